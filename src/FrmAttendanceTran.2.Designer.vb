@@ -1,0 +1,53 @@
+Partial Class FrmAttendanceTran
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents lblUserName As System.Windows.Forms.Label
+    Friend WithEvents TxtOper_Pass As System.Windows.Forms.TextBox
+    Public WithEvents cmdfocus As System.Windows.Forms.Button
+    Friend WithEvents PanelSavMast As System.Windows.Forms.Panel
+    Friend WithEvents PhotoPicture1 As System.Windows.Forms.PictureBox
+    Public WithEvents cmdphotoclear As System.Windows.Forms.Button
+    Public WithEvents cmdSnap As System.Windows.Forms.Button
+    Public WithEvents cmdCamara As System.Windows.Forms.Button
+    Public WithEvents cmdFile As System.Windows.Forms.Button
+    Friend WithEvents PanelColMode As System.Windows.Forms.Panel
+    Public WithEvents TxtEndHrs As System.Windows.Forms.TextBox
+    Public WithEvents TxtStartHrs As System.Windows.Forms.TextBox
+    Public WithEvents Label19 As System.Windows.Forms.Label
+    Public WithEvents Label17 As System.Windows.Forms.Label
+    Public WithEvents CboVehicle As System.Windows.Forms.ComboBox
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Public WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents CboShift As System.Windows.Forms.ComboBox
+    Public WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents DtpDate As System.Windows.Forms.DateTimePicker
+    Public WithEvents cmdPwdClear As System.Windows.Forms.Button
+    Public WithEvents cmdlostfocus As System.Windows.Forms.Button
+    Friend WithEvents lblUserCode As System.Windows.Forms.Label
+    Friend WithEvents LstAdd As System.Windows.Forms.ListView
+    Friend WithEvents dtpprintdate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents PhotoPicture As System.Windows.Forms.PictureBox
+    Public WithEvents cmdCloseCamara As System.Windows.Forms.Button
+    Friend WithEvents PhotoPictureEmp As System.Windows.Forms.PictureBox
+    Friend WithEvents DtpToDate As System.Windows.Forms.DateTimePicker
+    Public WithEvents CmdDelete As System.Windows.Forms.Button
+    Public WithEvents CmdAdd As System.Windows.Forms.Button
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Public WithEvents CmdExit As System.Windows.Forms.Button
+    Public WithEvents CmdSave As System.Windows.Forms.Button
+    Public WithEvents CmdView As System.Windows.Forms.Button
+    Public WithEvents CmdEdit As System.Windows.Forms.Button
+    Friend WithEvents CmdBack As System.Windows.Forms.Button
+    Friend WithEvents SKPrint As System.Drawing.Printing.PrintDocument
+    Friend WithEvents SKTimer As System.Windows.Forms.Timer
+    Public WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents SKOpenFileDialog As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents SKPrintDialog As System.Windows.Forms.PrintDialog
+    Friend WithEvents DtpFrDate As System.Windows.Forms.DateTimePicker
+    Public WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents cboPost As System.Windows.Forms.ComboBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+End Class

@@ -1,0 +1,49 @@
+Partial Class FrmAttendanceTran
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents cboStaff As System.Windows.Forms.ComboBox
+    Friend WithEvents DtpRecDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents CboBranch1 As System.Windows.Forms.ComboBox
+    Friend WithEvents DtpChkDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents DtpDate1 As System.Windows.Forms.DateTimePicker
+    Public WithEvents Label8 As System.Windows.Forms.Label
+    Public WithEvents TxtRemarks As System.Windows.Forms.TextBox
+    Friend WithEvents DataGrid As C1.Win.C1FlexGrid.C1FlexGrid
+    Public WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents CboInOut As System.Windows.Forms.ComboBox
+    Friend WithEvents CboStaff1 As System.Windows.Forms.ComboBox
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Public WithEvents cmdBulkAttnd As System.Windows.Forms.Button
+    Friend WithEvents MsfBulk As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents DtpIn As System.Windows.Forms.DateTimePicker
+    Friend WithEvents DtpInTime As System.Windows.Forms.DateTimePicker
+    Friend WithEvents DtpOut As System.Windows.Forms.DateTimePicker
+    Friend WithEvents DtpOutTime As System.Windows.Forms.DateTimePicker
+    Friend WithEvents DtpCapFile As System.Windows.Forms.DateTimePicker
+    Public WithEvents CmdImport As System.Windows.Forms.Button
+    Friend WithEvents LblProcess As System.Windows.Forms.Label
+    Friend WithEvents LblHelp As System.Windows.Forms.Label
+    Friend WithEvents cboDepartment As System.Windows.Forms.ComboBox
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Public WithEvents TxtRemarksOn As System.Windows.Forms.TextBox
+    Public WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents DtpOnDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents FrameAttnd As System.Windows.Forms.Panel
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents CboStaffOn As System.Windows.Forms.ComboBox
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents CboDesignationOn As System.Windows.Forms.ComboBox
+    Public WithEvents CmdMaster As System.Windows.Forms.Button
+    Friend WithEvents LblHrs As System.Windows.Forms.Label
+    Friend WithEvents Label31 As System.Windows.Forms.Label
+    Friend WithEvents Label30 As System.Windows.Forms.Label
+    Friend WithEvents DtpSOutTime As System.Windows.Forms.DateTimePicker
+    Friend WithEvents DtpSInTime As System.Windows.Forms.DateTimePicker
+    Friend WithEvents DtpFOutTime As System.Windows.Forms.DateTimePicker
+    Friend WithEvents DtpFInTime As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+End Class

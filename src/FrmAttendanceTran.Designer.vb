@@ -1,0 +1,1438 @@
+Partial Class FrmAttendanceTran
+    Inherits System.Windows.Forms.Form
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FrmAttendanceTran))
+        Me.Label5 = New System.Windows.Forms.Label()
+        Me.lblUserName = New System.Windows.Forms.Label()
+        Me.TxtOper_Pass = New System.Windows.Forms.TextBox()
+        Me.cmdfocus = New System.Windows.Forms.Button()
+        Me.PanelSavMast = New System.Windows.Forms.Panel()
+        Me.FrameAttnd = New System.Windows.Forms.Panel()
+        Me.CboDepartOn = New System.Windows.Forms.ComboBox()
+        Me.Label18 = New System.Windows.Forms.Label()
+        Me.ChkWeekOff = New System.Windows.Forms.CheckBox()
+        Me.Label15 = New System.Windows.Forms.Label()
+        Me.CboStaffOn = New System.Windows.Forms.ComboBox()
+        Me.Label12 = New System.Windows.Forms.Label()
+        Me.CboDesignationOn = New System.Windows.Forms.ComboBox()
+        Me.CmdMaster = New System.Windows.Forms.Button()
+        Me.Label13 = New System.Windows.Forms.Label()
+        Me.TxtRemarksOn = New System.Windows.Forms.TextBox()
+        Me.DtpOnDate = New System.Windows.Forms.DateTimePicker()
+        Me.LblHrs = New System.Windows.Forms.Label()
+        Me.Label31 = New System.Windows.Forms.Label()
+        Me.Label30 = New System.Windows.Forms.Label()
+        Me.DtpSOutTime = New System.Windows.Forms.DateTimePicker()
+        Me.DtpSInTime = New System.Windows.Forms.DateTimePicker()
+        Me.DtpFOutTime = New System.Windows.Forms.DateTimePicker()
+        Me.DtpFInTime = New System.Windows.Forms.DateTimePicker()
+        Me.Label27 = New System.Windows.Forms.Label()
+        Me.Label29 = New System.Windows.Forms.Label()
+        Me.Label28 = New System.Windows.Forms.Label()
+        Me.Label14 = New System.Windows.Forms.Label()
+        Me.Label8 = New System.Windows.Forms.Label()
+        Me.PhotoPicture1 = New System.Windows.Forms.PictureBox()
+        Me.cmdphotoclear = New System.Windows.Forms.Button()
+        Me.cmdSnap = New System.Windows.Forms.Button()
+        Me.cmdCamara = New System.Windows.Forms.Button()
+        Me.CboShift = New System.Windows.Forms.ComboBox()
+        Me.cmdFile = New System.Windows.Forms.Button()
+        Me.PanelColMode = New System.Windows.Forms.Panel()
+        Me.cmdBulkAttnd = New System.Windows.Forms.Button()
+        Me.Label9 = New System.Windows.Forms.Label()
+        Me.CboInOut = New System.Windows.Forms.ComboBox()
+        Me.CboBranch1 = New System.Windows.Forms.ComboBox()
+        Me.TxtRemarks = New System.Windows.Forms.TextBox()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.Label23 = New System.Windows.Forms.Label()
+        Me.DtpDate = New System.Windows.Forms.DateTimePicker()
+        Me.cmdPwdClear = New System.Windows.Forms.Button()
+        Me.Label26 = New System.Windows.Forms.Label()
+        Me.cboStaff = New System.Windows.Forms.ComboBox()
+        Me.Label2 = New System.Windows.Forms.Label()
+        Me.cboPost = New System.Windows.Forms.ComboBox()
+        Me.Label3 = New System.Windows.Forms.Label()
+        Me.CboDepart = New System.Windows.Forms.ComboBox()
+        Me.Label16 = New System.Windows.Forms.Label()
+        Me.cmdlostfocus = New System.Windows.Forms.Button()
+        Me.lblUserCode = New System.Windows.Forms.Label()
+        Me.LstAdd = New System.Windows.Forms.ListView()
+        Me.dtpprintdate = New System.Windows.Forms.DateTimePicker()
+        Me.PhotoPicture = New System.Windows.Forms.PictureBox()
+        Me.cmdCloseCamara = New System.Windows.Forms.Button()
+        Me.PhotoPictureEmp = New System.Windows.Forms.PictureBox()
+        Me.TxtEndHrs = New System.Windows.Forms.TextBox()
+        Me.TxtStartHrs = New System.Windows.Forms.TextBox()
+        Me.Label19 = New System.Windows.Forms.Label()
+        Me.Label17 = New System.Windows.Forms.Label()
+        Me.CboVehicle = New System.Windows.Forms.ComboBox()
+        Me.Label7 = New System.Windows.Forms.Label()
+        Me.DtpToDate = New System.Windows.Forms.DateTimePicker()
+        Me.CmdDelete = New System.Windows.Forms.Button()
+        Me.CmdAdd = New System.Windows.Forms.Button()
+        Me.GroupBox4 = New System.Windows.Forms.GroupBox()
+        Me.CmdExit = New System.Windows.Forms.Button()
+        Me.CmdSave = New System.Windows.Forms.Button()
+        Me.CmdView = New System.Windows.Forms.Button()
+        Me.CmdEdit = New System.Windows.Forms.Button()
+        Me.CmdBack = New System.Windows.Forms.Button()
+        Me.SKPrint = New System.Drawing.Printing.PrintDocument()
+        Me.SKTimer = New System.Windows.Forms.Timer(Me.components)
+        Me.Label6 = New System.Windows.Forms.Label()
+        Me.SKOpenFileDialog = New System.Windows.Forms.OpenFileDialog()
+        Me.SKPrintDialog = New System.Windows.Forms.PrintDialog()
+        Me.DtpFrDate = New System.Windows.Forms.DateTimePicker()
+        Me.Label4 = New System.Windows.Forms.Label()
+        Me.GroupBox1 = New System.Windows.Forms.GroupBox()
+        Me.TxtBetweenDates = New System.Windows.Forms.TextBox()
+        Me.CboEqual = New System.Windows.Forms.ComboBox()
+        Me.ChkExcel = New System.Windows.Forms.CheckBox()
+        Me.cboDepartment = New System.Windows.Forms.ComboBox()
+        Me.Label11 = New System.Windows.Forms.Label()
+        Me.CmdImport = New System.Windows.Forms.Button()
+        Me.CboStaff1 = New System.Windows.Forms.ComboBox()
+        Me.Label10 = New System.Windows.Forms.Label()
+        Me.DtpDate1 = New System.Windows.Forms.DateTimePicker()
+        Me.DtpChkDate = New System.Windows.Forms.DateTimePicker()
+        Me.DtpCapFile = New System.Windows.Forms.DateTimePicker()
+        Me.DtpRecDate = New System.Windows.Forms.DateTimePicker()
+        Me.DataGrid = New C1.Win.C1FlexGrid.C1FlexGrid()
+        Me.MsfBulk = New C1.Win.C1FlexGrid.C1FlexGrid()
+        Me.DtpIn = New System.Windows.Forms.DateTimePicker()
+        Me.DtpInTime = New System.Windows.Forms.DateTimePicker()
+        Me.DtpOut = New System.Windows.Forms.DateTimePicker()
+        Me.DtpOutTime = New System.Windows.Forms.DateTimePicker()
+        Me.LblProcess = New System.Windows.Forms.Label()
+        Me.LblHelp = New System.Windows.Forms.Label()
+        Me.DataGridView1 = New System.Windows.Forms.DataGridView()
+        Me.PanelSavMast.SuspendLayout()
+        Me.FrameAttnd.SuspendLayout()
+        CType(Me.PhotoPicture1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.PanelColMode.SuspendLayout()
+        CType(Me.PhotoPicture, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.PhotoPictureEmp, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.GroupBox4.SuspendLayout()
+        Me.GroupBox1.SuspendLayout()
+        CType(Me.DataGrid, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.MsfBulk, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.DataGridView1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        'Label5
+        Me.Label5.AutoSize = True
+        Me.Label5.BackColor = System.Drawing.Color.Transparent
+        Me.Label5.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label5.ForeColor = System.Drawing.Color.Blue
+        Me.Label5.Location = New System.Drawing.Point(32, 20)
+        Me.Label5.Name = "Label5"
+        Me.Label5.Size = New System.Drawing.Size(70, 13)
+        Me.Label5.TabIndex = 220
+        Me.Label5.Text = "PASSWORD"
+        'lblUserName
+        Me.lblUserName.BackColor = System.Drawing.Color.Transparent
+        Me.lblUserName.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblUserName.ForeColor = System.Drawing.Color.Black
+        Me.lblUserName.Location = New System.Drawing.Point(6, 424)
+        Me.lblUserName.Name = "lblUserName"
+        Me.lblUserName.Size = New System.Drawing.Size(250, 20)
+        Me.lblUserName.TabIndex = 134
+        Me.lblUserName.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        'TxtOper_Pass
+        Me.TxtOper_Pass.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.TxtOper_Pass.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.TxtOper_Pass.Location = New System.Drawing.Point(111, 16)
+        Me.TxtOper_Pass.Name = "TxtOper_Pass"
+        Me.TxtOper_Pass.PasswordChar = Global.Microsoft.VisualBasic.ChrW(43)
+        Me.TxtOper_Pass.Size = New System.Drawing.Size(111, 20)
+        Me.TxtOper_Pass.TabIndex = 221
+        Me.TxtOper_Pass.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        'cmdfocus
+        Me.cmdfocus.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+            Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.cmdfocus.AutoEllipsis = True
+        Me.cmdfocus.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
+        Me.cmdfocus.BackColor = System.Drawing.Color.Transparent
+        Me.cmdfocus.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
+        Me.cmdfocus.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.cmdfocus.FlatAppearance.BorderColor = System.Drawing.Color.Red
+        Me.cmdfocus.FlatAppearance.BorderSize = 0
+        Me.cmdfocus.FlatAppearance.CheckedBackColor = System.Drawing.Color.Transparent
+        Me.cmdfocus.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.cmdfocus.Font = New System.Drawing.Font("Microsoft Sans Serif", 13.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.World, CType(0, Byte), True)
+        Me.cmdfocus.ForeColor = System.Drawing.Color.Red
+        Me.cmdfocus.Location = New System.Drawing.Point(623, 62)
+        Me.cmdfocus.Name = "cmdfocus"
+        Me.cmdfocus.Padding = New System.Windows.Forms.Padding(0, 0, 14, 9)
+        Me.cmdfocus.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.cmdfocus.Size = New System.Drawing.Size(127, 0)
+        Me.cmdfocus.TabIndex = 174
+        Me.cmdfocus.Text = "E&xit"
+        Me.cmdfocus.UseVisualStyleBackColor = False
+        Me.cmdfocus.Visible = False
+        'PanelSavMast
+        Me.PanelSavMast.BackColor = System.Drawing.Color.Transparent
+        Me.PanelSavMast.Controls.Add(Me.FrameAttnd)
+        Me.PanelSavMast.Controls.Add(Me.Label8)
+        Me.PanelSavMast.Controls.Add(Me.PhotoPicture1)
+        Me.PanelSavMast.Controls.Add(Me.cmdphotoclear)
+        Me.PanelSavMast.Controls.Add(Me.cmdSnap)
+        Me.PanelSavMast.Controls.Add(Me.cmdCamara)
+        Me.PanelSavMast.Controls.Add(Me.CboShift)
+        Me.PanelSavMast.Controls.Add(Me.cmdFile)
+        Me.PanelSavMast.Controls.Add(Me.PanelColMode)
+        Me.PanelSavMast.Controls.Add(Me.lblUserName)
+        Me.PanelSavMast.Controls.Add(Me.cmdfocus)
+        Me.PanelSavMast.Controls.Add(Me.cmdlostfocus)
+        Me.PanelSavMast.Controls.Add(Me.lblUserCode)
+        Me.PanelSavMast.Controls.Add(Me.LstAdd)
+        Me.PanelSavMast.Controls.Add(Me.dtpprintdate)
+        Me.PanelSavMast.Controls.Add(Me.PhotoPicture)
+        Me.PanelSavMast.Controls.Add(Me.cmdCloseCamara)
+        Me.PanelSavMast.Controls.Add(Me.PhotoPictureEmp)
+        Me.PanelSavMast.Enabled = False
+        Me.PanelSavMast.Location = New System.Drawing.Point(13, 76)
+        Me.PanelSavMast.Name = "PanelSavMast"
+        Me.PanelSavMast.Size = New System.Drawing.Size(757, 250)
+        Me.PanelSavMast.TabIndex = 222
+        'FrameAttnd
+        Me.FrameAttnd.BackColor = System.Drawing.Color.Transparent
+        Me.FrameAttnd.Controls.Add(Me.CboDepartOn)
+        Me.FrameAttnd.Controls.Add(Me.Label18)
+        Me.FrameAttnd.Controls.Add(Me.ChkWeekOff)
+        Me.FrameAttnd.Controls.Add(Me.Label15)
+        Me.FrameAttnd.Controls.Add(Me.CboStaffOn)
+        Me.FrameAttnd.Controls.Add(Me.Label12)
+        Me.FrameAttnd.Controls.Add(Me.CboDesignationOn)
+        Me.FrameAttnd.Controls.Add(Me.CmdMaster)
+        Me.FrameAttnd.Controls.Add(Me.Label13)
+        Me.FrameAttnd.Controls.Add(Me.TxtRemarksOn)
+        Me.FrameAttnd.Controls.Add(Me.DtpOnDate)
+        Me.FrameAttnd.Controls.Add(Me.LblHrs)
+        Me.FrameAttnd.Controls.Add(Me.Label31)
+        Me.FrameAttnd.Controls.Add(Me.Label30)
+        Me.FrameAttnd.Controls.Add(Me.DtpSOutTime)
+        Me.FrameAttnd.Controls.Add(Me.DtpSInTime)
+        Me.FrameAttnd.Controls.Add(Me.DtpFOutTime)
+        Me.FrameAttnd.Controls.Add(Me.DtpFInTime)
+        Me.FrameAttnd.Controls.Add(Me.Label27)
+        Me.FrameAttnd.Controls.Add(Me.Label29)
+        Me.FrameAttnd.Controls.Add(Me.Label28)
+        Me.FrameAttnd.Controls.Add(Me.Label14)
+        Me.FrameAttnd.Location = New System.Drawing.Point(6, 1)
+        Me.FrameAttnd.Name = "FrameAttnd"
+        Me.FrameAttnd.Size = New System.Drawing.Size(329, 243)
+        Me.FrameAttnd.TabIndex = 356
+        Me.FrameAttnd.Visible = False
+        'CboDepartOn
+        Me.CboDepartOn.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.CboDepartOn.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.CboDepartOn.FormattingEnabled = True
+        Me.CboDepartOn.Location = New System.Drawing.Point(80, 75)
+        Me.CboDepartOn.Name = "CboDepartOn"
+        Me.CboDepartOn.Size = New System.Drawing.Size(242, 21)
+        Me.CboDepartOn.TabIndex = 692
+        'Label18
+        Me.Label18.AutoSize = True
+        Me.Label18.BackColor = System.Drawing.Color.Transparent
+        Me.Label18.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label18.ForeColor = System.Drawing.Color.Blue
+        Me.Label18.Location = New System.Drawing.Point(4, 79)
+        Me.Label18.Name = "Label18"
+        Me.Label18.Size = New System.Drawing.Size(82, 13)
+        Me.Label18.TabIndex = 693
+        Me.Label18.Text = "DEPARTMENT"
+        'ChkWeekOff
+        Me.ChkWeekOff.AutoSize = True
+        Me.ChkWeekOff.Location = New System.Drawing.Point(181, 9)
+        Me.ChkWeekOff.Name = "ChkWeekOff"
+        Me.ChkWeekOff.Size = New System.Drawing.Size(142, 17)
+        Me.ChkWeekOff.TabIndex = 691
+        Me.ChkWeekOff.Text = "With Out Week Off Staff"
+        Me.ChkWeekOff.UseVisualStyleBackColor = True
+        'Label15
+        Me.Label15.AutoSize = True
+        Me.Label15.BackColor = System.Drawing.Color.Transparent
+        Me.Label15.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label15.ForeColor = System.Drawing.Color.Blue
+        Me.Label15.Location = New System.Drawing.Point(4, 102)
+        Me.Label15.Name = "Label15"
+        Me.Label15.Size = New System.Drawing.Size(36, 13)
+        Me.Label15.TabIndex = 690
+        Me.Label15.Text = "DATE"
+        'CboStaffOn
+        Me.CboStaffOn.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.CboStaffOn.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.CboStaffOn.FormattingEnabled = True
+        Me.CboStaffOn.Location = New System.Drawing.Point(80, 31)
+        Me.CboStaffOn.Name = "CboStaffOn"
+        Me.CboStaffOn.Size = New System.Drawing.Size(242, 21)
+        Me.CboStaffOn.TabIndex = 686
+        'Label12
+        Me.Label12.AutoSize = True
+        Me.Label12.BackColor = System.Drawing.Color.Transparent
+        Me.Label12.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label12.ForeColor = System.Drawing.Color.Blue
+        Me.Label12.Location = New System.Drawing.Point(4, 35)
+        Me.Label12.Name = "Label12"
+        Me.Label12.Size = New System.Drawing.Size(40, 13)
+        Me.Label12.TabIndex = 687
+        Me.Label12.Text = "STAFF"
+        'CboDesignationOn
+        Me.CboDesignationOn.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.CboDesignationOn.DropDownStyle = System.Windows.Forms.ComboBoxStyle.Simple
+        Me.CboDesignationOn.Enabled = False
+        Me.CboDesignationOn.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.CboDesignationOn.FormattingEnabled = True
+        Me.CboDesignationOn.Location = New System.Drawing.Point(80, 53)
+        Me.CboDesignationOn.Name = "CboDesignationOn"
+        Me.CboDesignationOn.Size = New System.Drawing.Size(170, 21)
+        Me.CboDesignationOn.TabIndex = 689
+        'CmdMaster
+        Me.CmdMaster.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+            Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CmdMaster.AutoEllipsis = True
+        Me.CmdMaster.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
+        Me.CmdMaster.BackColor = System.Drawing.Color.LightGray
+        Me.CmdMaster.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
+        Me.CmdMaster.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CmdMaster.FlatAppearance.BorderColor = System.Drawing.Color.DeepSkyBlue
+        Me.CmdMaster.FlatAppearance.CheckedBackColor = System.Drawing.Color.Transparent
+        Me.CmdMaster.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.CmdMaster.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.CmdMaster.ForeColor = System.Drawing.Color.Blue
+        Me.CmdMaster.Image = CType(resources.GetObject("CmdMaster.Image"), System.Drawing.Image)
+        Me.CmdMaster.Location = New System.Drawing.Point(280, 212)
+        Me.CmdMaster.Name = "CmdMaster"
+        Me.CmdMaster.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.CmdMaster.Size = New System.Drawing.Size(42, 23)
+        Me.CmdMaster.TabIndex = 685
+        Me.CmdMaster.Text = "EXIT"
+        Me.CmdMaster.UseVisualStyleBackColor = False
+        'Label13
+        Me.Label13.AutoSize = True
+        Me.Label13.BackColor = System.Drawing.Color.Transparent
+        Me.Label13.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label13.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label13.ForeColor = System.Drawing.Color.Blue
+        Me.Label13.Location = New System.Drawing.Point(4, 217)
+        Me.Label13.Name = "Label13"
+        Me.Label13.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Label13.Size = New System.Drawing.Size(60, 13)
+        Me.Label13.TabIndex = 329
+        Me.Label13.Text = "REMARKS"
+        'TxtRemarksOn
+        Me.TxtRemarksOn.AcceptsReturn = True
+        Me.TxtRemarksOn.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.TxtRemarksOn.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.TxtRemarksOn.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.TxtRemarksOn.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.TxtRemarksOn.Location = New System.Drawing.Point(80, 212)
+        Me.TxtRemarksOn.MaxLength = 0
+        Me.TxtRemarksOn.Name = "TxtRemarksOn"
+        Me.TxtRemarksOn.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.TxtRemarksOn.Size = New System.Drawing.Size(199, 22)
+        Me.TxtRemarksOn.TabIndex = 348
+        'DtpOnDate
+        Me.DtpOnDate.CustomFormat = "dd/MMM/yyyy"
+        Me.DtpOnDate.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.DtpOnDate.Format = System.Windows.Forms.DateTimePickerFormat.Custom
+        Me.DtpOnDate.Location = New System.Drawing.Point(80, 97)
+        Me.DtpOnDate.Name = "DtpOnDate"
+        Me.DtpOnDate.Size = New System.Drawing.Size(242, 22)
+        Me.DtpOnDate.TabIndex = 303
+        'LblHrs
+        Me.LblHrs.AutoSize = True
+        Me.LblHrs.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.LblHrs.ForeColor = System.Drawing.Color.Blue
+        Me.LblHrs.Location = New System.Drawing.Point(195, 105)
+        Me.LblHrs.Name = "LblHrs"
+        Me.LblHrs.Size = New System.Drawing.Size(0, 13)
+        Me.LblHrs.TabIndex = 681
+        'Label31
+        Me.Label31.AutoSize = True
+        Me.Label31.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label31.ForeColor = System.Drawing.Color.Blue
+        Me.Label31.Location = New System.Drawing.Point(4, 194)
+        Me.Label31.Name = "Label31"
+        Me.Label31.Size = New System.Drawing.Size(77, 13)
+        Me.Label31.TabIndex = 680
+        Me.Label31.Text = "2 nd Out_Time"
+        'Label30
+        Me.Label30.AutoSize = True
+        Me.Label30.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label30.ForeColor = System.Drawing.Color.Blue
+        Me.Label30.Location = New System.Drawing.Point(4, 148)
+        Me.Label30.Name = "Label30"
+        Me.Label30.Size = New System.Drawing.Size(73, 13)
+        Me.Label30.TabIndex = 679
+        Me.Label30.Text = "1 st Out_Time"
+        'DtpSOutTime
+        Me.DtpSOutTime.CustomFormat = "hh:mm tt"
+        Me.DtpSOutTime.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.DtpSOutTime.Format = System.Windows.Forms.DateTimePickerFormat.Custom
+        Me.DtpSOutTime.Location = New System.Drawing.Point(80, 189)
+        Me.DtpSOutTime.Name = "DtpSOutTime"
+        Me.DtpSOutTime.ShowCheckBox = True
+        Me.DtpSOutTime.Size = New System.Drawing.Size(242, 22)
+        Me.DtpSOutTime.TabIndex = 674
+        'DtpSInTime
+        Me.DtpSInTime.CustomFormat = "hh:mm tt"
+        Me.DtpSInTime.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.DtpSInTime.Format = System.Windows.Forms.DateTimePickerFormat.Custom
+        Me.DtpSInTime.Location = New System.Drawing.Point(80, 166)
+        Me.DtpSInTime.Name = "DtpSInTime"
+        Me.DtpSInTime.ShowCheckBox = True
+        Me.DtpSInTime.Size = New System.Drawing.Size(242, 22)
+        Me.DtpSInTime.TabIndex = 673
+        'DtpFOutTime
+        Me.DtpFOutTime.CustomFormat = "hh:mm tt"
+        Me.DtpFOutTime.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.DtpFOutTime.Format = System.Windows.Forms.DateTimePickerFormat.Custom
+        Me.DtpFOutTime.Location = New System.Drawing.Point(80, 143)
+        Me.DtpFOutTime.Name = "DtpFOutTime"
+        Me.DtpFOutTime.ShowCheckBox = True
+        Me.DtpFOutTime.Size = New System.Drawing.Size(242, 22)
+        Me.DtpFOutTime.TabIndex = 672
+        'DtpFInTime
+        Me.DtpFInTime.CustomFormat = "hh:mm tt"
+        Me.DtpFInTime.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.DtpFInTime.Format = System.Windows.Forms.DateTimePickerFormat.Custom
+        Me.DtpFInTime.Location = New System.Drawing.Point(80, 120)
+        Me.DtpFInTime.Name = "DtpFInTime"
+        Me.DtpFInTime.ShowCheckBox = True
+        Me.DtpFInTime.Size = New System.Drawing.Size(242, 22)
+        Me.DtpFInTime.TabIndex = 671
+        'Label27
+        Me.Label27.BackColor = System.Drawing.Color.Transparent
+        Me.Label27.Font = New System.Drawing.Font("Times New Roman", 14.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label27.ForeColor = System.Drawing.Color.Blue
+        Me.Label27.Location = New System.Drawing.Point(3, 3)
+        Me.Label27.Name = "Label27"
+        Me.Label27.Size = New System.Drawing.Size(172, 31)
+        Me.Label27.TabIndex = 14
+        Me.Label27.Text = "ON DUTY UPDATE"
+        Me.Label27.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        'Label29
+        Me.Label29.AutoSize = True
+        Me.Label29.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label29.ForeColor = System.Drawing.Color.Blue
+        Me.Label29.Location = New System.Drawing.Point(4, 171)
+        Me.Label29.Name = "Label29"
+        Me.Label29.Size = New System.Drawing.Size(66, 13)
+        Me.Label29.TabIndex = 678
+        Me.Label29.Text = "2nd In_Time"
+        'Label28
+        Me.Label28.AutoSize = True
+        Me.Label28.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label28.ForeColor = System.Drawing.Color.Blue
+        Me.Label28.Location = New System.Drawing.Point(4, 125)
+        Me.Label28.Name = "Label28"
+        Me.Label28.Size = New System.Drawing.Size(65, 13)
+        Me.Label28.TabIndex = 677
+        Me.Label28.Text = "1 st In_Time"
+        'Label14
+        Me.Label14.AutoSize = True
+        Me.Label14.BackColor = System.Drawing.Color.Transparent
+        Me.Label14.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label14.ForeColor = System.Drawing.Color.Blue
+        Me.Label14.Location = New System.Drawing.Point(4, 57)
+        Me.Label14.Name = "Label14"
+        Me.Label14.Size = New System.Drawing.Size(81, 13)
+        Me.Label14.TabIndex = 688
+        Me.Label14.Text = "DESIGNATION"
+        'Label8
+        Me.Label8.AutoSize = True
+        Me.Label8.BackColor = System.Drawing.Color.Transparent
+        Me.Label8.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label8.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label8.ForeColor = System.Drawing.Color.Blue
+        Me.Label8.Location = New System.Drawing.Point(418, 173)
+        Me.Label8.Name = "Label8"
+        Me.Label8.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Label8.Size = New System.Drawing.Size(38, 13)
+        Me.Label8.TabIndex = 349
+        Me.Label8.Text = "SHIFT"
+        Me.Label8.Visible = False
+        'PhotoPicture1
+        Me.PhotoPicture1.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
+        Me.PhotoPicture1.Image = CType(resources.GetObject("PhotoPicture1.Image"), System.Drawing.Image)
+        Me.PhotoPicture1.Location = New System.Drawing.Point(621, 246)
+        Me.PhotoPicture1.Name = "PhotoPicture1"
+        Me.PhotoPicture1.Size = New System.Drawing.Size(132, 131)
+        Me.PhotoPicture1.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
+        Me.PhotoPicture1.TabIndex = 202
+        Me.PhotoPicture1.TabStop = False
+        Me.PhotoPicture1.Visible = False
+        'cmdphotoclear
+        Me.cmdphotoclear.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+            Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.cmdphotoclear.AutoEllipsis = True
+        Me.cmdphotoclear.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
+        Me.cmdphotoclear.BackColor = System.Drawing.Color.LightGray
+        Me.cmdphotoclear.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
+        Me.cmdphotoclear.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.cmdphotoclear.FlatAppearance.BorderColor = System.Drawing.Color.Red
+        Me.cmdphotoclear.FlatAppearance.BorderSize = 0
+        Me.cmdphotoclear.FlatAppearance.CheckedBackColor = System.Drawing.Color.Transparent
+        Me.cmdphotoclear.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cmdphotoclear.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.cmdphotoclear.Image = CType(resources.GetObject("cmdphotoclear.Image"), System.Drawing.Image)
+        Me.cmdphotoclear.Location = New System.Drawing.Point(686, 417)
+        Me.cmdphotoclear.Name = "cmdphotoclear"
+        Me.cmdphotoclear.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.cmdphotoclear.Size = New System.Drawing.Size(65, 0)
+        Me.cmdphotoclear.TabIndex = 201
+        Me.cmdphotoclear.Text = "Clear"
+        Me.cmdphotoclear.UseVisualStyleBackColor = False
+        'cmdSnap
+        Me.cmdSnap.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+            Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.cmdSnap.AutoEllipsis = True
+        Me.cmdSnap.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
+        Me.cmdSnap.BackColor = System.Drawing.Color.LightGray
+        Me.cmdSnap.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
+        Me.cmdSnap.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.cmdSnap.FlatAppearance.BorderColor = System.Drawing.Color.Red
+        Me.cmdSnap.FlatAppearance.BorderSize = 0
+        Me.cmdSnap.FlatAppearance.CheckedBackColor = System.Drawing.Color.Transparent
+        Me.cmdSnap.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cmdSnap.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.cmdSnap.Image = CType(resources.GetObject("cmdSnap.Image"), System.Drawing.Image)
+        Me.cmdSnap.Location = New System.Drawing.Point(619, 417)
+        Me.cmdSnap.Name = "cmdSnap"
+        Me.cmdSnap.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.cmdSnap.Size = New System.Drawing.Size(65, 0)
+        Me.cmdSnap.TabIndex = 200
+        Me.cmdSnap.Text = "Snap"
+        Me.cmdSnap.UseVisualStyleBackColor = False
+        'cmdCamara
+        Me.cmdCamara.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+            Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.cmdCamara.AutoEllipsis = True
+        Me.cmdCamara.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
+        Me.cmdCamara.BackColor = System.Drawing.Color.LightGray
+        Me.cmdCamara.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
+        Me.cmdCamara.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.cmdCamara.FlatAppearance.BorderColor = System.Drawing.Color.Red
+        Me.cmdCamara.FlatAppearance.BorderSize = 0
+        Me.cmdCamara.FlatAppearance.CheckedBackColor = System.Drawing.Color.Transparent
+        Me.cmdCamara.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cmdCamara.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.cmdCamara.Image = CType(resources.GetObject("cmdCamara.Image"), System.Drawing.Image)
+        Me.cmdCamara.Location = New System.Drawing.Point(687, 386)
+        Me.cmdCamara.Name = "cmdCamara"
+        Me.cmdCamara.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.cmdCamara.Size = New System.Drawing.Size(65, 0)
+        Me.cmdCamara.TabIndex = 199
+        Me.cmdCamara.Text = "Camara"
+        Me.cmdCamara.UseVisualStyleBackColor = False
+        'CboShift
+        Me.CboShift.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.CboShift.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.CboShift.FormattingEnabled = True
+        Me.CboShift.Location = New System.Drawing.Point(497, 165)
+        Me.CboShift.Name = "CboShift"
+        Me.CboShift.Size = New System.Drawing.Size(229, 24)
+        Me.CboShift.TabIndex = 328
+        Me.CboShift.Visible = False
+        'cmdFile
+        Me.cmdFile.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+            Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.cmdFile.AutoEllipsis = True
+        Me.cmdFile.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
+        Me.cmdFile.BackColor = System.Drawing.Color.LightGray
+        Me.cmdFile.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
+        Me.cmdFile.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.cmdFile.FlatAppearance.BorderColor = System.Drawing.Color.Red
+        Me.cmdFile.FlatAppearance.BorderSize = 0
+        Me.cmdFile.FlatAppearance.CheckedBackColor = System.Drawing.Color.Transparent
+        Me.cmdFile.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cmdFile.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.cmdFile.Image = CType(resources.GetObject("cmdFile.Image"), System.Drawing.Image)
+        Me.cmdFile.Location = New System.Drawing.Point(620, 386)
+        Me.cmdFile.Name = "cmdFile"
+        Me.cmdFile.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.cmdFile.Size = New System.Drawing.Size(65, 0)
+        Me.cmdFile.TabIndex = 198
+        Me.cmdFile.Text = "File"
+        Me.cmdFile.UseVisualStyleBackColor = False
+        'PanelColMode
+        Me.PanelColMode.Controls.Add(Me.cmdBulkAttnd)
+        Me.PanelColMode.Controls.Add(Me.Label9)
+        Me.PanelColMode.Controls.Add(Me.CboInOut)
+        Me.PanelColMode.Controls.Add(Me.CboBranch1)
+        Me.PanelColMode.Controls.Add(Me.TxtRemarks)
+        Me.PanelColMode.Controls.Add(Me.Label1)
+        Me.PanelColMode.Controls.Add(Me.Label23)
+        Me.PanelColMode.Controls.Add(Me.DtpDate)
+        Me.PanelColMode.Controls.Add(Me.cmdPwdClear)
+        Me.PanelColMode.Controls.Add(Me.Label26)
+        Me.PanelColMode.Controls.Add(Me.cboStaff)
+        Me.PanelColMode.Controls.Add(Me.Label2)
+        Me.PanelColMode.Controls.Add(Me.cboPost)
+        Me.PanelColMode.Controls.Add(Me.Label3)
+        Me.PanelColMode.Controls.Add(Me.CboDepart)
+        Me.PanelColMode.Controls.Add(Me.Label16)
+        Me.PanelColMode.Location = New System.Drawing.Point(6, 7)
+        Me.PanelColMode.Name = "PanelColMode"
+        Me.PanelColMode.Size = New System.Drawing.Size(329, 243)
+        Me.PanelColMode.TabIndex = 197
+        'cmdBulkAttnd
+        Me.cmdBulkAttnd.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+            Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.cmdBulkAttnd.AutoEllipsis = True
+        Me.cmdBulkAttnd.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
+        Me.cmdBulkAttnd.BackColor = System.Drawing.Color.Transparent
+        Me.cmdBulkAttnd.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
+        Me.cmdBulkAttnd.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.cmdBulkAttnd.FlatAppearance.BorderColor = System.Drawing.Color.DeepSkyBlue
+        Me.cmdBulkAttnd.FlatAppearance.CheckedBackColor = System.Drawing.Color.Transparent
+        Me.cmdBulkAttnd.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.cmdBulkAttnd.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cmdBulkAttnd.ForeColor = System.Drawing.Color.Blue
+        Me.cmdBulkAttnd.Image = CType(resources.GetObject("cmdBulkAttnd.Image"), System.Drawing.Image)
+        Me.cmdBulkAttnd.Location = New System.Drawing.Point(230, 129)
+        Me.cmdBulkAttnd.Name = "cmdBulkAttnd"
+        Me.cmdBulkAttnd.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.cmdBulkAttnd.Size = New System.Drawing.Size(87, 28)
+        Me.cmdBulkAttnd.TabIndex = 355
+        Me.cmdBulkAttnd.Text = "Bulk Attnd"
+        Me.cmdBulkAttnd.UseVisualStyleBackColor = False
+        Me.cmdBulkAttnd.Visible = False
+        'Label9
+        Me.Label9.AutoSize = True
+        Me.Label9.BackColor = System.Drawing.Color.Transparent
+        Me.Label9.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label9.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label9.ForeColor = System.Drawing.Color.Blue
+        Me.Label9.Location = New System.Drawing.Point(13, 137)
+        Me.Label9.Name = "Label9"
+        Me.Label9.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Label9.Size = New System.Drawing.Size(52, 13)
+        Me.Label9.TabIndex = 351
+        Me.Label9.Text = "IN / OUT"
+        'CboInOut
+        Me.CboInOut.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.CboInOut.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.CboInOut.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.CboInOut.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.CboInOut.FormattingEnabled = True
+        Me.CboInOut.Location = New System.Drawing.Point(92, 131)
+        Me.CboInOut.Name = "CboInOut"
+        Me.CboInOut.Size = New System.Drawing.Size(132, 24)
+        Me.CboInOut.TabIndex = 350
+        'CboBranch1
+        Me.CboBranch1.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.CboBranch1.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.CboBranch1.FormattingEnabled = True
+        Me.CboBranch1.Location = New System.Drawing.Point(92, 5)
+        Me.CboBranch1.Name = "CboBranch1"
+        Me.CboBranch1.Size = New System.Drawing.Size(229, 23)
+        Me.CboBranch1.TabIndex = 332
+        'TxtRemarks
+        Me.TxtRemarks.AcceptsReturn = True
+        Me.TxtRemarks.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.TxtRemarks.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.TxtRemarks.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.TxtRemarks.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.TxtRemarks.Location = New System.Drawing.Point(92, 165)
+        Me.TxtRemarks.MaxLength = 0
+        Me.TxtRemarks.Name = "TxtRemarks"
+        Me.TxtRemarks.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.TxtRemarks.Size = New System.Drawing.Size(229, 26)
+        Me.TxtRemarks.TabIndex = 348
+        'Label1
+        Me.Label1.AutoSize = True
+        Me.Label1.BackColor = System.Drawing.Color.Transparent
+        Me.Label1.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label1.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label1.ForeColor = System.Drawing.Color.Blue
+        Me.Label1.Location = New System.Drawing.Point(13, 172)
+        Me.Label1.Name = "Label1"
+        Me.Label1.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Label1.Size = New System.Drawing.Size(60, 13)
+        Me.Label1.TabIndex = 329
+        Me.Label1.Text = "REMARKS"
+        'Label23
+        Me.Label23.AutoSize = True
+        Me.Label23.BackColor = System.Drawing.Color.Transparent
+        Me.Label23.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label23.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label23.ForeColor = System.Drawing.Color.Blue
+        Me.Label23.Location = New System.Drawing.Point(13, 206)
+        Me.Label23.Name = "Label23"
+        Me.Label23.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Label23.Size = New System.Drawing.Size(33, 13)
+        Me.Label23.TabIndex = 305
+        Me.Label23.Text = "TIME"
+        'DtpDate
+        Me.DtpDate.CustomFormat = "dd/MMM/yyyy   hh : mm tt"
+        Me.DtpDate.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.DtpDate.Format = System.Windows.Forms.DateTimePickerFormat.Custom
+        Me.DtpDate.Location = New System.Drawing.Point(92, 201)
+        Me.DtpDate.Name = "DtpDate"
+        Me.DtpDate.Size = New System.Drawing.Size(229, 22)
+        Me.DtpDate.TabIndex = 303
+        'cmdPwdClear
+        Me.cmdPwdClear.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+            Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.cmdPwdClear.AutoEllipsis = True
+        Me.cmdPwdClear.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
+        Me.cmdPwdClear.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.cmdPwdClear.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
+        Me.cmdPwdClear.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.cmdPwdClear.FlatAppearance.BorderColor = System.Drawing.Color.Red
+        Me.cmdPwdClear.FlatAppearance.BorderSize = 0
+        Me.cmdPwdClear.FlatAppearance.CheckedBackColor = System.Drawing.Color.Transparent
+        Me.cmdPwdClear.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.cmdPwdClear.Font = New System.Drawing.Font("Arial", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cmdPwdClear.ForeColor = System.Drawing.Color.Black
+        Me.cmdPwdClear.Image = CType(resources.GetObject("cmdPwdClear.Image"), System.Drawing.Image)
+        Me.cmdPwdClear.Location = New System.Drawing.Point(127, 126)
+        Me.cmdPwdClear.Name = "cmdPwdClear"
+        Me.cmdPwdClear.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.cmdPwdClear.Size = New System.Drawing.Size(199, 0)
+        Me.cmdPwdClear.TabIndex = 205
+        Me.cmdPwdClear.Text = "ClearPwd"
+        Me.cmdPwdClear.UseVisualStyleBackColor = False
+        'Label26
+        Me.Label26.AutoSize = True
+        Me.Label26.BackColor = System.Drawing.Color.Transparent
+        Me.Label26.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label26.ForeColor = System.Drawing.Color.Blue
+        Me.Label26.Location = New System.Drawing.Point(13, 10)
+        Me.Label26.Name = "Label26"
+        Me.Label26.Size = New System.Drawing.Size(52, 13)
+        Me.Label26.TabIndex = 333
+        Me.Label26.Text = "BRANCH"
+        'cboStaff
+        Me.cboStaff.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.cboStaff.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cboStaff.FormattingEnabled = True
+        Me.cboStaff.Location = New System.Drawing.Point(92, 38)
+        Me.cboStaff.Name = "cboStaff"
+        Me.cboStaff.Size = New System.Drawing.Size(229, 21)
+        Me.cboStaff.TabIndex = 223
+        'Label2
+        Me.Label2.AutoSize = True
+        Me.Label2.BackColor = System.Drawing.Color.Transparent
+        Me.Label2.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label2.ForeColor = System.Drawing.Color.Blue
+        Me.Label2.Location = New System.Drawing.Point(13, 42)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(40, 13)
+        Me.Label2.TabIndex = 224
+        Me.Label2.Text = "STAFF"
+        'cboPost
+        Me.cboPost.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.cboPost.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cboPost.FormattingEnabled = True
+        Me.cboPost.Location = New System.Drawing.Point(92, 100)
+        Me.cboPost.Name = "cboPost"
+        Me.cboPost.Size = New System.Drawing.Size(229, 21)
+        Me.cboPost.TabIndex = 226
+        'Label3
+        Me.Label3.AutoSize = True
+        Me.Label3.BackColor = System.Drawing.Color.Transparent
+        Me.Label3.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label3.ForeColor = System.Drawing.Color.Blue
+        Me.Label3.Location = New System.Drawing.Point(13, 104)
+        Me.Label3.Name = "Label3"
+        Me.Label3.Size = New System.Drawing.Size(81, 13)
+        Me.Label3.TabIndex = 225
+        Me.Label3.Text = "DESIGNATION"
+        'CboDepart
+        Me.CboDepart.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.CboDepart.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.CboDepart.FormattingEnabled = True
+        Me.CboDepart.Location = New System.Drawing.Point(92, 69)
+        Me.CboDepart.Name = "CboDepart"
+        Me.CboDepart.Size = New System.Drawing.Size(229, 21)
+        Me.CboDepart.TabIndex = 359
+        'Label16
+        Me.Label16.AutoSize = True
+        Me.Label16.BackColor = System.Drawing.Color.Transparent
+        Me.Label16.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label16.ForeColor = System.Drawing.Color.Blue
+        Me.Label16.Location = New System.Drawing.Point(13, 73)
+        Me.Label16.Name = "Label16"
+        Me.Label16.Size = New System.Drawing.Size(82, 13)
+        Me.Label16.TabIndex = 360
+        Me.Label16.Text = "DEPARTMENT"
+        'cmdlostfocus
+        Me.cmdlostfocus.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+            Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.cmdlostfocus.AutoEllipsis = True
+        Me.cmdlostfocus.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
+        Me.cmdlostfocus.BackColor = System.Drawing.Color.Transparent
+        Me.cmdlostfocus.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
+        Me.cmdlostfocus.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.cmdlostfocus.FlatAppearance.BorderColor = System.Drawing.Color.Red
+        Me.cmdlostfocus.FlatAppearance.BorderSize = 0
+        Me.cmdlostfocus.FlatAppearance.CheckedBackColor = System.Drawing.Color.Transparent
+        Me.cmdlostfocus.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.cmdlostfocus.Font = New System.Drawing.Font("Microsoft Sans Serif", 13.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.World, CType(0, Byte), True)
+        Me.cmdlostfocus.ForeColor = System.Drawing.Color.Red
+        Me.cmdlostfocus.Image = CType(resources.GetObject("cmdlostfocus.Image"), System.Drawing.Image)
+        Me.cmdlostfocus.Location = New System.Drawing.Point(627, 13)
+        Me.cmdlostfocus.Name = "cmdlostfocus"
+        Me.cmdlostfocus.Padding = New System.Windows.Forms.Padding(0, 0, 14, 9)
+        Me.cmdlostfocus.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.cmdlostfocus.Size = New System.Drawing.Size(127, 0)
+        Me.cmdlostfocus.TabIndex = 173
+        Me.cmdlostfocus.Text = "E&xit"
+        Me.cmdlostfocus.UseVisualStyleBackColor = False
+        Me.cmdlostfocus.Visible = False
+        'lblUserCode
+        Me.lblUserCode.BackColor = System.Drawing.Color.Transparent
+        Me.lblUserCode.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblUserCode.ForeColor = System.Drawing.Color.Black
+        Me.lblUserCode.Location = New System.Drawing.Point(286, 424)
+        Me.lblUserCode.Name = "lblUserCode"
+        Me.lblUserCode.Size = New System.Drawing.Size(52, 20)
+        Me.lblUserCode.TabIndex = 135
+        Me.lblUserCode.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        'LstAdd
+        Me.LstAdd.AllowColumnReorder = True
+        Me.LstAdd.AllowDrop = True
+        Me.LstAdd.AutoArrange = False
+        Me.LstAdd.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.LstAdd.BackgroundImageTiled = True
+        Me.LstAdd.Font = New System.Drawing.Font("Courier New", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.LstAdd.ForeColor = System.Drawing.Color.Black
+        Me.LstAdd.FullRowSelect = True
+        Me.LstAdd.GridLines = True
+        Me.LstAdd.LabelEdit = True
+        Me.LstAdd.Location = New System.Drawing.Point(340, 7)
+        Me.LstAdd.MultiSelect = False
+        Me.LstAdd.Name = "LstAdd"
+        Me.LstAdd.Size = New System.Drawing.Size(414, 235)
+        Me.LstAdd.TabIndex = 138
+        Me.LstAdd.UseCompatibleStateImageBehavior = False
+        Me.LstAdd.View = System.Windows.Forms.View.Details
+        'dtpprintdate
+        Me.dtpprintdate.CustomFormat = "dd/MMM/yyyy"
+        Me.dtpprintdate.Enabled = False
+        Me.dtpprintdate.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.dtpprintdate.Format = System.Windows.Forms.DateTimePickerFormat.Custom
+        Me.dtpprintdate.Location = New System.Drawing.Point(346, 201)
+        Me.dtpprintdate.Name = "dtpprintdate"
+        Me.dtpprintdate.Size = New System.Drawing.Size(107, 21)
+        Me.dtpprintdate.TabIndex = 155
+        'PhotoPicture
+        Me.PhotoPicture.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
+        Me.PhotoPicture.Image = CType(resources.GetObject("PhotoPicture.Image"), System.Drawing.Image)
+        Me.PhotoPicture.Location = New System.Drawing.Point(621, 246)
+        Me.PhotoPicture.Name = "PhotoPicture"
+        Me.PhotoPicture.Size = New System.Drawing.Size(132, 131)
+        Me.PhotoPicture.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
+        Me.PhotoPicture.TabIndex = 203
+        Me.PhotoPicture.TabStop = False
+        'cmdCloseCamara
+        Me.cmdCloseCamara.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+            Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.cmdCloseCamara.AutoEllipsis = True
+        Me.cmdCloseCamara.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
+        Me.cmdCloseCamara.BackColor = System.Drawing.Color.LightGray
+        Me.cmdCloseCamara.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
+        Me.cmdCloseCamara.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.cmdCloseCamara.FlatAppearance.BorderColor = System.Drawing.Color.Red
+        Me.cmdCloseCamara.FlatAppearance.BorderSize = 0
+        Me.cmdCloseCamara.FlatAppearance.CheckedBackColor = System.Drawing.Color.Transparent
+        Me.cmdCloseCamara.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cmdCloseCamara.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.cmdCloseCamara.Location = New System.Drawing.Point(686, 386)
+        Me.cmdCloseCamara.Name = "cmdCloseCamara"
+        Me.cmdCloseCamara.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.cmdCloseCamara.Size = New System.Drawing.Size(65, 0)
+        Me.cmdCloseCamara.TabIndex = 204
+        Me.cmdCloseCamara.Text = "Stop"
+        Me.cmdCloseCamara.UseVisualStyleBackColor = False
+        'PhotoPictureEmp
+        Me.PhotoPictureEmp.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
+        Me.PhotoPictureEmp.Image = CType(resources.GetObject("PhotoPictureEmp.Image"), System.Drawing.Image)
+        Me.PhotoPictureEmp.Location = New System.Drawing.Point(420, 91)
+        Me.PhotoPictureEmp.Name = "PhotoPictureEmp"
+        Me.PhotoPictureEmp.Size = New System.Drawing.Size(132, 131)
+        Me.PhotoPictureEmp.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
+        Me.PhotoPictureEmp.TabIndex = 176
+        Me.PhotoPictureEmp.TabStop = False
+        'TxtEndHrs
+        Me.TxtEndHrs.AcceptsReturn = True
+        Me.TxtEndHrs.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.TxtEndHrs.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.TxtEndHrs.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.TxtEndHrs.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.TxtEndHrs.Location = New System.Drawing.Point(762, 388)
+        Me.TxtEndHrs.MaxLength = 0
+        Me.TxtEndHrs.Name = "TxtEndHrs"
+        Me.TxtEndHrs.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.TxtEndHrs.Size = New System.Drawing.Size(199, 26)
+        Me.TxtEndHrs.TabIndex = 345
+        Me.TxtEndHrs.Visible = False
+        'TxtStartHrs
+        Me.TxtStartHrs.AcceptsReturn = True
+        Me.TxtStartHrs.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.TxtStartHrs.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.TxtStartHrs.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.TxtStartHrs.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.TxtStartHrs.Location = New System.Drawing.Point(762, 352)
+        Me.TxtStartHrs.MaxLength = 0
+        Me.TxtStartHrs.Name = "TxtStartHrs"
+        Me.TxtStartHrs.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.TxtStartHrs.Size = New System.Drawing.Size(199, 26)
+        Me.TxtStartHrs.TabIndex = 343
+        Me.TxtStartHrs.Visible = False
+        'Label19
+        Me.Label19.AutoSize = True
+        Me.Label19.BackColor = System.Drawing.Color.Transparent
+        Me.Label19.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label19.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label19.ForeColor = System.Drawing.Color.Blue
+        Me.Label19.Location = New System.Drawing.Point(649, 360)
+        Me.Label19.Name = "Label19"
+        Me.Label19.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Label19.Size = New System.Drawing.Size(85, 13)
+        Me.Label19.TabIndex = 344
+        Me.Label19.Text = "START HOURS"
+        Me.Label19.Visible = False
+        'Label17
+        Me.Label17.AutoSize = True
+        Me.Label17.BackColor = System.Drawing.Color.Transparent
+        Me.Label17.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label17.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label17.ForeColor = System.Drawing.Color.Blue
+        Me.Label17.Location = New System.Drawing.Point(649, 396)
+        Me.Label17.Name = "Label17"
+        Me.Label17.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Label17.Size = New System.Drawing.Size(72, 13)
+        Me.Label17.TabIndex = 346
+        Me.Label17.Text = "END HOURS"
+        Me.Label17.Visible = False
+        'CboVehicle
+        Me.CboVehicle.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.CboVehicle.Cursor = System.Windows.Forms.Cursors.Default
+        Me.CboVehicle.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.CboVehicle.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.CboVehicle.Location = New System.Drawing.Point(591, 349)
+        Me.CboVehicle.Name = "CboVehicle"
+        Me.CboVehicle.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.CboVehicle.Size = New System.Drawing.Size(199, 24)
+        Me.CboVehicle.TabIndex = 330
+        Me.CboVehicle.Visible = False
+        'Label7
+        Me.Label7.AutoSize = True
+        Me.Label7.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label7.ForeColor = System.Drawing.Color.Blue
+        Me.Label7.Location = New System.Drawing.Point(478, 354)
+        Me.Label7.Name = "Label7"
+        Me.Label7.Size = New System.Drawing.Size(52, 13)
+        Me.Label7.TabIndex = 331
+        Me.Label7.Text = "VEHICLE"
+        Me.Label7.Visible = False
+        'DtpToDate
+        Me.DtpToDate.CustomFormat = "dd/MMM/yyyy"
+        Me.DtpToDate.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.DtpToDate.Format = System.Windows.Forms.DateTimePickerFormat.Custom
+        Me.DtpToDate.Location = New System.Drawing.Point(99, 130)
+        Me.DtpToDate.Name = "DtpToDate"
+        Me.DtpToDate.Size = New System.Drawing.Size(119, 22)
+        Me.DtpToDate.TabIndex = 332
+        'CmdDelete
+        Me.CmdDelete.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+            Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CmdDelete.AutoEllipsis = True
+        Me.CmdDelete.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
+        Me.CmdDelete.BackColor = System.Drawing.Color.Transparent
+        Me.CmdDelete.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
+        Me.CmdDelete.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CmdDelete.FlatAppearance.BorderColor = System.Drawing.Color.DeepSkyBlue
+        Me.CmdDelete.FlatAppearance.CheckedBackColor = System.Drawing.Color.Transparent
+        Me.CmdDelete.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.CmdDelete.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.CmdDelete.ForeColor = System.Drawing.Color.Blue
+        Me.CmdDelete.Image = CType(resources.GetObject("CmdDelete.Image"), System.Drawing.Image)
+        Me.CmdDelete.Location = New System.Drawing.Point(264, 6)
+        Me.CmdDelete.Name = "CmdDelete"
+        Me.CmdDelete.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.CmdDelete.Size = New System.Drawing.Size(87, 28)
+        Me.CmdDelete.TabIndex = 3
+        Me.CmdDelete.Text = "&Delete"
+        Me.CmdDelete.UseVisualStyleBackColor = False
+        'CmdAdd
+        Me.CmdAdd.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+            Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CmdAdd.AutoEllipsis = True
+        Me.CmdAdd.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
+        Me.CmdAdd.BackColor = System.Drawing.Color.Transparent
+        Me.CmdAdd.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
+        Me.CmdAdd.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CmdAdd.FlatAppearance.BorderColor = System.Drawing.Color.DeepSkyBlue
+        Me.CmdAdd.FlatAppearance.CheckedBackColor = System.Drawing.Color.Transparent
+        Me.CmdAdd.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.CmdAdd.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.CmdAdd.ForeColor = System.Drawing.Color.Blue
+        Me.CmdAdd.Image = CType(resources.GetObject("CmdAdd.Image"), System.Drawing.Image)
+        Me.CmdAdd.Location = New System.Drawing.Point(0, 6)
+        Me.CmdAdd.Name = "CmdAdd"
+        Me.CmdAdd.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.CmdAdd.Size = New System.Drawing.Size(87, 28)
+        Me.CmdAdd.TabIndex = 0
+        Me.CmdAdd.Text = "&Add"
+        Me.CmdAdd.UseVisualStyleBackColor = False
+        'GroupBox4
+        Me.GroupBox4.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
+        Me.GroupBox4.BackColor = System.Drawing.Color.Transparent
+        Me.GroupBox4.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
+        Me.GroupBox4.Controls.Add(Me.CmdExit)
+        Me.GroupBox4.Controls.Add(Me.CmdSave)
+        Me.GroupBox4.Controls.Add(Me.CmdView)
+        Me.GroupBox4.Controls.Add(Me.CmdEdit)
+        Me.GroupBox4.Controls.Add(Me.CmdDelete)
+        Me.GroupBox4.Controls.Add(Me.CmdAdd)
+        Me.GroupBox4.Controls.Add(Me.CmdBack)
+        Me.GroupBox4.Location = New System.Drawing.Point(228, 6)
+        Me.GroupBox4.Name = "GroupBox4"
+        Me.GroupBox4.Size = New System.Drawing.Size(525, 34)
+        Me.GroupBox4.TabIndex = 219
+        Me.GroupBox4.TabStop = False
+        'CmdExit
+        Me.CmdExit.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+            Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CmdExit.AutoEllipsis = True
+        Me.CmdExit.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
+        Me.CmdExit.BackColor = System.Drawing.Color.Transparent
+        Me.CmdExit.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
+        Me.CmdExit.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CmdExit.FlatAppearance.BorderColor = System.Drawing.Color.DeepSkyBlue
+        Me.CmdExit.FlatAppearance.CheckedBackColor = System.Drawing.Color.Transparent
+        Me.CmdExit.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.CmdExit.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.CmdExit.ForeColor = System.Drawing.Color.Blue
+        Me.CmdExit.Image = CType(resources.GetObject("CmdExit.Image"), System.Drawing.Image)
+        Me.CmdExit.Location = New System.Drawing.Point(437, 6)
+        Me.CmdExit.Name = "CmdExit"
+        Me.CmdExit.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.CmdExit.Size = New System.Drawing.Size(87, 28)
+        Me.CmdExit.TabIndex = 5
+        Me.CmdExit.Text = "E&xit"
+        Me.CmdExit.UseVisualStyleBackColor = False
+        'CmdSave
+        Me.CmdSave.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+            Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CmdSave.AutoEllipsis = True
+        Me.CmdSave.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
+        Me.CmdSave.BackColor = System.Drawing.Color.Transparent
+        Me.CmdSave.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
+        Me.CmdSave.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CmdSave.FlatAppearance.BorderColor = System.Drawing.Color.DeepSkyBlue
+        Me.CmdSave.FlatAppearance.CheckedBackColor = System.Drawing.Color.Transparent
+        Me.CmdSave.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.CmdSave.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.CmdSave.ForeColor = System.Drawing.Color.Blue
+        Me.CmdSave.Image = CType(resources.GetObject("CmdSave.Image"), System.Drawing.Image)
+        Me.CmdSave.Location = New System.Drawing.Point(88, 6)
+        Me.CmdSave.Name = "CmdSave"
+        Me.CmdSave.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.CmdSave.Size = New System.Drawing.Size(87, 28)
+        Me.CmdSave.TabIndex = 1
+        Me.CmdSave.Text = "&Save"
+        Me.CmdSave.UseVisualStyleBackColor = False
+        'CmdView
+        Me.CmdView.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+            Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CmdView.AutoEllipsis = True
+        Me.CmdView.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
+        Me.CmdView.BackColor = System.Drawing.Color.Transparent
+        Me.CmdView.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
+        Me.CmdView.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CmdView.FlatAppearance.BorderColor = System.Drawing.Color.DeepSkyBlue
+        Me.CmdView.FlatAppearance.CheckedBackColor = System.Drawing.Color.Transparent
+        Me.CmdView.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.CmdView.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.CmdView.ForeColor = System.Drawing.Color.Blue
+        Me.CmdView.Image = CType(resources.GetObject("CmdView.Image"), System.Drawing.Image)
+        Me.CmdView.Location = New System.Drawing.Point(352, 6)
+        Me.CmdView.Name = "CmdView"
+        Me.CmdView.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.CmdView.Size = New System.Drawing.Size(87, 28)
+        Me.CmdView.TabIndex = 4
+        Me.CmdView.Text = "&View"
+        Me.CmdView.UseVisualStyleBackColor = False
+        'CmdEdit
+        Me.CmdEdit.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+            Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CmdEdit.AutoEllipsis = True
+        Me.CmdEdit.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
+        Me.CmdEdit.BackColor = System.Drawing.Color.Transparent
+        Me.CmdEdit.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
+        Me.CmdEdit.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CmdEdit.FlatAppearance.BorderColor = System.Drawing.Color.DeepSkyBlue
+        Me.CmdEdit.FlatAppearance.CheckedBackColor = System.Drawing.Color.Transparent
+        Me.CmdEdit.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.CmdEdit.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.CmdEdit.ForeColor = System.Drawing.Color.Blue
+        Me.CmdEdit.Image = CType(resources.GetObject("CmdEdit.Image"), System.Drawing.Image)
+        Me.CmdEdit.Location = New System.Drawing.Point(176, 6)
+        Me.CmdEdit.Name = "CmdEdit"
+        Me.CmdEdit.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.CmdEdit.Size = New System.Drawing.Size(87, 28)
+        Me.CmdEdit.TabIndex = 2
+        Me.CmdEdit.Text = "&Edit"
+        Me.CmdEdit.UseVisualStyleBackColor = False
+        'CmdBack
+        Me.CmdBack.Location = New System.Drawing.Point(121, 8)
+        Me.CmdBack.Name = "CmdBack"
+        Me.CmdBack.Size = New System.Drawing.Size(0, 0)
+        Me.CmdBack.TabIndex = 99
+        Me.CmdBack.Text = "&Back"
+        Me.CmdBack.UseVisualStyleBackColor = True
+        'Label6
+        Me.Label6.AutoSize = True
+        Me.Label6.BackColor = System.Drawing.Color.Transparent
+        Me.Label6.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label6.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label6.ForeColor = System.Drawing.Color.Blue
+        Me.Label6.Location = New System.Drawing.Point(14, 135)
+        Me.Label6.Name = "Label6"
+        Me.Label6.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Label6.Size = New System.Drawing.Size(49, 13)
+        Me.Label6.TabIndex = 333
+        Me.Label6.Text = "To_Date"
+        'SKOpenFileDialog
+        Me.SKOpenFileDialog.FileName = "OpenFileDialog1"
+        'SKPrintDialog
+        Me.SKPrintDialog.UseEXDialog = True
+        'DtpFrDate
+        Me.DtpFrDate.CustomFormat = "dd/MMM/yyyy"
+        Me.DtpFrDate.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.DtpFrDate.Format = System.Windows.Forms.DateTimePickerFormat.Custom
+        Me.DtpFrDate.Location = New System.Drawing.Point(99, 101)
+        Me.DtpFrDate.Name = "DtpFrDate"
+        Me.DtpFrDate.Size = New System.Drawing.Size(119, 22)
+        Me.DtpFrDate.TabIndex = 330
+        'Label4
+        Me.Label4.AutoSize = True
+        Me.Label4.BackColor = System.Drawing.Color.Transparent
+        Me.Label4.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label4.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label4.ForeColor = System.Drawing.Color.Blue
+        Me.Label4.Location = New System.Drawing.Point(14, 106)
+        Me.Label4.Name = "Label4"
+        Me.Label4.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Label4.Size = New System.Drawing.Size(59, 13)
+        Me.Label4.TabIndex = 331
+        Me.Label4.Text = "From_Date"
+        'GroupBox1
+        Me.GroupBox1.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
+        Me.GroupBox1.BackColor = System.Drawing.Color.Transparent
+        Me.GroupBox1.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
+        Me.GroupBox1.Controls.Add(Me.TxtBetweenDates)
+        Me.GroupBox1.Controls.Add(Me.CboEqual)
+        Me.GroupBox1.Controls.Add(Me.ChkExcel)
+        Me.GroupBox1.Controls.Add(Me.cboDepartment)
+        Me.GroupBox1.Controls.Add(Me.Label11)
+        Me.GroupBox1.Controls.Add(Me.CmdImport)
+        Me.GroupBox1.Controls.Add(Me.CboStaff1)
+        Me.GroupBox1.Controls.Add(Me.Label10)
+        Me.GroupBox1.Controls.Add(Me.DtpDate1)
+        Me.GroupBox1.Controls.Add(Me.DtpChkDate)
+        Me.GroupBox1.Controls.Add(Me.Label6)
+        Me.GroupBox1.Controls.Add(Me.DtpFrDate)
+        Me.GroupBox1.Controls.Add(Me.DtpToDate)
+        Me.GroupBox1.Controls.Add(Me.Label4)
+        Me.GroupBox1.Location = New System.Drawing.Point(773, 75)
+        Me.GroupBox1.Name = "GroupBox1"
+        Me.GroupBox1.Size = New System.Drawing.Size(234, 246)
+        Me.GroupBox1.TabIndex = 228
+        Me.GroupBox1.TabStop = False
+        Me.GroupBox1.Text = "View Date"
+        'TxtBetweenDates
+        Me.TxtBetweenDates.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.TxtBetweenDates.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TxtBetweenDates.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.TxtBetweenDates.Location = New System.Drawing.Point(99, 159)
+        Me.TxtBetweenDates.Name = "TxtBetweenDates"
+        Me.TxtBetweenDates.Size = New System.Drawing.Size(119, 24)
+        Me.TxtBetweenDates.TabIndex = 414
+        Me.TxtBetweenDates.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        'CboEqual
+        Me.CboEqual.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.CboEqual.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.CboEqual.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.CboEqual.FormattingEnabled = True
+        Me.CboEqual.Location = New System.Drawing.Point(14, 159)
+        Me.CboEqual.Name = "CboEqual"
+        Me.CboEqual.Size = New System.Drawing.Size(79, 24)
+        Me.CboEqual.TabIndex = 415
+        'ChkExcel
+        Me.ChkExcel.AutoSize = True
+        Me.ChkExcel.ForeColor = System.Drawing.Color.Blue
+        Me.ChkExcel.Location = New System.Drawing.Point(21, 220)
+        Me.ChkExcel.Name = "ChkExcel"
+        Me.ChkExcel.Size = New System.Drawing.Size(87, 17)
+        Me.ChkExcel.TabIndex = 359
+        Me.ChkExcel.Text = "Excel Format"
+        Me.ChkExcel.UseVisualStyleBackColor = True
+        'cboDepartment
+        Me.cboDepartment.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.cboDepartment.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cboDepartment.FormattingEnabled = True
+        Me.cboDepartment.Location = New System.Drawing.Point(3, 33)
+        Me.cboDepartment.Name = "cboDepartment"
+        Me.cboDepartment.Size = New System.Drawing.Size(229, 21)
+        Me.cboDepartment.TabIndex = 357
+        'Label11
+        Me.Label11.AutoSize = True
+        Me.Label11.BackColor = System.Drawing.Color.Transparent
+        Me.Label11.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label11.ForeColor = System.Drawing.Color.Blue
+        Me.Label11.Location = New System.Drawing.Point(76, 17)
+        Me.Label11.Name = "Label11"
+        Me.Label11.Size = New System.Drawing.Size(82, 13)
+        Me.Label11.TabIndex = 358
+        Me.Label11.Text = "DEPARTMENT"
+        'CmdImport
+        Me.CmdImport.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+            Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CmdImport.AutoEllipsis = True
+        Me.CmdImport.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
+        Me.CmdImport.BackColor = System.Drawing.Color.Transparent
+        Me.CmdImport.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
+        Me.CmdImport.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CmdImport.FlatAppearance.BorderColor = System.Drawing.Color.DeepSkyBlue
+        Me.CmdImport.FlatAppearance.CheckedBackColor = System.Drawing.Color.Transparent
+        Me.CmdImport.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.CmdImport.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.CmdImport.ForeColor = System.Drawing.Color.Blue
+        Me.CmdImport.Image = CType(resources.GetObject("CmdImport.Image"), System.Drawing.Image)
+        Me.CmdImport.Location = New System.Drawing.Point(131, 192)
+        Me.CmdImport.Name = "CmdImport"
+        Me.CmdImport.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.CmdImport.Size = New System.Drawing.Size(87, 28)
+        Me.CmdImport.TabIndex = 356
+        Me.CmdImport.Text = "Import"
+        Me.CmdImport.UseVisualStyleBackColor = False
+        Me.CmdImport.Visible = False
+        'CboStaff1
+        Me.CboStaff1.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.CboStaff1.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.CboStaff1.FormattingEnabled = True
+        Me.CboStaff1.Location = New System.Drawing.Point(3, 73)
+        Me.CboStaff1.Name = "CboStaff1"
+        Me.CboStaff1.Size = New System.Drawing.Size(229, 21)
+        Me.CboStaff1.TabIndex = 338
+        'Label10
+        Me.Label10.AutoSize = True
+        Me.Label10.BackColor = System.Drawing.Color.Transparent
+        Me.Label10.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label10.ForeColor = System.Drawing.Color.Blue
+        Me.Label10.Location = New System.Drawing.Point(84, 57)
+        Me.Label10.Name = "Label10"
+        Me.Label10.Size = New System.Drawing.Size(74, 13)
+        Me.Label10.TabIndex = 339
+        Me.Label10.Text = "STAFF NAME"
+        'DtpDate1
+        Me.DtpDate1.CustomFormat = "dd/MMM/yyyy"
+        Me.DtpDate1.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.DtpDate1.Format = System.Windows.Forms.DateTimePickerFormat.Custom
+        Me.DtpDate1.Location = New System.Drawing.Point(38, -27)
+        Me.DtpDate1.Name = "DtpDate1"
+        Me.DtpDate1.Size = New System.Drawing.Size(119, 22)
+        Me.DtpDate1.TabIndex = 337
+        Me.DtpDate1.Visible = False
+        'DtpChkDate
+        Me.DtpChkDate.CustomFormat = "dd/MMM/yyyy"
+        Me.DtpChkDate.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.DtpChkDate.Format = System.Windows.Forms.DateTimePickerFormat.Custom
+        Me.DtpChkDate.Location = New System.Drawing.Point(87, -31)
+        Me.DtpChkDate.Name = "DtpChkDate"
+        Me.DtpChkDate.Size = New System.Drawing.Size(119, 22)
+        Me.DtpChkDate.TabIndex = 334
+        Me.DtpChkDate.Visible = False
+        'DtpCapFile
+        Me.DtpCapFile.CustomFormat = "dd/MMM/yyyy   hh : mm tt"
+        Me.DtpCapFile.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.DtpCapFile.Format = System.Windows.Forms.DateTimePickerFormat.Custom
+        Me.DtpCapFile.Location = New System.Drawing.Point(523, 46)
+        Me.DtpCapFile.Name = "DtpCapFile"
+        Me.DtpCapFile.Size = New System.Drawing.Size(229, 22)
+        Me.DtpCapFile.TabIndex = 340
+        Me.DtpCapFile.Visible = False
+        'DtpRecDate
+        Me.DtpRecDate.CustomFormat = "dd/MMM/yyyy"
+        Me.DtpRecDate.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.DtpRecDate.Format = System.Windows.Forms.DateTimePickerFormat.Custom
+        Me.DtpRecDate.Location = New System.Drawing.Point(449, 356)
+        Me.DtpRecDate.Name = "DtpRecDate"
+        Me.DtpRecDate.Size = New System.Drawing.Size(119, 22)
+        Me.DtpRecDate.TabIndex = 331
+        Me.DtpRecDate.Visible = False
+        'DataGrid
+        Me.DataGrid.AllowEditing = False
+        Me.DataGrid.BackColor = System.Drawing.Color.White
+        Me.DataGrid.ColumnInfo = "7,0,0,0,0,95,Columns:"
+        Me.DataGrid.FocusRect = C1.Win.C1FlexGrid.FocusRectEnum.Solid
+        Me.DataGrid.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.DataGrid.Location = New System.Drawing.Point(8, 332)
+        Me.DataGrid.Name = "DataGrid"
+        Me.DataGrid.Rows.DefaultSize = 19
+        Me.DataGrid.SelectionMode = C1.Win.C1FlexGrid.SelectionModeEnum.Row
+        Me.DataGrid.Size = New System.Drawing.Size(993, 327)
+        Me.DataGrid.StyleInfo = resources.GetString("DataGrid.StyleInfo")
+        Me.DataGrid.TabIndex = 354
+        'MsfBulk
+        Me.MsfBulk.BackColor = System.Drawing.Color.White
+        Me.MsfBulk.ColumnInfo = "7,0,0,0,0,95,Columns:"
+        Me.MsfBulk.FocusRect = C1.Win.C1FlexGrid.FocusRectEnum.None
+        Me.MsfBulk.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.MsfBulk.Location = New System.Drawing.Point(10, 120)
+        Me.MsfBulk.Name = "MsfBulk"
+        Me.MsfBulk.Rows.DefaultSize = 19
+        Me.MsfBulk.SelectionMode = C1.Win.C1FlexGrid.SelectionModeEnum.Cell
+        Me.MsfBulk.Size = New System.Drawing.Size(11, 553)
+        Me.MsfBulk.StyleInfo = resources.GetString("MsfBulk.StyleInfo")
+        Me.MsfBulk.TabIndex = 668
+        Me.MsfBulk.Visible = False
+        'DtpIn
+        Me.DtpIn.CustomFormat = "dd/MMM/yyyy"
+        Me.DtpIn.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.DtpIn.Format = System.Windows.Forms.DateTimePickerFormat.Custom
+        Me.DtpIn.Location = New System.Drawing.Point(550, -24)
+        Me.DtpIn.Name = "DtpIn"
+        Me.DtpIn.Size = New System.Drawing.Size(119, 22)
+        Me.DtpIn.TabIndex = 669
+        Me.DtpIn.Visible = False
+        'DtpInTime
+        Me.DtpInTime.CustomFormat = "hh:mm tt"
+        Me.DtpInTime.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.DtpInTime.Format = System.Windows.Forms.DateTimePickerFormat.Custom
+        Me.DtpInTime.Location = New System.Drawing.Point(550, -24)
+        Me.DtpInTime.Name = "DtpInTime"
+        Me.DtpInTime.Size = New System.Drawing.Size(119, 22)
+        Me.DtpInTime.TabIndex = 670
+        Me.DtpInTime.Visible = False
+        'DtpOut
+        Me.DtpOut.CustomFormat = "dd/MMM/yyyy"
+        Me.DtpOut.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.DtpOut.Format = System.Windows.Forms.DateTimePickerFormat.Custom
+        Me.DtpOut.Location = New System.Drawing.Point(550, -24)
+        Me.DtpOut.Name = "DtpOut"
+        Me.DtpOut.Size = New System.Drawing.Size(119, 22)
+        Me.DtpOut.TabIndex = 671
+        Me.DtpOut.Visible = False
+        'DtpOutTime
+        Me.DtpOutTime.CustomFormat = "hh:mm tt"
+        Me.DtpOutTime.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.DtpOutTime.Format = System.Windows.Forms.DateTimePickerFormat.Custom
+        Me.DtpOutTime.Location = New System.Drawing.Point(550, -24)
+        Me.DtpOutTime.Name = "DtpOutTime"
+        Me.DtpOutTime.Size = New System.Drawing.Size(119, 22)
+        Me.DtpOutTime.TabIndex = 672
+        Me.DtpOutTime.Visible = False
+        'LblProcess
+        Me.LblProcess.AutoSize = True
+        Me.LblProcess.BackColor = System.Drawing.Color.Transparent
+        Me.LblProcess.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.LblProcess.ForeColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))
+        Me.LblProcess.Location = New System.Drawing.Point(758, 19)
+        Me.LblProcess.Name = "LblProcess"
+        Me.LblProcess.Size = New System.Drawing.Size(74, 13)
+        Me.LblProcess.TabIndex = 673
+        Me.LblProcess.Text = "Processing....."
+        Me.LblProcess.Visible = False
+        'LblHelp
+        Me.LblHelp.BackColor = System.Drawing.Color.Transparent
+        Me.LblHelp.Font = New System.Drawing.Font("Times New Roman", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.LblHelp.ForeColor = System.Drawing.Color.Blue
+        Me.LblHelp.Location = New System.Drawing.Point(10, 662)
+        Me.LblHelp.Name = "LblHelp"
+        Me.LblHelp.Size = New System.Drawing.Size(971, 23)
+        Me.LblHelp.TabIndex = 674
+        Me.LblHelp.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        'DataGridView1
+        Me.DataGridView1.AllowUserToDeleteRows = False
+        Me.DataGridView1.BackgroundColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.DataGridView1.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.DataGridView1.Location = New System.Drawing.Point(8, 6)
+        Me.DataGridView1.Name = "DataGridView1"
+        Me.DataGridView1.ReadOnly = True
+        Me.DataGridView1.Size = New System.Drawing.Size(10, 16)
+        Me.DataGridView1.TabIndex = 675
+        Me.DataGridView1.Visible = False
+        'FrmAttendanceTran
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.BackgroundImage = Global.ALLABEX.My.Resources.Resources._30
+        Me.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
+        Me.ClientSize = New System.Drawing.Size(1016, 734)
+        Me.Controls.Add(Me.DataGridView1)
+        Me.Controls.Add(Me.LblProcess)
+        Me.Controls.Add(Me.DtpOutTime)
+        Me.Controls.Add(Me.DtpOut)
+        Me.Controls.Add(Me.DtpCapFile)
+        Me.Controls.Add(Me.DtpInTime)
+        Me.Controls.Add(Me.DtpIn)
+        Me.Controls.Add(Me.MsfBulk)
+        Me.Controls.Add(Me.DataGrid)
+        Me.Controls.Add(Me.CboVehicle)
+        Me.Controls.Add(Me.Label7)
+        Me.Controls.Add(Me.TxtEndHrs)
+        Me.Controls.Add(Me.Label5)
+        Me.Controls.Add(Me.TxtStartHrs)
+        Me.Controls.Add(Me.Label19)
+        Me.Controls.Add(Me.TxtOper_Pass)
+        Me.Controls.Add(Me.Label17)
+        Me.Controls.Add(Me.PanelSavMast)
+        Me.Controls.Add(Me.GroupBox4)
+        Me.Controls.Add(Me.GroupBox1)
+        Me.Controls.Add(Me.DtpRecDate)
+        Me.Controls.Add(Me.LblHelp)
+        Me.DoubleBuffered = True
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.Name = "FrmAttendanceTran"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = "ATTENDANCE ENTRY"
+        Me.PanelSavMast.ResumeLayout(False)
+        Me.PanelSavMast.PerformLayout()
+        Me.FrameAttnd.ResumeLayout(False)
+        Me.FrameAttnd.PerformLayout()
+        CType(Me.PhotoPicture1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.PanelColMode.ResumeLayout(False)
+        Me.PanelColMode.PerformLayout()
+        CType(Me.PhotoPicture, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.PhotoPictureEmp, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.GroupBox4.ResumeLayout(False)
+        Me.GroupBox1.ResumeLayout(False)
+        Me.GroupBox1.PerformLayout()
+        CType(Me.DataGrid, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.MsfBulk, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.DataGridView1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+
+End Class

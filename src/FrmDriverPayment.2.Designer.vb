@@ -1,0 +1,50 @@
+Partial Class FrmDriverPayment
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents TxtSearch As System.Windows.Forms.ComboBox
+    Friend WithEvents CboBank As System.Windows.Forms.ComboBox
+    Friend WithEvents TxtDiscount As System.Windows.Forms.TextBox
+    Friend WithEvents TxtTotDr As System.Windows.Forms.TextBox
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents TxtTotBal As System.Windows.Forms.TextBox
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents TxtTotCr As System.Windows.Forms.TextBox
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents TxtTotal As System.Windows.Forms.TextBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents LstAdd As System.Windows.Forms.ListView
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents CmbParty As System.Windows.Forms.ComboBox
+    Friend WithEvents TxtRemarks As System.Windows.Forms.TextBox
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents CboColl As System.Windows.Forms.ComboBox
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents CboCashCounter As System.Windows.Forms.ComboBox
+    Friend WithEvents DtpChqdate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents TxtChqNo As System.Windows.Forms.TextBox
+    Friend WithEvents DataColl As System.Windows.Forms.DataGridView
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Public WithEvents CmdSave As System.Windows.Forms.Button
+    Public WithEvents CmdView As System.Windows.Forms.Button
+    Public WithEvents CmdAdd As System.Windows.Forms.Button
+    Public WithEvents CmdEdit As System.Windows.Forms.Button
+    Public WithEvents CmdDelete As System.Windows.Forms.Button
+    Public WithEvents CmdExit As System.Windows.Forms.Button
+    Public WithEvents cmdMain As System.Windows.Forms.Button
+    Friend WithEvents CmdClose As System.Windows.Forms.Button
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents LstDetails As System.Windows.Forms.ListView
+    Friend WithEvents LstName As System.Windows.Forms.ListView
+    Friend WithEvents DataBal As System.Windows.Forms.DataGridView
+    Friend WithEvents DataAll As System.Windows.Forms.DataGridView
+    Friend WithEvents LblAcName As System.Windows.Forms.Label
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents LblTrans As System.Windows.Forms.Label
+    Friend WithEvents Msf1 As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents DataGrid As System.Windows.Forms.DataGridView
+    Friend WithEvents Msf As C1.Win.C1FlexGrid.C1FlexGrid
+End Class

@@ -1,0 +1,51 @@
+Partial Class FrmHolidays
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Public WithEvents CmdExit As System.Windows.Forms.Button
+    Public WithEvents CmdSave As System.Windows.Forms.Button
+    Public WithEvents CmdView As System.Windows.Forms.Button
+    Public WithEvents CmdEdit As System.Windows.Forms.Button
+    Public WithEvents CmdDelete As System.Windows.Forms.Button
+    Public WithEvents CmdAdd As System.Windows.Forms.Button
+    Friend WithEvents CmdBack As System.Windows.Forms.Button
+    Public WithEvents TxtStartHrs As System.Windows.Forms.TextBox
+    Public WithEvents cmdlostfocus As System.Windows.Forms.Button
+    Friend WithEvents PhotoPicture1 As System.Windows.Forms.PictureBox
+    Friend WithEvents lblUserName As System.Windows.Forms.Label
+    Friend WithEvents DtpInTime As System.Windows.Forms.DateTimePicker
+    Public WithEvents cmdSnap As System.Windows.Forms.Button
+    Public WithEvents cmdphotoclear As System.Windows.Forms.Button
+    Friend WithEvents CboStaff1 As System.Windows.Forms.ComboBox
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents DtpDate1 As System.Windows.Forms.DateTimePicker
+    Friend WithEvents TxtOper_Pass As System.Windows.Forms.TextBox
+    Public WithEvents cmdCamara As System.Windows.Forms.Button
+    Public WithEvents cmdFile As System.Windows.Forms.Button
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents cboDepartment As System.Windows.Forms.ComboBox
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents DtpCapFile As System.Windows.Forms.DateTimePicker
+    Friend WithEvents DtpChkDate As System.Windows.Forms.DateTimePicker
+    Public WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents DtpFrDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents DtpToDate As System.Windows.Forms.DateTimePicker
+    Public WithEvents Label4 As System.Windows.Forms.Label
+    Public WithEvents CboVehicle As System.Windows.Forms.ComboBox
+    Friend WithEvents DtpRecDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents LblHelp As System.Windows.Forms.Label
+    Friend WithEvents DataGrid As C1.Win.C1FlexGrid.C1FlexGrid
+    Public WithEvents Label17 As System.Windows.Forms.Label
+    Public WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents PanelSavMast As System.Windows.Forms.Panel
+    Friend WithEvents PanelColMode As System.Windows.Forms.Panel
+    Public WithEvents Label13 As System.Windows.Forms.Label
+    Public WithEvents Label12 As System.Windows.Forms.Label
+    Public WithEvents Label8 As System.Windows.Forms.Label
+    Public WithEvents cmdBulkAttnd As System.Windows.Forms.Button
+    Public WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents CboInOut As System.Windows.Forms.ComboBox
+    Friend WithEvents CboType As System.Windows.Forms.ComboBox
+End Class

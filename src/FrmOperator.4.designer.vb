@@ -1,0 +1,49 @@
+Partial Class frmOperator
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents cboGender As System.Windows.Forms.ComboBox
+    Friend WithEvents CboDesignation As System.Windows.Forms.ComboBox
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents Timer1 As System.Windows.Forms.Timer
+    Public WithEvents TxtIFSCCode As System.Windows.Forms.TextBox
+    Public WithEvents TxtBankAcNo As System.Windows.Forms.TextBox
+    Public WithEvents Label23 As System.Windows.Forms.Label
+    Public WithEvents CboBank As System.Windows.Forms.ComboBox
+    Public WithEvents Label24 As System.Windows.Forms.Label
+    Public WithEvents Label25 As System.Windows.Forms.Label
+    Friend WithEvents FrameAttnd As System.Windows.Forms.Panel
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents Label31 As System.Windows.Forms.Label
+    Friend WithEvents Label30 As System.Windows.Forms.Label
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents TxtLunchHrs As System.Windows.Forms.TextBox
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents DtpSOutTime As System.Windows.Forms.DateTimePicker
+    Friend WithEvents DtpSInTime As System.Windows.Forms.DateTimePicker
+    Friend WithEvents DtpFOutTime As System.Windows.Forms.DateTimePicker
+    Friend WithEvents DtpFInTime As System.Windows.Forms.DateTimePicker
+    Friend WithEvents LblHrs As System.Windows.Forms.Label
+    Friend WithEvents cboWeekOff As System.Windows.Forms.ComboBox
+    Friend WithEvents Label32 As System.Windows.Forms.Label
+    Friend WithEvents Label33 As System.Windows.Forms.Label
+    Public WithEvents CmdMaster As System.Windows.Forms.Button
+    Friend WithEvents DtpDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents CmdReport As System.Windows.Forms.Button
+    Friend WithEvents Msf As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents Label34 As System.Windows.Forms.Label
+    Friend WithEvents CboNationality As System.Windows.Forms.ComboBox
+    Friend WithEvents Label35 As System.Windows.Forms.Label
+    Friend WithEvents CboBloodGroup As System.Windows.Forms.ComboBox
+    Friend WithEvents Label36 As System.Windows.Forms.Label
+    Friend WithEvents Label37 As System.Windows.Forms.Label
+    Friend WithEvents Label38 As System.Windows.Forms.Label
+    Friend WithEvents Label39 As System.Windows.Forms.Label
+    Friend WithEvents TxtAadharNo As System.Windows.Forms.TextBox
+    Friend WithEvents Label40 As System.Windows.Forms.Label
+    Friend WithEvents Label41 As System.Windows.Forms.Label
+    Friend WithEvents TxtTechnicalQualification As System.Windows.Forms.ComboBox
+    Friend WithEvents TxtLanguageKnown As System.Windows.Forms.ComboBox
+End Class

@@ -1,0 +1,51 @@
+Partial Class FrmOutStandingReport
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents LinkLblClear As System.Windows.Forms.Label
+    Friend WithEvents LblExit As System.Windows.Forms.Label
+    Friend WithEvents TxtTranNo As System.Windows.Forms.TextBox
+    Friend WithEvents SkTimer As System.Windows.Forms.Timer
+    Friend WithEvents CmbParty As System.Windows.Forms.ComboBox
+    Friend WithEvents LblView As System.Windows.Forms.Label
+    Friend WithEvents C1FlexGrid2 As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents LblDelete As System.Windows.Forms.Label
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents CboCategory As System.Windows.Forms.ComboBox
+    Friend WithEvents RadioStaff As System.Windows.Forms.RadioButton
+    Friend WithEvents ChkTransaction As System.Windows.Forms.CheckBox
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents DtpToDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents DtpFrDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents ChkSummary As System.Windows.Forms.CheckBox
+    Friend WithEvents RadioAll As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioCredit As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioDebit As System.Windows.Forms.RadioButton
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents TxtTotDr1 As System.Windows.Forms.TextBox
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents TxtTotCr1 As System.Windows.Forms.TextBox
+    Friend WithEvents TxtTotBal1 As System.Windows.Forms.TextBox
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents TxtTotDr As System.Windows.Forms.TextBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents TxtTotCr As System.Windows.Forms.TextBox
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents TxtTotBal As System.Windows.Forms.TextBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents LblEdit As System.Windows.Forms.Label
+    Friend WithEvents LblSave As System.Windows.Forms.Label
+    Friend WithEvents LblAdd As System.Windows.Forms.Label
+    Public WithEvents CmdSave As System.Windows.Forms.Button
+    Friend WithEvents DataAll As System.Windows.Forms.DataGridView
+    Public WithEvents CmdView As System.Windows.Forms.Button
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Public WithEvents CmdAdd As System.Windows.Forms.Button
+    Public WithEvents CmdEdit As System.Windows.Forms.Button
+    Public WithEvents CmdDelete As System.Windows.Forms.Button
+    Public WithEvents CmdExit As System.Windows.Forms.Button
+    Public WithEvents cmdMain As System.Windows.Forms.Button
+End Class

@@ -1,0 +1,55 @@
+Partial Class FrmWorkScheduleTran
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents TxtFinishedRemarks As System.Windows.Forms.TextBox
+    Friend WithEvents TxtDefaultSMS As System.Windows.Forms.TextBox
+    Friend WithEvents TxtOthSMS As System.Windows.Forms.TextBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents TxtAttachFile5 As System.Windows.Forms.TextBox
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents TxtAttachFile4 As System.Windows.Forms.TextBox
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents TxtAttachFile3 As System.Windows.Forms.TextBox
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents TxtAttachFile2 As System.Windows.Forms.TextBox
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents TxtAttachFile1 As System.Windows.Forms.TextBox
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents TxtOthMailID As System.Windows.Forms.TextBox
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents TxtDeaultMailID As System.Windows.Forms.TextBox
+    Friend WithEvents chkstatus As System.Windows.Forms.CheckBox
+    Friend WithEvents chkdefaultmail As System.Windows.Forms.CheckBox
+    Friend WithEvents chkpersonmail As System.Windows.Forms.CheckBox
+    Friend WithEvents chkbranchmail As System.Windows.Forms.CheckBox
+    Friend WithEvents chkdeparmentmail As System.Windows.Forms.CheckBox
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents TxtRemarks As System.Windows.Forms.TextBox
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents cboPerson As System.Windows.Forms.ComboBox
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents cboProject As System.Windows.Forms.ComboBox
+    Friend WithEvents CboDepartment As System.Windows.Forms.ComboBox
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents CboBranch As System.Windows.Forms.ComboBox
+    Friend WithEvents TranID As System.Windows.Forms.Label
+    Friend WithEvents TxtTranID As System.Windows.Forms.TextBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents DtpDueDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents DtpTranDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents chkDepartmentSMS As System.Windows.Forms.CheckBox
+    Friend WithEvents chkBranchSMS As System.Windows.Forms.CheckBox
+    Friend WithEvents chkPersonSMS As System.Windows.Forms.CheckBox
+    Friend WithEvents ChkDefaultSMS As System.Windows.Forms.CheckBox
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents TxtTranIDE As System.Windows.Forms.TextBox
+    Friend WithEvents TxtWorkDetailsE As System.Windows.Forms.TextBox
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents DtpDueDateE As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+End Class

@@ -1,0 +1,52 @@
+Partial Class frmSalaryMaster
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents cmdPwdClear As System.Windows.Forms.Button
+    Public WithEvents cmdfocus As System.Windows.Forms.Button
+    Public WithEvents cmdSnap As System.Windows.Forms.Button
+    Public WithEvents cmdCamara As System.Windows.Forms.Button
+    Public WithEvents cmdFile As System.Windows.Forms.Button
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Public WithEvents cmdphotoclear As System.Windows.Forms.Button
+    Friend WithEvents cboPost As System.Windows.Forms.ComboBox
+    Friend WithEvents dtpprintdate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents LstAdd As System.Windows.Forms.ListView
+    Friend WithEvents cboStaff As System.Windows.Forms.ComboBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Public WithEvents cmdCloseCamara As System.Windows.Forms.Button
+    Friend WithEvents PhotoPicture As System.Windows.Forms.PictureBox
+    Friend WithEvents PhotoPicture1 As System.Windows.Forms.PictureBox
+    Public WithEvents CmdExit As System.Windows.Forms.Button
+    Public WithEvents CmdSave As System.Windows.Forms.Button
+    Public WithEvents CmdView As System.Windows.Forms.Button
+    Public WithEvents CmdEdit As System.Windows.Forms.Button
+    Public WithEvents CmdDelete As System.Windows.Forms.Button
+    Public WithEvents CmdAdd As System.Windows.Forms.Button
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents CmdBack As System.Windows.Forms.Button
+    Friend WithEvents PanelSavMast As System.Windows.Forms.Panel
+    Friend WithEvents TxtLeaveBonus As System.Windows.Forms.TextBox
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents TxtLeaveMonth As System.Windows.Forms.TextBox
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents CmbParty As System.Windows.Forms.ComboBox
+    Friend WithEvents lblUserName As System.Windows.Forms.Label
+    Public WithEvents cmdlostfocus As System.Windows.Forms.Button
+    Friend WithEvents lblUserCode As System.Windows.Forms.Label
+    Friend WithEvents TxtOper_Pass As System.Windows.Forms.TextBox
+    Friend WithEvents Button3 As System.Windows.Forms.Button
+    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents CmdName As System.Windows.Forms.Button
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents DataGrid As System.Windows.Forms.DataGridView
+    Friend WithEvents SKPrint As System.Drawing.Printing.PrintDocument
+    Friend WithEvents SKTimer As System.Windows.Forms.Timer
+    Friend WithEvents SKPrintDialog As System.Windows.Forms.PrintDialog
+    Friend WithEvents SKOpenFileDialog As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents TxtPictPath As System.Windows.Forms.TextBox
+    Friend WithEvents PanelColMode As System.Windows.Forms.Panel
+    Friend WithEvents DtpSalaryToDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents TxtEmployerESI As System.Windows.Forms.TextBox
+End Class
