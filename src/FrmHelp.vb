@@ -136,6 +136,6 @@ Public Class FrmHelp
         ' The click handler reads neither sender nor e, so any EventArgs can be passed here.
         ' Reusing it from Load means the help text is already filled when the window opens, with
         ' no click needed.
-        cmdOperLogRelease_Click(cmdOperLogRelease, conset.DrabeRio)
+        cmdOperLogRelease_Click(cmdOperLogRelease, conset.SKClick)
     End Sub
 End Class

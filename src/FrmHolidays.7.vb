@@ -40,7 +40,7 @@ Partial Public Class FrmHolidays
                 ' A row here marks the employee's employer as fixed salary: active, not deleted,
                 ' Fixed='Y'. Only then is the shift list cut down to shift code 6 and that shift
                 ' pre-selected.
-                RS = GALRALIX("select * from SalaryMaster where Cuscode=(select top 1 Cuscode From Operator where Oper_Code=" & Val(Trim(Mid(CboStaff1.Text, InStr(Trim(CboStaff1.Text), "`") + 1))) & ") and isnull(de,'')<>'Y' and isnull(Active,'')<>'N' and isnull(Fixed,'')='Y' ", MainCon)
+                RS = SKDATA("select * from SalaryMaster where Cuscode=(select top 1 Cuscode From Operator where Oper_Code=" & Val(Trim(Mid(CboStaff1.Text, InStr(Trim(CboStaff1.Text), "`") + 1))) & ") and isnull(de,'')<>'Y' and isnull(Active,'')<>'N' and isnull(Fixed,'')='Y' ", MainCon)
                 If RS.Read Then
                     ' The reader is closed on both paths, so it is never left open on the
                     ' connection.

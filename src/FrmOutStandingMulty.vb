@@ -6,6 +6,7 @@ Partial Public Class FrmOutStandingMulty
     Friend WithEvents DtpTranDate As System.Windows.Forms.DateTimePicker
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents Label17 As System.Windows.Forms.Label
     Friend WithEvents Label4 As System.Windows.Forms.Label
     Public WithEvents CmdSave As System.Windows.Forms.Button
     Public WithEvents CmdView As System.Windows.Forms.Button

@@ -17,7 +17,7 @@ Partial Public Class FrmStaffPermission
         If MainForm.RSS.Read = False Then Exit Sub
 
         Dim Rst1 As SqlDataReader
-        Rst1 = GALRALIX("select * from SalaryMaster where Cuscode=(select top 1 Cuscode From Operator where Oper_Code=" & Val(Trim(Mid(CboStaff1.Text, InStr(Trim(CboStaff1.Text), "`") + 1))) & ") and isnull(de,'')<>'Y' and isnull(Active,'')<>'N' and isnull(Fixed,'')='Y' ", MainCon)
+        Rst1 = SKDATA("select * from SalaryMaster where Cuscode=(select top 1 Cuscode From Operator where Oper_Code=" & Val(Trim(Mid(CboStaff1.Text, InStr(Trim(CboStaff1.Text), "`") + 1))) & ") and isnull(de,'')<>'Y' and isnull(Active,'')<>'N' and isnull(Fixed,'')='Y' ", MainCon)
         ' A row here means the operator's customer has an active, undeleted, fixed-salary record.
         ' Only then is the shift list refilled.
         If Rst1.Read = True Then
@@ -101,7 +101,7 @@ Partial Public Class FrmStaffPermission
         ' The match ignores case and surrounding spaces. For this code the picker keeps its
         ' current value.
         If UCase(Trim(compcode)) <> "SRR34" Then
-            Dim Rs As SqlDataReader = GALRALIX("select getdate() Dates from Code", MainCon)
+            Dim Rs As SqlDataReader = SKDATA("select getdate() Dates from Code", MainCon)
             If Rs.Read Then
                 Me.DtpDate.Value = Format(Rs.Item("Dates"), "dd/MMM/yyyy hh:mm tt")
             End If

@@ -32,32 +32,6 @@ Partial Public Class FrmWorkScheduleTran
         Return combo
     End Function
     ''' <summary>
-    ''' Runs STRSTR and returns an open reader on STRDATA. On error it offers a retry. Choosing No,
-    ''' or an error with a blank description, returns Nothing.
-    ''' </summary>
-    Function SKDATA(ByVal STRSTR As String, ByVal STRDATA As SqlClient.SqlConnection) As SqlClient.SqlDataReader
-L1:
-        On Error GoTo ERR1
-        Dim CMD As New SqlClient.SqlCommand(STRSTR, STRDATA)
-        ' The connection is closed before it is reopened. So each call ends any reader still open
-        ' on the same connection, and only one reader per connection is usable at a time.
-        If CMD.Connection.State <> ConnectionState.Closed Then CMD.Connection.Close()
-        CMD.Connection.Open()
-        CMD.ExecuteNonQuery()
-        Dim DR As SqlClient.SqlDataReader
-        DR = CMD.ExecuteReader
-        Return DR
-ERR1:
-        If Trim(Err.Description) <> "" Then
-            If MsgBox(Err.Description & " Are You Retry ", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                GoTo L1
-            Else
-                Exit Function
-            End If
-        End If
-
-    End Function
-    ''' <summary>
     ''' Drops the view named STRSTR if one exists; otherwise drops a table of that name. Only one of
     ''' the two is dropped per call.
     ''' </summary>

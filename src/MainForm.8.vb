@@ -6,7 +6,7 @@ Partial Public Class MainForm
     ''' StrMenuName. It returns True only when a top-level item matches; any error shows its message
     ''' and returns False.
     ''' </summary>
-    Private Function MenuVisibleShow(ByVal StrUserCode As Double) As Boolean
+    Friend Function MenuVisibleShow(ByVal StrUserCode As Double) As Boolean
         conset.company(compcode)
         On Error GoTo ERR1
         MenuVisibleShow = False : MenuShow = False

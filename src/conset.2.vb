@@ -4,7 +4,7 @@ Imports System.Data.SqlClient
 Partial Module conset
 
     Public pass As String
-    Public MainCon As SqlConnection
+    Public MainCon As New SqlConnection
 
     Public Function SKADODBConnection(ByVal STRDataBase As String, ByVal StrServer As String) As Connection
         Dim CON As New ADODB.Connection

@@ -19,7 +19,7 @@ Partial Public Class FrmHolidays
         If MainForm.RSS.Read = False Then Exit Sub
         ' Fixed shift applies only when the operator's customer has a salary row that is not
         ' deleted, not inactive, and marked Fixed 'Y'; null flags count as empty.
-        Dim RDR As SqlClient.SqlDataReader = conset.GALRALIX("select * from SalaryMaster where Cuscode=(select top 1 Cuscode From Operator where Oper_Code=" & Val(Trim(Mid(CboStaff1.Text, InStr(Trim(CboStaff1.Text), "`") + 1))) & ") and isnull(de,'')<>'Y' and isnull(Active,'')<>'N' and isnull(Fixed,'')='Y' ", conset.MainCon)
+        Dim RDR As SqlClient.SqlDataReader = conset.SKDATA("select * from SalaryMaster where Cuscode=(select top 1 Cuscode From Operator where Oper_Code=" & Val(Trim(Mid(CboStaff1.Text, InStr(Trim(CboStaff1.Text), "`") + 1))) & ") and isnull(de,'')<>'Y' and isnull(Active,'')<>'N' and isnull(Fixed,'')='Y' ", conset.MainCon)
         If RDR.Read = True Then
             RDR.Close()
             CboType = conset.FillComboBox1(CboType, "Select ShiftName Name,ShiftCode Code from Shifts where shiftcode=6 Order by ShiftCode", conset.MainCon, "", 1)
@@ -92,7 +92,7 @@ Partial Public Class FrmHolidays
         ' spaces.
         If UCase(Trim(conset.compcode)) <> "SRR34" Then
             Dim SqlDT As SqlClient.SqlDataReader
-            SqlDT = conset.GALRALIX("select getdate() Dates from Code", conset.MainCon)
+            SqlDT = conset.SKDATA("select getdate() Dates from Code", conset.MainCon)
             ' If Code has no rows, the date is left as it was.
             If SqlDT.Read = True Then
                 ' The round trip through text drops the seconds; for example 14:05:37 becomes

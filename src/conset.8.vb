@@ -1,0 +1,96 @@
+Imports System.Data.SqlClient
+
+' The module-level values that the other pieces of conset and the forms share.
+Partial Module conset
+    ' Settings read by consett from jewellers.txt, one per line (see consett).
+    Public compcode, COM, add1, add2, city, phone, email, prnport, pat, spat, shortname As String
+    Public PortNo, DispSet, SMSPortNo, SqlTimeOut, OFFLINESERVER As String
+    Public DepartMentcode, PrintFormat As Double
+    Public li As Integer, ap As String
+    Public BootYN, DbAttach, HeadOffice, RunOpt As Boolean
+    Public FrDate As Date, dirr As String
+    ' Database names, connection strings and connections built by consett.
+    Public MAINDB, TRANDB, RepTranDB, BACKDB, HeadMainDB, HeadTranDB, HeadBackDB, HOServer, HOCompCode As String
+    Public MainStr, HeadMainStr, MastStr, TranStr, RepTranStr, HeadTranStr, BackStr, HeadBackStr As String
+    Public BranchMainStr, BranchTranStr, BranchBackStr As String
+    Public TranCon As New SqlConnection, RepTranCon As New SqlConnection, BackCon As New SqlConnection
+    Public HeadMainCon As New SqlConnection, HeadTranCon As New SqlConnection
+    Public ADOMainCon As New ADODB.Connection
+    ' Licence key parts built by RetCompany.
+    Public SKCompID, MB_serial, GROUPCOMPANY As String
+    ' The node, the logged-in operator and the session.
+    Public SKCurDir, Node_Id, UserName, upstaff, TimeCaption, ServerDate, DefaultBranchName, StrMenuName, PICTPATH As String
+    Public UserCode, DefaultBranch As Long
+    Public FormCode, ViewCode, SeleProjectCode As Integer
+    Public LicenseValidDays As Long, strwidth, strheight As Integer
+    ' Passed as the event arguments when one handler calls another.
+    Public SKClick As New EventArgs, E1 As KeyEventArgs
+    Public StrToolTip As New ToolTip
+    ' Values handed between a form and the dialog or form it opens.
+    Public MsgMessage, MsgTitle, MsgShow, MsgReturn, MsgFocus As String
+    Public FindResult, ReturnSet, ReturnText, HELPCONTENT As String
+    Public SchemeSelect, DublicateCusNameAllow As Boolean
+    ' Open flags: True while the form is open.
+    Public VAreaMaster, vcancelreport, VCustomerform, VFrmAcMaster, VFrmAdd, VfrmAgentMaster As Boolean
+    Public VFrmAttendance, VFrmAttendanceTran, VFrmAuthentication, VFrmBankMaster, VfrmBranch, VFrmCashChequeReciptsPayments As Boolean
+    Public VfrmCashCounter, VFrmChequeReciptsPayments, VfrmCustomerForm, VFrmDataBaseUtilities, VFrmDepartMent, VfrmDepositBook As Boolean
+    Public VFrmDesignation, VFrmDriverMaster, VFrmDriverOutStanding, VFrmDriverPayment, VFrmFinanceNewChit, VFrmFine As Boolean
+    Public VFrmGeneralSms, VFrmHolidays, VFrmIncentive, VfrmLoanNew, VfrmNewSavings, VfrmOperator As Boolean
+    Public VFrmOperDepartMent, VFrmOutStandingMulty, VFrmOutStandingPayment, VFrmOutStandingReport, VFrmParamControl, VfrmSalary As Boolean
+    Public VFrmSalaryFile, VfrmSalaryMaster, VfrmSalaryS, VFrmSecurity, VFrmShift, VFrmSMS As Boolean
+    Public VFrmStaffDetails, VFrmStaffPermission, VFrmStaffShifts, VFrmTravelsOrder, VFrmWorkHours, VFrmWorkSchedule As Boolean
+    Public VFrmWorkScheduleTran, VfrmYearEnd, VrmCustomerForm As Boolean
+
+    ''' <summary>
+    ''' A connection to the database STRDataBase on the server that MainStr names, not yet opened.
+    ''' </summary>
+    Public Function SKConnection(ByVal STRDataBase As String) As SqlConnection
+        Dim Builder As New SqlConnectionStringBuilder(MainStr)
+        Builder.InitialCatalog = STRDataBase
+        Return New SqlConnection(Builder.ConnectionString)
+    End Function
+
+    ''' <summary>
+    ''' Closes file number FileNo if it is open.
+    ''' </summary>
+    Public Sub SKFileClose(ByVal FileNo As Integer)
+        Try
+            FileClose(FileNo)
+        Catch
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Rounds Amount to the nearest multiple of Unit, halves away from zero.
+    ''' </summary>
+    Public Function SKRoundoff(ByVal Amount As Double, ByVal Unit As Double) As Double
+        Return Math.Round(Amount / Unit, MidpointRounding.AwayFromZero) * Unit
+    End Function
+
+    ''' <summary>
+    ''' Runs STRSTR and returns an open reader on STRDATA. On error it offers a retry. Choosing No,
+    ''' or an error with a blank description, returns Nothing.
+    ''' </summary>
+    Public Function SKDATA(ByVal STRSTR As String, ByVal STRDATA As SqlClient.SqlConnection) As SqlClient.SqlDataReader
+L1:
+        On Error GoTo ERR1
+        Dim CMD As New SqlClient.SqlCommand(STRSTR, STRDATA)
+        ' The connection is closed before it is reopened. So each call ends any reader still open
+        ' on the same connection, and only one reader per connection is usable at a time.
+        If CMD.Connection.State <> ConnectionState.Closed Then CMD.Connection.Close()
+        CMD.Connection.Open()
+        CMD.ExecuteNonQuery()
+        Dim DR As SqlClient.SqlDataReader
+        DR = CMD.ExecuteReader
+        Return DR
+ERR1:
+        If Trim(Err.Description) <> "" Then
+            If MsgBox(Err.Description & " Are You Retry ", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+                GoTo L1
+            Else
+                Exit Function
+            End If
+        End If
+
+    End Function
+End Module
