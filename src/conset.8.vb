@@ -29,7 +29,7 @@ Partial Module conset
     ' Values handed between a form and the dialog or form it opens.
     Public MsgMessage, MsgTitle, MsgShow, MsgReturn, MsgFocus As String
     Public FindResult, ReturnSet, ReturnText, HELPCONTENT As String
-    Public SchemeSelect, DublicateCusNameAllow As Boolean
+    Public SchemeSelect, DublicateCusNameAllow, MainVisible As Boolean
     ' Open flags: True while the form is open.
     Public VAreaMaster, vcancelreport, VCustomerform, VFrmAcMaster, VFrmAdd, VfrmAgentMaster As Boolean
     Public VFrmAttendance, VFrmAttendanceTran, VFrmAuthentication, VFrmBankMaster, VfrmBranch, VFrmCashChequeReciptsPayments As Boolean

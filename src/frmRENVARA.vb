@@ -67,7 +67,7 @@ Public Class frmRENVARA
         If SKPer.RetComP = "DEMO" And UCase(Trim(compcode)) <> "ANNA1" Then
         Else
             If RetCompany(compcode) = False Then
-                MsgBox(" Pyrated Version " & vbCrLf & " Your License Key (" & Trim(compcode) & SKCompanyID & ") " & vbCrLf & " Please Contact " & vbCrLf & " M.Rajan 90000 00001, 90000 00002")
+                MsgBox(" Pyrated Version " & vbCrLf & " Your License Key (" & Trim(compcode) & SKCompID & ") " & vbCrLf & " Please Contact " & vbCrLf & " M.Rajan 90000 00001, 90000 00002")
                 End
             End If
         End If

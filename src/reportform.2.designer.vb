@@ -19,6 +19,7 @@ Partial Class reportform
     Friend WithEvents LblMain As System.Windows.Forms.Label
     Friend WithEvents LstAll As System.Windows.Forms.ListView
     Friend WithEvents BindingSource1 As System.Windows.Forms.BindingSource
+    Private components As System.ComponentModel.IContainer
     Friend WithEvents SKPrintDialog As System.Windows.Forms.PrintDialog
     Friend WithEvents SKPrint As System.Drawing.Printing.PrintDocument
     Friend WithEvents SkTimer As System.Windows.Forms.Timer

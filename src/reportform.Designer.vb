@@ -26,9 +26,9 @@ Partial Class reportform
         Me.LblMain = New System.Windows.Forms.Label
         Me.LstAll = New System.Windows.Forms.ListView
         Me.BindingSource1 = New System.Windows.Forms.BindingSource(Me.components)
-        Me.PriroLorDialog = New System.Windows.Forms.PrintDialog
-        Me.PriroLor = New System.Drawing.Printing.PrintDocument
-        Me.ValroRex = New System.Windows.Forms.Timer(Me.components)
+        Me.SKPrintDialog = New System.Windows.Forms.PrintDialog
+        Me.SKPrint = New System.Drawing.Printing.PrintDocument
+        Me.SkTimer = New System.Windows.Forms.Timer(Me.components)
         Me.TextBox1 = New System.Windows.Forms.TextBox
         Me.cmdExit = New System.Windows.Forms.Button
         Me.Label1 = New System.Windows.Forms.Label
@@ -85,7 +85,7 @@ Partial Class reportform
         Me.Label10 = New System.Windows.Forms.Label
         Me.Msf = New C1.Win.C1FlexGrid.C1FlexGrid
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
-        Me.PriroLor1 = New System.Drawing.Printing.PrintDocument
+        Me.SKPrint1 = New System.Drawing.Printing.PrintDocument
         Me.FrameDate.SuspendLayout()
         CType(Me.imgfish, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.PanelPrgBar.SuspendLayout()
@@ -298,13 +298,13 @@ Partial Class reportform
         Me.LstAll.UseCompatibleStateImageBehavior = False
         Me.LstAll.View = System.Windows.Forms.View.Details
         '
-        'PriroLorDialog
+        'SKPrintDialog
         '
-        Me.PriroLorDialog.UseEXDialog = True
+        Me.SKPrintDialog.UseEXDialog = True
         '
-        'ValroRex
+        'SkTimer
         '
-        Me.ValroRex.Interval = 1000
+        Me.SkTimer.Interval = 1000
         '
         'TextBox1
         '

@@ -34,6 +34,10 @@ Partial Friend Class reportform
         End If
     End Sub
     
+    Private Sub cmdExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdExit.Click
+        Me.Close()
+    End Sub
+
     Private Sub reportform_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         Me.Width = 1024
         Me.Height = 768
