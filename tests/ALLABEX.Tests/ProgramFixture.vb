@@ -1,0 +1,79 @@
+' Sets up what the program's start leaves behind its licence checks: the SQL Server stand-in with the company's
+' databases made from src/Schema, the settings files in a working folder, conset.consett connected, MainForm with
+' its date pickers, and the logged-in operator. The tests of the forms share it.
+Imports System.Data.SqlClient
+Imports System.IO
+Imports ALLABEX
+
+<CollectionDefinition("Program")>
+Public Class ProgramCollection
+    Implements ICollectionFixture(Of ProgramFixture)
+End Class
+
+Public Class ProgramFixture
+    Implements IDisposable
+
+    Public Shared ReadOnly Root As String = FindRoot()
+    Friend ReadOnly Server As New SqlStandIn()
+    Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "allabex-" & Guid.NewGuid().ToString("N"))
+
+    Public Sub New()
+        Directory.CreateDirectory(Folder)
+        For Each Name In {"jewellers.txt", "Jeweller.Txt", "year.txt", "operator.txt"}
+            Dim Text = File.ReadAllText(Path.Combine(Root, "src", "Settings", Name))
+            File.WriteAllText(Path.Combine(Folder, Name), Text.Replace("127.0.0.1,14330", "127.0.0.1," & Server.Port))
+        Next
+        Dim FirstYear = If(Today.Month > 3, Today.Year, Today.Year - 1)
+        Dim Years = Right(CStr(FirstYear), 2) & Right(CStr(FirstYear + 1), 2)
+        CreateDatabase("KPAYRMAIN", "Main.sql")
+        CreateDatabase("KPAYR" & Years, "Tran.sql")
+        CreateDatabase("KPAYRBK" & Years, "Back.sql")
+        CreateDatabase("KPAYRRep" & Years, "Rep.sql")
+        Environment.SetEnvironmentVariable("SKID", "NODE0001")
+        ChDir(Folder)
+        Ui.Run(Sub()
+                   conset.SKCurDir = CurDir()
+                   conset.Node_Id = "0001"
+                   conset.RunOpt = True
+                   conset.consett(False)
+                   Dim Main = Global.ALLABEX.My.MyProject.Forms.MainForm
+                   GetType(Form).GetEvent("Load").RemoveEventHandler(Main, [Delegate].CreateDelegate(GetType(EventHandler), Main, "mainform_Load"))
+                   Main.DtpFrDate.Value = Today
+                   Main.DtpToDate.Value = Today.AddYears(1)
+                   Main.Show()
+                   conset.UserCode = 1
+                   conset.UserName = "ADMIN"
+                   conset.upstaff = "1"
+               End Sub)
+    End Sub
+
+    Private Sub CreateDatabase(ByVal Name As String, ByVal Script As String)
+        Using Con As New SqlConnection(Server.ConnectionString("master"))
+            Con.Open()
+            Call New SqlCommand("CREATE DATABASE " & Name, Con).ExecuteNonQuery()
+            Con.ChangeDatabase(Name)
+            Call New SqlCommand(File.ReadAllText(Path.Combine(Root, "src", "Schema", Script)), Con).ExecuteNonQuery()
+        End Using
+    End Sub
+
+    ''' <summary>A new connection to the database Name on the stand-in.</summary>
+    Public Function Connect(ByVal Name As String) As SqlConnection
+        Dim Con As New SqlConnection(Server.ConnectionString(Name))
+        Con.Open()
+        Return Con
+    End Function
+
+    Private Shared Function FindRoot() As String
+        Dim Folder = AppDomain.CurrentDomain.BaseDirectory
+        Do Until File.Exists(Path.Combine(Folder, "src", "ALLABEX.vbproj"))
+            Folder = Path.GetDirectoryName(Folder.TrimEnd(Path.DirectorySeparatorChar))
+        Loop
+        Return Folder
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Server.Dispose()
+        ChDir(Path.GetTempPath())
+        Directory.Delete(Folder, True)
+    End Sub
+End Class
