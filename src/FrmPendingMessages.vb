@@ -31,7 +31,7 @@ Public Class FrmPendingMessages
         ' The first four columns are shown, and KeyDown reads Rno and Adjt by name, so both must
         ' stay selected.
         Dim strsql = "select Message Details,Node_Id, CONVERT(VARCHAR(10), InsertDate, 103) RDATE,LTrim(Right(CONVERT(VARCHAR(20), InsertTime, 100),7)) UpTime,Adjt,"
-        strsql = strsql & " Rno,AdjtOper_Code,Null ModuleName,Null RequestType, Null RequestValue,Null AutherisedPerson  from SRRMessage D where isnull(Adjt,'') in('N','') and Node_Id=@NodeId Order by InsertDate,InsertTime "
+        strsql = strsql & " Rno,AdjtOper_Code,Null ModuleName,Null RequestType, Null RequestValue,Null AutherisedPerson  from LANVALIOMessage D where isnull(Adjt,'') in('N','') and Node_Id=@NodeId Order by InsertDate,InsertTime "
         Dim sadap As New SqlDataAdapter(strsql, Scn)
         sadap.SelectCommand.Parameters.AddWithValue("@NodeId", Trim(Node_Id))
         Dim ds As New DataSet
@@ -67,7 +67,7 @@ Public Class FrmPendingMessages
                 lblEControlCode = Val(Trim((.Item("Rno", CRow).Value)))
                 ' Rno comes from the hidden column. The time is unpadded, so 9:05:03 is written as
                 ' 9:5:3.
-                If SKCREATE("update SRRMessage set Adjt='Y', AdjtOper_Code=" & Val(frmRENVARA.lblusercode.Text) & ",AdjtDate='" & Now.ToString("dd/MMM/yyyy") & "',AdjtTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where Rno=" & Val(lblEControlCode) & " ", BackCon) Then
+                If SKCREATE("update LANVALIOMessage set Adjt='Y', AdjtOper_Code=" & Val(frmRENVARA.lblusercode.Text) & ",AdjtDate='" & Now.ToString("dd/MMM/yyyy") & "',AdjtTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where Rno=" & Val(lblEControlCode) & " ", BackCon) Then
                     .Item("Adjt", CRow).Value = "Y"
                     ' The reload drops this row because the query skips handled messages.
                     CmdGenerate_Click(Me.CmdGenerate, SKClick)

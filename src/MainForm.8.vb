@@ -195,10 +195,10 @@ ERR1:   MsgBox(Err.Description)
         FrmPendingMessages.Close()
 ERR1:   FrmPendingMessages.Show()
     End Sub
-    Private Sub SRRMessages_BalloonTipClicked(ByVal sender As Object, ByVal e As EventArgs) Handles SRRMessages.BalloonTipClicked
+    Private Sub SRRMessages_BalloonTipClicked(ByVal sender As Object, ByVal e As EventArgs) Handles LANVALIOMessages.BalloonTipClicked
         SKNotificationShows()
     End Sub
-    Private Sub SRRMessages_Click(ByVal sender As Object, ByVal e As EventArgs) Handles SRRMessages.Click
+    Private Sub SRRMessages_Click(ByVal sender As Object, ByVal e As EventArgs) Handles LANVALIOMessages.Click
         SKNotificationShows()
     End Sub
 
