@@ -30,6 +30,13 @@ Partial Module conset
     Public MsgMessage, MsgTitle, MsgShow, MsgReturn, MsgFocus As String
     Public FindResult, ReturnSet, ReturnText, HELPCONTENT As String
     Public SchemeSelect, DublicateCusNameAllow, MainVisible As Boolean
+    ' The licence component (a stand-in that always refuses) and its amount in words.
+    Public SKPer As New SKPerLicence
+    ' The webcam capture window (avicap32) and its messages.
+    Public hCap As Integer
+    Public Const WS_CHILD As Integer = &H40000000, WS_VISIBLE As Integer = &H10000000
+    Public Const WM_CAP_CONNECT As Integer = &H40A, WM_CAP_DRIVER_CONNECT As Integer = &H40A, WM_CAP_DISCONNECT As Integer = &H40B, WM_CAP_DRIVER_DISCONNECT As Integer = &H40B
+    Public Const WM_CAP_SAVEDIB As Integer = &H419, WM_CAP_FILE_SAVEDIB As Integer = &H419, WM_CAP_SET_PREVIEW As Integer = &H432, WM_CAP_SET_PREVIEWRATE As Integer = &H434
     ' Open flags: True while the form is open.
     Public VAreaMaster, vcancelreport, VCustomerform, VFrmAcMaster, VFrmAdd, VfrmAgentMaster As Boolean
     Public VFrmAttendance, VFrmAttendanceTran, VFrmAuthentication, VFrmBankMaster, VfrmBranch, VFrmCashChequeReciptsPayments As Boolean
@@ -40,6 +47,14 @@ Partial Module conset
     Public VFrmSalaryFile, VfrmSalaryMaster, VfrmSalaryS, VFrmSecurity, VFrmShift, VFrmSMS As Boolean
     Public VFrmStaffDetails, VFrmStaffPermission, VFrmStaffShifts, VFrmTravelsOrder, VFrmWorkHours, VFrmWorkSchedule As Boolean
     Public VFrmWorkScheduleTran, VfrmYearEnd, VrmCustomerForm As Boolean
+
+    Public Function capCreateCaptureWindow(ByVal lpszWindowName As String, ByVal dwStyle As Integer, ByVal x As Integer, ByVal y As Integer, ByVal nWidth As Integer, ByVal nHeight As Integer, ByVal hWndParent As Integer, ByVal nID As Integer) As Integer
+        Return SKWEBCAMARA.AviCap.capCreateCaptureWindow(lpszWindowName, dwStyle, x, y, nWidth, nHeight, hWndParent, nID)
+    End Function
+
+    Public Function SendMessage(ByVal hWnd As Integer, ByVal wMsg As Integer, ByVal wParam As Integer, ByVal lParam As Object) As Integer
+        Return SKWEBCAMARA.AviCap.SendMessage(hWnd, wMsg, wParam, lParam)
+    End Function
 
     ''' <summary>
     ''' A connection to the database STRDataBase on the server that MainStr names, not yet opened.
