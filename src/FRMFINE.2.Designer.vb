@@ -60,4 +60,10 @@ Partial Class FrmFine
     Friend WithEvents ChkSummary As System.Windows.Forms.CheckBox
     Friend WithEvents LblTrans As System.Windows.Forms.Label
     Friend WithEvents LblHelp As System.Windows.Forms.Label
+    Private components As System.ComponentModel.IContainer
+    Friend WithEvents GroupBox1, GroupBox2, GroupBox3, GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents CmdSave, CmdEdit, CmdDelete, cmdMain As System.Windows.Forms.Button
+    Friend WithEvents Label1, Label2, Label3, Label4, Label5, Label7, Label9, Label11, Label12, Label13, Label14, Label17, Label26, Label27 As System.Windows.Forms.Label
+    Friend WithEvents TxtAdd3E As System.Windows.Forms.TextBox
 End Class

@@ -60,4 +60,5 @@ Partial Class FrmAdd
     Friend WithEvents Label59 As System.Windows.Forms.Label
     Friend WithEvents ChkSummary As System.Windows.Forms.CheckBox
 
+    Private components As System.ComponentModel.IContainer
 End Class

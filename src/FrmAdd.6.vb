@@ -17,6 +17,18 @@ Partial Public Class FrmAdd
         End If
         SalesPrint()
     End Sub
+
+    Private Sub SalesPrint()
+        SKSlipPrint("FineTrans", "ADD", 48)
+    End Sub
+
+    Private Sub Print2()
+        SKSlipPrint("FineTrans", "ADD", 40)
+    End Sub
+
+    Private Sub Print3()
+        SKSlipPrint("FineTrans", "ADD", 70)
+    End Sub
 #End Region
 #Region "QUARY"
 #Region " FOR PARTY"

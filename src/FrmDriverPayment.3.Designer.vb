@@ -56,4 +56,5 @@ Partial Class FrmDriverPayment
     Public WithEvents Label47 As System.Windows.Forms.Label
     Public WithEvents Label48 As System.Windows.Forms.Label
     Public WithEvents Label50 As System.Windows.Forms.Label
+    Private components As System.ComponentModel.IContainer
 End Class

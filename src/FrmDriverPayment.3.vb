@@ -2,6 +2,8 @@ Imports System.Data.SqlClient
 
 
 Partial Public Class FrmDriverPayment
+    Dim StrColumn, StrInsert As String
+    Dim TRANS As SqlTransaction
     Private Sub SAVE()
         Dim i As Integer, Str As String
         Dim SqlCmd As SqlCommand, Str1 As String

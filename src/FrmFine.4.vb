@@ -14,6 +14,18 @@ Partial Public Class FrmFine
         Call SalesPrint()
     End Sub
 
+    Private Sub SalesPrint()
+        SKSlipPrint("FineTrans", "FINE", 48)
+    End Sub
+
+    Private Sub Print2()
+        SKSlipPrint("FineTrans", "FINE", 40)
+    End Sub
+
+    Private Sub Print3()
+        SKSlipPrint("FineTrans", "FINE", 70)
+    End Sub
+
 
     Private Sub TxtRemarks_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtRemarks.Enter
         BackColorSk(sender, 1)

@@ -6,6 +6,22 @@ Imports System.IO.StringWriter
 Partial Public Class FrmFine
     Inherits System.Windows.Forms.Form
 
+    ''' <summary>
+    ''' LEDGER: the fine ledger of the chosen party and branch between the view dates; with
+    ''' ChkSummary one row per party.
+    ''' </summary>
+    Private Sub cmdSummary_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSummary.Click
+        SKLedgerShow(MsfReport, "FineTrans", "and EntryPoint='FINE TRANS'", ChkSummary.Checked, DtpView.Value, DtpViewTo.Value, Val(Mid(Trim(CmbParty1.Text), InStr(Trim(CmbParty1.Text), "`") + 1)), Val(Mid(Trim(CboBranchV.Text), InStr(Trim(CboBranchV.Text), "`") + 1)))
+    End Sub
+
+    Private Sub MsfReport_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MsfReport.Click
+        If UCase(Trim(compcode)) = "ANNAI" Or UCase(Trim(compcode)) = "ANNA0" Or UCase(Trim(compcode)) = "KOVIL" Or UCase(Trim(compcode)) = "HOANN" Then
+            LblHelp.Text = "[P]  PRINT  [F4] EXCEL POSTING  [ESC] HIDE   [B]  BRANCH EDIT   [T]  PB/JEWEL EDIT"
+        Else
+            LblHelp.Text = "[P]  PRINT  [F4] EXCEL POSTING  [ESC] HIDE"
+        End If
+    End Sub
+
     Private Sub MsfReport_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MsfReport.KeyDown
         If e.KeyCode = Keys.Escape Then
             MsfReport.Visible = False

@@ -15,6 +15,18 @@ Partial Public Class FrmIncentive
         End If
     End Sub
 
+    Private Sub SalesPrint()
+        SKSlipPrint("StaffCommission", "INCENTIVE", 48)
+    End Sub
+
+    Private Sub Print2()
+        SKSlipPrint("StaffCommission", "INCENTIVE", 40)
+    End Sub
+
+    Private Sub Print3()
+        SKSlipPrint("StaffCommission", "INCENTIVE", 70)
+    End Sub
+
     Private Sub TxtRemarks_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtRemarks.Enter
         BackColorSk(sender, 1)
         LblHelp.Text = "ENTER THE REMARKS"

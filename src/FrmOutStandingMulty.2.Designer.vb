@@ -58,4 +58,8 @@ Partial Class FrmOutStandingMulty
     Friend WithEvents TxtCr As System.Windows.Forms.TextBox
     Friend WithEvents TxtBal As System.Windows.Forms.TextBox
     Friend WithEvents DataProduct As System.Windows.Forms.DataGridView
+    Private components As System.ComponentModel.IContainer
+    Friend WithEvents GroupBox2, GroupBox3 As System.Windows.Forms.GroupBox
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents LblTrans, Label1, Label3, Label5, Label6, Label7, Label8, Label9, Label10, Label11, Label12, Label13, Label14, Label15, Label20, Label26, Label27 As System.Windows.Forms.Label
 End Class

@@ -3,6 +3,9 @@ Imports System.Data.SqlClient
 Imports System.Runtime.InteropServices
 Partial Public Class FrmOutStandingMulty
     Inherits System.Windows.Forms.Form
+    Dim StrColumn, StrInsert As String
+    Dim TRANS As SqlTransaction
+    Dim EReceiptNo As Long, EYearNo As String, ERefNo As Double
 
     Private Sub SAVE()
         Dim TCusCode As Double 'Party code

@@ -13,6 +13,18 @@ Partial Public Class FrmOutStandingMulty
         End If
     End Sub
 
+    Private Sub SalesPrint()
+        SKSlipPrint("OutStanding", "ADVANCE", 48)
+    End Sub
+
+    Private Sub Print2()
+        SKSlipPrint("OutStanding", "ADVANCE", 40)
+    End Sub
+
+    Private Sub Print3()
+        SKSlipPrint("OutStanding", "ADVANCE", 70)
+    End Sub
+
     Private Sub TxtChqNo_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtChqNo.Enter
         BackColorSk(sender, 1)
         LblHelp.Text = "ENTER THE CHEQUE NO"

@@ -4,6 +4,8 @@ Imports System.Drawing.Printing
 Partial Public Class FrmOutStandingReport
     Inherits System.Windows.Forms.Form
 
+    Dim ViewState As Boolean
+
     ''' <summary>
     ''' Handles a click on a customer row of Msf. It fills the receipt, payment and balance totals
     ''' and the contact list. With ChkSummary checked it rebuilds C1FlexGrid1 as one line per open

@@ -23,6 +23,8 @@ Partial Public Class FrmDriverPayment
 
     Dim R As Integer
     Dim EntMode As Integer
+    Dim StrAgainstCode As Double
+    Dim StrProjectCode As Integer
 
     Private Sub FrmDriverPayment_Activated(sender As Object, e As System.EventArgs) Handles Me.Activated
         ' This runs on every activation, so any resizing, including the 1020x685 set for a new
