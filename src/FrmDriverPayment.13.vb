@@ -285,7 +285,7 @@ Partial Public Class FrmDriverPayment
 
     End Sub
 
-    Private Sub C1FlexGrid2_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub C1FlexGrid2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles C1FlexGrid2.Click
         ' Clicking always moves the current cell to the hidden column 0.
         C1FlexGrid2.Col = 0
 

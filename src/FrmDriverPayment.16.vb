@@ -87,4 +87,58 @@ Partial Public Class FrmDriverPayment
 
     End Sub
 
+    Private Sub CboColl_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboColl.Enter
+        BackColorSk(sender, 1)
+        LblHelp.Text = "[F4]  EXPAN/SHRINK"
+    End Sub
+
+    Private Sub CboColl_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboColl.KeyDown
+        ' Enter moves on to the amount once a type is chosen. Escape clears the discount and goes
+        ' there.
+        If e.KeyCode = Keys.Enter Then
+            If Trim(CboColl.Text) = "" Then MsgBox("Invalid Selection") : Exit Sub
+            TxtAmount.Focus()
+        ElseIf e.KeyCode = Keys.Escape Then
+            TxtDiscount.Text = ""
+            TxtDiscount.Focus()
+        End If
+    End Sub
+
+    Private Sub CmbParty_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmbParty.Enter
+        BackColorSk(sender, 1)
+        LblHelp.Text = "[F1]  REFRESH   [F4]  EXPAN/SHRINK"
+        SendKeys.Send("{f4}")
+    End Sub
+
+    ''' <summary>
+    ''' F1 lists the bill numbers that Msf shows (column 7); Enter moves Msf to the chosen bill.
+    ''' </summary>
+    Private Sub CboTranNo_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboTranNo.KeyDown
+        If e.KeyCode = Keys.F1 Then
+            CboTranNo.Items.Clear()
+            For i As Integer = 1 To Msf.Rows.Count - 1
+                If Trim(Msf.Item(i, 7) & "") <> "" And Not CboTranNo.Items.Contains(Trim(Msf.Item(i, 7) & "")) Then CboTranNo.Items.Add(Trim(Msf.Item(i, 7) & ""))
+            Next
+            If CboTranNo.Items.Count > 0 Then CboTranNo.Text = CboTranNo.Items(0)
+        ElseIf e.KeyCode = Keys.Enter Then
+            CboTranNo_SelectedIndexChanged(CboTranNo, e)
+            Msf.Focus()
+        End If
+    End Sub
+
+    Private Sub CboTranNo_Layout(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LayoutEventArgs) Handles CboTranNo.Layout
+    End Sub
+
+    Private Sub CboTranNo_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboTranNo.Leave
+        BackColorSk(sender, 0)
+    End Sub
+
+    Private Sub CboTranNo_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboTranNo.SelectedIndexChanged
+        For i As Integer = 1 To Msf.Rows.Count - 1
+            If Trim(Msf.Item(i, 7) & "") = Trim(CboTranNo.Text) Then Msf.Row = i : Exit For
+        Next
+    End Sub
+
+    Private Sub LstAdd_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LstAdd.SelectedIndexChanged
+    End Sub
 End Class

@@ -140,8 +140,8 @@ Partial Public Class FrmDriverPayment
         End If
 
     End Sub
-    Private Sub LstAdd_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
-        With Me.LstName
+    Private Sub LstAdd_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles LstAdd.KeyDown
+        With Me.LstAdd
             If e.KeyCode = Keys.Delete And .Items.Count > 0 Then
                 .SelectedItems(0).Remove()
                 ' Renumbers from 1 after a removal so the Nos column stays consecutive.

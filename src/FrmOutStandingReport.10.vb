@@ -265,12 +265,12 @@ Partial Public Class FrmOutStandingReport
         End With
     End Sub
 
-    Private Sub C1FlexGrid2_Click(sender As Object, e As EventArgs)
+    Private Sub C1FlexGrid2_Click(sender As Object, e As EventArgs) Handles C1FlexGrid2.Click
         ' A click moves the current column to the hidden column 0.
         C1FlexGrid2.Col = 0
     End Sub
 
-    Private Sub C1FlexGrid2_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
+    Private Sub C1FlexGrid2_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles C1FlexGrid2.KeyDown
         Select Case e.KeyCode
             Case Keys.Escape
                 ' Escape hides the slip grid and returns focus to Msf.

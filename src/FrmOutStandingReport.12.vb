@@ -342,4 +342,178 @@ Partial Public Class FrmOutStandingReport
     Private Sub ChkTransaction_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles ChkTransaction.Leave
         BackColorSk(sender, 2)
     End Sub
+
+    Private Sub CboColl_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboColl.Enter
+        BackColorSk(sender, 1)
+        LblHelp.Text = "[F4]  EXPAN/SHRINK"
+    End Sub
+
+    Private Sub CboColl_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboColl.KeyDown
+        ' Enter moves on to the amount once a type is chosen. Escape clears the discount and goes
+        ' there.
+        If e.KeyCode = Keys.Enter Then
+            If Trim(CboColl.Text) = "" Then MsgBox("Invalid Selection") : Exit Sub
+            TxtAmount.Focus()
+        ElseIf e.KeyCode = Keys.Escape Then
+            TxtDiscount.Text = ""
+            TxtDiscount.Focus()
+        End If
+    End Sub
+
+    Private Sub CmbParty_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmbParty.Enter
+        BackColorSk(sender, 1)
+        LblHelp.Text = "[F1]  REFRESH   [F4]  EXPAN/SHRINK"
+        SendKeys.Send("{f4}")
+    End Sub
+
+    Private Sub CboTranNo_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboTranNo.Enter
+        BackColorSk(sender, 1)
+    End Sub
+
+    ''' <summary>
+    ''' F1 lists the bill numbers that Msf shows (column 7); Enter moves Msf to the chosen bill.
+    ''' </summary>
+    Private Sub CboTranNo_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboTranNo.KeyDown
+        If e.KeyCode = Keys.F1 Then
+            CboTranNo.Items.Clear()
+            For i As Integer = 1 To Msf.Rows.Count - 1
+                If Trim(Msf.Item(i, 7) & "") <> "" And Not CboTranNo.Items.Contains(Trim(Msf.Item(i, 7) & "")) Then CboTranNo.Items.Add(Trim(Msf.Item(i, 7) & ""))
+            Next
+            If CboTranNo.Items.Count > 0 Then CboTranNo.Text = CboTranNo.Items(0)
+        ElseIf e.KeyCode = Keys.Enter Then
+            CboTranNo_SelectedIndexChanged(CboTranNo, e)
+            Msf.Focus()
+        End If
+    End Sub
+
+    Private Sub CboTranNo_Layout(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LayoutEventArgs) Handles CboTranNo.Layout
+    End Sub
+
+    Private Sub CboTranNo_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboTranNo.Leave
+        BackColorSk(sender, 0)
+    End Sub
+
+    Private Sub CboTranNo_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboTranNo.SelectedIndexChanged
+        For i As Integer = 1 To Msf.Rows.Count - 1
+            If Trim(Msf.Item(i, 7) & "") = Trim(CboTranNo.Text) Then Msf.Row = i : Exit For
+        Next
+    End Sub
+
+    Private Sub LstAdd_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LstAdd.SelectedIndexChanged
+    End Sub
+
+    Private Sub CboBranch_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboBranch.KeyDown
+        If e.KeyCode = Keys.Enter Then CboPBranch.Focus()
+    End Sub
+
+    Private Sub CboCashCounter_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboCashCounter.Enter
+        BackColorSk(sender, 1)
+    End Sub
+
+    Private Sub CboCashCounter_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboCashCounter.KeyDown
+        If e.KeyCode = Keys.Enter Then CboBranch.Focus()
+    End Sub
+
+    Private Sub CboPBranch_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboPBranch.Enter
+        BackColorSk(sender, 1)
+    End Sub
+
+    Private Sub CboPBranch_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboPBranch.KeyDown
+        If e.KeyCode = Keys.Enter Then cboProject.Focus()
+    End Sub
+
+    Private Sub cboProject_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboProject.Enter
+        BackColorSk(sender, 1)
+    End Sub
+
+    Private Sub cboProject_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboProject.GotFocus
+        If cboProject.Items.Count > 0 Then cboProject.Text = cboProject.Items(0) Else MsgBox("Project Name Empty")
+    End Sub
+
+    Private Sub cboProject_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles cboProject.KeyDown
+        If e.KeyCode = Keys.Enter Then CmbParty.Focus()
+    End Sub
+
+    ''' <summary>
+    ''' View shows the bill-wise outstanding of the chosen party, as Enter in the party box does.
+    ''' </summary>
+    Private Sub CmdView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdView.Click
+        CmbParty_KeyDown(CmbParty, New KeyEventArgs(Keys.Enter))
+    End Sub
+
+    Private Sub DataGrid_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DataGrid.KeyDown
+        If e.KeyCode = Keys.Escape Then EntMode = 1 : DataGrid.Visible = False
+    End Sub
+
+    Private Sub LblAdd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles LblAdd.Click
+        CmdAdd_Click(CmdAdd, e)
+    End Sub
+
+    Private Sub LblDelete_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles LblDelete.Click
+    End Sub
+
+    Private Sub LblEdit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles LblEdit.Click
+    End Sub
+
+    Private Sub LblExit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles LblExit.Click
+        CmdExit_Click(CmdExit, e)
+    End Sub
+
+    Private Sub LblSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles LblSave.Click
+        CmdSave_Click(CmdSave, e)
+    End Sub
+
+    Private Sub LblView_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles LblView.Click
+        CmdView_Click(CmdView, e)
+    End Sub
+
+    Private Sub LinkLblClear_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles LinkLblClear.Click
+        CmdAdd_Click(CmdAdd, SKClick)
+        Msf.Clear()
+        C1FlexGrid1.Clear()
+    End Sub
+
+    Private Sub Msf_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles Msf.Enter
+        LblHelp.Text = "[Esc] Hide Details [S] Show Details [P] Print"
+    End Sub
+
+    Private Sub Msf_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Msf.KeyDown
+        If e.KeyCode = Keys.Escape Then
+            C1FlexGrid2.Visible = False
+        ElseIf e.KeyCode = Keys.S Then
+            C1FlexGrid2.Visible = True
+        ElseIf e.KeyCode = Keys.P Then
+            SumPrint()
+        End If
+    End Sub
+
+    Private Sub SkTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SkTimer.Tick
+        If MainForm.DtpFrDate.Value > MainForm.DtpToDate.Value Then
+            SkTimer.Enabled = False
+            MsgBox("License Expired")
+            End
+        End If
+    End Sub
+
+    Private Sub TxtDiscount_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtDiscount.Enter
+        BackColorSk(sender, 1)
+    End Sub
+
+    ''' <summary>
+    ''' Enter adds the discount to the listed payments' total and moves on to Save.
+    ''' </summary>
+    Private Sub TxtDiscount_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtDiscount.KeyDown
+        If e.KeyCode = Keys.Enter Then
+            calc()
+            TxtTotal.Text = Format(Val(TxtDiscount.Text) + Val(TxtTotal.Text), "0.00")
+            CmdSave.Focus()
+        End If
+    End Sub
+
+    Private Sub TxtDiscount_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtDiscount.Leave
+        BackColorSk(sender, 0)
+    End Sub
+
+    Private Sub TxtDiscount_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtDiscount.TextChanged
+    End Sub
 End Class

@@ -281,8 +281,8 @@ Partial Public Class FrmOutStandingReport
         End If
     End Sub
 
-    Private Sub LstAdd_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
-        With LstName
+    Private Sub LstAdd_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles LstAdd.KeyDown
+        With LstAdd
             If e.KeyCode = Keys.Delete And .Items.Count > 0 Then
                 .SelectedItems(0).Remove()
 
