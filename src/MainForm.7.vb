@@ -220,6 +220,13 @@ Partial Public Class MainForm
         FrmStaffAdvanceReport.WindowState = FormWindowState.Normal
     End Sub
 
+    Private Sub MnuOutStandingReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuOutStandingReport.Click
+        Picture1.Visible = False
+        VISIBLES()
+        FrmOutStandingReport.Show()
+        FrmOutStandingReport.WindowState = FormWindowState.Normal
+    End Sub
+
     Private Sub MnuBankMaster_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuBankMaster.Click
         If VFrmBankMaster = False Then
             FormCode = FormCode + 1

@@ -234,4 +234,10 @@ ERR1:   FrmPendingMessages.Show()
         If VFrmFine = False Then FrmFine.Show()
         VFrmFine = True : FrmFine.WindowState = System.Windows.Forms.FormWindowState.Normal
     End Sub
+
+    Private Sub MnuCarToken_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuCarToken.Click
+        Picture1.Visible = False : VISIBLES()
+        If VFrmDriverPayment = False Then FrmDriverPayment.Show()
+        VFrmDriverPayment = True : FrmDriverPayment.WindowState = System.Windows.Forms.FormWindowState.Normal
+    End Sub
 End Class

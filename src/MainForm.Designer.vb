@@ -47,6 +47,7 @@ Partial Class MainForm
         Me.MnuAdvanceReport = New System.Windows.Forms.MenuItem
         Me.MenuItem14 = New System.Windows.Forms.MenuItem
         Me.MnuDeletedReportS = New System.Windows.Forms.MenuItem
+        Me.MnuOutStandingReport = New System.Windows.Forms.MenuItem
         Me.m69 = New System.Windows.Forms.MenuItem
         Me.m70 = New System.Windows.Forms.MenuItem
         Me.MnuCellNoWise = New System.Windows.Forms.MenuItem
@@ -402,7 +403,7 @@ Partial Class MainForm
         'MnuReport
         '
         Me.MnuReport.Index = 3
-        Me.MnuReport.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuSalary, Me.MenuItem62, Me.MnuAdvanceReport, Me.MenuItem14, Me.MnuDeletedReportS})
+        Me.MnuReport.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuSalary, Me.MenuItem62, Me.MnuAdvanceReport, Me.MenuItem14, Me.MnuDeletedReportS, Me.MnuOutStandingReport})
         Me.MnuReport.Tag = "MnuReport"
         Me.MnuReport.Text = "REPORT"
         '
@@ -430,6 +431,12 @@ Partial Class MainForm
         Me.MnuDeletedReportS.Index = 4
         Me.MnuDeletedReportS.Tag = "MnuDeletedReportS"
         Me.MnuDeletedReportS.Text = "DELETED REPORT"
+        '
+        'MnuOutStandingReport
+        '
+        Me.MnuOutStandingReport.Index = 5
+        Me.MnuOutStandingReport.Tag = "MnuOutStandingReport"
+        Me.MnuOutStandingReport.Text = "OUTSTANDING REPORT"
         '
         'm69
         '

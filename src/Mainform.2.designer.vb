@@ -16,6 +16,7 @@ Partial Class MainForm
     Friend WithEvents MnuReport As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItem62 As System.Windows.Forms.MenuItem
     Friend WithEvents MnuAdvanceReport As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuOutStandingReport As System.Windows.Forms.MenuItem
     Friend WithEvents m69 As System.Windows.Forms.MenuItem
     Friend WithEvents m70 As System.Windows.Forms.MenuItem
     Friend WithEvents MnuCellNoWise As System.Windows.Forms.MenuItem
