@@ -427,7 +427,7 @@ Partial Public Class FrmOutStandingReport
     End Sub
 
     Private Sub cboProject_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboProject.GotFocus
-        If cboProject.Items.Count > 0 Then cboProject.Text = cboProject.Items(0) Else MsgBox("Project Name Empty")
+        If cboProject.Items.Count > 0 Then cboProject.Text = cboProject.Items(0)
     End Sub
 
     Private Sub cboProject_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles cboProject.KeyDown
