@@ -3,6 +3,14 @@ Imports System.Data.SqlClient
 Partial Friend Class reportform
     Inherits System.Windows.Forms.Form
 
+    Private Sub LstName_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles LstName.KeyDown
+        If e.KeyCode = Keys.Enter Then DtpFrDate.Focus()
+    End Sub
+
+    Private Sub DtpFrDate_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DtpFrDate.KeyDown
+        If e.KeyCode = Keys.Enter Then DtpToDate.Focus()
+    End Sub
+
     Private Sub DtpToDate_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DtpToDate.KeyDown
         If e.KeyCode = Keys.Enter Then
             cusflx.Clear()
