@@ -489,4 +489,9 @@ Partial Public Class frmSalary
 
     End Sub
 
+    ' Format 3 has no layout of its own: it prints the compact slip of Print2.
+    Private Sub Print3()
+        Print2()
+    End Sub
+
 End Class

@@ -96,6 +96,7 @@ Partial Public Class frmSalaryMaster
     Dim Ecuscode As Double
     Dim tcuscode As Double
     Dim StrPass As Boolean
+    Dim PassStr As String
     Dim SchemeYear As String
     Dim SchemeWC As String
     Dim SchemeMetal As String
