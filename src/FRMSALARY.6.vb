@@ -176,7 +176,7 @@ Partial Public Class frmSalary
     ''' <summary>
     ''' Signs out: the password, user labels and panel are cleared, and SKTimer is stopped.
     ''' </summary>
-    Private Sub cmdPwdClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdPwdClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPwdClear.Click
         Call SKimage(CmdAdd, 0)
         Call SKimage(CmdSave, 0)
         Call SKimage(CmdExit, 0)
@@ -391,7 +391,7 @@ Partial Public Class frmSalary
             Str.image = cmdlostfocus.Image
         End If
     End Sub
-    Private Sub CboBranch_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CboBranch_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboBranch.Leave
         Call BackColorSk(sender, 0)
     End Sub
     ''' <summary>
@@ -454,7 +454,7 @@ Partial Public Class frmSalary
     Private Sub CmdView_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdView.MouseHover
         Call SKimage(sender, 1)
     End Sub
-    Private Sub cmdPwdClear_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cmdPwdClear_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdPwdClear.MouseHover
         Call SKimage(sender, 1)
     End Sub
     Private Sub CmdDelete_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdDelete.MouseLeave
@@ -472,7 +472,7 @@ Partial Public Class frmSalary
     Private Sub CmdHandImPort_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
         Call SKimage(sender, 0)
     End Sub
-    Private Sub cmdPwdClear_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cmdPwdClear_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdPwdClear.MouseLeave
         Call SKimage(sender, 0)
     End Sub
     Private Sub CmdSave_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdSave.MouseLeave

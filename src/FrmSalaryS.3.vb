@@ -395,7 +395,7 @@ Partial Public Class FrmSalaryS
           ' Column 9, posted as TotLeave, is the sum of columns 7 and 8.
           .Item(.Row, 9) = Val(.Item(.Row, 7) & "") + Val(.Item(.Row, 8) & "")
           ' Val turns a cancelled or non-numeric reply into 0, which leaves a zero leave amount.
-          AdjtBank = Val(InputBox("Enter Your Adjt Leave With + - Simple"))
+          AdjtBank = If(GenAdjt, Val(.Item(.Row, 9) & ""), Val(InputBox("Enter Your Adjt Leave With + - Simple")))
           .Item(.Row, 10) = 0
           .Item(.Row, 11) = 0
           If Val(AdjtBank) > 0 Then .Item(.Row, 10) = Val(AdjtBank) Else .Item(.Row, 11) = Val(AdjtBank)

@@ -62,7 +62,7 @@ Partial Public Class frmSalaryMaster
 
     End Sub
 
-    Private Sub DataGrid_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DataGrid.KeyDown
+    Private Sub DataGrid_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
         With Me
             If (e.KeyCode = Keys.Escape) Then
                 Exit Sub

@@ -84,7 +84,7 @@ Partial Public Class frmSalaryMaster
     Private Sub TxtOthDeductions_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtOthDeductions.Leave
         BackColorSk(sender, 0)
     End Sub
-    Private Sub TxtBasic_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtBasic_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtBasic.TextChanged
 
     End Sub
     Private Sub chkCashBank_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkCashBank.CheckedChanged
