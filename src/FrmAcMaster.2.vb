@@ -4,7 +4,7 @@ Partial Public Class FrmAcMaster
 
     Dim adfun As Int16
     Dim ad As Integer
-    Dim StrColumn As String
+    Dim StrColumn, StrInsert, SkCon As String
     Dim cuscode As Double
     Dim Ecuscode As Double
     Private Sub allp()

@@ -40,6 +40,7 @@ Partial Module conset
     Public VFrmSalaryFile, VfrmSalaryMaster, VfrmSalaryS, VFrmSecurity, VFrmShift, VFrmSMS As Boolean
     Public VFrmStaffDetails, VFrmStaffPermission, VFrmStaffShifts, VFrmTravelsOrder, VFrmWorkHours, VFrmWorkSchedule As Boolean
     Public VFrmWorkScheduleTran, VfrmYearEnd, VrmCustomerForm As Boolean
+    Public StrProduct, CustSearch As String ' the product line ("EC", "SUPERMARKET"); which master frmCustomerForm opens frmarea for
 
     ''' <summary>
     ''' A connection to the database STRDataBase on the server that MainStr names, not yet opened.

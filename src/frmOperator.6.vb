@@ -4,7 +4,9 @@ Partial Public Class frmOperator
 
     Dim SkCon, StrInsert, StrColumn As String
     Dim EntMode As Integer
-    Dim JDate As String
+    Dim JDate, EndDate As String
+    Dim MAINS As SqlTransaction
+    Dim hCap As Integer, PictSavname As String
 
     Private Sub TxtAttnCode_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtAttnCode.Enter
         BackColorSk(sender, 1)

@@ -30,6 +30,88 @@ Partial Public Class frmOperator
         MainForm.ViewSet()
     End Sub
 
+    Private Sub CmdView_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdView.Click
+        cusflx.Clear() : ad = 4 : EntMode = 0
+        empt()
+    End Sub
+
+    ''' <summary>
+    ''' Saving asks the authoriser's password; Enter there runs ENT and SAVE.
+    ''' </summary>
+    Private Sub CmdSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdSave.Click
+        b = "" : TxtUser_Pass.Text = "" : TxtUser_Pass.Focus()
+    End Sub
+
+    Private Sub lblnew_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblnew.Click
+        CmdAdd_Click(CmdAdd, e)
+    End Sub
+
+    Private Sub lblSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblSave.Click
+        CmdSave_Click(CmdSave, e)
+    End Sub
+
+    Private Sub lblView_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblView.Click
+        CmdView_Click(CmdView, e)
+    End Sub
+
+    Private Sub lblExit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblExit.Click
+        CmdExit_Click(CmdExit, e)
+    End Sub
+
+    ''' <summary>
+    ''' The first row of StrSql run with @Code, or Nothing.
+    ''' </summary>
+    Private Function OperRow(ByVal StrSql As String, ByVal Code As Double) As DataRow
+        Dim T As New DataTable, Cmd As New SqlCommand(StrSql, HeadMainCon)
+        Cmd.Parameters.AddWithValue("@Code", Code)
+        If HeadMainCon.State <> ConnectionState.Closed Then HeadMainCon.Close()
+        HeadMainCon.Open() : T.Load(Cmd.ExecuteReader)
+        If T.Rows.Count > 0 Then Return T.Rows(0) Else Return Nothing
+    End Function
+
+    Private Sub PickCode(ByVal C As ComboBox, ByVal Code As Object)
+        For Each S As String In C.Items
+            If Val(Mid(S, InStr(S, "`") + 1)) = Val(Code & "") Then C.Text = S
+        Next
+    End Sub
+
+    Private Sub PickDate(ByVal D As DateTimePicker, ByVal V As Object)
+        If IsDBNull(V) Then D.Checked = False Else D.Value = V : D.Checked = True
+    End Sub
+
+    ''' <summary>
+    ''' Enter on a listed operator loads it for editing (EntMode 2); Escape hides the list.
+    ''' </summary>
+    Private Sub cusflx_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles cusflx.KeyDown
+        If e.KeyCode = Keys.Escape Then cusflx.Visible = False : TxtOper_Name.Focus()
+        If e.KeyCode <> Keys.Enter Or cusflx.SelectedItems.Count = 0 Then Exit Sub
+        Dim O As DataRow = OperRow("select * from Operator where Oper_code=@Code", Val(cusflx.SelectedItems(0).SubItems(5).Text))
+        If O Is Nothing Then Exit Sub
+        ad = 7 : empt() : EntMode = 2 : TxtUser_Pass.Text = ""
+        TxtOper_Code.Text = O!Oper_Code : TxtOper_Name.Text = O!OperName & "" : TxtOper_Pass.Text = O!OperPass & "" : CusCode = Val(O!CusCode & "")
+        TxtSo.Text = O!sof & "" : TxtCo.Text = O!cof & "" : TxtDoorNo.Text = O!doorno & "" : TxtAddress1.Text = O!add1 & "" : TxtAddress2.Text = O!add2 & "" : TxtAddress3.Text = O!add3 & ""
+        CboArea.Text = O!area & "" : CboCity.Text = O!city & "" : TxtPincode.Text = O!pincode & "" : TxtPhone.Text = O!phone & "" : TxtCellNo.Text = O!cell & "" : TxtEmail.Text = O!email & ""
+        TxtShName.Text = O!Oper_ShName & "" : TxtAttnCode.Text = O!AttnCode & "" : cboGender.Text = O!Gender & "" : TxtQualify.Text = O!Qualy & "" : TxtIntroducer.Text = O!Introducer & ""
+        TxtCommPer.Text = O!CommPer & "" : TxtUANNo.Text = O!UANNo & "" : TxtEPFNo.Text = O!EPFNo & "" : TxtESINo.Text = O!ESINo & "" : TxtLunchHrs.Text = O!LunchHrs & ""
+        CboNationality.Text = O!Nationality & "" : CboBloodGroup.Text = O!BloodGroup & "" : TxtTechnicalQualification.Text = O!TechnicalQualification & ""
+        TxtLanguageKnown.Text = O!LanguageKnown & "" : TxtWorkingExperience.Text = O!WorkingExperience & "" : TxtReference.Text = O!ReferenceDetails & "" : TxtIDProof.Text = O!IDProof & ""
+        CboActive.Text = IIf(O!Active & "" = "N", "NO", "YES") : CboSuperUser.Text = IIf(O!OperLevel & "" = "Y", "YES", "NO") : CboRetd.Text = IIf(O!Retd & "" = "Y", "YES", "NO")
+        cboWeekOff.Text = cboWeekOff.Items(Val(O!WeekOff & "") Mod cboWeekOff.Items.Count)
+        JDate = "" : If Not IsDBNull(O!Jdate) Then DtpJoinDate.Value = O!Jdate : JDate = Format(O!Jdate, "dd/MMM/yyyy")
+        If Not IsDBNull(O!Bdate) Then DtpBirthDate.Value = O!Bdate
+        If Not IsDBNull(O!RDate) Then DtpRetdDate.Value = O!RDate
+        PickDate(DtpEPFJoinDate, O!EPFJDate) : PickDate(DtpFInTime, O!FInTime) : PickDate(DtpFOutTime, O!FOutTime) : PickDate(DtpSInTime, O!SInTime) : PickDate(DtpSOutTime, O!SOutTime)
+        PickCode(CboBranch, O!Branch) : PickCode(CboDepartment, O!DepartmentCode) : PickCode(CboDesignation, O!DesignationCode)
+        If Trim(O!Pictpath & "") <> "" AndAlso Dir(TxtPictPath.Text & "\" & O!Pictpath) <> "" Then PhotoPicture.Load(TxtPictPath.Text & "\" & O!Pictpath) Else PhotoPicture.Load(SKCurDir & "\lantalor.jpg")
+        Dim C As DataRow = OperRow("select * from Customer where CusCode=@Code", CusCode)
+        If Not C Is Nothing Then
+            TxtAadharNo.Text = C!AadharNo & "" : CboBank.Text = C!BankName & "" : CboBankBranch.Text = C!BankBranchName & "" : TxtIFSCCode.Text = C!IFSCCode & "" : TxtBankAcNo.Text = C!BankAcNo & ""
+            CboAgent = FillComboBox1(CboAgent, "Select AgentName Name,AgentCode Code from AgentMaster where isnull(de,'')<>'Y' order by name", MainCon, "NONE", 1)
+            PickCode(CboAgent, C!AgentCode)
+        End If
+        cusflx.Visible = False : TxtOper_Name.Focus()
+    End Sub
+
     ''' <summary>
     ''' Blanks the entry fields and unchecks the four shift time pickers. A picker that stays
     ''' unchecked means no time was set.
