@@ -11,12 +11,12 @@ Partial Public Class FrmOperDepartMent
     Friend WithEvents SkTimer As System.Windows.Forms.Timer
     Friend WithEvents TxtPictPath As System.Windows.Forms.TextBox
 
-    Private Sub TxtCellNo_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub TxtCellNo_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles TxtCellNo.Leave
         ' 1 on Enter and 0 on Leave work as a pair, so only the focused field stays highlighted.
         BackColorSk(eventSender, 0)
     End Sub
 
-    Private Sub TxtCellNo_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub TxtCellNo_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles TxtCellNo.Enter
         BackColorSk(eventSender, 1)
     End Sub
 
@@ -38,21 +38,21 @@ Partial Public Class FrmOperDepartMent
         SendKeys.Send("{f4}")
     End Sub
 
-    Private Sub TxtSo_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TxtSo_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtSo.KeyPress
         ' Each typed character is replaced with its upper-case form, so these fields hold
         ' capitals.
         e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
     End Sub
 
-    Private Sub TxtOper_Name_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TxtOper_Name_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtOper_Name.KeyPress
         e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
     End Sub
 
-    Private Sub TxtCo_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TxtCo_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtCo.KeyPress
         e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
     End Sub
 
-    Private Sub TxtDoorNo_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TxtDoorNo_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtDoorNo.KeyPress
         e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
     End Sub
 
@@ -68,7 +68,7 @@ Partial Public Class FrmOperDepartMent
         e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
     End Sub
 
-    Private Sub TxtPincode_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TxtPincode_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtPincode.KeyPress
         ' Unlike the address fields, the pin code keeps the case as typed.
         e.KeyChar = Chr(Asc(e.KeyChar))
     End Sub
@@ -173,7 +173,7 @@ Partial Public Class FrmOperDepartMent
         BackColorSk(sender, 0)
     End Sub
 
-    Private Sub TxtUser_Pass_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TxtUser_Pass_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtUser_Pass.Leave
         BackColorSk(sender, 0)
     End Sub
 
@@ -253,7 +253,7 @@ Partial Public Class FrmOperDepartMent
         End If
     End Sub
 
-    Private Sub FrmOperDepartMent_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub FrmOperDepartMent_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Me.Width = 1020 : Me.Height = 685
         SkTimer.Enabled = True
@@ -308,7 +308,7 @@ Partial Public Class FrmOperDepartMent
         End If
     End Sub
 
-    Private Sub SkTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SkTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SkTimer.Tick
         ' A start date later than the end date on MainForm ends the whole application. The timer
         ' is stopped first so that further ticks during the modal message cannot open more
         ' messages before End runs.
@@ -319,11 +319,11 @@ Partial Public Class FrmOperDepartMent
         End If
     End Sub
 
-    Private Sub TxtOper_Code_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TxtOper_Code_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtOper_Code.Enter
         BackColorSk(sender, 1)
     End Sub
 
-    Private Sub TxtOper_Code_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TxtOper_Code_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtOper_Code.Leave
         BackColorSk(sender, 0)
     End Sub
 
@@ -344,11 +344,11 @@ LL:
         MsgBox(Err.Description)
     End Sub
 
-    Private Sub CboDesignation_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CboDesignation_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CboDesignation.Enter
         BackColorSk(sender, 1)
     End Sub
 
-    Private Sub CboDesignation_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub CboDesignation_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboDesignation.KeyDown
         If e.KeyCode = Keys.Enter Then
             ' The department is checked again here because focus can reach this box by mouse or
             ' Tab without passing the department check on Enter.
@@ -367,11 +367,11 @@ LL:
         End If
     End Sub
 
-    Private Sub CboDesignation_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CboDesignation_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CboDesignation.Leave
         BackColorSk(sender, 0)
     End Sub
 
-    Private Sub CboDesignation_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CboDesignation_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CboDesignation.SelectedIndexChanged
 
     End Sub
 End Class

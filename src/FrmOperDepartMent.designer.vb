@@ -1,6 +1,9 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class FrmOperDepartMent
     Inherits System.Windows.Forms.Form
 
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.

@@ -45,4 +45,10 @@ Partial Class FrmOperDepartMent
     Public WithEvents CboCity As System.Windows.Forms.ComboBox
     Public WithEvents CboArea As System.Windows.Forms.ComboBox
     Public WithEvents TxtAddress1 As System.Windows.Forms.TextBox
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents PanMain As System.Windows.Forms.Panel
+    Friend WithEvents PhotoPicture As System.Windows.Forms.PictureBox
+    Friend WithEvents Label1, Label2, Label3, Label5, Label14 As System.Windows.Forms.Label
+    Public WithEvents LblAddress, LblArea, LblCellNo, LblCity, LblCo, LblDoorNo, LblPincode, LblSo As System.Windows.Forms.Label
+    Public WithEvents TxtCo, TxtDoorNo, TxtPincode, TxtSo As System.Windows.Forms.TextBox
 End Class

@@ -171,6 +171,161 @@ ENDOFF:
         Me.TxtOper_Name.Focus()
     End Sub
 
+    Dim b As String
+
+    Sub BackColorSk(ByVal Str As Object, ByVal Pattern As Integer)
+        If Pattern = 1 Then Str.backcolor = Color.Aqua Else Str.backcolor = Color.White
+    End Sub
+
+    ''' <summary>
+    ''' Blanks the operator's fields; the name box then lists no one until something is typed.
+    ''' </summary>
+    Private Sub empt()
+        For Each C As Control In GroupBox1.Controls
+            If TypeOf C Is TextBox Or TypeOf C Is ComboBox Then C.Text = ""
+        Next
+        cusflx.Visible = False : DtpEndDate.Enabled = False
+    End Sub
+
+    Private Sub CmdAdd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdAdd.Click
+        CmdView_Click(CmdView, e) : EntMode = 1
+    End Sub
+
+    Private Sub CmdExit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdExit.Click
+        TxtUser_Pass.Text = "" : MainForm.Picture1.Visible = True
+        Me.WindowState = FormWindowState.Minimized
+        MainForm.ViewSet()
+    End Sub
+
+    Private Sub lblnew_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblnew.Click
+        CmdAdd_Click(CmdAdd, e)
+    End Sub
+
+    Private Sub lblSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblSave.Click
+        CmdSave_Click(CmdSave, e)
+    End Sub
+
+    Private Sub lblView_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblView.Click
+        CmdView_Click(CmdView, e)
+    End Sub
+
+    Private Sub lblExit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblExit.Click
+        CmdExit_Click(CmdExit, e)
+    End Sub
+
+    Private Sub TxtAddress_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtAddress1.Enter, TxtAddress2.Enter, TxtAddress3.Enter, TxtPhone.Enter
+        BackColorSk(sender, 1)
+    End Sub
+
+    Private Sub TxtAddress_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtAddress1.Leave, TxtAddress2.Leave, TxtAddress3.Leave, TxtPhone.Leave
+        BackColorSk(sender, 0)
+    End Sub
+
+    ''' <summary>
+    ''' Enter walks address 1, 2, 3, area, city; phone goes on to active.
+    ''' </summary>
+    Private Sub TxtAddress_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtAddress1.KeyDown, TxtAddress2.KeyDown, TxtAddress3.KeyDown, TxtPhone.KeyDown
+        If e.KeyCode <> Keys.Enter Then Exit Sub
+        If sender Is TxtAddress1 Then TxtAddress2.Focus() Else If sender Is TxtAddress2 Then TxtAddress3.Focus() Else If sender Is TxtAddress3 Then CboArea.Focus() Else CboActive.Focus()
+    End Sub
+
+    Private Sub CboArea_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboArea.KeyDown
+        If e.KeyCode = Keys.F1 Then CboArea = AreaBox(CboArea) : CboArea.Focus() : SendKeys.Send("{f4}")
+        If e.KeyCode = Keys.Enter Then CboCity.Focus()
+    End Sub
+
+    Private Sub CboCity_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboCity.KeyDown
+        If e.KeyCode = Keys.F1 Then CboCity = CityBox(CboCity) : CboCity.Focus() : SendKeys.Send("{f4}")
+        If e.KeyCode = Keys.Enter Then TxtPincode.Focus()
+    End Sub
+
+    ''' <summary>
+    ''' Lists the operators whose name or short name starts with the typed text.
+    ''' </summary>
+    Private Sub TxtOper_Name_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtOper_Name.TextChanged
+        If ad = 7 Or Trim(TxtOper_Name.Text) = "" Then Exit Sub
+        Dim T As New DataTable, Cmd As New SqlCommand("select OperName,doorno,add1,area,city,Oper_Code from Operator where isnull(de,'')<>'Y' and (OperName like @Name + '%' or isnull(Oper_ShName,'') like @Name + '%') order by OperName", HeadMainCon)
+        Cmd.Parameters.AddWithValue("@Name", Trim(TxtOper_Name.Text))
+        If HeadMainCon.State <> ConnectionState.Closed Then HeadMainCon.Close()
+        HeadMainCon.Open() : T.Load(Cmd.ExecuteReader)
+        With cusflx
+            .Clear() : .Visible = True : .Width = 560 : .Height = 400 : .Left = 20 : .Top = 50
+            For Each H As String In New String() {"", "Operator Name", "Address", "Area", "City", "Code"}
+                .Columns.Add(H, IIf(H = "", 1, 100))
+            Next
+            For Each O As DataRow In T.Rows
+                .Items.Add("").SubItems.AddRange(New String() {O!OperName & "", O!doorno & " " & O!add1, O!area & "", O!city & "", O!Oper_Code & ""})
+            Next
+        End With
+    End Sub
+
+    Private Sub TxtOper_Name_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtOper_Name.KeyDown
+        If e.KeyCode = Keys.Down And cusflx.Visible Then cusflx.Focus()
+    End Sub
+
+    ''' <summary>
+    ''' Enter on a listed operator shows his status; Escape hides the list.
+    ''' </summary>
+    Private Sub cusflx_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles cusflx.KeyDown
+        If e.KeyCode = Keys.Escape Then cusflx.Visible = False : TxtOper_Name.Focus()
+        If e.KeyCode <> Keys.Enter Or cusflx.SelectedItems.Count = 0 Then Exit Sub
+        Dim T As New DataTable, Cmd As New SqlCommand("select * from Operator where Oper_Code=@Code", HeadMainCon)
+        Cmd.Parameters.AddWithValue("@Code", Val(cusflx.SelectedItems(0).SubItems(5).Text))
+        If HeadMainCon.State <> ConnectionState.Closed Then HeadMainCon.Close()
+        HeadMainCon.Open() : T.Load(Cmd.ExecuteReader)
+        If T.Rows.Count = 0 Then Exit Sub
+        Dim O As DataRow = T.Rows(0)
+        ad = 7 : empt()
+        TxtOper_Name.Text = O!OperName & "" : TxtOper_Code.Text = O!Oper_Code : TxtSo.Text = O!sof & "" : TxtCo.Text = O!cof & "" : TxtDoorNo.Text = O!doorno & ""
+        TxtAddress1.Text = O!add1 & "" : TxtAddress2.Text = O!add2 & "" : TxtAddress3.Text = O!add3 & "" : CboArea.Text = O!area & "" : CboCity.Text = O!city & ""
+        TxtPincode.Text = O!pincode & "" : TxtPhone.Text = O!phone & "" : TxtCellNo.Text = O!cell & "" : TxtEmail.Text = O!email & "" : TxtQualify.Text = O!Qualy & "" : TxtIntroducer.Text = O!Introducer & ""
+        CboActive.Text = IIf(O!Active & "" = "N", "NO", "YES") : CboRetd.Text = IIf(O!Retd & "" = "Y", "YES", "NO")
+        If Not IsDBNull(O!Jdate) Then DtpJoinDate.Value = O!Jdate
+        If Not IsDBNull(O!Bdate) Then DtpBirthDate.Value = O!Bdate
+        If Not IsDBNull(O!RDate) Then DtpRetdDate.Value = O!RDate
+        CboDepartment = FillComboBox(CboDepartment, "select Department Name,DepartmentCode Code from Department where isnull(active,'')<>'N' order by Department", HeadMainCon, "")
+        CboDesignation = FillComboBox(CboDesignation, "select Designation Name,DesignationCode Code from Designation where isnull(active,'')<>'N' order by Designation", HeadMainCon, "")
+        CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(active,'')<>'N' order by Branch", HeadMainCon, "")
+        For Each P As Object() In New Object() {New Object() {CboDepartment, O!DepartmentCode}, New Object() {CboDesignation, O!DesignationCode}, New Object() {CboBranch, O!Branch}}
+            For Each S As String In P(0).Items
+                If Val(Mid(S, InStr(S, "`") + 1)) = Val(P(1) & "") Then P(0).Text = S
+            Next
+        Next
+        Dim Pict As String = Trim(TxtPictPath.Text) & "\" & Trim(O!Pictpath & "")
+        If Trim(O!Pictpath & "") <> "" AndAlso Dir(Pict) <> "" Then PhotoPicture.Load(Pict) Else PhotoPicture.Image = Nothing
+        CboDepartment.Focus()
+    End Sub
+
+    Private Sub cusflx_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cusflx.SelectedIndexChanged
+    End Sub
+
+    ''' <summary>
+    ''' Keys are gathered in b (coded as frmOperator does) and Enter checks them as the authoriser's password.
+    ''' </summary>
+    Private Sub TxtUser_Pass_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtUser_Pass.KeyDown
+        If e.KeyCode = Keys.Enter Then
+            TxtUser_Pass.Text = b : b = Nothing : ENT()
+        ElseIf e.KeyCode > 47 And e.KeyCode < 58 Then
+            b = b + Chr(e.KeyCode + 138 + 48)
+        Else
+            b = b + Chr(e.KeyCode + 138)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' An operator with AUser or OperLevel 'Y' and this password authorises the change (upstaff) and SAVE runs.
+    ''' </summary>
+    Private Sub ENT()
+        upstaff = ""
+        Dim T As New DataTable, Cmd As New SqlCommand("SELECT * FROM operator WHERE operpass=@operpass and (isnull(AUser,'')='Y' or isnull(OperLevel,'')='Y')", HeadMainCon)
+        Cmd.Parameters.AddWithValue("@operpass", Trim(TxtUser_Pass.Text))
+        If HeadMainCon.State <> ConnectionState.Closed Then HeadMainCon.Close()
+        HeadMainCon.Open() : T.Load(Cmd.ExecuteReader)
+        If Trim(TxtUser_Pass.Text) <> "" And T.Rows.Count > 0 Then upstaff = T.Rows(0)!Oper_code & "" : SAVE() : Exit Sub
+        MsgBox("Sorry Invalid Password/User ", MsgBoxStyle.Information Or MsgBoxStyle.MsgBoxSetForeground, "Payroll Support")
+        TxtUser_Pass.Text = Nothing : TxtUser_Pass.Focus()
+    End Sub
+
     Public Function GetEmbeddedImage(ByVal strName As String) As Image
         Try
             Dim _assembly As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
