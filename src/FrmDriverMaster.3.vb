@@ -10,8 +10,11 @@ Partial Public Class FrmDriverMaster
     Dim ad As Integer
     Dim Ecuscode As Double
     Dim CusCode As Double
-    Dim JDate As String
+    Dim JDate, EndDate As String
     Dim PictSavname As String
+    Dim SkCon, StrInsert, StrColumn As String
+    Dim MAINS As SqlTransaction
+    Dim R As Integer
 
 #Region "Common Function"
     ''' <summary>

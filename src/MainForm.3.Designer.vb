@@ -30,6 +30,7 @@ Partial Class MainForm
     Friend WithEvents MnuGeneral As System.Windows.Forms.MenuItem
     Friend WithEvents MnuSecurityMaster As System.Windows.Forms.MenuItem
     Friend WithEvents MnuOperator As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuDriverMaster As System.Windows.Forms.MenuItem
     Friend WithEvents m42 As System.Windows.Forms.MenuItem
     Friend WithEvents MnuParamControl As System.Windows.Forms.MenuItem
     Friend WithEvents m43 As System.Windows.Forms.MenuItem

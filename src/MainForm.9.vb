@@ -35,6 +35,20 @@ Showagain:
         FrmStaffDetails.WindowState = FormWindowState.Normal
     End Sub
 
+    Private Sub MnuDriverMaster_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuDriverMaster.Click
+        If VFrmDriverMaster = False Then
+            FormCode = FormCode + 1
+            ViewCode = ViewCode + 1
+            SKCREATE("Delete from ViewMaster where node_Id='" & Replace(Trim(Node_Id), "'", "''") & "' and ViewName='" & Replace(CStr(MnuDriverMaster.Tag), "'", "''") & "'", MainCon)
+            SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & Replace(CStr(MnuDriverMaster.Tag), "'", "''") & "'," & Val(FormCode) & ",'" & Replace(Trim(Node_Id), "'", "''") & "','" & Replace(MnuDriverMaster.Text, "'", "''") & "')", MainCon)
+        End If
+        Picture1.Visible = False
+        VISIBLES()
+        If VFrmDriverMaster = False Then FrmDriverMaster.Show()
+        VFrmDriverMaster = True
+        FrmDriverMaster.WindowState = FormWindowState.Normal
+    End Sub
+
     Private Sub MenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem3.Click
     End Sub
 

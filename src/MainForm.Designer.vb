@@ -147,6 +147,7 @@ Partial Class MainForm
         Me.MnuOperator = New System.Windows.Forms.MenuItem
         Me.MenuItem3 = New System.Windows.Forms.MenuItem
         Me.MnuStaffDetails = New System.Windows.Forms.MenuItem
+        Me.MnuDriverMaster = New System.Windows.Forms.MenuItem
         Me.MenuItem10 = New System.Windows.Forms.MenuItem
         Me.MnuDepartment = New System.Windows.Forms.MenuItem
         Me.MenuItem230 = New System.Windows.Forms.MenuItem
@@ -1015,7 +1016,9 @@ Partial Class MainForm
         'MnuStaff
         '
         Me.MnuStaff.Index = 2
-        Me.MnuStaff.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MnuOperator, Me.MenuItem3, Me.MnuStaffDetails, Me.MenuItem10, Me.MnuDepartment, Me.MenuItem230, Me.MnuDesignation, Me.MenuItem225, Me.MnuShift, Me.MenuItem9, Me.MnuOperDepartment, Me.m45, Me.MnuSalaryMaster, Me.m46, Me.MnuAgentMaster, Me.MenuItem7, Me.MnuStaffShifts})
+        Me.MnuStaff.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MnuOperator, Me.MenuItem3, Me.MnuStaffDetails, Me.MenuItem10, Me.MnuDepartment, Me.MenuItem230, Me.MnuDesignation, Me.MenuItem225, Me.MnuShift, Me.MenuItem9, Me.MnuOperDepartment, Me.m45, Me.MnuSalaryMaster, Me.m46, Me.MnuAgentMaster, Me.MenuItem7, Me.MnuStaffShifts, Me.MnuDriverMaster})
+        Me.MnuDriverMaster.Tag = "MnuDriverMaster"
+        Me.MnuDriverMaster.Text = "DRIVER MASTER"
         Me.MnuStaff.Tag = "MnuStaff"
         Me.MnuStaff.Text = "STAFF"
         '
