@@ -47,6 +47,7 @@ Partial Module conset
     Public VFrmSalaryFile, VfrmSalaryMaster, VfrmSalaryS, VFrmSecurity, VFrmShift, VFrmSMS As Boolean
     Public VFrmStaffDetails, VFrmStaffPermission, VFrmStaffShifts, VFrmTravelsOrder, VFrmWorkHours, VFrmWorkSchedule As Boolean
     Public VFrmWorkScheduleTran, VfrmYearEnd, VrmCustomerForm As Boolean
+    Public StrProduct, CustSearch As String ' the product line ("EC", "SUPERMARKET"); which master frmCustomerForm opens frmarea for
 
     Public Function capCreateCaptureWindow(ByVal lpszWindowName As String, ByVal dwStyle As Integer, ByVal x As Integer, ByVal y As Integer, ByVal nWidth As Integer, ByVal nHeight As Integer, ByVal hWndParent As Integer, ByVal nID As Integer) As Integer
         Return SKWEBCAMARA.AviCap.capCreateCaptureWindow(lpszWindowName, dwStyle, x, y, nWidth, nHeight, hWndParent, nID)
