@@ -1,6 +1,5 @@
 Imports System.Data.SqlClient
 Imports System.Math
-Imports System.Windows.Forms.DateTimePickerFormat
 Imports C1.Win.C1FlexGrid
 
 Partial Public Class FrmAttendance : Inherits System.Windows.Forms.Form

@@ -116,7 +116,7 @@ Partial Public Class FrmHolidays
     End Sub
 
     Private Sub CboStaff1_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboStaff1.Leave
-        Call RenteNor(sender, 0)
+        Call BackColorSk(sender, 0)
     End Sub
 
 End Class

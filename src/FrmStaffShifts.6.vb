@@ -362,7 +362,7 @@ Partial Public Class FrmStaffShifts
 
     End Sub
 
-    Private Sub CboStaff1_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CboStaff1_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboStaff1.Enter
         BackColorSk(sender, 1)
 
     End Sub

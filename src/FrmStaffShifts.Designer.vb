@@ -58,10 +58,10 @@ Partial Class FrmStaffShifts
         Me.Label6 = New System.Windows.Forms.Label
         Me.DtpFrDate = New System.Windows.Forms.DateTimePicker
         Me.Label4 = New System.Windows.Forms.Label
-        Me.ValroRex = New System.Windows.Forms.Timer(Me.components)
-        Me.PridaRex = New System.Windows.Forms.OpenFileDialog
-        Me.PriroLor = New System.Drawing.Printing.PrintDocument
-        Me.PriroLorDialog = New System.Windows.Forms.PrintDialog
+        Me.SKTimer = New System.Windows.Forms.Timer(Me.components)
+        Me.SKOpenFileDialog = New System.Windows.Forms.OpenFileDialog
+        Me.SKPrint = New System.Drawing.Printing.PrintDocument
+        Me.SKPrintDialog = New System.Windows.Forms.PrintDialog
         Me.PhotoPicture = New System.Windows.Forms.PictureBox
         Me.dtpprintdate = New System.Windows.Forms.DateTimePicker
         Me.TxtOper_Pass = New System.Windows.Forms.TextBox
@@ -729,10 +729,10 @@ Partial Class FrmStaffShifts
         Me.Label4.Size = New System.Drawing.Size(70, 13)
         Me.Label4.TabIndex = 331
         Me.Label4.Text = "DATE FROM"
-        'PridaRex
-        Me.PridaRex.FileName = "OpenFileDialog1"
-        'PriroLorDialog
-        Me.PriroLorDialog.UseEXDialog = True
+        'SKOpenFileDialog
+        Me.SKOpenFileDialog.FileName = "OpenFileDialog1"
+        'SKPrintDialog
+        Me.SKPrintDialog.UseEXDialog = True
         'PhotoPicture
         Me.PhotoPicture.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
         Me.PhotoPicture.Image = CType(resources.GetObject("PhotoPicture.Image"), System.Drawing.Image)

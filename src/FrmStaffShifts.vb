@@ -123,6 +123,7 @@ Partial Public Class FrmStaffShifts
     ''' </summary>
     Dim edno, cuscode, Ecuscode, tcuscode As Double
     Dim StrPass As Boolean
+    Dim StrPassword As String
     Dim SchemeYear As String
     Dim SchemeWC, SchemeMetal As String
     Dim PictSavname, PictPath As String

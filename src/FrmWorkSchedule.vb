@@ -18,7 +18,7 @@ Public Class FrmWorkSchedule
     Dim EBranch As Integer
     Dim ERefNo As Double
 
-    Private Sub FrmWorkSchedule_Activated(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub FrmWorkSchedule_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         Dim StrTable As String = ""
         Dim StrCostCol As String = ""
         Dim StrRange As String = ""
@@ -27,13 +27,13 @@ Public Class FrmWorkSchedule
         Me.KeyPreview = True
     End Sub
 
-    Private Sub FrmWorkSchedule_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs)
+    Private Sub FrmWorkSchedule_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         MainForm.Picture1.Visible = True
         VFrmWorkSchedule = False
         MainForm.ViewSet()
     End Sub
 
-    Private Sub FrmWorkSchedule_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub FrmWorkSchedule_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Me.Width = 1024
         Me.Height = 768
         Me.KeyPreview = True
