@@ -136,6 +136,12 @@ Partial Public Class MainForm
         FrmWorkScheduleTran.WindowState = FormWindowState.Normal
     End Sub
 
+    Private Sub MnuWorkSchedule_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuWorkSchedule.Click
+        Picture1.Visible = False : VISIBLES()
+        If VFrmWorkSchedule = False Then FrmWorkSchedule.Show()
+        VFrmWorkSchedule = True : FrmWorkSchedule.WindowState = FormWindowState.Normal
+    End Sub
+
     Private Sub MnuDepartment_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuDepartment.Click
         If VFrmDepartMent = False Then
             FormCode = FormCode + 1

@@ -20,6 +20,7 @@ Partial Class MainForm
         Me.MnuSalarys = New System.Windows.Forms.MenuItem
         Me.MnuTransaction = New System.Windows.Forms.MenuItem
         Me.MnuWorkScheduleTransaction = New System.Windows.Forms.MenuItem
+        Me.MnuWorkSchedule = New System.Windows.Forms.MenuItem
         Me.MenuItem114 = New System.Windows.Forms.MenuItem
         Me.MnuWorkHours = New System.Windows.Forms.MenuItem
         Me.MenuItem232 = New System.Windows.Forms.MenuItem
@@ -250,7 +251,7 @@ Partial Class MainForm
         'MnuTransaction
         '
         Me.MnuTransaction.Index = 2
-        Me.MnuTransaction.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MnuWorkScheduleTransaction, Me.MenuItem114, Me.MnuWorkHours, Me.MenuItem232, Me.MnuAttendanceTransactions, Me.MenuItem271, Me.MnuCarToken, Me.MenuItem2, Me.MnuAdvance, Me.MenuItem4, Me.MnuFine, Me.MenuItem12, Me.MnuIncentive, Me.MenuItem1, Me.MnuAdd, Me.MenuItem5, Me.MnuPermissionLeave, Me.MenuItem8, Me.MnuHolidays, Me.MenuItem84, Me.MnuTravelsOutStanding})
+        Me.MnuTransaction.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MnuWorkScheduleTransaction, Me.MenuItem114, Me.MnuWorkHours, Me.MenuItem232, Me.MnuAttendanceTransactions, Me.MenuItem271, Me.MnuCarToken, Me.MenuItem2, Me.MnuAdvance, Me.MenuItem4, Me.MnuFine, Me.MenuItem12, Me.MnuIncentive, Me.MenuItem1, Me.MnuAdd, Me.MenuItem5, Me.MnuPermissionLeave, Me.MenuItem8, Me.MnuHolidays, Me.MenuItem84, Me.MnuTravelsOutStanding, Me.MnuWorkSchedule})
         Me.MnuTransaction.Tag = "MnuTransaction"
         Me.MnuTransaction.Text = "TRANSACTION"
         '
@@ -386,6 +387,13 @@ Partial Class MainForm
         Me.MnuTravelsOutStanding.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MnuTravelsOutStandGeneral})
         Me.MnuTravelsOutStanding.Tag = "MnuTravelsOutStanding"
         Me.MnuTravelsOutStanding.Text = "OUTSTANDING"
+        '
+        'MnuWorkSchedule
+        '
+        Me.MnuWorkSchedule.Index = 21
+        Me.MnuWorkSchedule.Tag = "MnuWorkSchedule"
+        Me.MnuWorkSchedule.Text = "WORK SCHEDULE ENTRY"
+        Me.MnuWorkSchedule.Visible = False
         '
         'MnuTravelsOutStandGeneral
         '

@@ -10,6 +10,7 @@ Partial Class MainForm
 	Friend WithEvents MenuItem6 As System.Windows.Forms.MenuItem
 	Friend WithEvents MnuTransaction As System.Windows.Forms.MenuItem
     Friend WithEvents MnuWorkScheduleTransaction As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuWorkSchedule As System.Windows.Forms.MenuItem
 	Friend WithEvents MenuItem114 As System.Windows.Forms.MenuItem
     Friend WithEvents MnuWorkHours As System.Windows.Forms.MenuItem
     Friend WithEvents MnuWeddingDateWise As System.Windows.Forms.MenuItem
