@@ -69,7 +69,7 @@ Partial Public Class FrmAttendance
          "order by Branch", "select Branch Name,BranchCode Code,1 Rno from Branch where isnull(active,'')<>'N' and branchcode in(" & Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) & ") union " & _
          "select Branch Name,BranchCode Code,1 Rno from Branch where isnull(active,'')<>'N' and branchcode not in(" & Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) & ") order by rno"), MainCon, "ALL")
         ' With no branches the form exits here, and SkTimer is never started.
-        If CboBranch.Items.Count > 0 Then CboBranch.Text = CboBranch.Items(0) Else : MsgBox("Branch Name Empty") : CboBranch.Focus() : Exit Sub
+        If CboBranch.Items.Count > 0 Then CboBranch.Text = CboBranch.Items(0) Else MsgBox("Branch Name Empty") : CboBranch.Focus() : Exit Sub
         SkTimer.Enabled = True
     End Sub
     Private Sub SKPrint_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles SKPrint.PrintPage

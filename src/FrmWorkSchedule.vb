@@ -78,8 +78,8 @@ Public Class FrmWorkSchedule
     End Sub
 
     ''' <summary>
-    ''' The pickers are set from formatted text that is converted back to Date. DtpDate gets today
-    ''' at midnight and DtpTime gets the current time. The SMS, e-mail and reminder fields are left
+    ''' DtpDate is set from formatted text that is converted back to Date, so it gets today at
+    ''' midnight. DtpTime gets the current time. The SMS, e-mail and reminder fields are left
     ''' as they are.
     ''' </summary>
     Private Sub Cls()
@@ -88,7 +88,7 @@ Public Class FrmWorkSchedule
         CboCategory.Text = ""
         CboPerson.Text = ""
         DtpDate.Value = Now.ToString("dd/MMM/yyyy")
-        DtpTime.Value = Now.ToString("hh : mm tt")
+        DtpTime.Value = Now
 
     End Sub
 
