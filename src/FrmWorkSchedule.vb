@@ -18,7 +18,7 @@ Public Class FrmWorkSchedule
     Dim EBranch As Integer
     Dim ERefNo As Double
 
-    Private Sub FrmWorkSchedule_Activated(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub FrmWorkSchedule_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         Dim StrTable As String = ""
         Dim StrCostCol As String = ""
         Dim StrRange As String = ""
@@ -27,13 +27,13 @@ Public Class FrmWorkSchedule
         Me.KeyPreview = True
     End Sub
 
-    Private Sub FrmWorkSchedule_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs)
+    Private Sub FrmWorkSchedule_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         MainForm.Picture1.Visible = True
         VFrmWorkSchedule = False
         MainForm.ViewSet()
     End Sub
 
-    Private Sub FrmWorkSchedule_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub FrmWorkSchedule_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Me.Width = 1024
         Me.Height = 768
         Me.KeyPreview = True
@@ -78,8 +78,8 @@ Public Class FrmWorkSchedule
     End Sub
 
     ''' <summary>
-    ''' The pickers are set from formatted text that is converted back to Date. DtpDate gets today
-    ''' at midnight and DtpTime gets the current time. The SMS, e-mail and reminder fields are left
+    ''' DtpDate is set from formatted text that is converted back to Date, so it gets today at
+    ''' midnight. DtpTime gets the current time. The SMS, e-mail and reminder fields are left
     ''' as they are.
     ''' </summary>
     Private Sub Cls()
@@ -88,7 +88,7 @@ Public Class FrmWorkSchedule
         CboCategory.Text = ""
         CboPerson.Text = ""
         DtpDate.Value = Now.ToString("dd/MMM/yyyy")
-        DtpTime.Value = Now.ToString("hh : mm tt")
+        DtpTime.Value = Now
 
     End Sub
 
