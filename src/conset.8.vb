@@ -19,7 +19,8 @@ Partial Module conset
     ' Licence key parts built by RetCompany.
     Public SKCompID, MB_serial, GROUPCOMPANY As String
     ' The node, the logged-in operator and the session.
-    Public SKCurDir, Node_Id, UserName, upstaff, TimeCaption, ServerDate, DefaultBranchName, StrMenuName, PICTPATH As String
+    Public SKCurDir, Node_Id, UserName, upstaff, TimeCaption, DefaultBranchName, StrMenuName, PICTPATH As String
+    Public ServerDate As Date
     Public UserCode, DefaultBranch As Long
     Public FormCode, ViewCode, SeleProjectCode As Integer
     Public LicenseValidDays As Long, strwidth, strheight As Integer
