@@ -39,6 +39,7 @@ Partial Friend Class Session
             Next
         Catch ex As Exception
             Dim e = ToSqlErr(ex)
+            If Store.Trace Then Console.Error.WriteLine("ERR: " & ex.Message.Replace(vbLf, " "))
             Msg(e.Num, e.Message, e.Cls)
             Done(3, 0, 0)
         End Try
@@ -74,7 +75,7 @@ Partial Friend Class Session
     End Function
 
     Function Cond(p As BooleanExpression) As Boolean
-        Return Num(Store.Scalar2("SELECT CASE WHEN " & RwOf(p).Sq(p) & " THEN 1 ELSE 0 END", Params)) = 1
+        Return Num(Store.Scalar2("SELECT CASE WHEN " & If(TypeOf p Is ExistsPredicate, "EXISTS ", "") & RwOf(p).Sq(p) & " THEN 1 ELSE 0 END", Params)) = 1
     End Function
 
     Sub Exec(st As TSqlStatement)
@@ -335,7 +336,7 @@ Partial Friend Class Session
             Next
         End Using
         DateTriggers(qn)
-        Done(&H11, SelectCmd, res.Rows.Count)
+        Done(&H11, InsertCmd, res.Rows.Count)
     End Sub
 
     Shared Function KindDecl(c As Col) As String

@@ -288,7 +288,7 @@ Friend Class Rw
         Dim nm = f.FunctionName.Value.ToLowerInvariant(), ps = f.Parameters
         Select Case nm
             Case "dateadd", "datediff", "datepart", "datename"
-                If ps.Count > 0 Then Add(ps(0), Function() Lit(Raw(ps(0))))
+                If ps.Count > 0 Then Add(ps(0), Function() Lit(Raw(ps(0)).Trim(""""c, "["c, "]"c, "'"c)))
             Case "isnull"
                 Add(f.FunctionName, Function() "ifnull")
                 If ps.Count = 2 AndAlso TypeOf ps(1) Is StringLiteral Then Add(ps(1), Function() If(Ty(ps(0)) = "date", DateWrap(ps(1), Sq(ps(1))), Sq(ps(1))))
