@@ -8,6 +8,8 @@ Friend Class SqlStandIn
     Implements IDisposable
     ReadOnly Proc As Process
     Public ReadOnly Port As Integer, DataDir As String
+    ' The sa password that the shipped settings (src/Settings/jewellers.txt) give.
+    Public Const Password As String = "ALLABEX"
 
     Sub New()
         Dim l As New TcpListener(IPAddress.Loopback, 0)
@@ -30,7 +32,7 @@ Friend Class SqlStandIn
     End Sub
 
     Function ConnectionString(Optional db As String = "master") As String
-        Return "Data Source=127.0.0.1," & Port & ";Initial Catalog=" & db & ";User ID=sa;Password=sa"
+        Return "Data Source=127.0.0.1," & Port & ";Initial Catalog=" & db & ";User ID=sa;Password=" & Password
     End Function
 
     ' Opens a connection and runs the given statements (if any) on it.
