@@ -16,7 +16,7 @@ Friend Class SqlStandIn
         l.Start() : Port = CType(l.LocalEndpoint, IPEndPoint).Port : l.Stop()
         DataDir = Path.Combine(Path.GetTempPath(), "sqlstandin-" & Guid.NewGuid().ToString("N"))
         Dim exe = Path.Combine(Path.GetDirectoryName(New Uri(GetType(SqlStandIn).Assembly.CodeBase).LocalPath), "SqlServer.exe")
-        Dim args = """" & exe & """ " & Port & " """ & DataDir & """ sa"
+        Dim args = """" & exe & """ " & Port & " """ & DataDir & """ " & Password
         Proc = Process.Start(If(Type.GetType("Mono.Runtime") Is Nothing, New ProcessStartInfo(exe, args.Substring(exe.Length + 3)), New ProcessStartInfo("mono", args)))
         Dim until = Now.AddSeconds(30)
         Do
