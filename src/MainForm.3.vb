@@ -26,7 +26,7 @@ Partial Public Class MainForm
         Picture1.Visible = False
     End Sub
     Public Sub clear_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
-        FrmAcHeadMaster.Close()
+        FrmAcMaster.Close()
         Picture1.Visible = True
     End Sub
     Public Sub cof_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
@@ -35,7 +35,7 @@ Partial Public Class MainForm
     End Sub
     Public Sub customer_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
         Picture1.Visible = False
-        FrmAcHeadMaster.Show()
+        FrmAcMaster.Show()
     End Sub
     Public Sub door_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
         rep = 4

@@ -57,7 +57,7 @@ Partial Public Class MainForm
         Picture1.Visible = False
         VISIBLES()
         If VCustomerform = True Then
-            FrmAcHeadMaster.Close()
+            FrmAcMaster.Close()
             VCustomerform = False
         End If
         If VrmCustomerForm = True Then
@@ -216,7 +216,7 @@ Partial Public Class MainForm
             VFrmSalaryFile = False
         End If
         If VFrmDataBaseUtilities Then
-            FrmDataBaseUtilities.Close()
+            FrmBackUp.Close()
             VFrmDataBaseUtilities = False
         End If
         frmRENVARA.Close()
@@ -328,16 +328,16 @@ Partial Public Class MainForm
         If VCustomerform = False Then
             FormCode = FormCode + 1
             ViewCode = ViewCode + 1
-            ' The open check uses VCustomerform, the flag shared with FrmAcHeadMaster. Logout also
-            ' closes FrmAcHeadMaster under that flag.
+            ' The open check uses VCustomerform, the flag shared with FrmAcMaster. Logout also
+            ' closes FrmAcMaster under that flag.
             SKCREATE("Delete from ViewMaster where node_Id='" & Trim(Node_Id) & "' and ViewName='" & MnuHeadCreation.Tag & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) " & " values ('" & MnuHeadCreation.Tag & "'," & Val(FormCode) & ",'" & Trim(Node_Id) & "','" & MnuHeadCreation.Text & "')", MainCon)
         End If
         Picture1.Visible = False
         VISIBLES()
-        If VCustomerform = False Then FrmAcHeadMaster.Show()
+        If VCustomerform = False Then FrmAcMaster.Show()
         VCustomerform = True
-        FrmAcHeadMaster.WindowState = System.Windows.Forms.FormWindowState.Normal
+        FrmAcMaster.WindowState = System.Windows.Forms.FormWindowState.Normal
 
     End Sub
 
