@@ -67,7 +67,7 @@ Public Class SqlServerStandInTests
             Assert.Equal({GetType(Integer), GetType(String), GetType(Decimal), GetType(Double), GetType(Boolean), GetType(Date)}, t.Columns.Cast(Of DataColumn).Select(Function(x) x.DataType).ToArray())
             Assert.Equal(1, New SqlCommand("update Operator set Rate = 2 where OperName = 'somu'", c).ExecuteNonQuery())
         End Using
-        Assert.Equal(18456, Assert.Throws(Of SqlException)(Sub() Call New SqlConnection(S.ConnectionString().Replace("Password=sa", "Password=x")).Open()).Number)
+        Assert.Equal(18456, Assert.Throws(Of SqlException)(Sub() Call New SqlConnection(S.ConnectionString().Replace("Password=" & SqlStandIn.Password, "Password=x")).Open()).Number)
         Assert.Equal(4060, Assert.Throws(Of SqlException)(Sub() Call New SqlConnection(S.ConnectionString("NoSuchDb") & ";ConnectRetryCount=0").Open()).Number)
     End Sub
 
