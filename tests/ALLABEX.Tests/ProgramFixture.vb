@@ -64,7 +64,7 @@ Public Class ProgramFixture
     End Function
 
     Private Shared Function FindRoot() As String
-        Dim Folder = AppDomain.CurrentDomain.BaseDirectory
+        Dim Folder = Path.GetDirectoryName(New Uri(GetType(ProgramFixture).Assembly.CodeBase).LocalPath)
         Do Until File.Exists(Path.Combine(Folder, "src", "ALLABEX.vbproj"))
             Folder = Path.GetDirectoryName(Folder.TrimEnd(Path.DirectorySeparatorChar))
         Loop
