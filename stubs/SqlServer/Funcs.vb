@@ -135,7 +135,7 @@ Friend Module Tsql
     ' CONVERT / CAST to a T-SQL type given as text, e.g. "varchar(20)", "numeric(18,2)".
     Function ConvertTo(type As String, v As Object, style As Object) As Object
         If Nul(v) Then Return DBNull.Value
-        Dim m = Regex.Match(type.ToLowerInvariant(), "^(\w+)\s*(?:\(\s*(\w+)\s*(?:,\s*(\d+))?\))?")
+        Dim m = Regex.Match(type.ToLowerInvariant(), "^(\w+)\s*(?:\(\s*(\w+)\s*(?:,\s*(\d+))?\))?(?:\|(\d+))?")
         Dim nm = m.Groups(1).Value, st = If(Nul(style), 0, CInt(Num(style)))
         Select Case nm
             Case "datetime", "smalldatetime", "date", "datetime2", "time"
@@ -155,7 +155,7 @@ Friend Module Tsql
             Case "float", "real" : Return Num(v)
             Case Else
                 Dim s As String
-                If IsCanon(v) Then s = DateText(ToDate(v).Value, st) Else s = Txt(v)
+                If IsCanon(v) Then s = DateText(ToDate(v).Value, st) Else s = If(m.Groups(4).Success AndAlso IsNum(v), Num(v).ToString("F" & m.Groups(4).Value, Inv), Txt(v))
                 Dim n = If(m.Groups(2).Success AndAlso m.Groups(2).Value <> "max", CInt(m.Groups(2).Value), 30)
                 If nm.Contains("char") AndAlso s.Length > n Then s = s.Substring(0, n)
                 If (nm = "char" OrElse nm = "nchar") Then s = s.PadRight(If(m.Groups(2).Success, n, 1))

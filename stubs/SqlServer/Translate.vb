@@ -157,6 +157,21 @@ Friend Class Rw
     End Function
 
     Function ColType(c As ColumnReferenceExpression) As String
+        Return KindOfDecl(ColDecl(c))
+    End Function
+
+    ' The text form of a decimal column keeps its scale, as in SQL Server: CONVERT(varchar, 5.00000).
+    Function Conv(dt As DataTypeReference, e As ScalarExpression, style As ScalarExpression) As String
+        Dim t = Raw(dt).ToLowerInvariant(), c = TryCast(e, ColumnReferenceExpression)
+        If c IsNot Nothing AndAlso (t.Contains("char") OrElse t.Contains("text")) Then
+            Dim d = If(ColDecl(c), "")
+            If TypeName(d) = "decimal" OrElse TypeName(d) = "numeric" Then t &= "|" & Convert.ToString(TypeArg(d, 2))
+            If TypeName(d).EndsWith("money") Then t &= "|2"
+        End If
+        Return "tsql_convert(" & Lit(t) & ", " & Sq(e) & ", " & If(style Is Nothing, "NULL", Sq(style)) & ")"
+    End Function
+
+    Function ColDecl(c As ColumnReferenceExpression) As String
         Dim ids = c.MultiPartIdentifier.Identifiers
         If ids.Count = 0 Then Return Nothing
         Dim col = ids(ids.Count - 1).Value, qual = If(ids.Count > 1, ids(ids.Count - 2).Value, Nothing)
@@ -165,7 +180,7 @@ Friend Class Rw
             Dim d = If(n.SchemaObject.DatabaseIdentifier Is Nothing, S.Db, n.SchemaObject.DatabaseIdentifier.Value)
             Dim cl = Store.Cols(d, n.SchemaObject.BaseIdentifier.Value)
             Dim hit = cl?.FirstOrDefault(Function(x) String.Equals(x(0), col, StringComparison.OrdinalIgnoreCase))
-            If hit IsNot Nothing Then Return KindOfDecl(hit(1))
+            If hit IsNot Nothing Then Return hit(1)
         Next
         Return Nothing
     End Function
@@ -329,16 +344,16 @@ Friend Class Rw
     End Function
 
     Public Overrides Sub Visit(c As ConvertCall)
-        Add(c, Function() "tsql_convert(" & Lit(Raw(c.DataType).ToLowerInvariant()) & ", " & Sq(c.Parameter) & ", " & If(c.Style Is Nothing, "NULL", Sq(c.Style)) & ")")
+        Add(c, Function() Conv(c.DataType, c.Parameter, c.Style))
     End Sub
     Public Overrides Sub Visit(c As TryConvertCall)
-        Add(c, Function() "tsql_convert(" & Lit(Raw(c.DataType).ToLowerInvariant()) & ", " & Sq(c.Parameter) & ", " & If(c.Style Is Nothing, "NULL", Sq(c.Style)) & ")")
+        Add(c, Function() Conv(c.DataType, c.Parameter, c.Style))
     End Sub
     Public Overrides Sub Visit(c As CastCall)
-        Add(c, Function() "tsql_convert(" & Lit(Raw(c.DataType).ToLowerInvariant()) & ", " & Sq(c.Parameter) & ", NULL)")
+        Add(c, Function() Conv(c.DataType, c.Parameter, Nothing))
     End Sub
     Public Overrides Sub Visit(c As TryCastCall)
-        Add(c, Function() "tsql_convert(" & Lit(Raw(c.DataType).ToLowerInvariant()) & ", " & Sq(c.Parameter) & ", NULL)")
+        Add(c, Function() Conv(c.DataType, c.Parameter, Nothing))
     End Sub
     Public Overrides Sub Visit(c As IdentityFunctionCall)
         Add(c, Function() "NULL")
