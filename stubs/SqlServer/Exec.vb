@@ -92,7 +92,12 @@ Partial Friend Class Session
             Case TypeOf st Is SelectStatement
                 Dim s = CType(st, SelectStatement), r = RwOf(s)
                 If s.Into IsNot Nothing Then SelectInto(s, r) : Return
-                SendResult(Query(r.Sq(s)), SelectCmd)
+                Dim q = s.QueryExpression
+                While TypeOf q Is BinaryQueryExpression
+                    q = CType(q, BinaryQueryExpression).FirstQueryExpression
+                End While
+                Dim els = TryCast(q, QuerySpecification)?.SelectElements
+                SendResult(Query(r.Sq(s), If(els IsNot Nothing AndAlso els.All(Function(x) TypeOf x Is SelectScalarExpression), els.Select(Function(x) r.Ty(CType(x, SelectScalarExpression).Expression)).ToList(), Nothing)), SelectCmd)
                 Return
             Case TypeOf st Is InsertStatement, TypeOf st Is UpdateStatement, TypeOf st Is DeleteStatement
                 If FmtOnly Then Exit Select
@@ -190,7 +195,7 @@ Partial Friend Class Session
     End Function
 
     ' ---- results ----
-    Function Query(sql As String) As Result
+    Function Query(sql As String, Optional hints As List(Of String) = Nothing) As Result
         Dim res As New Result
         Using k = Store.Cmd(sql, Params), rd = k.ExecuteReader()
             For i = 0 To rd.FieldCount - 1
@@ -203,12 +208,12 @@ Partial Friend Class Session
             End While
         End Using
         For i = 0 To res.Cols.Count - 1
-            Typed(res, i)
+            Typed(res, i, If(hints IsNot Nothing AndAlso i < hints.Count, hints(i), Nothing))
         Next
         Return res
     End Function
 
-    Shared Sub Typed(res As Result, i As Integer)
+    Shared Sub Typed(res As Result, i As Integer, hint As String)
         Dim c = res.Cols(i), vals = res.Rows.Select(Function(r) r(i)).Where(Function(v) Not Nul(v)).ToList()
         Dim t = TypeName(c.Decl), m = Regex.Match(If(c.Decl, ""), "\((\d+)(?:,(\d+))?\)")
         Select Case t
@@ -220,10 +225,10 @@ Partial Friend Class Session
             Case "money", "smallmoney" : c.K = "D"c : c.P = 19 : c.Sc = 4
             Case "datetime", "smalldatetime", "date", "datetime2", "time" : c.K = "T"c
             Case "image", "varbinary", "binary" : c.K = "X"c
-            Case "" : c.K = If(vals.Count = 0, "S"c, If(vals.All(Function(v) TypeOf v Is Long), "I"c, If(vals.All(Function(v) IsNum(v)), "D"c, If(vals.All(AddressOf IsCanon), "T"c, If(vals.All(Function(v) TypeOf v Is Byte()), "X"c, "S"c)))))
+            Case "" : c.K = If(vals.Count = 0, If(hint = "num", "D"c, If(hint = "date", "T"c, "S"c)), If(vals.All(Function(v) TypeOf v Is Long), "I"c, If(vals.All(Function(v) IsNum(v)), "D"c, If(vals.All(AddressOf IsCanon), "T"c, If(vals.All(Function(v) TypeOf v Is Byte()), "X"c, "S"c)))))
                 ' Numbers that SQLite computed in floating point go out as decimals, without the float noise.
                 If c.K = "D"c AndAlso vals.Any(Function(v) Math.Abs(Num(v)) > 1.0E+20) Then c.K = "F"c
-                If c.K = "D"c Then c.P = 38 : c.Sc = CByte(vals.Max(Function(v) (Math.Round(CDec(Num(v)), 6).ToString("0.######", Inv) & ".").Split("."c)(1).Length))
+                If c.K = "D"c Then c.P = 38 : c.Sc = CByte(vals.DefaultIfEmpty(0.0).Max(Function(v) (Math.Round(CDec(Num(v)), 6).ToString("0.######", Inv) & ".").Split("."c)(1).Length))
             Case Else : c.K = "S"c
         End Select
         If c.K = "I"c AndAlso vals.Any(Function(v) IsNum(v) AndAlso Math.Abs(Num(v)) > Integer.MaxValue) Then c.K = "L"c
