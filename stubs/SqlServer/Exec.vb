@@ -79,6 +79,7 @@ Partial Friend Class Session
     End Function
 
     Sub Exec(st As TSqlStatement)
+        If Store.Trace Then Console.Error.WriteLine("STMT: " & st.GetType().Name)
         Select Case True
             Case TypeOf st Is IfStatement
                 Dim i = CType(st, IfStatement)

@@ -187,7 +187,7 @@ Friend Class Rw
 
     Function Ty(e As ScalarExpression) As String
         If e Is Nothing Then Return Nothing
-        If TypeOf e Is StringLiteral Then Return "text"
+        If TypeOf e Is StringLiteral OrElse TypeOf e Is LeftFunctionCall OrElse TypeOf e Is RightFunctionCall Then Return "text"
         If TypeOf e Is IntegerLiteral OrElse TypeOf e Is NumericLiteral OrElse TypeOf e Is RealLiteral OrElse TypeOf e Is MoneyLiteral OrElse TypeOf e Is UnaryExpression Then Return "num"
         If TypeOf e Is ColumnReferenceExpression Then Return ColType(CType(e, ColumnReferenceExpression))
         If TypeOf e Is ParenthesisExpression Then Return Ty(CType(e, ParenthesisExpression).Expression)
@@ -221,7 +221,7 @@ Friend Class Rw
             Select Case f.FunctionName.Value.ToLowerInvariant()
                 Case "getdate", "dateadd", "getutcdate", "sysdatetime" : Return "date"
                 Case "isnull", "max", "min", "coalesce" : Return If(f.Parameters.Count > 0, Ty(f.Parameters(0)), Nothing)
-                Case "left", "right", "substring", "ltrim", "rtrim", "upper", "lower", "replace", "str", "replicate", "space", "reverse", "concat", "datename", "char", "nchar", "newid" : Return "text"
+                Case "left", "right", "substring", "ltrim", "rtrim", "upper", "lower", "replace", "str", "replicate", "space", "reverse", "concat", "datename", "char", "nchar", "newid", "db_name", "host_name", "app_name", "suser_sname", "user_name" : Return "text"
                 Case Else : Return "num"
             End Select
         End If

@@ -114,6 +114,12 @@ Public Class SqlServerStandInTests
             tr.Commit()
             Assert.Equal("other|8", One(c, "select max(Note) + '|' + convert(varchar, max(Id)) from Pay"))
         End Using
+        Using c = S.Open("P3", "use master")
+            Call New SqlCommand("insert into P3..Pay(Id) values (9)", c, c.BeginTransaction()).ExecuteNonQuery()
+        End Using
+        Using c = S.Open("P3")
+            Assert.Equal("P3|0", One(c, "select db_name() + '|' + convert(varchar, count(*)) from Pay where Id = 9"))
+        End Using
     End Sub
 
     <Fact>
@@ -154,7 +160,7 @@ Public Class SqlServerStandInTests
             Assert.Equal(2, One(c, "select count(*) from SKTmp1"))
             S.Open("P5", clear, clear, "alter table Customer add Rno int identity(1,1)", "alter table Customer add Remarks varchar(20)", "truncate table OutStanding").Dispose()
             Assert.Equal("1,2,3", String.Join(",", Table(c, "select Rno from Customer order by Rno").Rows.Cast(Of DataRow).Select(Function(x) x(0))))
-            Assert.Equal("CusCode:decimal,CusName:varchar,Area:varchar,Rno:int,Remarks:varchar", String.Join(",", Table(c, "select COLUMN_NAME, DATA_TYPE from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME = 'customer' order by ORDINAL_POSITION").Rows.Cast(Of DataRow).Select(Function(x) x(0) & ":" & x(1))))
+            Assert.Equal("CusCode:decimal,CusName:varchar,Area:varchar,Remarks:varchar", String.Join(",", Table(c, "select COLUMN_NAME, DATA_TYPE from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME = 'customer' and COLUMNPROPERTY(object_id(TABLE_NAME), COLUMN_NAME, 'IsIdentity') <> 1 order by ORDINAL_POSITION").Rows.Cast(Of DataRow).Select(Function(x) x(0) & ":" & x(1))))
             Assert.Equal(0, One(c, "select count(*) from sysobjects where name = 'SKTmp1'") + One(c, "select count(*) from OutStanding"))
         End Using
     End Sub
