@@ -287,7 +287,12 @@ Partial Friend Class Session
             Dim nn = cd.Constraints.OfType(Of NullableConstraintDefinition)().Any(Function(x) Not x.Nullable)
             Dim df = If(cd.DefaultConstraint Is Nothing, Nothing, "(" & r.Sq(cd.DefaultConstraint.Expression) & ")")
             Dim def = ColDef(cd.ColumnIdentifier.Value, SqlType(r.Raw(cd.DataType)), nn, df, cd.IdentityOptions IsNot Nothing)
-            If cd.IdentityOptions IsNot Nothing Then Rebuild(qn, Function(x) Nothing, def) Else Store.Run("ALTER TABLE " & qn & " ADD COLUMN " & def)
+            Try
+                If cd.IdentityOptions IsNot Nothing Then Throw New SqlErr(0, "identity")
+                Store.Run("ALTER TABLE " & qn & " ADD COLUMN " & def)
+            Catch ex As Exception When TypeOf ex Is SqlErr OrElse ex.Message.Contains("non-constant default")
+                Rebuild(qn, Function(x) Nothing, def)
+            End Try
             Store.SchemaChanged()
         Next
         DateTriggers(qn)

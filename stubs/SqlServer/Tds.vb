@@ -30,15 +30,20 @@ Partial Friend Class Session
                 Dim d = ReadMsg(type, status)
                 If d Is Nothing Then Exit Do
                 SyncLock Store.Lock
-                    If (status And &H18) <> 0 Then ResetConn()
-                    Select Case type
-                        Case 18 : PreLogin()
-                        Case 16 : If Not Login(d) Then Send() : Exit Do
-                        Case 1 : Batch(Encoding.Unicode.GetString(d, Skip(d), d.Length - Skip(d)), Nothing, False)
-                        Case 3 : Rpc(d)
-                        Case 14 : Tm(d)
-                        Case 6 : InProc = False : Done(&H20, 0, 0)
-                    End Select
+                    Try
+                        If (status And &H18) <> 0 Then ResetConn()
+                        Select Case type
+                            Case 18 : PreLogin()
+                            Case 16 : If Not Login(d) Then Send() : Exit Do
+                            Case 1 : Batch(Encoding.Unicode.GetString(d, Skip(d), d.Length - Skip(d)), Nothing, False)
+                            Case 3 : Rpc(d)
+                            Case 14 : Tm(d)
+                            Case 6 : InProc = False : Done(&H20, 0, 0)
+                        End Select
+                    Catch ex As Exception When type <> 16 AndAlso type <> 18
+                        Dim e = ToSqlErr(ex)
+                        InProc = False : Msg(e.Num, e.Message, e.Cls) : Done(2, 0, 0)
+                    End Try
                 End SyncLock
                 Send()
             Loop
