@@ -16,7 +16,7 @@ Partial Friend Class Session
     Dim PacketSize As Integer = 4096, InProc, FmtOnly As Boolean, TxId As Long
 
     Sub New(c As TcpClient, pw As String)
-        Cl = c : Ns = c.GetStream() : Pwd = pw
+        Cl = c : Cl.NoDelay = True : Ns = c.GetStream() : Pwd = pw
         W = New BinaryWriter(Buf)
         SyncLock All
             Spid = NextSpid : NextSpid += 1 : All.Add(Me)
@@ -95,13 +95,14 @@ Partial Friend Class Session
     Sub Send()
         Dim data = Buf.ToArray()
         Buf.SetLength(0)
-        Dim off = 0, id = 1, max = PacketSize - 8
+        Dim off = 0, id = 1, max = PacketSize - 8, o As New MemoryStream
         While off < data.Length
             Dim n = Math.Min(max, data.Length - off)
-            Ns.Write(New Byte() {4, CByte(If(off + n >= data.Length, 1, 0)), CByte((n + 8) >> 8), CByte((n + 8) And 255), CByte(Spid >> 8), CByte(Spid And 255), CByte(id And 255), 0}, 0, 8)
-            Ns.Write(data, off, n)
+            o.Write(New Byte() {4, CByte(If(off + n >= data.Length, 1, 0)), CByte((n + 8) >> 8), CByte((n + 8) And 255), CByte(Spid >> 8), CByte(Spid And 255), CByte(id And 255), 0}, 0, 8)
+            o.Write(data, off, n)
             off += n : id += 1
         End While
+        Ns.Write(o.GetBuffer(), 0, CInt(o.Length))
     End Sub
 
     Shared Function Skip(d() As Byte) As Integer
