@@ -15,6 +15,7 @@ Friend Class Rw
     Dim seq As Integer
     ReadOnly Active As New List(Of Rep)
     Public ReadOnly Tabs As New List(Of NamedTableReference)
+    ReadOnly Derived As New List(Of QueryDerivedTable)
     Public Ident As String
 
     Sub New(root As TSqlFragment, ses As Session)
@@ -157,8 +158,21 @@ Friend Class Rw
     End Function
 
     Function ColType(c As ColumnReferenceExpression) As String
-        Return KindOfDecl(ColDecl(c))
+        Dim k = KindOfDecl(ColDecl(c))
+        If k IsNot Nothing Then Return k
+        ' A column of a derived table has the type of its expression there.
+        Dim ids = c.MultiPartIdentifier.Identifiers, col = ids.Last().Value, qual = If(ids.Count > 1, ids(ids.Count - 2).Value, Nothing)
+        For Each d In Derived.Where(Function(x) qual Is Nothing OrElse String.Equals(x.Alias?.Value, qual, StringComparison.OrdinalIgnoreCase))
+            Dim qs = TryCast(d.QueryExpression, QuerySpecification)
+            Dim el = qs?.SelectElements.OfType(Of SelectScalarExpression)().FirstOrDefault(Function(x) String.Equals(If(x.ColumnName?.Value, TryCast(x.Expression, ColumnReferenceExpression)?.MultiPartIdentifier.Identifiers.Last().Value), col, StringComparison.OrdinalIgnoreCase))
+            If el IsNot Nothing AndAlso el.Expression IsNot c Then Return Ty(el.Expression)
+        Next
+        Return Nothing
     End Function
+
+    Public Overrides Sub Visit(d As QueryDerivedTable)
+        Derived.Add(d)
+    End Sub
 
     ' The text form of a decimal column keeps its scale, as in SQL Server: CONVERT(varchar, 5.00000).
     Function Conv(dt As DataTypeReference, e As ScalarExpression, style As ScalarExpression) As String
