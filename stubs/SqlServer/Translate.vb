@@ -57,9 +57,6 @@ Friend Class Rw
         End While
         Return sb.ToString()
     End Function
-    Function Span(x As TSqlFragment) As String
-        Return Sq(x)
-    End Function
 
     Shared ReadOnly SqliteWords As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase) From {"isnull", "notnull", "limit", "glob", "regexp", "autoincrement", "returning", "nothing", "offset", "indexed", "abort", "virtual"}
 
@@ -271,7 +268,7 @@ Friend Class Rw
     End Sub
 
     Public Overrides Sub Visit(n As QueryParenthesisExpression)
-        If InUnion.Contains(n) Then Add(n, Function() "SELECT * FROM " & Span(n))
+        If InUnion.Contains(n) Then Add(n, Function() "SELECT * FROM " & Sq(n))
     End Sub
 
     Public Overrides Sub Visit(qs As QuerySpecification)
@@ -279,7 +276,7 @@ Friend Class Rw
         If top IsNot Nothing Then
             Add(top, Function() "")
             If Not top.Percent Then Add(qs, Function()
-                                               Dim x = Span(qs) & " LIMIT " & Sq(top.Expression)
+                                               Dim x = Sq(qs) & " LIMIT " & Sq(top.Expression)
                                                Return If(InUnion.Contains(qs), "SELECT * FROM (" & x & ")", x)
                                            End Function)
         End If
@@ -289,7 +286,7 @@ Friend Class Rw
             If e.ColumnName IsNot Nothing Then
                 Add(e, Function() Sq(e.Expression) & " AS " & Q(e.ColumnName.Value))
             ElseIf TypeOf e.Expression IsNot ColumnReferenceExpression Then
-                Add(e, Function() Span(e) & " AS ""~""")
+                Add(e, Function() Sq(e) & " AS ""~""")
             End If
         Next
     End Sub
