@@ -249,11 +249,18 @@ Friend Class Rw
         Return "tsql_dt(" & text & ")"
     End Function
 
+    ' A value next to a date or a number takes that type, as SQL Server converts it ('' is 1900-01-01 or 0).
+    Function AsType(t As String, e As ScalarExpression, text As String) As String
+        If t = "date" Then Return DateWrap(e, text)
+        If t = "num" AndAlso TypeOf e Is StringLiteral AndAlso CType(e, StringLiteral).Value.Trim() = "" Then Return "0"
+        Return text
+    End Function
+
     Function Cmp(a As ScalarExpression, b As ScalarExpression, ByRef l As String, ByRef r As String) As String
         Dim ta = Ty(a), tb = Ty(b)
         l = Sq(a) : r = Sq(b)
-        If ta = "date" AndAlso tb <> "date" Then r = DateWrap(b, r)
-        If tb = "date" AndAlso ta <> "date" Then l = DateWrap(a, l)
+        If ta <> tb AndAlso tb <> "date" Then r = AsType(ta, b, r)
+        If ta <> tb AndAlso ta <> "date" Then l = AsType(tb, a, l)
         Return ta
     End Function
 
@@ -317,7 +324,7 @@ Friend Class Rw
                 If ps.Count > 0 Then Add(ps(0), Function() Lit(Raw(ps(0)).Trim(""""c, "["c, "]"c, "'"c)))
             Case "isnull"
                 Add(f.FunctionName, Function() "ifnull")
-                If ps.Count = 2 AndAlso TypeOf ps(1) Is StringLiteral Then Add(ps(1), Function() If(Ty(ps(0)) = "date", DateWrap(ps(1), Sq(ps(1))), Sq(ps(1))))
+                If ps.Count = 2 AndAlso TypeOf ps(1) Is StringLiteral Then Add(ps(1), Function() AsType(Ty(ps(0)), ps(1), Sq(ps(1))))
             Case "db_name" : Add(f, Function() Lit(S.Db))
             Case "host_name" : Add(f, Function() Lit(S.Host))
             Case "app_name" : Add(f, Function() Lit(S.App))
