@@ -188,6 +188,7 @@ Partial Friend Class Session
             Case Else
                 If Not FmtOnly Then Store.Run(RwOf(st).Sq(st), Params)
         End Select
+        Store.SchemaChanged()
         Done(1, 0, 0)
     End Sub
 
