@@ -172,16 +172,6 @@ Partial Friend Class Session
             Case TypeOf st Is BeginTransactionStatement : BeginTx()
             Case TypeOf st Is CommitTransactionStatement : EndTx(True)
             Case TypeOf st Is RollbackTransactionStatement : EndTx(False)
-            Case TypeOf st Is DeclareVariableStatement
-                For Each d In CType(st, DeclareVariableStatement).Declarations
-                    Params(d.VariableName.Value.ToLowerInvariant()) = If(d.Value Is Nothing, DBNull.Value, Store.Scalar2("SELECT " & RwOf(d.Value).Sq(d.Value), Params))
-                Next
-            Case TypeOf st Is SetVariableStatement
-                Dim s = CType(st, SetVariableStatement)
-                Params(s.Variable.Name.ToLowerInvariant()) = Store.Scalar2("SELECT " & RwOf(s.Expression).Sq(s.Expression), Params)
-            Case TypeOf st Is PrintStatement
-                Dim e = CType(st, PrintStatement).Expression
-                Msg(0, Txt(Store.Scalar2("SELECT " & RwOf(e).Sq(e), Params)), 0)
             Case TypeOf st Is SetOnOffStatement, TypeOf st Is SetCommandStatement, TypeOf st Is SetTransactionIsolationLevelStatement, TypeOf st Is SetIdentityInsertStatement
                 Dim m = Regex.Match(Raw(RwOf(st), st), "fmtonly(on|off)", RegexOptions.IgnoreCase)
                 If m.Success Then FmtOnly = m.Groups(1).Value.ToLowerInvariant() = "on"
@@ -377,7 +367,7 @@ Partial Friend Class Session
         Store.Attach(f)
         Try
             If File.Exists(target) Then File.Delete(target)
-            Store.Run("VACUUM " & Q(f.ToLowerInvariant()) & " INTO " & Rw.Lit(target))
+            Store.Run("VACUUM " & Q(f.ToLowerInvariant()) & " INTO @f", New Dictionary(Of String, Object) From {{"@f", target}})
         Catch ex As Exception
             Msg(3201, "Cannot open backup device '" & target & "'. Operating system error 3(The system cannot find the path specified.).", 16)
             Throw New SqlErr(3013, "BACKUP DATABASE is terminating abnormally.")

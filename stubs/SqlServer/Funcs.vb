@@ -366,17 +366,6 @@ End Class
         Return DatePart("dd", a(0))
     End Function
 End Class
-<SqliteFunction(Name:="isdate", Arguments:=1)> Class FIsDate : Inherits Fn
-    Protected Overrides Function F(a() As Object) As Object
-        Return If(TypeOf a(0) Is String AndAlso CStr(a(0)).Trim() <> "" AndAlso ToDate(a(0)) IsNot Nothing, 1L, 0L)
-    End Function
-End Class
-<SqliteFunction(Name:="isnumeric", Arguments:=1)> Class FIsNumeric : Inherits Fn
-    Protected Overrides Function F(a() As Object) As Object
-        Dim r As Double
-        Return If(IsNum(a(0)) OrElse (TypeOf a(0) Is String AndAlso Double.TryParse(CStr(a(0)), NumberStyles.Any, Inv, r)), 1L, 0L)
-    End Function
-End Class
 <SqliteFunction(Name:="len", Arguments:=1)> Class FLen : Inherits Fn
     Protected Overrides Function F(a() As Object) As Object
         Return If(Nul(a(0)), Nothing, CObj(CLng(Txt(a(0)).TrimEnd(" "c).Length)))
@@ -415,11 +404,6 @@ End Class
         Return New String(" "c, Math.Max(0, CInt(Num(a(0)))))
     End Function
 End Class
-<SqliteFunction(Name:="reverse", Arguments:=1)> Class FReverse : Inherits Fn
-    Protected Overrides Function F(a() As Object) As Object
-        Return If(Nul(a(0)), Nothing, StrReverse(Txt(a(0))))
-    End Function
-End Class
 <SqliteFunction(Name:="str", Arguments:=-1)> Class FStr : Inherits Fn
     Protected Overrides Function F(a() As Object) As Object
         Return StrFn(a)
@@ -428,16 +412,6 @@ End Class
 <SqliteFunction(Name:="round", Arguments:=-1)> Class FRound : Inherits Fn
     Protected Overrides Function F(a() As Object) As Object
         Return RoundFn(a)
-    End Function
-End Class
-<SqliteFunction(Name:="concat", Arguments:=-1)> Class FConcat : Inherits Fn
-    Protected Overrides Function F(a() As Object) As Object
-        Return String.Concat(a.Select(Function(x) If(Txt(x), "")))
-    End Function
-End Class
-<SqliteFunction(Name:="newid", Arguments:=0)> Class FNewId : Inherits Fn
-    Protected Overrides Function F(a() As Object) As Object
-        Return Guid.NewGuid().ToString().ToUpperInvariant()
     End Function
 End Class
 <SqliteFunction(Name:="tsql_type", Arguments:=1)> Class FType : Inherits Fn

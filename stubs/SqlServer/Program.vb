@@ -80,7 +80,7 @@ Friend Module Store
         Dim n = name.ToLowerInvariant()
         If Attached.Contains(n) Then Attached.Remove(n) : Attached.Add(n) : Return
         If Attached.Count >= 9 AndAlso TxList.Count = 0 Then Run("DETACH DATABASE " & Q(Attached(0))) : Attached.RemoveAt(0)
-        Run("ATTACH DATABASE '" & FileOf(Find(name)).Replace("'", "''") & "' AS " & Q(n))
+        Run("ATTACH DATABASE @f AS " & Q(n), New Dictionary(Of String, Object) From {{"@f", FileOf(Find(name))}})
         Run("PRAGMA " & Q(n) & ".synchronous=OFF")
         Attached.Add(n)
     End Sub

@@ -232,7 +232,7 @@ Friend Class Rw
             Select Case f.FunctionName.Value.ToLowerInvariant()
                 Case "getdate", "dateadd", "getutcdate", "sysdatetime" : Return "date"
                 Case "isnull", "max", "min", "coalesce" : Return If(f.Parameters.Count > 0, Ty(f.Parameters(0)), Nothing)
-                Case "left", "right", "substring", "ltrim", "rtrim", "upper", "lower", "replace", "str", "replicate", "space", "reverse", "concat", "datename", "char", "nchar", "newid", "db_name", "host_name", "app_name", "suser_sname", "user_name" : Return "text"
+                Case "left", "right", "substring", "ltrim", "rtrim", "upper", "lower", "replace", "str", "replicate", "space", "datename", "char", "nchar", "db_name", "host_name", "app_name", "suser_sname", "user_name" : Return "text"
                 Case Else : Return "num"
             End Select
         End If
