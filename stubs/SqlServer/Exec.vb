@@ -79,6 +79,7 @@ Partial Friend Class Session
     End Function
 
     Sub Exec(st As TSqlStatement)
+        If Store.Trace Then Console.Error.WriteLine("STMT: " & st.GetType().Name)
         Select Case True
             Case TypeOf st Is IfStatement
                 Dim i = CType(st, IfStatement)
@@ -92,7 +93,12 @@ Partial Friend Class Session
             Case TypeOf st Is SelectStatement
                 Dim s = CType(st, SelectStatement), r = RwOf(s)
                 If s.Into IsNot Nothing Then SelectInto(s, r) : Return
-                SendResult(Query(r.Sq(s)), SelectCmd)
+                Dim q = s.QueryExpression
+                While TypeOf q Is BinaryQueryExpression
+                    q = CType(q, BinaryQueryExpression).FirstQueryExpression
+                End While
+                Dim els = TryCast(q, QuerySpecification)?.SelectElements
+                SendResult(Query(r.Sq(s), If(els IsNot Nothing AndAlso els.All(Function(x) TypeOf x Is SelectScalarExpression), els.Select(Function(x) r.Ty(CType(x, SelectScalarExpression).Expression)).ToList(), Nothing)), SelectCmd)
                 Return
             Case TypeOf st Is InsertStatement, TypeOf st Is UpdateStatement, TypeOf st Is DeleteStatement
                 If FmtOnly Then Exit Select
@@ -166,22 +172,13 @@ Partial Friend Class Session
             Case TypeOf st Is BeginTransactionStatement : BeginTx()
             Case TypeOf st Is CommitTransactionStatement : EndTx(True)
             Case TypeOf st Is RollbackTransactionStatement : EndTx(False)
-            Case TypeOf st Is DeclareVariableStatement
-                For Each d In CType(st, DeclareVariableStatement).Declarations
-                    Params(d.VariableName.Value.ToLowerInvariant()) = If(d.Value Is Nothing, DBNull.Value, Store.Scalar2("SELECT " & RwOf(d.Value).Sq(d.Value), Params))
-                Next
-            Case TypeOf st Is SetVariableStatement
-                Dim s = CType(st, SetVariableStatement)
-                Params(s.Variable.Name.ToLowerInvariant()) = Store.Scalar2("SELECT " & RwOf(s.Expression).Sq(s.Expression), Params)
-            Case TypeOf st Is PrintStatement
-                Dim e = CType(st, PrintStatement).Expression
-                Msg(0, Txt(Store.Scalar2("SELECT " & RwOf(e).Sq(e), Params)), 0)
             Case TypeOf st Is SetOnOffStatement, TypeOf st Is SetCommandStatement, TypeOf st Is SetTransactionIsolationLevelStatement, TypeOf st Is SetIdentityInsertStatement
                 Dim m = Regex.Match(Raw(RwOf(st), st), "fmtonly(on|off)", RegexOptions.IgnoreCase)
                 If m.Success Then FmtOnly = m.Groups(1).Value.ToLowerInvariant() = "on"
             Case Else
                 If Not FmtOnly Then Store.Run(RwOf(st).Sq(st), Params)
         End Select
+        Store.SchemaChanged()
         Done(1, 0, 0)
     End Sub
 
@@ -190,7 +187,7 @@ Partial Friend Class Session
     End Function
 
     ' ---- results ----
-    Function Query(sql As String) As Result
+    Function Query(sql As String, Optional hints As List(Of String) = Nothing) As Result
         Dim res As New Result
         Using k = Store.Cmd(sql, Params), rd = k.ExecuteReader()
             For i = 0 To rd.FieldCount - 1
@@ -203,12 +200,12 @@ Partial Friend Class Session
             End While
         End Using
         For i = 0 To res.Cols.Count - 1
-            Typed(res, i)
+            Typed(res, i, If(hints IsNot Nothing AndAlso i < hints.Count, hints(i), Nothing))
         Next
         Return res
     End Function
 
-    Shared Sub Typed(res As Result, i As Integer)
+    Shared Sub Typed(res As Result, i As Integer, hint As String)
         Dim c = res.Cols(i), vals = res.Rows.Select(Function(r) r(i)).Where(Function(v) Not Nul(v)).ToList()
         Dim t = TypeName(c.Decl), m = Regex.Match(If(c.Decl, ""), "\((\d+)(?:,(\d+))?\)")
         Select Case t
@@ -220,7 +217,10 @@ Partial Friend Class Session
             Case "money", "smallmoney" : c.K = "D"c : c.P = 19 : c.Sc = 4
             Case "datetime", "smalldatetime", "date", "datetime2", "time" : c.K = "T"c
             Case "image", "varbinary", "binary" : c.K = "X"c
-            Case "" : c.K = If(vals.Count = 0, "S"c, If(vals.All(Function(v) TypeOf v Is Long), "I"c, If(vals.All(Function(v) IsNum(v)), "F"c, If(vals.All(AddressOf IsCanon), "T"c, If(vals.All(Function(v) TypeOf v Is Byte()), "X"c, "S"c)))))
+            Case "" : c.K = If(vals.Count = 0, If(hint = "num", "D"c, If(hint = "date", "T"c, "S"c)), If(vals.All(Function(v) TypeOf v Is Long), "I"c, If(vals.All(Function(v) IsNum(v)), "D"c, If(vals.All(AddressOf IsCanon), "T"c, If(vals.All(Function(v) TypeOf v Is Byte()), "X"c, "S"c)))))
+                ' Numbers that SQLite computed in floating point go out as decimals, without the float noise.
+                If c.K = "D"c AndAlso vals.Any(Function(v) Math.Abs(Num(v)) > 1.0E+20) Then c.K = "F"c
+                If c.K = "D"c Then c.P = 38 : c.Sc = CByte(vals.DefaultIfEmpty(0.0).Max(Function(v) (Math.Round(CDec(Num(v)), 6).ToString("0.######", Inv) & ".").Split("."c)(1).Length))
             Case Else : c.K = "S"c
         End Select
         If c.K = "I"c AndAlso vals.Any(Function(v) IsNum(v) AndAlso Math.Abs(Num(v)) > Integer.MaxValue) Then c.K = "L"c
@@ -278,7 +278,12 @@ Partial Friend Class Session
             Dim nn = cd.Constraints.OfType(Of NullableConstraintDefinition)().Any(Function(x) Not x.Nullable)
             Dim df = If(cd.DefaultConstraint Is Nothing, Nothing, "(" & r.Sq(cd.DefaultConstraint.Expression) & ")")
             Dim def = ColDef(cd.ColumnIdentifier.Value, SqlType(r.Raw(cd.DataType)), nn, df, cd.IdentityOptions IsNot Nothing)
-            If cd.IdentityOptions IsNot Nothing Then Rebuild(qn, Function(x) Nothing, def) Else Store.Run("ALTER TABLE " & qn & " ADD COLUMN " & def)
+            Try
+                If cd.IdentityOptions IsNot Nothing Then Throw New SqlErr(0, "identity")
+                Store.Run("ALTER TABLE " & qn & " ADD COLUMN " & def)
+            Catch ex As Exception When TypeOf ex Is SqlErr OrElse ex.Message.Contains("non-constant default")
+                Rebuild(qn, Function(x) Nothing, def)
+            End Try
             Store.SchemaChanged()
         Next
         DateTriggers(qn)
@@ -362,7 +367,7 @@ Partial Friend Class Session
         Store.Attach(f)
         Try
             If File.Exists(target) Then File.Delete(target)
-            Store.Run("VACUUM " & Q(f.ToLowerInvariant()) & " INTO " & Rw.Lit(target))
+            Store.Run("VACUUM " & Q(f.ToLowerInvariant()) & " INTO @f", New Dictionary(Of String, Object) From {{"@f", target}})
         Catch ex As Exception
             Msg(3201, "Cannot open backup device '" & target & "'. Operating system error 3(The system cannot find the path specified.).", 16)
             Throw New SqlErr(3013, "BACKUP DATABASE is terminating abnormally.")

@@ -135,7 +135,7 @@ Friend Module Tsql
     ' CONVERT / CAST to a T-SQL type given as text, e.g. "varchar(20)", "numeric(18,2)".
     Function ConvertTo(type As String, v As Object, style As Object) As Object
         If Nul(v) Then Return DBNull.Value
-        Dim m = Regex.Match(type.ToLowerInvariant(), "^(\w+)\s*(?:\(\s*(\w+)\s*(?:,\s*(\d+))?\))?")
+        Dim m = Regex.Match(type.ToLowerInvariant(), "^(\w+)\s*(?:\(\s*(\w+)\s*(?:,\s*(\d+))?\))?(?:\|(\d+))?")
         Dim nm = m.Groups(1).Value, st = If(Nul(style), 0, CInt(Num(style)))
         Select Case nm
             Case "datetime", "smalldatetime", "date", "datetime2", "time"
@@ -155,7 +155,7 @@ Friend Module Tsql
             Case "float", "real" : Return Num(v)
             Case Else
                 Dim s As String
-                If IsCanon(v) Then s = DateText(ToDate(v).Value, st) Else s = Txt(v)
+                If IsCanon(v) Then s = DateText(ToDate(v).Value, st) Else s = If(m.Groups(4).Success AndAlso IsNum(v), Num(v).ToString("F" & m.Groups(4).Value, Inv), Txt(v))
                 Dim n = If(m.Groups(2).Success AndAlso m.Groups(2).Value <> "max", CInt(m.Groups(2).Value), 30)
                 If nm.Contains("char") AndAlso s.Length > n Then s = s.Substring(0, n)
                 If (nm = "char" OrElse nm = "nchar") Then s = s.PadRight(If(m.Groups(2).Success, n, 1))
@@ -366,17 +366,6 @@ End Class
         Return DatePart("dd", a(0))
     End Function
 End Class
-<SqliteFunction(Name:="isdate", Arguments:=1)> Class FIsDate : Inherits Fn
-    Protected Overrides Function F(a() As Object) As Object
-        Return If(TypeOf a(0) Is String AndAlso CStr(a(0)).Trim() <> "" AndAlso ToDate(a(0)) IsNot Nothing, 1L, 0L)
-    End Function
-End Class
-<SqliteFunction(Name:="isnumeric", Arguments:=1)> Class FIsNumeric : Inherits Fn
-    Protected Overrides Function F(a() As Object) As Object
-        Dim r As Double
-        Return If(IsNum(a(0)) OrElse (TypeOf a(0) Is String AndAlso Double.TryParse(CStr(a(0)), NumberStyles.Any, Inv, r)), 1L, 0L)
-    End Function
-End Class
 <SqliteFunction(Name:="len", Arguments:=1)> Class FLen : Inherits Fn
     Protected Overrides Function F(a() As Object) As Object
         Return If(Nul(a(0)), Nothing, CObj(CLng(Txt(a(0)).TrimEnd(" "c).Length)))
@@ -415,11 +404,6 @@ End Class
         Return New String(" "c, Math.Max(0, CInt(Num(a(0)))))
     End Function
 End Class
-<SqliteFunction(Name:="reverse", Arguments:=1)> Class FReverse : Inherits Fn
-    Protected Overrides Function F(a() As Object) As Object
-        Return If(Nul(a(0)), Nothing, StrReverse(Txt(a(0))))
-    End Function
-End Class
 <SqliteFunction(Name:="str", Arguments:=-1)> Class FStr : Inherits Fn
     Protected Overrides Function F(a() As Object) As Object
         Return StrFn(a)
@@ -428,16 +412,6 @@ End Class
 <SqliteFunction(Name:="round", Arguments:=-1)> Class FRound : Inherits Fn
     Protected Overrides Function F(a() As Object) As Object
         Return RoundFn(a)
-    End Function
-End Class
-<SqliteFunction(Name:="concat", Arguments:=-1)> Class FConcat : Inherits Fn
-    Protected Overrides Function F(a() As Object) As Object
-        Return String.Concat(a.Select(Function(x) If(Txt(x), "")))
-    End Function
-End Class
-<SqliteFunction(Name:="newid", Arguments:=0)> Class FNewId : Inherits Fn
-    Protected Overrides Function F(a() As Object) As Object
-        Return Guid.NewGuid().ToString().ToUpperInvariant()
     End Function
 End Class
 <SqliteFunction(Name:="tsql_type", Arguments:=1)> Class FType : Inherits Fn

@@ -16,7 +16,7 @@ Partial Friend Class Session
     Dim PacketSize As Integer = 4096, InProc, FmtOnly As Boolean, TxId As Long
 
     Sub New(c As TcpClient, pw As String)
-        Cl = c : Ns = c.GetStream() : Pwd = pw
+        Cl = c : Cl.NoDelay = True : Ns = c.GetStream() : Pwd = pw
         W = New BinaryWriter(Buf)
         SyncLock All
             Spid = NextSpid : NextSpid += 1 : All.Add(Me)
@@ -30,15 +30,20 @@ Partial Friend Class Session
                 Dim d = ReadMsg(type, status)
                 If d Is Nothing Then Exit Do
                 SyncLock Store.Lock
-                    If (status And &H18) <> 0 Then ResetConn()
-                    Select Case type
-                        Case 18 : PreLogin()
-                        Case 16 : If Not Login(d) Then Send() : Exit Do
-                        Case 1 : Batch(Encoding.Unicode.GetString(d, Skip(d), d.Length - Skip(d)), Nothing, False)
-                        Case 3 : Rpc(d)
-                        Case 14 : Tm(d)
-                        Case 6 : InProc = False : Done(&H20, 0, 0)
-                    End Select
+                    Try
+                        If (status And &H18) <> 0 Then ResetConn()
+                        Select Case type
+                            Case 18 : PreLogin()
+                            Case 16 : If Not Login(d) Then Send() : Exit Do
+                            Case 1 : Batch(Encoding.Unicode.GetString(d, Skip(d), d.Length - Skip(d)), Nothing, False)
+                            Case 3 : Rpc(d)
+                            Case 14 : Tm(d)
+                            Case 6 : InProc = False : Done(&H20, 0, 0)
+                        End Select
+                    Catch ex As Exception When type <> 16 AndAlso type <> 18
+                        Dim e = ToSqlErr(ex)
+                        InProc = False : Msg(e.Num, e.Message, e.Cls) : Done(2, 0, 0)
+                    End Try
                 End SyncLock
                 Send()
             Loop
@@ -90,13 +95,14 @@ Partial Friend Class Session
     Sub Send()
         Dim data = Buf.ToArray()
         Buf.SetLength(0)
-        Dim off = 0, id = 1, max = PacketSize - 8
+        Dim off = 0, id = 1, max = PacketSize - 8, o As New MemoryStream
         While off < data.Length
             Dim n = Math.Min(max, data.Length - off)
-            Ns.Write(New Byte() {4, CByte(If(off + n >= data.Length, 1, 0)), CByte((n + 8) >> 8), CByte((n + 8) And 255), CByte(Spid >> 8), CByte(Spid And 255), CByte(id And 255), 0}, 0, 8)
-            Ns.Write(data, off, n)
+            o.Write(New Byte() {4, CByte(If(off + n >= data.Length, 1, 0)), CByte((n + 8) >> 8), CByte((n + 8) And 255), CByte(Spid >> 8), CByte(Spid And 255), CByte(id And 255), 0}, 0, 8)
+            o.Write(data, off, n)
             off += n : id += 1
         End While
+        Ns.Write(o.GetBuffer(), 0, CInt(o.Length))
     End Sub
 
     Shared Function Skip(d() As Byte) As Integer

@@ -15,6 +15,7 @@ Friend Class Rw
     Dim seq As Integer
     ReadOnly Active As New List(Of Rep)
     Public ReadOnly Tabs As New List(Of NamedTableReference)
+    ReadOnly Derived As New List(Of QueryDerivedTable)
     Public Ident As String
 
     Sub New(root As TSqlFragment, ses As Session)
@@ -55,9 +56,6 @@ Friend Class Rw
             End If
         End While
         Return sb.ToString()
-    End Function
-    Function Span(x As TSqlFragment) As String
-        Return Sq(x)
     End Function
 
     Shared ReadOnly SqliteWords As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase) From {"isnull", "notnull", "limit", "glob", "regexp", "autoincrement", "returning", "nothing", "offset", "indexed", "abort", "virtual"}
@@ -157,6 +155,34 @@ Friend Class Rw
     End Function
 
     Function ColType(c As ColumnReferenceExpression) As String
+        Dim k = KindOfDecl(ColDecl(c))
+        If k IsNot Nothing Then Return k
+        ' A column of a derived table has the type of its expression there.
+        Dim ids = c.MultiPartIdentifier.Identifiers, col = ids.Last().Value, qual = If(ids.Count > 1, ids(ids.Count - 2).Value, Nothing)
+        For Each d In Derived.Where(Function(x) qual Is Nothing OrElse String.Equals(x.Alias?.Value, qual, StringComparison.OrdinalIgnoreCase))
+            Dim qs = TryCast(d.QueryExpression, QuerySpecification)
+            Dim el = qs?.SelectElements.OfType(Of SelectScalarExpression)().FirstOrDefault(Function(x) String.Equals(If(x.ColumnName?.Value, TryCast(x.Expression, ColumnReferenceExpression)?.MultiPartIdentifier.Identifiers.Last().Value), col, StringComparison.OrdinalIgnoreCase))
+            If el IsNot Nothing AndAlso el.Expression IsNot c Then Return Ty(el.Expression)
+        Next
+        Return Nothing
+    End Function
+
+    Public Overrides Sub Visit(d As QueryDerivedTable)
+        Derived.Add(d)
+    End Sub
+
+    ' The text form of a decimal column keeps its scale, as in SQL Server: CONVERT(varchar, 5.00000).
+    Function Conv(dt As DataTypeReference, e As ScalarExpression, style As ScalarExpression) As String
+        Dim t = Raw(dt).ToLowerInvariant(), c = TryCast(e, ColumnReferenceExpression)
+        If c IsNot Nothing AndAlso (t.Contains("char") OrElse t.Contains("text")) Then
+            Dim d = If(ColDecl(c), "")
+            If TypeName(d) = "decimal" OrElse TypeName(d) = "numeric" Then t &= "|" & Convert.ToString(TypeArg(d, 2))
+            If TypeName(d).EndsWith("money") Then t &= "|2"
+        End If
+        Return "tsql_convert(" & Lit(t) & ", " & Sq(e) & ", " & If(style Is Nothing, "NULL", Sq(style)) & ")"
+    End Function
+
+    Function ColDecl(c As ColumnReferenceExpression) As String
         Dim ids = c.MultiPartIdentifier.Identifiers
         If ids.Count = 0 Then Return Nothing
         Dim col = ids(ids.Count - 1).Value, qual = If(ids.Count > 1, ids(ids.Count - 2).Value, Nothing)
@@ -165,14 +191,14 @@ Friend Class Rw
             Dim d = If(n.SchemaObject.DatabaseIdentifier Is Nothing, S.Db, n.SchemaObject.DatabaseIdentifier.Value)
             Dim cl = Store.Cols(d, n.SchemaObject.BaseIdentifier.Value)
             Dim hit = cl?.FirstOrDefault(Function(x) String.Equals(x(0), col, StringComparison.OrdinalIgnoreCase))
-            If hit IsNot Nothing Then Return KindOfDecl(hit(1))
+            If hit IsNot Nothing Then Return hit(1)
         Next
         Return Nothing
     End Function
 
     Function Ty(e As ScalarExpression) As String
         If e Is Nothing Then Return Nothing
-        If TypeOf e Is StringLiteral Then Return "text"
+        If TypeOf e Is StringLiteral OrElse TypeOf e Is LeftFunctionCall OrElse TypeOf e Is RightFunctionCall Then Return "text"
         If TypeOf e Is IntegerLiteral OrElse TypeOf e Is NumericLiteral OrElse TypeOf e Is RealLiteral OrElse TypeOf e Is MoneyLiteral OrElse TypeOf e Is UnaryExpression Then Return "num"
         If TypeOf e Is ColumnReferenceExpression Then Return ColType(CType(e, ColumnReferenceExpression))
         If TypeOf e Is ParenthesisExpression Then Return Ty(CType(e, ParenthesisExpression).Expression)
@@ -206,7 +232,7 @@ Friend Class Rw
             Select Case f.FunctionName.Value.ToLowerInvariant()
                 Case "getdate", "dateadd", "getutcdate", "sysdatetime" : Return "date"
                 Case "isnull", "max", "min", "coalesce" : Return If(f.Parameters.Count > 0, Ty(f.Parameters(0)), Nothing)
-                Case "left", "right", "substring", "ltrim", "rtrim", "upper", "lower", "replace", "str", "replicate", "space", "reverse", "concat", "datename", "char", "nchar", "newid" : Return "text"
+                Case "left", "right", "substring", "ltrim", "rtrim", "upper", "lower", "replace", "str", "replicate", "space", "datename", "char", "nchar", "db_name", "host_name", "app_name", "suser_sname", "user_name" : Return "text"
                 Case Else : Return "num"
             End Select
         End If
@@ -223,11 +249,18 @@ Friend Class Rw
         Return "tsql_dt(" & text & ")"
     End Function
 
+    ' A value next to a date or a number takes that type, as SQL Server converts it ('' is 1900-01-01 or 0).
+    Function AsType(t As String, e As ScalarExpression, text As String) As String
+        If t = "date" Then Return DateWrap(e, text)
+        If t = "num" AndAlso TypeOf e Is StringLiteral AndAlso CType(e, StringLiteral).Value.Trim() = "" Then Return "0"
+        Return text
+    End Function
+
     Function Cmp(a As ScalarExpression, b As ScalarExpression, ByRef l As String, ByRef r As String) As String
         Dim ta = Ty(a), tb = Ty(b)
         l = Sq(a) : r = Sq(b)
-        If ta = "date" AndAlso tb <> "date" Then r = DateWrap(b, r)
-        If tb = "date" AndAlso ta <> "date" Then l = DateWrap(a, l)
+        If ta <> tb AndAlso tb <> "date" Then r = AsType(ta, b, r)
+        If ta <> tb AndAlso ta <> "date" Then l = AsType(tb, a, l)
         Return ta
     End Function
 
@@ -242,7 +275,7 @@ Friend Class Rw
     End Sub
 
     Public Overrides Sub Visit(n As QueryParenthesisExpression)
-        If InUnion.Contains(n) Then Add(n, Function() "SELECT * FROM " & Span(n))
+        If InUnion.Contains(n) Then Add(n, Function() "SELECT * FROM " & Sq(n))
     End Sub
 
     Public Overrides Sub Visit(qs As QuerySpecification)
@@ -250,7 +283,7 @@ Friend Class Rw
         If top IsNot Nothing Then
             Add(top, Function() "")
             If Not top.Percent Then Add(qs, Function()
-                                               Dim x = Span(qs) & " LIMIT " & Sq(top.Expression)
+                                               Dim x = Sq(qs) & " LIMIT " & Sq(top.Expression)
                                                Return If(InUnion.Contains(qs), "SELECT * FROM (" & x & ")", x)
                                            End Function)
         End If
@@ -260,7 +293,7 @@ Friend Class Rw
             If e.ColumnName IsNot Nothing Then
                 Add(e, Function() Sq(e.Expression) & " AS " & Q(e.ColumnName.Value))
             ElseIf TypeOf e.Expression IsNot ColumnReferenceExpression Then
-                Add(e, Function() Span(e) & " AS ""~""")
+                Add(e, Function() Sq(e) & " AS ""~""")
             End If
         Next
     End Sub
@@ -291,7 +324,7 @@ Friend Class Rw
                 If ps.Count > 0 Then Add(ps(0), Function() Lit(Raw(ps(0)).Trim(""""c, "["c, "]"c, "'"c)))
             Case "isnull"
                 Add(f.FunctionName, Function() "ifnull")
-                If ps.Count = 2 AndAlso TypeOf ps(1) Is StringLiteral Then Add(ps(1), Function() If(Ty(ps(0)) = "date", DateWrap(ps(1), Sq(ps(1))), Sq(ps(1))))
+                If ps.Count = 2 AndAlso TypeOf ps(1) Is StringLiteral Then Add(ps(1), Function() AsType(Ty(ps(0)), ps(1), Sq(ps(1))))
             Case "db_name" : Add(f, Function() Lit(S.Db))
             Case "host_name" : Add(f, Function() Lit(S.Host))
             Case "app_name" : Add(f, Function() Lit(S.App))
@@ -329,16 +362,16 @@ Friend Class Rw
     End Function
 
     Public Overrides Sub Visit(c As ConvertCall)
-        Add(c, Function() "tsql_convert(" & Lit(Raw(c.DataType).ToLowerInvariant()) & ", " & Sq(c.Parameter) & ", " & If(c.Style Is Nothing, "NULL", Sq(c.Style)) & ")")
+        Add(c, Function() Conv(c.DataType, c.Parameter, c.Style))
     End Sub
     Public Overrides Sub Visit(c As TryConvertCall)
-        Add(c, Function() "tsql_convert(" & Lit(Raw(c.DataType).ToLowerInvariant()) & ", " & Sq(c.Parameter) & ", " & If(c.Style Is Nothing, "NULL", Sq(c.Style)) & ")")
+        Add(c, Function() Conv(c.DataType, c.Parameter, c.Style))
     End Sub
     Public Overrides Sub Visit(c As CastCall)
-        Add(c, Function() "tsql_convert(" & Lit(Raw(c.DataType).ToLowerInvariant()) & ", " & Sq(c.Parameter) & ", NULL)")
+        Add(c, Function() Conv(c.DataType, c.Parameter, Nothing))
     End Sub
     Public Overrides Sub Visit(c As TryCastCall)
-        Add(c, Function() "tsql_convert(" & Lit(Raw(c.DataType).ToLowerInvariant()) & ", " & Sq(c.Parameter) & ", NULL)")
+        Add(c, Function() Conv(c.DataType, c.Parameter, Nothing))
     End Sub
     Public Overrides Sub Visit(c As IdentityFunctionCall)
         Add(c, Function() "NULL")
