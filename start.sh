@@ -14,10 +14,10 @@ first=$(date +%Y); [ "$(date +%-m)" -gt 3 ] || first=$((first - 1))
 years=${first: -2}$(printf %02d $(( (first + 1) % 100 )))
 mono stubs/SqlServer/bin/Debug/net48/SqlServer.exe "$port" run/data "$password" \
     "${company}MAIN=src/Schema/Main.sql" "${company}${years}=src/Schema/Tran.sql" \
-    "${company}BK${years}=src/Schema/Back.sql" "${company}Rep${years}=src/Schema/Rep.sql" &
+    "${company}BK${years}=src/Schema/Back.sql" "${company}Rep${years}=src/Schema/Rep.sql" > run/sqlserver.log 2>&1 &
 server_pid=$!
 trap 'kill $server_pid 2>/dev/null' EXIT
-until (exec 3<>/dev/tcp/127.0.0.1/"$port") 2>/dev/null; do sleep 0.2; done
+until grep -q "^Ready" run/sqlserver.log; do kill -0 $server_pid || { cat run/sqlserver.log; exit 1; }; sleep 0.2; done
 bash stubs/printer.sh
 cd run
 export SKID=${SKID:-NODE0001} MONO_IOMAP=all LANG=en_GB.UTF-8

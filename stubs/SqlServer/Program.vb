@@ -3,19 +3,36 @@ Imports System.IO
 Imports Mono.Data.Sqlite
 
 Module Program
-    ' mono SqlServer.exe <port> <datafolder> [sa password]
+    ' mono SqlServer.exe <port> <datafolder> [sa password [database=script.sql ...]]
     Sub Main(args As String())
         If args.Length < 2 Then Console.Error.WriteLine("usage: SqlServer.exe <port> <datafolder> [sa password]") : Environment.Exit(2)
         Store.Open(args(1))
         Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, CInt(args(0)))
         l.Start()
         Console.WriteLine("SQL Server stand-in listening on 127.0.0.1:" & args(0))
+        Call New Threading.Thread(Sub() CreateDatabases(args)).Start()
         Do
             Dim c = l.AcceptTcpClient()
             Dim s As New Session(c, If(args.Length > 2, args(2), Nothing))
             Dim t As New Threading.Thread(AddressOf s.Run) With {.IsBackground = True}
             t.Start()
         Loop
+    End Sub
+
+    ' Makes each named database that does not exist yet and runs its script in it, through the server itself.
+    Sub CreateDatabases(args As String())
+        For Each pair In args.Skip(3)
+            Dim name = pair.Split("="c)(0)
+            If Store.Find(name) IsNot Nothing Then Continue For
+            Using c As New Data.SqlClient.SqlConnection("Data Source=127.0.0.1," & args(0) & ";User ID=sa;Password=" & args(2))
+                c.Open()
+                Call New Data.SqlClient.SqlCommand("CREATE DATABASE [" & name & "]", c).ExecuteNonQuery()
+                c.ChangeDatabase(name)
+                Call New Data.SqlClient.SqlCommand(File.ReadAllText(pair.Substring(name.Length + 1)), c).ExecuteNonQuery()
+            End Using
+            Console.WriteLine("Created database " & name)
+        Next
+        Console.WriteLine("Ready")
     End Sub
 End Module
 
