@@ -1,0 +1,1 @@
+-- Rep.sql: the database <compcode>Rep<yy><yy>; it holds only scratch tables that the code creates itself.
