@@ -19,9 +19,17 @@ Public Class ProgramFixture
 
     Public Sub New()
         Directory.CreateDirectory(Folder)
-        For Each Name In {"jewellers.txt", "Jeweller.Txt", "year.txt", "operator.txt"}
-            Dim Text = File.ReadAllText(Path.Combine(Root, "src", "Settings", Name))
-            File.WriteAllText(Path.Combine(Folder, Name), Text.Replace("127.0.0.1,14330", "127.0.0.1," & Server.Port))
+        For Each Setting In Directory.GetFiles(Path.Combine(Root, "src", "Settings"))
+            File.Copy(Setting, Path.Combine(Folder, Path.GetFileName(Setting)))
+            ' The native picture loader takes the code's "folder\picture" path as one name, which only a
+            ' program outside Mono's path mapping can write.
+            If Not Setting.EndsWith(".txt", StringComparison.OrdinalIgnoreCase) Then Process.Start("cp", "'" & Setting & "' '" & Folder & "\" & Path.GetFileName(Setting) & "'").WaitForExit()
+        Next
+        For Each Name In {"jewellers.txt", "Jeweller.Txt"}
+            File.WriteAllText(Path.Combine(Folder, Name), File.ReadAllText(Path.Combine(Folder, Name)).Replace("127.0.0.1,14330", "127.0.0.1," & Server.Port))
+        Next
+        For Each Name In {"Attendance", "Backup", "Pictures/Staff"}
+            Directory.CreateDirectory(Path.Combine(Folder, Name))
         Next
         Dim FirstYear = If(Today.Month > 3, Today.Year, Today.Year - 1)
         Dim Years = Right(CStr(FirstYear), 2) & Right(CStr(FirstYear + 1), 2)
@@ -75,5 +83,8 @@ Public Class ProgramFixture
         Server.Dispose()
         ChDir(Path.GetTempPath())
         Directory.Delete(Folder, True)
+        For Each Setting In Directory.GetFiles(Path.Combine(Root, "src", "Settings"))
+            Process.Start("rm", "-f '" & Folder & "\" & Path.GetFileName(Setting) & "'").WaitForExit()
+        Next
     End Sub
 End Class
