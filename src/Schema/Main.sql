@@ -111,7 +111,7 @@ CREATE TABLE OperDepartment (
 CREATE TABLE ParamControl (
   ParamCode varchar(50), ParamLong numeric(18,2), ParamText varchar(500));
 CREATE TABLE Params (
-  Active varchar(10), Area varchar(100), BloodGroup varchar(100), Category varchar(100), City varchar(100),
+  Active varchar(10), Area varchar(100), BloodGroup varchar(100), Category varchar(100), City varchar(100), Remarks varchar(100),
   Code numeric(18,0), IssBranch varchar(100), Member varchar(100), Occupation varchar(100), PinCode varchar(50),
   Religion varchar(100), State varchar(100));
 CREATE TABLE Project (
