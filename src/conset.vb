@@ -486,7 +486,7 @@ err:
                     Kill(SKCurDir & "\Jewellers.Txt")
                 End If
                 FileCopy(SKCurDir & "\Jeweller.Txt", SKCurDir & "\Jewellers.Txt")
-                GoTo Boot
+                Resume Boot
             End If
         End If
 

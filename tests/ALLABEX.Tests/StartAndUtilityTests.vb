@@ -93,4 +93,101 @@ Public Class StartAndUtilityTests
         Assert.Equal(1, Sql("KPAYRMAIN", "select count(*) from ViewMaster where Node_Id='0001' and ViewName='MnuSMS'"))
         Assert.Equal(1, Sql("KPAYRMAIN", "select count(*) from ViewMaster where Node_Id='0001' and ViewName='MnuPersonalDetails'"))
     End Sub
+
+    <Fact>
+    Public Sub ClearReconnectsAndRewritesTheYearFile()
+        Dim YearFile = Path.Combine(Program.Folder, "year.txt")
+        Ui.Run(Sub()
+                   conset.TranCon.Close()
+                   File.WriteAllText(YearFile, File.ReadAllText(YearFile).Replace("Setup file :", "Setup file :R8"))
+                   Click(Forms.MainForm.MnuClear)
+                   Assert.Equal(ConnectionState.Closed, conset.TranCon.State)
+                   Ui.Answers.Enqueue("Yes")
+                   Click(Forms.MainForm.MnuClear)
+                   Assert.Equal(ConnectionState.Open, conset.TranCon.State)
+               End Sub)
+        Dim FirstYear = If(Today.Month > 3, Today.Year, Today.Year - 1)
+        Assert.Equal({"From Date  :01/Apr/" & FirstYear, "To Date    :31/Mar/" & (FirstYear + 1), "Setup file :"}, File.ReadAllLines(YearFile))
+    End Sub
+
+    ''' <summary>frmRENVARA as MainForm's Load leaves it shown, but without its own Load: that runs the licence check,
+    ''' which refuses this machine and ends the program.</summary>
+    Private Shared Function LoginScreen() As frmRENVARA
+        Dim F = Forms.frmRENVARA
+        If Not F.Visible Then
+            GetType(Form).GetEvent("Load").RemoveEventHandler(F, [Delegate].CreateDelegate(GetType(EventHandler), F, "frmRENVARA_Load"))
+            F.Show()
+        End If
+        Return F
+    End Function
+
+    <Fact>
+    Public Sub YearSelectionSwitchesTheYearDatabases()
+        Dim FirstYear = If(Today.Month > 3, Today.Year, Today.Year - 1), Prior = FirstYear - 1
+        Dim Years = Function(Y As Integer) Right(CStr(Y), 2) & Right(CStr(Y + 1), 2)
+        For Each Db In {"KPAYR", "KPAYRBK", "KPAYRRep"}
+            Sql("master", "CREATE DATABASE " & Db & Years(Prior))
+        Next
+        Sql("KPAYRMAIN", "insert into sksunyear (FromDate,ToDate,Active) values ('" & Prior & "-04-01','" & FirstYear & "-03-31','Y'),('2019-04-01','2020-03-31','Y')")
+        Dim Pick = Sub(Y As Integer)
+                       Dim F = LoginScreen()
+                       Click(Forms.MainForm.MnuYearSelect)
+                       F.LSTYEAR.Items.Cast(Of ListViewItem).Single(Function(I) I.SubItems(1).Text = "01/Apr/" & Y).Selected = True
+                       Ui.Messages.Clear()
+                       Click(F.cmdyearselect)
+                   End Sub
+        Ui.Run(Sub()
+                   Pick(Prior)
+                   Assert.Equal({"Year Selection Success"}, Ui.Messages)
+                   Assert.Equal("KPAYR" & Years(Prior), conset.TRANDB)
+                   Assert.Equal(ConnectionState.Open, conset.BackCon.State)
+                   Pick(2019)
+                   Assert.Equal("Failure This Selection", Ui.Messages.Last())
+                   Pick(FirstYear)
+                   Assert.Equal({"Year Selection Success"}, Ui.Messages)
+                   Assert.Equal("KPAYR" & Years(FirstYear), conset.TRANDB)
+                   Assert.Equal("KPAYRBK" & Years(FirstYear), conset.BackCon.Database)
+               End Sub)
+        Assert.Equal("From Date  :01/Apr/" & FirstYear, File.ReadAllLines(Path.Combine(Program.Folder, "year.txt"))(0))
+    End Sub
+
+    ''' <summary>Lets MainForm's clock show the logged-in operator, as it does once the login enables it.</summary>
+    Private Shared Sub ShowUser()
+        Ui.Run(Sub() Forms.MainForm.Timer1.Enabled = True)
+        Ui.Wait(150)
+        Ui.Run(Sub() Forms.MainForm.Timer1.Enabled = False)
+    End Sub
+
+    <Fact>
+    Public Sub MenusFollowTheOperatorsRightsAndRecentViewsReopen()
+        Sql("KPAYRMAIN", "insert into Operator (Oper_Code,OperName,OperPass,Active) values (82,'R8VIEWER','x','Y'); insert into SecurityMast (Oper_Code,ControlCode,Visible,Access,Active) values (82,'MnuFile','Y','Y','Y'),(82,'MnuDataBaseUtility','Y','Y','Y'),(82,'MnuExit','N','N','Y')")
+        ShowUser()
+        Ui.Run(Sub() KeepState(Sub()
+                                   Dim M = Forms.MainForm
+                                   resChanger.MenuVisible(82)
+                                   Assert.True(M.MnuFile.Visible AndAlso M.MnuDataBaseUtility.Visible)
+                                   Assert.False(M.MnuExit.Visible OrElse M.MnuClear.Visible OrElse M.MnuGeneralMaster.Visible OrElse M.MnuSMS.Visible)
+                                   resChanger.MenuVisible(1)
+                                   Assert.True(M.MnuExit.Visible AndAlso M.MnuClear.Visible AndAlso M.MnuOperator.Visible)
+                                   conset.SKCREATE("Delete From ViewMaster where Node_Id='0001'", conset.MainCon)
+                                   conset.FormCode = 0 : conset.ViewCode = 0
+                                   For Each Item In {M.MnuDepartment, M.MnuOperatorLogRelease}
+                                       Click(Item)
+                                   Next
+                                   Forms.FrmDepartMent.Close() : Forms.FrmOperLogRelease.Close()
+                                   Click(M.MnuPrevious)
+                                   Assert.True(Forms.FrmDepartMent.Visible)
+                                   Forms.FrmDepartMent.Close()
+                                   Dim Row = M.DataProduct.Rows.Cast(Of DataGridViewRow).Single(Function(R) CStr(R.Cells("ViewName").Value) = "MnuOperatorLogRelease")
+                                   M.DataProduct.CurrentCell = Row.Cells(0)
+                                   Press(M.DataProduct, Keys.Enter)
+                                   Assert.True(Forms.FrmOperLogRelease.Visible)
+                                   Forms.FrmOperLogRelease.Close()
+                                   Click(M.MnuPrevious)
+                                   Assert.False(Forms.FrmDepartMent.Visible OrElse Forms.FrmOperLogRelease.Visible)
+                                   Click(M.MnuNext)
+                                   Assert.True(Forms.FrmOperLogRelease.Visible)
+                                   Forms.FrmOperLogRelease.Close()
+                               End Sub))
+    End Sub
 End Class
