@@ -110,6 +110,39 @@ Public Class StartAndUtilityTests
         Assert.Equal({"From Date  :01/Apr/" & FirstYear, "To Date    :31/Mar/" & (FirstYear + 1), "Setup file :"}, File.ReadAllLines(YearFile))
     End Sub
 
+    <Fact>
+    Public Sub ConsetHelpersReadSettingsFillListsAndCheckRights()
+        Sql("KPAYRMAIN", "insert into ParamControl (ParamCode,ParamLong,ParamText) values ('R8LIMIT',25,'R8 TEXT'); insert into Operator (Oper_Code,OperName,Active) values (83,'R8CASHIER','Y'),(84,'R8AUDITOR','Y'); insert into SecurityMast (Oper_Code,ControlCode,Visible,Access,Active) values (83,'SK7','Y','N','Y')")
+        Ui.Run(Sub()
+                   Ui.Messages.Clear()
+                   Assert.Equal("25", Val(conset.SKPARAMCONTROL("R8LIMIT", "ParamLong")).ToString())
+                   Assert.Equal("R8 TEXT", conset.SKPARAMCONTROL("R8LIMIT", "PARAMTEXT"))
+                   Assert.Equal("", conset.SKPARAMCONTROL("R8MISSING", "PARAMTEXT"))
+                   Assert.True(conset.SKCREATE("select Oper_Code,OperName into R8Scratch from Operator where Oper_Code in (83,84)", conset.MainCon))
+                   Assert.Equal("Oper_Code,OperName", conset.FetchCol("R8Scratch", "", conset.MainCon, 1))
+                   Assert.Equal("O.Oper_Code,O.OperName", conset.FetchCol("R8Scratch", "O", conset.MainCon, 0))
+                   Dim Combo = conset.FillComboBox(New ComboBox, "select OperName Name,Oper_Code Code from R8Scratch order by OperName", conset.MainCon, "all")
+                   Assert.Equal({"ALL", LSet("R8AUDITOR", 100) & "`84", LSet("R8CASHIER", 100) & "`83"}, Combo.Items.Cast(Of String))
+                   Combo = conset.FillComboBox1(New ComboBox, "select OperName Name,Oper_Code Code from R8Scratch order by OperName", conset.MainCon, "", 1)
+                   Assert.Equal({"R8AUDITOR`84", "R8CASHIER`83"}, Combo.Items.Cast(Of String))
+                   Assert.True(conset.GetRecord("select * from R8Scratch where Oper_Code=84", conset.MainCon))
+                   conset.SKCLEAR("R8Scratch", conset.MainCon)
+                   Assert.False(conset.GetRecord("select * from sysobjects where name='R8Scratch'", conset.MainCon))
+                   Assert.False(conset.SKCREATE("insert into R8Scratch (Oper_Code) values (1)", conset.MainCon))
+                   Assert.StartsWith("Invalid object name 'R8Scratch'", Ui.Messages.Single())
+                   Assert.True(conset.SKDate("05/03/2024"))
+                   Assert.Equal(#3/5/2024#, conset.chkdate)
+                   Assert.False(conset.SKDate("31/02/2024") OrElse conset.SKDate("5/3/2024"))
+                   Assert.Equal("", conset.SKDateReturn("05/13/2024"))
+                   Assert.True(conset.SKDateMachineCap("03052024") AndAlso conset.chkdate = #3/5/2024#)
+                   Assert.True(conset.SKDateMachineNew1("2024-12-31") AndAlso conset.chkdate = #12/31/2024#)
+                   Assert.True(conset.SKAccess("SK7", 1))
+                   Assert.False(conset.SKAccess("SK7", 83))
+                   Assert.True(conset.SKVisible("SK7", 83))
+                   Assert.False(conset.SKVisible("SK7", 84))
+               End Sub)
+    End Sub
+
     ''' <summary>frmRENVARA as MainForm's Load leaves it shown, but without its own Load: that runs the licence check,
     ''' which refuses this machine and ends the program.</summary>
     Private Shared Function LoginScreen() As frmRENVARA
