@@ -184,6 +184,68 @@ Public Class StartAndUtilityTests
         Assert.Equal("From Date  :01/Apr/" & FirstYear, File.ReadAllLines(Path.Combine(Program.Folder, "year.txt"))(0))
     End Sub
 
+    ''' <summary>Types Digits on the top-row keys of a password box, which keeps what it reads, not the box's text.</summary>
+    Private Shared Sub TypeKeys(ByVal Box As Control, ByVal Digits As String)
+        For Each D In Digits
+            Press(Box, CType(Keys.D0 + Val(D), Keys))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub LoginChecksThePasswordLogsInAndLocksTheOperator()
+        Sql("KPAYRMAIN", "update Operator set Lok='' where Oper_Code=1")
+        Ui.Run(Sub() KeepState(Sub()
+                                   Dim F = LoginScreen()
+                                   Ui.Messages.Clear()
+                                   TypeInto(F.cbouser, "ADMIN")
+                                   Press(F.cbouser, Keys.Enter)
+                                   TypeKeys(F.txtpassword, "9999")
+                                   Press(F.txtpassword, Keys.Enter)
+                                   Assert.Equal({"Sorry Invalid Password"}, Ui.Messages)
+                                   TypeKeys(F.txtpassword, "1234")
+                                   Press(F.txtpassword, Keys.Enter)
+                                   Assert.Equal(1, Ui.Messages.Count)
+                                   Assert.False(F.panellogin.Visible)
+                                   Assert.Equal("ADMIN", F.LBLUSERNAME.Text)
+                                   Assert.True(Forms.MainForm.Timer1.Enabled)
+                                   Forms.MainForm.Timer1.Enabled = False
+                                   F.panellogin.Visible = True
+                               End Sub))
+        Assert.Equal(1, Sql("KPAYRMAIN", "select count(*) from OperatorLog where Oper_Code=1 and Remarks='LOGIN' and InOut='I' and Node_Id='0001'"))
+        Assert.Equal("Y", Sql("KPAYRMAIN", "select Lok from Operator where Oper_Code=1"))
+        Assert.NotEqual("", File.ReadAllText(Path.Combine(Program.Folder, "operator.txt")).Trim())
+        Sql("KPAYRMAIN", "update Operator set Lok='' where Oper_Code=1")
+    End Sub
+
+    <Fact>
+    Public Sub LoginChangesThePasswordBuildsRightsAndShowsHelp()
+        Sql("KPAYRMAIN", "insert into Operator (Oper_Code,OperName,OperPass,Active) values (85,'R8CLERK',N'" & ChrW(235) & ChrW(236) & "','Y'),(86,'R8TRAINEE','','Y'); insert into OperDepartment (Oper_Code,Branch,Active) values (85,1,'Y')")
+        Ui.Run(Sub() KeepState(Sub()
+                                   Dim F = LoginScreen()
+                                   Ui.Messages.Clear()
+                                   TypeInto(F.cbouser, "R8CLERK")
+                                   For Each Old In {"13", "12"}
+                                       TypeKeys(F.txtpassword, Old)
+                                       F.txtpassword1.Focus()
+                                       TypeKeys(F.txtpassword1, "56")
+                                       Press(F.txtpassword1, Keys.Enter)
+                                   Next
+                                   Assert.Equal({"Sorry Invalid Password", "Sucessfully Change Your Password"}, Ui.Messages)
+                                   conset.UserCode = 86
+                                   Try
+                                       GetType(frmRENVARA).GetMethod("GenerateSecurity", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(F, Nothing)
+                                   Finally
+                                       conset.UserCode = 1
+                                   End Try
+                                   Click(F.HelpPict)
+                                   Assert.Contains("1. SELECT THE USER NAME", Forms.FrmHelp.RichTextBox1.Text)
+                                   Forms.FrmHelp.Close()
+                               End Sub))
+        Assert.Equal(ChrW(239) & ChrW(240), Sql("KPAYRMAIN", "select OperPass from Operator where Oper_Code=85"))
+        Assert.Equal(10, Sql("KPAYRMAIN", "select count(*) from SecurityMast where Oper_Code=86 and ControlCode like 'SK%' and Visible='N'"))
+        Assert.Equal(1, Sql("KPAYRMAIN", "select count(*) from SecurityMast where Oper_Code=86 and ControlCode='MnuOperatorLogRelease' and MainMenuName='FILE'"))
+    End Sub
+
     ''' <summary>Lets MainForm's clock show the logged-in operator, as it does once the login enables it.</summary>
     Private Shared Sub ShowUser()
         Ui.Run(Sub() Forms.MainForm.Timer1.Enabled = True)
