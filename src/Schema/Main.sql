@@ -113,7 +113,7 @@ CREATE TABLE ParamControl (
 CREATE TABLE Params (
   Active varchar(10), Area varchar(100), BloodGroup varchar(100), Category varchar(100), City varchar(100),
   Code numeric(18,0), IssBranch varchar(100), Member varchar(100), Occupation varchar(100), PinCode varchar(50),
-  Religion varchar(100), State varchar(100));
+  Religion varchar(100), State varchar(100), De varchar(10));
 CREATE TABLE Project (
   Active varchar(10), ProjectCode numeric(18,0), ProjectName varchar(100));
 CREATE TABLE SalaryMaster (
@@ -320,6 +320,11 @@ INSERT INTO CashCounter (CashCounterCode, CashCounter, Node_Id, BranchCode, Acti
 (1, 'COUNTER 1', '0001', 1, 'Y', 0, 0);
 INSERT INTO Project (ProjectCode, ProjectName, Active) VALUES
 (8, 'GENERAL', 'Y'), (9, 'DRIVER', 'Y'), (20, 'STAFF', 'Y');
+INSERT INTO Params (Area, City, Category, Occupation, Religion, BloodGroup, Member, Active, De) VALUES
+('ANNA NAGAR', NULL, NULL, NULL, NULL, NULL, NULL, 'Y', 'N'), (NULL, 'MADURAI', NULL, NULL, NULL, NULL, NULL, 'Y', 'N'),
+(NULL, NULL, 'GENERAL', NULL, NULL, NULL, NULL, 'Y', 'N'), (NULL, NULL, NULL, 'BUSINESS', NULL, NULL, NULL, 'Y', 'N'),
+(NULL, NULL, NULL, NULL, 'HINDU', NULL, NULL, 'Y', 'N'), (NULL, NULL, NULL, NULL, NULL, 'O+', NULL, 'Y', 'N'),
+(NULL, NULL, NULL, NULL, NULL, NULL, 'WIFE', 'Y', 'N');
 INSERT INTO Department (DepartmentCode, Department, Active) VALUES
 (1, 'GENERAL', 'Y');
 INSERT INTO Designation (DesignationCode, Designation, Active) VALUES
