@@ -64,6 +64,8 @@ Partial Public Class FrmAcMaster
                     .Item(.Row, 1) = Trim(oRS!CusName & "")
                     .Item(.Row, 2) = Trim(oRS!CusName & "")
                     .Item(.Row, 3) = Trim(oRS!CusName & "")
+                    ' Column 4 marks the party's heading row, so Save does not take it for a bank account.
+                    .Item(.Row, 4) = Trim(oRS!CusName & "")
                     .AllowMerging = C1.Win.C1FlexGrid.AllowMergingEnum.Custom
                     .Rows(.Row).AllowMerging = True
                     .Rows(.Row).TextAlign = C1.Win.C1FlexGrid.TextAlignEnum.CenterCenter

@@ -50,5 +50,4 @@ Partial Class FrmAcMaster
     Public WithEvents CboSubLedger As System.Windows.Forms.ComboBox
     Public WithEvents Label32 As System.Windows.Forms.Label
     Public WithEvents CboOpeningType As System.Windows.Forms.ComboBox
-    Public WithEvents CboType As System.Windows.Forms.ComboBox
 End Class

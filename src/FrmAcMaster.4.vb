@@ -5,9 +5,9 @@ Partial Public Class FrmAcMaster
     Inherits System.Windows.Forms.Form
 
     Private Sub TxtName_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles TxtName.TextChanged
-        ' Index 7 of CboType skips the search completely, so typing in that mode leaves the frame
-        ' and both lists as they were.
-        If CboType.SelectedIndex <> 7 Then
+        ' While ad is 7 the text is being filled from a picked row, so the search is skipped and the
+        ' frame and both lists stay as they were.
+        If ad <> 7 Then
             With cusflx
                 ' The frame is shown and placed on every keystroke, even when the text is too
                 ' short to search.

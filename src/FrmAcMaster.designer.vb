@@ -24,7 +24,6 @@ Partial Class FrmAcMaster
         Me.TxtSealSearch = New System.Windows.Forms.TextBox
         Me.CboState = New System.Windows.Forms.ComboBox
         Me.CboOpeningType = New System.Windows.Forms.ComboBox
-        Me.CboType = New System.Windows.Forms.ComboBox
         Me.TxtOpening = New System.Windows.Forms.TextBox
         Me.Label33 = New System.Windows.Forms.Label
         Me.CboSubLedger = New System.Windows.Forms.ComboBox

@@ -11,6 +11,11 @@ Public Class MasterTests
         Program = Fixture
     End Sub
 
+    Private Shared ReadOnly FirstYear As Integer = If(Today.Month > 3, Today.Year, Today.Year - 1)
+    Private Shared ReadOnly TranDb As String = "KPAYR" & (FirstYear Mod 100).ToString("00") & ((FirstYear + 1) Mod 100).ToString("00")
+
+    Private Shared ReadOnly PreviousDb As String = "KPAYR" & ((FirstYear - 1) Mod 100).ToString("00") & (FirstYear Mod 100).ToString("00")
+
     Private Function Scalar(ByVal Db As String, ByVal Sql As String) As Object
         Using Con = Program.Connect(Db)
             Return New SqlCommand(Sql, Con).ExecuteScalar()
@@ -78,8 +83,13 @@ Public Class MasterTests
                        Next
                        Assert.Equal(2, F.ChildBirth.Items.Count)
                        Ui.Answers.Enqueue("Yes")
+                       conset.ReturnSet = If(Name = "CUSTOMER CYPRESS", "NEWDEPOSIT", "")
                        Click(F.CmdSave)
                    Next
+                   Assert.True(Forms.frmDEPARTMENT.Visible)
+                   Assert.Equal(CStr(Scalar("KPAYRMAIN", "select CusCode from Customer where CusName='CUSTOMER CYPRESS'")), CStr(conset.ReturnText))
+                   Forms.frmDEPARTMENT.Close()
+                   conset.VfrmDepositBook = False
                    Click(F.CmdAdd)
                    Click(F.CmdSave)
                    TypeInto(F.TxtName, "CUSTOMER C")
@@ -111,5 +121,67 @@ Public Class MasterTests
         Assert.Equal("NEW GARDEN|N|CUSTOMER CEDAR SON", Scalar("KPAYRMAIN", "select c.area+'|'+c.de+'|'+d.PersonName from Customer c join CustomerDetails d on d.CusCode=c.CusCode and d.de='N' where c.CusName='CUSTOMER CEDAR'"))
         Assert.Equal(2, CInt(Scalar("KPAYRMAIN", "select count(*) from CustomerDetails d join Customer c on d.CusCode=c.CusCode where c.CusName='CUSTOMER CEDAR' and d.de='Y'")))
         Assert.Equal("Y", Scalar("KPAYRMAIN", "select de from Customer where CusName='CUSTOMER CYPRESS'"))
+    End Sub
+    <Fact>
+    Public Sub AcMasterSavesHeadsWithBankDetailsSearchesBySealEditsAndDeletes()
+        Using Con = Program.Connect("master")
+            Call New SqlCommand("CREATE DATABASE " & PreviousDb, Con).ExecuteNonQuery()
+            Con.ChangeDatabase(PreviousDb)
+            Call New SqlCommand(IO.File.ReadAllText(IO.Path.Combine(ProgramFixture.Root, "src", "Schema", "Tran.sql")), Con).ExecuteNonQuery()
+        End Using
+        Ui.Messages.Clear()
+        Ui.Run(Sub()
+                   Click(Forms.MainForm.MnuAcBankDetails)
+                   Dim F = Forms.FrmAcMaster
+                   For Each Head In {"HEAD HAZEL`HZ1", "HEAD HOLLY`HL2", "HEAD HORNBEAM`HZ1"}
+                       Click(F.CmdAdd)
+                       TypeInto(F.CboGroup, "ASSETS")
+                       TypeInto(F.CboSubGroup, "SUNDRY DEBTORS")
+                       TypeInto(F.TxtName, Head.Split("`"c)(0))
+                       TypeInto(F.TxtDealerSeal, Head.Split("`"c)(1))
+                       F.CboProject.Items(0).Checked = True
+                       F.LstBranch.Items(0).Checked = True
+                       For Each Bank In {"SBI`1001", "IOB`1002"}
+                           Press(F.MsfBankDetails, Keys.F3)
+                           F.MsfBankDetails(F.MsfBankDetails.Row, 0) = Bank.Split("`"c)(0)
+                           F.MsfBankDetails(F.MsfBankDetails.Row, 1) = Bank.Split("`"c)(1)
+                       Next
+                       Press(F.MsfBankDetails, Keys.Delete)
+                       Ui.Dialogs.Enqueue(Sub(D)
+                                              CType(D, FrmTamil).TxtTamilColourName.Text = "மரம்"
+                                              D.Close()
+                                          End Sub)
+                       Click(F.CmdTamil)
+                       Ui.Answers.Enqueue("Yes")
+                       Click(F.CmdSave)
+                   Next
+                   Click(F.CmdAdd)
+                   Click(F.CmdSave)
+                   TypeInto(F.TxtSealSearch, "HZ")
+                   Assert.Equal(1, F.cusflx.Items.Count)
+                   F.cusflx.Items(0).Selected = True
+                   Press(F.cusflx, Keys.Enter)
+                   Assert.Equal("HEAD HAZEL", F.TxtName.Text)
+                   Assert.Equal("SBI", F.MsfBankDetails(2, 0))
+                   TypeInto(F.CboCity, "SALEM")
+                   Ui.Answers.Enqueue("Yes")
+                   Click(F.CmdSave)
+                   TypeInto(F.TxtName, "HEAD HO")
+                   Assert.Equal(1, F.cusflx.Items.Count)
+                   F.cusflx.Items(0).Selected = True
+                   Press(F.cusflx, Keys.Enter)
+                   Ui.Answers.Enqueue("Yes")
+                   Click(F.CmdDelete)
+                   Click(F.CmdCopy)
+                   F.LSTYEAR.Items(1).Selected = True
+                   Ui.Answers.Enqueue("Yes")
+                   Press(F.LSTYEAR, Keys.F1)
+                   F.Close()
+                   conset.VFrmAcMaster = False
+               End Sub)
+        Assert.Equal({"Saved Customer Code #", "Saved Customer Code #", "This Dealer Seal Already Exist", "Please Fill Name", "Edit Sucess", "Delete Sucess", "Are You Confirm MOVE TO PREVIOUS YEAR  KPAYR# - KPAYR#", "UpDate Over"}, Shown())
+        Assert.Equal("SALEM", Scalar(PreviousDb, "select c.City from KPAYRMAIN.dbo.Customer c join AcHeadMaster a on a.CusCode=c.CusCode where c.CusName='HEAD HAZEL'"))
+        Assert.Equal("SALEM|மரம்|SUNDRY DEBTORS|SBI 1001", Scalar("KPAYRMAIN", "select c.City+'|'+c.NameT+'|'+a.AcSubGroup+'|'+b.BankName+' '+b.BankAcNo from Customer c join " & TranDb & ".dbo.AcHeadMaster a on a.CusCode=c.CusCode join LinkAcBankDetails b on b.CusCode=c.CusCode and b.Active='Y' where c.CusName='HEAD HAZEL'"))
+        Assert.Equal("Y|Y|4", Scalar("KPAYRMAIN", "select c.De+'|'+a.De+'|'+cast((select count(*) from LinkAcHead l where l.CusCode=c.CusCode) as varchar) from Customer c join " & TranDb & ".dbo.AcHeadMaster a on a.CusCode=c.CusCode where c.CusName='HEAD HOLLY'"))
     End Sub
 End Class
