@@ -1,0 +1,185 @@
+' The attendance forms' jobs driven from their menu items: holidays, permissions, shifts, punches, the device import,
+' the reports and the work schedules.
+Imports System.Data.SqlClient
+Imports ALLABEX
+
+<Collection("Program")>
+Public Class AttendanceTests
+    Private ReadOnly Program As ProgramFixture
+
+    Public Sub New(ByVal Fixture As ProgramFixture)
+        Program = Fixture
+    End Sub
+
+    Private Shared Sub Login(ByVal Box As Control, Optional ByVal Digits As String = "1234")
+        For Each D In Digits
+            Press(Box, Keys.D0 + Val(D))
+        Next
+        Press(Box, Keys.Enter)
+    End Sub
+
+    Private Function Scalar(ByVal Sql As String) As Object
+        Using Con = Program.Connect("KPAYRMAIN")
+            Return New SqlCommand(Sql, Con).ExecuteScalar()
+        End Using
+    End Function
+
+    ' Two staff of this class's own, in a department of their own.
+    Private Sub Staff()
+        If CInt(Scalar("select count(*) from Operator where Oper_Code in (901,902)")) > 0 Then Return
+        Using Con = Program.Connect("KPAYRMAIN")
+            Call New SqlCommand("insert into Operator (Oper_Code,OperName,OperPass,AttnCode,Active,Retd,Branch,DepartmentCode,DesignationCode,CusCode,Cell,JDate,De) values " &
+                "(901,'ATTN ANAND','x901','901','Y','N',1,91,1,901,'9000000901','2026-04-01','N'),(902,'ATTN BALU','x902','902','Y','N',1,91,1,902,'9000000902','2026-04-01','N');" &
+                "insert into OperDepartment (Oper_Code,Branch,DepartmentCode,DesignationCode,Active,JDate,De) values (901,1,91,1,'Y','2026-04-01','N'),(902,1,91,1,'Y','2026-04-01','N');" &
+                "insert into Department (DepartmentCode,Department,Active) values (91,'ATTN DEPT','Y')", Con).ExecuteNonQuery()
+        End Using
+    End Sub
+
+    ' Answers a print: the print dialog's OK when it opens one, and the preview, whose document name is kept.
+    Private Shared Sub PrintInto(ByVal Names As List(Of String), Optional ByVal Dialog As Boolean = True)
+        If Dialog Then Ui.Dialogs.Enqueue(Sub(D) D.Controls.OfType(Of Button).First(Function(B) B.Text = "OK").PerformClick())
+        Ui.Dialogs.Enqueue(Sub(D)
+                               Names.Add(CType(D, PrintPreviewDialog).Document.DocumentName) : D.Close()
+                           End Sub)
+    End Sub
+
+    ' Answers the Excel export's save dialog with a new file; Sheet reads it back and closes the window Excel opened.
+    Private Shared Function SaveAs() As String
+        Dim Name = IO.Path.Combine(IO.Path.GetTempPath(), "attn" & Guid.NewGuid().ToString("N") & ".xls")
+        Ui.Dialogs.Enqueue(Sub(D)
+                               D.Controls.OfType(Of ComboBox).First(Function(C) C.Text = "").Text = Name
+                               D.Controls.OfType(Of Button).First(Function(B) B.Text = "Save").PerformClick()
+                           End Sub)
+        Return Name
+    End Function
+
+    Private Shared Function Sheet(ByVal Name As String) As String
+        For Each W In Application.OpenForms.Cast(Of Form).Where(Function(X) X.Text = "Excel").ToList()
+            W.Close()
+        Next
+        Using S As New IO.FileStream(Name, IO.FileMode.Open)
+            Dim Book As New NPOI.HSSF.UserModel.HSSFWorkbook(S), Fmt As New NPOI.SS.UserModel.DataFormatter
+            Dim Sh = Book.GetSheetAt(0)
+            Return Sh.SheetName & ":" & String.Join("|", Enumerable.Range(0, Sh.LastRowNum + 1).Select(Function(R) String.Join(",", Sh.GetRow(R).Cells.Select(Function(C) Fmt.FormatCellValue(C)))))
+        End Using
+    End Function
+
+    ' The password prompt of FrmMsgBox, answered with Text and OK.
+    Private Shared Sub Prompt(ByVal Text As String)
+        Ui.Dialogs.Enqueue(Sub(D)
+                               CType(D, FrmMsgBox).TxtInput.Text = Text : CType(D, FrmMsgBox).CmdOk.PerformClick()
+                           End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub HolidaysSaveViewPrintExcelAndSoftDelete()
+        Dim Printed As New List(Of String), Xls As String = Nothing
+        Ui.Run(Sub()
+                   Click(Forms.MainForm.MnuHolidays)
+                   Dim F = Forms.FrmHolidays
+                   Ui.Messages.Clear()
+                   Login(F.TxtOper_Pass, "9999")
+                   Assert.Equal({"Invalid Password"}, Ui.Messages)
+                   Login(F.TxtOper_Pass)
+                   Assert.True(F.PanelSavMast.Enabled)
+                   For Each Day In {"PONGAL", "DIWALI", "DIWALI"}
+                       Click(F.CmdAdd)
+                       TypeInto(F.CboType, Day) : TypeInto(F.TxtDays, "1") : TypeInto(F.TxtRemarks, "FESTIVAL " & Day)
+                       Ui.Answers.Enqueue("Yes")
+                       Press(F.TxtRemarks, Keys.Enter)
+                   Next
+                   Assert.StartsWith("This Holiday Already DIWALI", Ui.Messages.Last())
+                   F.DtpFrDate.Value = Today.AddDays(-1) : F.DtpToDate.Value = Today
+                   TypeInto(F.CboType, "DIWALI")
+                   Click(F.CmdView)
+                   Assert.Equal("FESTIVAL DIWALI", F.DataGrid(1, 8))
+                   TypeInto(F.CboType, "")
+                   Click(F.CmdView)
+                   Assert.Equal(3, F.DataGrid.Rows.Count)
+                   Ui.Answers.Enqueue("Yes") : PrintInto(Printed)
+                   Press(F.DataGrid, Keys.P)
+                   Xls = SaveAs()
+                   Press(F.DataGrid, Keys.F4)
+                   F.DataGrid.Row = 1
+                   Press(F.DataGrid, Keys.Delete)
+                   Assert.Equal(2, F.DataGrid.Rows.Count)
+                   F.Close()
+               End Sub)
+        Assert.StartsWith("-" & Today.ToString("dd/MM/yyyy"), Printed.Single())
+        Assert.Matches("FESTIVAL PONGAL.*\|.*FESTIVAL DIWALI", Sheet(Xls))
+        Assert.Equal(1, CInt(Scalar("select count(*) from HoliDays where De='Y' and Types in ('PONGAL','DIWALI')")))
+        Assert.Equal(2, CInt(Scalar("select count(*) from HoliDays where Types in ('PONGAL','DIWALI') and Remarks like 'FESTIVAL%'")))
+    End Sub
+
+    <Fact>
+    Public Sub PermissionSaveViewPrintExcelAndSoftDelete()
+        Staff()
+        Dim Printed As New List(Of String), Xls As String = Nothing
+        Ui.Run(Sub()
+                   Click(Forms.MainForm.MnuPermissionLeave)
+                   Dim F = Forms.FrmStaffPermission
+                   Login(F.TxtOper_Pass)
+                   Ui.Messages.Clear()
+                   For Each Who In {"", "ATTN ANAND`901", "ATTN BALU`902"}
+                       Click(F.CmdAdd)
+                       TypeInto(F.cboStaff, Who) : TypeInto(F.CboType, "PERMISSION") : TypeInto(F.TxtDays, "2") : TypeInto(F.TxtRemarks, "LEAVE " & Who)
+                       Ui.Answers.Enqueue("Yes")
+                       Press(F.TxtRemarks, Keys.Enter)
+                   Next
+                   Assert.Equal("Invalid Staff Name", Ui.Messages.First())
+                   F.DtpFrDate.Value = Today.AddDays(-1) : F.DtpToDate.Value = Today
+                   TypeInto(F.cboDepartment, "ATTN DEPT`91")
+                   Click(F.CmdView)
+                   Assert.Equal({"ATTN ANAND", "ATTN BALU"}, {F.DataGrid(1, 1), F.DataGrid(2, 1)})
+                   Ui.Answers.Enqueue("Yes") : PrintInto(Printed)
+                   Press(F.DataGrid, Keys.P)
+                   Xls = SaveAs()
+                   Press(F.DataGrid, Keys.F4)
+                   F.DataGrid.Row = 2
+                   Press(F.DataGrid, Keys.Delete)
+                   Assert.Equal(2, F.DataGrid.Rows.Count)
+                   F.Close()
+               End Sub)
+        Assert.StartsWith("PERMISSION-", Printed.Single())
+        Assert.Matches("^PERMISSION:.*\|ATTN DEPT,ATTN ANAND,STAFF,.*\|ATTN DEPT,ATTN BALU", Sheet(Xls))
+        Assert.Equal("902", Scalar("select Oper_Code from StaffAttnds where De='Y' and AttndType='PERMISSION'").ToString())
+        Assert.Equal(2D, CDec(Scalar("select Nos from StaffAttnds where Oper_Code=901 and AttndType='PERMISSION' and Remarks='LEAVE ATTN ANAND`901'")))
+    End Sub
+
+    <Fact>
+    Public Sub ShiftsSaveOneThenManyAfterThePasswordViewAndSoftDelete()
+        Staff()
+        Ui.Run(Sub()
+                   Click(Forms.MainForm.MnuStaffShifts)
+                   Dim F = Forms.FrmStaffShifts
+                   Login(F.TxtOper_Pass)
+                   Click(F.CmdAdd)
+                   TypeInto(F.cboStaff, "ATTN ANAND`901") : TypeInto(F.CboShift, "SHIFT-2`2") : TypeInto(F.TxtRemarks, "DAY")
+                   Ui.Answers.Enqueue("Yes")
+                   Press(F.TxtRemarks, Keys.Enter)
+                   F.DtpDate.Value = Today.AddDays(1)
+                   TypeInto(F.cboStaff, "") : TypeInto(F.CboDepart, "ATTN DEPT`91") : TypeInto(F.CboShift, "SHIFT-3`3") : TypeInto(F.TxtRemarks, "NIGHT")
+                   Click(F.CmdMulty)
+                   Assert.Equal({"ATTN ANAND", "ATTN BALU"}, {F.MsfStaff(1, "StaffName"), F.MsfStaff(2, "StaffName")})
+                   Assert.Equal("SHIFT-2", F.MsfStaff(1, "Shifts"))
+                   Press(F.MsfStaff, Keys.A)
+                   Ui.Messages.Clear()
+                   Prompt("ABC")
+                   Press(F.MsfStaff, Keys.F3)
+                   Assert.Equal({"Invalid Password"}, Ui.Messages)
+                   F.DtpDate.Value = Today
+                   Prompt("mst") : Ui.Answers.Enqueue("Yes")
+                   Press(F.MsfStaff, Keys.F3)
+                   F.DtpFrDate.Value = Today : F.DtpToDate.Value = Today
+                   TypeInto(F.cboDepartment, "ATTN DEPT`91")
+                   Click(F.CmdView)
+                   Assert.Equal(4, F.DataGrid.Rows.Count)
+                   F.DataGrid.Row = 1
+                   Press(F.DataGrid, Keys.Delete)
+                   Assert.Equal(3, F.DataGrid.Rows.Count)
+                   F.Close()
+               End Sub)
+        Assert.Equal(2, CInt(Scalar("select count(*) from StaffShifts where Shifts=3 and Remarks='NIGHT' and Oper_Code in (901,902)")))
+        Assert.Equal(1, CInt(Scalar("select count(*) from StaffShifts where De='Y' and Oper_Code in (901,902)")))
+    End Sub
+End Class
