@@ -182,4 +182,43 @@ Public Class AttendanceTests
         Assert.Equal(2, CInt(Scalar("select count(*) from StaffShifts where Shifts=3 and Remarks='NIGHT' and Oper_Code in (901,902)")))
         Assert.Equal(1, CInt(Scalar("select count(*) from StaffShifts where De='Y' and Oper_Code in (901,902)")))
     End Sub
+    <Fact>
+    Public Sub WorkHoursSaveViewAdjustSoftDeletePrintAndExcel()
+        Staff()
+        Dim Pages = 0, Xls As String = Nothing
+        Ui.Run(Sub()
+                   Click(Forms.MainForm.MnuWorkHours)
+                   Dim F = Forms.FrmWorkHours
+                   Login(F.TxtOper_Pass)
+                   Ui.Messages.Clear()
+                   For Each Job In {"ATTN ANAND`901|9:00|11:20", "ATTN BALU`902|14:00|16:00", "ATTN ANAND`901|12:00|12:00"}
+                       Dim P = Job.Split("|"c)
+                       Click(F.CmdAdd)
+                       TypeInto(F.cboStaff, P(0)) : TypeInto(F.CboCompany, "ATTN ACME")
+                       Press(F.CboProject, Keys.F1) : Press(F.CboWorkType, Keys.F1) : TypeInto(F.CboWorkType, "DEVELOPMENT")
+                       F.DtpFrDate.Value = Today.Add(TimeSpan.Parse(P(1))) : F.DtpToDate.Value = Today.Add(TimeSpan.Parse(P(2)))
+                       Press(F.DtpToDate, Keys.Enter)
+                       TypeInto(F.TxtRemarks, "BUILD " & P(1))
+                       Ui.Answers.Enqueue("Yes")
+                       Press(F.TxtRemarks, Keys.Enter)
+                   Next
+                   Ui.Answers.Clear()
+                   Assert.Equal({"Do You Want Add Record", "SAVED ", "Do You Want Add Record", "SAVED ", "Invalid Time"}, Ui.Messages)
+                   Click(F.CmdView)
+                   Dim Rows = Enumerable.Range(1, F.Msf.Rows.Count - 1).Select(Function(R) F.Msf(R, "Remarks") & "=" & F.Msf(R, "Hrs")).ToList()
+                   Assert.Equal({"BUILD 14:00=2.00", "BUILD 9:00=2.50", "CURRENT PERIOD=4.50"}, Rows.Take(3))
+                   F.Msf.Row = 2 : Press(F.Msf, Keys.A)
+                   F.Msf.Row = 1 : Press(F.Msf, Keys.Delete)
+                   Ui.Dialogs.Enqueue(Sub(D) D.Controls.OfType(Of Button).First(Function(B) B.Text = "OK").PerformClick())
+                   AddHandler F.Msf.PrintParameters.PrintDocument.PrintPage, Sub(S, E) Pages += 1
+                   Press(F.Msf, Keys.P)
+                   Xls = SaveAs()
+                   Press(F.Msf, Keys.F4)
+                   F.Close()
+               End Sub)
+        Assert.Equal(1, Pages)
+        Assert.Matches("^WORK HOURS REPORT:Sno,Remarks,.*\|3,CURRENT PERIOD,4.5,ATTN ACME,0\|", Sheet(Xls))
+        Assert.Equal("Y", Scalar("select Adjt from WorkHours where Remarks='BUILD 9:00'"))
+        Assert.Equal("Y", Scalar("select De from WorkHours where Remarks='BUILD 14:00'"))
+    End Sub
 End Class
