@@ -110,7 +110,7 @@ CREATE TABLE WorkDetails (
   DeTime datetime);
 CREATE TABLE WorkSchedule (
   WorkDate datetime, DueDate datetime, WorkTime datetime, SMSNoS varchar(500), EmailIDS varchar(500),
-  WorkID numeric(18,0), WorkName varchar(500), Category varchar(100), Person varchar(100), RefNo numeric(18,0),
+  WorkID varchar(50), WorkName varchar(500), Category varchar(100), Person varchar(100), RefNo numeric(18,0),
   RecIssNo numeric(18,0), YearControl varchar(20), Node_Id varchar(20), UpStaff numeric(18,0), UpDated datetime,
   UpTime datetime, Edi varchar(10), De varchar(10));
 CREATE TABLE WorkTran (

@@ -7,7 +7,7 @@ Friend Module Tsql
     Public ReadOnly Inv As CultureInfo = CultureInfo.InvariantCulture
     Public ReadOnly Base As New Date(1900, 1, 1)
     ReadOnly CanonRx As New Regex("^\d{4}-\d\d-\d\d \d\d:\d\d:\d\d\.\d{3}$")
-    ReadOnly TimeRx As New Regex("(\d{1,2}):(\d{1,2})(?::(\d{1,2})(?:[.:](\d{1,7}))?)?\s*([AP]M)?", RegexOptions.IgnoreCase)
+    ReadOnly TimeRx As New Regex("(\d{1,2}) *: *(\d{1,2})(?: *: *(\d{1,2})(?:[.:](\d{1,7}))?)?\s*([AP]M)?", RegexOptions.IgnoreCase)
     ReadOnly Months() As String = {"jan", "feb", "mar", "apr", "may", "jun", "jul", "aug", "sep", "oct", "nov", "dec"}
 
     ' Dates are kept as sortable text: yyyy-MM-dd HH:mm:ss.fff

@@ -221,4 +221,36 @@ Public Class AttendanceTests
         Assert.Equal("Y", Scalar("select Adjt from WorkHours where Remarks='BUILD 9:00'"))
         Assert.Equal("Y", Scalar("select De from WorkHours where Remarks='BUILD 14:00'"))
     End Sub
+    <Fact>
+    Public Sub WorkScheduleSavesUnderTheBControlNumberAndViewsByPerson()
+        Dim Ids As New List(Of String)
+        Ui.Run(Sub()
+                   Click(Forms.MainForm.MnuWorkSchedule)
+                   Dim F = Forms.FrmWorkSchedule
+                   Ui.Messages.Clear()
+                   Press(F.TxtEmail, Keys.Enter)
+                   For Each Work In {"ATTN AUDIT", "ATTN STOCK"}
+                       Click(F.CmdAdd)
+                       TypeInto(F.CboWork, Work) : TypeInto(F.CboCategory, "ATTN CHECK") : TypeInto(F.CboPerson, "ATTN RAVI")
+                       F.DtpTime.Value = Today.AddHours(9.5) : F.DtpRemainder.Value = Today.AddDays(3)
+                       TypeInto(F.TxtSms, "9000000901") : TypeInto(F.TxtEmail, "Ravi@Example.com")
+                       Ui.Answers.Enqueue("Yes")
+                       Press(F.TxtEmail, Keys.Enter)
+                       Ids.Add(IO.File.ReadAllLines("Print.txt")(1))
+                   Next
+                   Assert.Equal("Invalid Person", Ui.Messages(0))
+                   Assert.StartsWith("WORK ID : ", Ui.Messages.Last())
+                   F.DtpVDate.Value = Today : F.DtpVToDate.Value = Today
+                   TypeInto(F.CboVPerson, "ATTN RAVI")
+                   Press(F.CboVPerson, Keys.Enter)
+                   Assert.Equal({"ATTN AUDIT", "ATTN STOCK"}, {F.MsfReport(1, "WorkName"), F.MsfReport(2, "WorkName")})
+                   Assert.Equal("9:30AM", F.MsfReport(1, "Times"))
+                   F.Close()
+               End Sub)
+        Using Con = Program.Connect("KPAYR" & Right(CStr(If(Today.Month > 3, Today.Year, Today.Year - 1)), 2) & Right(CStr(If(Today.Month > 3, Today.Year + 1, Today.Year)), 2))
+            Dim Last = CInt(New SqlCommand("select WorkTranID from BControl", Con).ExecuteScalar())
+            Assert.Equal({"RecIssNo    :" & (Last - 1), "RecIssNo    :" & Last}, Ids)
+            Assert.Equal("ravi@example.com|N", New SqlCommand("select EmailIDS + '|' + Lok from WorkSchedule, BControl where RecIssNo=" & Last, Con).ExecuteScalar())
+        End Using
+    End Sub
 End Class

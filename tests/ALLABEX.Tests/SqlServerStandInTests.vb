@@ -138,6 +138,7 @@ Public Class SqlServerStandInTests
             Assert.Equal("6:30PM", r(1)("F")) : Assert.Equal(New Date(1900, 1, 1, 9, 5, 3), DateAdd("n", -5, r(2)("G")))
             Assert.Equal("RAmu|AM|** 10|3|101|100|101|1", One(c, "select upper(left(Name, 2)) + lower(right(rtrim(Name), 2)) + '|' + substring(Name, 2, 2) + '|' + replicate('*', 2) + space(1) + str(10, 2) + '|' + convert(varchar, charindex('M', Name)) + '|' + convert(varchar, round(Amt, 0)) + '|' + convert(varchar, floor(Amt)) + '|' + convert(varchar, ceiling(Amt)) + '|' + convert(varchar, abs(-1)) from Staff where Code = 1"))
             Assert.Equal(1, One(c, "select count(*) from Staff where getdate() - 1 < getdate() and dateadd(month, 1, RDate) > '15/Apr/2026' and RDate = convert(datetime, '01/04/2026', 103)"))
+            Assert.Equal(New Date(2026, 4, 1, 21, 30, 0), One(c, "select convert(datetime, '01/Apr/2026 09 : 30 PM')"))
         End Using
     End Sub
 
