@@ -30,6 +30,12 @@ Partial Public Class FrmWorkScheduleTran
         KeyPreview = True
     End Sub
 
+    Private Sub FrmWorkScheduleTran_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+        MainForm.Picture1.Visible = True
+        VFrmWorkScheduleTran = False
+        MainForm.ViewSet()
+    End Sub
+
     Private Sub FrmWorkScheduleTran_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Width = 1020
         Me.Height = 685
@@ -155,7 +161,7 @@ Partial Public Class FrmWorkScheduleTran
             DataGridTran.Columns(4).Width = 75
             DataGridTran.Columns(5).Width = 50
             DataGridTran.Columns(6).Width = 50
-            DataGridTran.Columns(7).Width = 0
+            DataGridTran.Columns(7).Visible = False
             DataGridTran.Columns(8).Width = 50
             DataGridTran.Columns(9).Width = 50
             DataGridTran.Columns(10).Width = 50

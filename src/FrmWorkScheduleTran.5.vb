@@ -157,14 +157,14 @@ Partial Public Class FrmWorkScheduleTran
             .Refresh()
             ' Width 0 hides Rno (0) and RefNo (7). The indexes follow the select list order, so
             ' changing that list means changing these indexes too.
-            .Columns(0).Width = 0
+            .Columns(0).Visible = False
             .Columns(1).Width = 75
             .Columns(2).Width = 75
             .Columns(3).Width = 500
             .Columns(4).Width = 75
             .Columns(5).Width = 50
             .Columns(6).Width = 50
-            .Columns(7).Width = 0
+            .Columns(7).Visible = False
             .Columns(8).Width = 50
             .Columns(9).Width = 50
             .Columns(10).Width = 50
@@ -187,7 +187,7 @@ Partial Public Class FrmWorkScheduleTran
             DtpTranDate.Value = Trim(GRc.Item("TranDate", GRc.CurrentRow.Index).Value)
             ' The task is found by TranId, RefNo, YearControl, TranDate and Branch together,
             ' skipping rows marked de = 'Y'.
-            Dim RSS As SqlDataReader = SKDATA("Select W.* from WorkTran W where TranId=" & Val(GRc.Item("TranId", GRc.CurrentRow.Index).Value) & " and RefNo=" & Val(GRc.Item("RefNo", GRc.CurrentRow.Index).Value) & " and YearControl =" & Trim(GRc.Item("YearControl", GRc.CurrentRow.Index).Value) & " and Trandate='" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & "' and isnull(w.De,'')<>'Y' and w.branch=" & Val(GRc.Item("Branch", GRc.CurrentRow.Index).Value) & "", TranCon)
+            Dim RSS As SqlDataReader = SKDATA("Select W.* from WorkTran W where TranId=" & Val(GRc.Item("TranId", GRc.CurrentRow.Index).Value) & " and RefNo=" & Val(GRc.Item("RefNo", GRc.CurrentRow.Index).Value) & " and YearControl =" & Trim(GRc.Item("Yearcontrol", GRc.CurrentRow.Index).Value) & " and Trandate='" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & "' and isnull(w.De,'')<>'Y' and w.branch=" & Val(GRc.Item("Branch", GRc.CurrentRow.Index).Value) & "", TranCon)
             GRc = Nothing
             ' Set before the read loop, so it is 2 even when no row matches. In that case the
             ' fields keep what CmdAdd_Click left.
@@ -195,9 +195,9 @@ Partial Public Class FrmWorkScheduleTran
             Do While RSS.Read
                 ' The edit keys come from the grid row, not the reader. RefNo is read by name even
                 ' though its column is hidden.
-                EReceiptNo = Val(DataGrid.Item("TranID", DataGrid.CurrentRow.Index).Value)
+                EReceiptNo = Val(DataGrid.Item("TranId", DataGrid.CurrentRow.Index).Value)
                 ERefNo = Val(DataGrid.Item("RefNo", DataGrid.CurrentRow.Index).Value)
-                EYearNo = Trim(DataGrid.Item("YearControl", DataGrid.CurrentRow.Index).Value)
+                EYearNo = Trim(DataGrid.Item("Yearcontrol", DataGrid.CurrentRow.Index).Value)
                 EBranch = Val(DataGrid.Item("Branch", DataGrid.CurrentRow.Index).Value)
                 DtpDueDate.Value = Format(RSS.Item("duedate"), "dd/MMM/yyyy")
                 ' Appending "" turns a DBNull column into an empty string, so a missing value

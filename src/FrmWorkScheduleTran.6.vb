@@ -179,7 +179,7 @@ L1:
             ' Rows with de = 'Y' are excluded. Rows come in TranDate, Rno order, so the editors
             ' end up holding the last matching row. R holds the number of rows read.
             Panel3.Visible = True
-            Dim str = "select GetDate() as GDate,* from WorkDetails where isnull(de,'')<>'Y' and TranID=" & Val(DataGridTran.Item("TranId", DataGridTran.CurrentRow.Index).Value) & " and RefNo=" & Val(DataGridTran.Item("RefNo", DataGridTran.CurrentRow.Index).Value) & " and YearControl ='" & Replace(Trim(DataGridTran.Item("YearControl", DataGridTran.CurrentRow.Index).Value), "'", "''") & "' and Branch=" & Val(DataGridTran.Item("Branch", DataGridTran.CurrentRow.Index).Value) & " order by TranDate,Rno "
+            Dim str = "select GetDate() as GDate,* from WorkDetails where isnull(de,'')<>'Y' and TranID=" & Val(DataGridTran.Item("TranId", DataGridTran.CurrentRow.Index).Value) & " and RefNo=" & Val(DataGridTran.Item("RefNo", DataGridTran.CurrentRow.Index).Value) & " and YearControl ='" & Replace(Trim(DataGridTran.Item("Yearcontrol", DataGridTran.CurrentRow.Index).Value), "'", "''") & "' and Branch=" & Val(DataGridTran.Item("Branch", DataGridTran.CurrentRow.Index).Value) & " order by TranDate,Rno "
             Dim DR As SqlClient.SqlDataReader
             DR = SKDATA(str, ALLABEX.conset.TranCon)
             R = 0
@@ -241,7 +241,7 @@ L1:
         strPo = " select * from WorkDetails where isnull(de,'')<>'Y' and   TranID=" & Val(DataGridTran.Item("TranId", DataGridTran.CurrentRow.Index).Value) & " and RefNo=" & Val(DataGridTran.Item("RefNo", DataGridTran.CurrentRow.Index).Value) & " and YearControl =@YearControl and Branch=" & Val(DataGridTran.Item("Branch", DataGridTran.CurrentRow.Index).Value) & " order by TranDate,Rno "
         Dim PoDa As SqlClient.SqlDataAdapter
         PoDa = New SqlClient.SqlDataAdapter(strPo, ALLABEX.conset.TranCon)
-        PoDa.SelectCommand.Parameters.AddWithValue("@YearControl", Trim(DataGridTran.Item("YearControl", DataGridTran.CurrentRow.Index).Value))
+        PoDa.SelectCommand.Parameters.AddWithValue("@YearControl", Trim(DataGridTran.Item("Yearcontrol", DataGridTran.CurrentRow.Index).Value))
         Dim DaDs As DataSet
         DaDs = New DataSet
         PoDa.Fill(DaDs, "SKWorkDetails" & ALLABEX.conset.Node_Id)
@@ -307,7 +307,7 @@ L1:
                 StrColumn = StrColumn + "TranID,"
                 StrInsert = StrInsert + "" & Val(DataGridTran.Item("TranId", DataGridTran.CurrentRow.Index).Value) & ","
                 StrColumn = StrColumn + "YearControl,"
-                StrInsert = StrInsert + "'" & Replace(Trim(DataGridTran.Item("YearControl", DataGridTran.CurrentRow.Index).Value), "'", "''") & "',"
+                StrInsert = StrInsert + "'" & Replace(Trim(DataGridTran.Item("Yearcontrol", DataGridTran.CurrentRow.Index).Value), "'", "''") & "',"
                 StrColumn = StrColumn + "ProjectCode,"
                 StrInsert = StrInsert + "" & Val(DataGridTran.Item("ProjectCode", DataGridTran.CurrentRow.Index).Value) & ","
                 StrColumn = StrColumn + "Node_Id,"

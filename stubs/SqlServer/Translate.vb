@@ -294,6 +294,8 @@ Friend Class Rw
                 Add(e, Function() Sq(e.Expression) & " AS " & Q(e.ColumnName.Value))
             ElseIf TypeOf e.Expression IsNot ColumnReferenceExpression Then
                 Add(e, Function() Sq(e) & " AS ""~""")
+            ElseIf CType(e.Expression, ColumnReferenceExpression).ColumnType = ColumnType.Regular Then
+                Add(e, Function() Sq(e) & " AS " & Q(CType(e.Expression, ColumnReferenceExpression).MultiPartIdentifier.Identifiers.Last().Value))
             End If
         Next
     End Sub

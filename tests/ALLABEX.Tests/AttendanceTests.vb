@@ -64,6 +64,17 @@ Public Class AttendanceTests
         End Using
     End Function
 
+    Private Shared Sub Pick(ByVal Box As ComboBox, ByVal Name As String)
+        Box.SelectedItem = Box.Items.Cast(Of Object).First(Function(I) CStr(I).StartsWith(Name))
+    End Sub
+
+    Private Function Tran(ByVal Sql As String) As Object
+        Dim First = If(Today.Month > 3, Today.Year, Today.Year - 1)
+        Using Con = Program.Connect("KPAYR" & Right(CStr(First), 2) & Right(CStr(First + 1), 2))
+            Return New SqlCommand(Sql, Con).ExecuteScalar()
+        End Using
+    End Function
+
     ' The password prompt of FrmMsgBox, answered with Text and OK.
     Private Shared Sub Prompt(ByVal Text As String)
         Ui.Dialogs.Enqueue(Sub(D)
@@ -252,5 +263,60 @@ Public Class AttendanceTests
             Assert.Equal({"RecIssNo    :" & (Last - 1), "RecIssNo    :" & Last}, Ids)
             Assert.Equal("ravi@example.com|N", New SqlCommand("select EmailIDS + '|' + Lok from WorkSchedule, BControl where RecIssNo=" & Last, Con).ExecuteScalar())
         End Using
+    End Sub
+    <Fact>
+    Public Sub WorkScheduleTranSavesEditsAndFollowsUpPendingWork()
+        Staff()
+        Dim Ids As New List(Of String)
+        Ui.Run(Sub()
+                   Click(Forms.MainForm.MnuWorkScheduleTransaction)
+                   Dim F = Forms.FrmWorkScheduleTran
+                   Ui.Messages.Clear()
+                   For Each Work In {"ATTN FIX PUMP|ATTN ANAND", "ATTN PAINT GATE|ATTN BALU", "|"}
+                       Click(F.CmdAdd)
+                       Pick(F.CboDepartment, "ATTN DEPT") : Pick(F.cboPerson, Work.Split("|"c)(1))
+                       TypeInto(F.TxtRemarks, Work.Split("|"c)(0)) : F.DtpDueDate.Value = Today.AddDays(2)
+                       F.chkstatus.Checked = (Work = "|")
+                       If Work <> "|" Then Ui.Answers.Enqueue("Yes")
+                       Click(F.CmdSave)
+                       Ids.Add(Ui.Messages.Last())
+                   Next
+                   Assert.Equal("Please Fill Finished Remarks", Ids(2))
+                   F.chkstatus.Checked = False
+                   Click(F.CmdView)
+                   F.DataGrid.CurrentCell = F.DataGrid(1, 1)
+                   Press(F.DataGrid, Keys.Enter)
+                   Assert.Equal("ATTN PAINT GATE", F.TxtRemarks.Text)
+                   Assert.StartsWith("ATTN BALU", F.cboPerson.Text)
+                   TypeInto(F.TxtRemarks, "ATTN PAINT GATE BLUE")
+                   Ui.Answers.Enqueue("Yes")
+                   Click(F.CmdSave)
+                   Click(F.CmdDueDate)
+                   Assert.True(F.Panel2.Visible)
+                   Assert.Equal({"ATTN FIX PUMP", "ATTN PAINT GATE BLUE"}, {F.DataGridTran("WorkDetail", 0).Value, F.DataGridTran("WorkDetail", 1).Value})
+                   F.DataGridTran.CurrentCell = F.DataGridTran(0, 1)
+                   Press(F.DataGridTran, Keys.Up)
+                   Assert.Equal("ATTN FIX PUMP", F.DataGridDetails("Remarks", 0).Value)
+                   Press(F.DataGridTran, Keys.E)
+                   Assert.True(F.Panel3.Visible)
+                   Ui.Messages.Clear()
+                   Press(F.TxtRemarksE, Keys.Enter)
+                   TypeInto(F.TxtRemarksE, "ATTN VENDOR CALLED")
+                   Ui.Answers.Enqueue("Yes")
+                   Press(F.TxtRemarksE, Keys.Enter)
+                   Assert.Equal({"Please Fill Remarks", "Do You Want Update Your Details", "UpDate Sucess"}, Ui.Messages)
+                   F.Close()
+                   conset.DepartMentcode = 91
+                   Click(Forms.MainForm.MnuWorkScheduleTransaction)
+                   conset.DepartMentcode = 0
+                   Assert.True(Forms.FrmWorkScheduleTran.Panel2.Visible)
+                   Assert.Equal(2, Forms.FrmWorkScheduleTran.DataGridTran.Rows.Cast(Of DataGridViewRow).Count(Function(R) Not R.IsNewRow))
+                   Forms.FrmWorkScheduleTran.Close()
+               End Sub)
+        Dim Id = Val(Mid(Ids(1), 10))
+        Assert.Equal(Ids(0), "TranID : " & (Id - 1))
+        Assert.Equal("Y|ATTN PAINT GATE", Tran("select De + '|' + WorkDetail from WorkTran where TranID=" & Id & " and Edi='N'"))
+        Assert.Equal("ATTN PAINT GATE BLUE", Tran("select WorkDetail from WorkDetails where TranID=" & Id & " and isnull(De,'')<>'Y'"))
+        Assert.Equal("ATTN VENDOR CALLED", Tran("select Remarks from WorkDetails where TranID=" & (Id - 1) & " and WorkDetail='ATTN FIX PUMP' and Rno=(select max(Rno) from WorkDetails)"))
     End Sub
 End Class
