@@ -75,6 +75,17 @@ Public Class AttendanceTests
         End Using
     End Function
 
+    ' Runs Work as a company whose settings take the branch under test (the company code decides it), then goes back.
+    Private Shared Sub AsCompany(ByVal Code As String, ByVal Work As Action)
+        Dim Was = conset.compcode
+        conset.compcode = Code
+        Try
+            Ui.Run(Work)
+        Finally
+            conset.compcode = Was
+        End Try
+    End Sub
+
     ' The password prompt of FrmMsgBox, answered with Text and OK.
     Private Shared Sub Prompt(ByVal Text As String)
         Ui.Dialogs.Enqueue(Sub(D)
@@ -318,5 +329,38 @@ Public Class AttendanceTests
         Assert.Equal("Y|ATTN PAINT GATE", Tran("select De + '|' + WorkDetail from WorkTran where TranID=" & Id & " and Edi='N'"))
         Assert.Equal("ATTN PAINT GATE BLUE", Tran("select WorkDetail from WorkDetails where TranID=" & Id & " and isnull(De,'')<>'Y'"))
         Assert.Equal("ATTN VENDOR CALLED", Tran("select Remarks from WorkDetails where TranID=" & (Id - 1) & " and WorkDetail='ATTN FIX PUMP' and Rno=(select max(Rno) from WorkDetails)"))
+    End Sub
+    <Fact>
+    Public Sub AttendanceEntrySavesAPunchAndAnOnDutyEntryAndQueuesTheirSms()
+        Staff()
+        AsCompany("SRR09", Sub()
+                               Click(Forms.MainForm.MnuAttendanceTransactions)
+                               Dim F = Forms.FrmAttendanceTran
+                               Login(F.TxtOper_Pass)
+                               Ui.Messages.Clear()
+                               For Each Who In {"", "ATTN ANAND`901"}
+                                   Click(F.CmdAdd)
+                                   TypeInto(F.cboStaff, Who) : TypeInto(F.cboPost, "STAFF`1") : TypeInto(F.CboInOut, "IN") : TypeInto(F.CboShift, "SHIFT-1`1")
+                                   F.DtpDate.Value = Today.AddHours(9.25) : TypeInto(F.TxtRemarks, "ON TIME")
+                                   If Who <> "" Then Ui.Answers.Enqueue("Yes")
+                                   Press(F.TxtRemarks, Keys.Enter)
+                               Next
+                               Click(F.cmdBulkAttnd)
+                               Assert.True(F.FrameAttnd.Visible)
+                               Press(F.CboStaffOn, Keys.F1) : TypeInto(F.CboStaffOn, "ATTN BALU`902")
+                               F.DtpOnDate.Value = Today
+                               F.DtpFInTime.Checked = True : F.DtpFInTime.Value = Today.AddHours(10) : F.DtpFOutTime.Checked = True : F.DtpFOutTime.Value = Today.AddHours(13)
+                               F.DtpSInTime.Checked = False : F.DtpSOutTime.Checked = False
+                               Press(F.TxtRemarksOn, Keys.Enter)
+                               TypeInto(F.TxtRemarksOn, "CLIENT VISIT")
+                               Ui.Answers.Enqueue("No") : Ui.Answers.Enqueue("Yes")
+                               Press(F.TxtRemarksOn, Keys.Enter)
+                               Assert.Equal({"Invalid Staff Name", "Do You Want Add Record", "Attendance SAVED ", "Invalid Remarks", "All Staff OnDuty UpDate", "Do You Want Add Record", "Attendance SAVED "}, Ui.Messages)
+                               F.Close()
+                           End Sub)
+        Assert.Equal("I|" & Today.AddHours(9.25).ToString("yyyy-MM-dd HH:mm") & "|ON TIME", Scalar("select InOut + '|' + convert(varchar(16), ATime, 120) + '|' + Remarks from StaffAttnd where Oper_Code=901 and Remarks='ON TIME'"))
+        Assert.Equal("I 10:00|O 13:00", Scalar("select min(InOut + ' ' + convert(varchar(5), ATime, 108)) + '|' + max(InOut + ' ' + convert(varchar(5), ATime, 108)) from StaffAttnd where Oper_Code=902 and Edi='O' and Remarks='CLIENT VISIT'"))
+        Assert.Equal(3, CInt(Scalar("select count(*) from SMSTable where Send='N' and Message like 'Staff Attnd Manual - ATTN ANAND IN %ON TIME By ADMIN'")))
+        Assert.Equal(6, CInt(Scalar("select count(*) from SMSTable where Message like 'Staff Attnd OnDuty - ATTN BALU %CLIENT VISIT By ADMIN'")))
     End Sub
 End Class
