@@ -34,12 +34,37 @@ Public Class SalaryTests
     End Sub
 
     ' A staff member with an operator row, a customer account and a SalaryMaster row.
-    Private Sub Staff(ByVal Code As Integer, ByVal Name As String, ByVal Basic As Integer)
+    Private Sub Staff(ByVal Code As Integer, ByVal Name As String, ByVal Basic As Integer, Optional ByVal Master As Boolean = True)
         Sql("Main", "INSERT INTO Operator (Oper_Code, OperName, CusCode, Active, Branch, DesignationCode, DepartmentCode, AttnCode, JDate) VALUES (" & Code & ",'" & Name & "'," & Code & ",'Y',1,1,1,'" & Code & "','2020-01-01')")
         Sql("Main", "INSERT INTO Customer (CusCode, CusName, Category, Cell, De) VALUES (" & Code & ",'" & Name & "','STAFF','98400" & Code & "','N')")
-        Sql("Main", "INSERT INTO SalaryMaster (Oper_Code, Post, DesignationCode, Basic, Da, HRA, PFDeduct, ESIDeduct, PF, ESI, Total, NetAmt, LeavePerMonth, LeaveBonusPerDay, Active, De, CusCode, BankAmt, FromDate, ToDate, UpDated) VALUES (" &
+        If Master Then Sql("Main", "INSERT INTO SalaryMaster (Oper_Code, Post, DesignationCode, Basic, Da, HRA, PFDeduct, ESIDeduct, PF, ESI, Total, NetAmt, LeavePerMonth, LeaveBonusPerDay, Active, De, CusCode, BankAmt, FromDate, ToDate, UpDated) VALUES (" &
             Code & ",'STAFF',1," & Basic & ",1000,500,300,100,300,100," & Basic + 1900 & "," & Basic + 1100 & ",2,50,'Y','N'," & Code & ",0,'2020-01-01','2099-12-31','2020-01-01')")
     End Sub
+
+
+    ' Presses the dialog's OK (Print, Save, Yes) button, or closes it (a print preview).
+    Private Shared Sub Ok(ByVal D As Form)
+        Dim B = Buttons(D).FirstOrDefault(Function(X) {"OK", "Ok", "Print", "Save", "Yes", "YES"}.Contains(X.Text.Replace("&", "")))
+        If B Is Nothing Then D.Close() Else B.PerformClick()
+    End Sub
+
+    Private Shared Function Buttons(ByVal C As Control) As IEnumerable(Of Button)
+        Return C.Controls.OfType(Of Button).Concat(C.Controls.Cast(Of Control).SelectMany(Function(X) Buttons(X)))
+    End Function
+
+    ' Types Text into the dialog's (InputBox's, file dialog's) text box, then presses OK or Save.
+    Private Shared Function Answer(ByVal Text As String) As Action(Of Form)
+        Return Sub(D)
+                   Dim Boxes = D.Controls.Find("", True)
+                   Dim Box As Control = All(D).FirstOrDefault(Function(X) TypeOf X Is TextBox OrElse (TypeOf X Is ComboBox AndAlso CType(X, ComboBox).DropDownStyle = ComboBoxStyle.DropDown))
+                   Box.Text = Text
+                   Ok(D)
+               End Sub
+    End Function
+
+    Private Shared Function All(ByVal C As Control) As IEnumerable(Of Control)
+        Return C.Controls.Cast(Of Control).SelectMany(Function(X) {X}.Concat(All(X)))
+    End Function
 
     <Fact>
     Public Sub SalaryPaymentSettlesAnAdvanceAndIsViewedReprintedAndDeleted()
@@ -92,5 +117,41 @@ Public Class SalaryTests
         Assert.Equal(500D, CDec(Sql("Tran", "SELECT Amount FROM OutStanding WHERE BillNo='ADV1101' AND RecIss='R'")))
         Assert.Equal("N", Sql("Tran", "SELECT Lok FROM BControl"))
         Assert.Equal(3, CInt(Sql("Tran", "SELECT COUNT(*) FROM Collection WHERE De='Y' AND RefNo=" & CInt(Sql("Main", "SELECT RefNo FROM SalaryTran WHERE Oper_Code=1101")))))
+    End Sub
+
+    <Fact>
+    Public Sub SalaryMasterSavesANewRowRetiringTheOldAndSoftDeletesFromTheView()
+        Staff(1201, "MASA STAFF", 0, False)
+        Staff(1202, "MASB STAFF", 7000)
+        Ui.Run(Sub()
+                   Click(Forms.MainForm.MnuSalaryMaster)
+                   Dim F = Forms.frmSalaryMaster
+                   Ui.Messages.Clear()
+                   LogIn(F.TxtOper_Pass, True)
+                   LogIn(F.TxtOper_Pass)
+                   For Each Code In {1201, 1202}
+                       Click(F.CmdAdd)
+                       Pick(F.cboStaff, Code)
+                       Press(F.cboStaff, Keys.Enter)
+                       TypeInto(F.TxtBasic, CStr(Code * 10)) : TypeInto(F.TxtDA, "600") : TypeInto(F.TxtPF, "250") : TypeInto(F.TxtBank, "4000")
+                       Press(F.TxtOthers, Keys.Enter)           ' total and net
+                       F.CboFixed.Text = "NO"
+                       Press(F.CboShift, Keys.F1)
+                       If Code = 1201 Then Pick(F.CboShift, 2)
+                       Ui.Answers.Enqueue("Yes")
+                       Press(F.CmbParty, Keys.Enter)
+                   Next
+                   Click(F.CmdView)
+                   Dim Row = F.DataGrid.Rows.Cast(Of DataGridViewRow).First(Function(R) CInt(R.Cells("Oper_Code").Value) = 1201)
+                   F.DataGrid.CurrentCell = Row.Cells(0)
+                   Press(F.DataGrid, Keys.Delete)
+                   F.Close()
+               End Sub)
+        Assert.Equal({"Invalid Password", "Do You Want Add Record", "Salary Master SAVED ", "Do You Want Add Record", "Salary Master SAVED ", "Delete Sucees"}, Ui.Messages)
+        Assert.Equal(12020D, CDec(Sql("Main", "SELECT Basic FROM SalaryMaster WHERE Oper_Code=1202 AND De='N'")))
+        Assert.Equal(13170D, CDec(Sql("Main", "SELECT NetAmt FROM SalaryMaster WHERE Oper_Code=1202 AND De='N'")))   ' 12020+600+HRA 500+PF 300+ESI 100-250-100
+        Assert.Equal(7000D, CDec(Sql("Main", "SELECT Basic FROM SalaryMaster WHERE Oper_Code=1202 AND De='Y'")))
+        Assert.Equal("Y", Sql("Main", "SELECT De FROM SalaryMaster WHERE Oper_Code=1201"))
+        Assert.Equal(2, CInt(Sql("Main", "SELECT COUNT(*) FROM StaffShifts WHERE Oper_Code IN (1201, 1202) AND Shifts=1 OR Oper_Code=1201 AND Shifts=2")))
     End Sub
 End Class
