@@ -55,7 +55,6 @@ Public Class SalaryTests
     ' Types Text into the dialog's (InputBox's, file dialog's) text box, then presses OK or Save.
     Private Shared Function Answer(ByVal Text As String) As Action(Of Form)
         Return Sub(D)
-                   Dim Boxes = D.Controls.Find("", True)
                    Dim Box As Control = All(D).FirstOrDefault(Function(X) TypeOf X Is TextBox OrElse (TypeOf X Is ComboBox AndAlso CType(X, ComboBox).DropDownStyle = ComboBoxStyle.DropDown))
                    Box.Text = Text
                    Ok(D)
@@ -153,5 +152,39 @@ Public Class SalaryTests
         Assert.Equal(7000D, CDec(Sql("Main", "SELECT Basic FROM SalaryMaster WHERE Oper_Code=1202 AND De='Y'")))
         Assert.Equal("Y", Sql("Main", "SELECT De FROM SalaryMaster WHERE Oper_Code=1201"))
         Assert.Equal(2, CInt(Sql("Main", "SELECT COUNT(*) FROM StaffShifts WHERE Oper_Code IN (1201, 1202) AND Shifts=1 OR Oper_Code=1201 AND Shifts=2")))
+    End Sub
+
+    <Fact>
+    Public Sub SalaryMasterReportPrintsExportsChangesTheBankAmountAndShowsHistory()
+        Staff(1203, "MASC STAFF", 9000)
+        Dim Xls = IO.Path.Combine(IO.Path.GetTempPath(), "salrep1203.xls")
+        Ui.Run(Sub()
+                   Click(Forms.MainForm.MnuSalaryMaster)
+                   Dim F = Forms.frmSalaryMaster
+                   Ui.Messages.Clear()
+                   Pick(F.cboStaff, 1203)
+                   Ui.Dialogs.Enqueue(AddressOf Ok)                 ' the calculation date: today
+                   Ui.Answers.Enqueue("No") : Ui.Answers.Enqueue("No")
+                   Click(F.cmdReport)
+                   Dim R = Enumerable.Range(1, F.Msf.Rows.Count - 1).First(Function(I) Val(F.Msf.Item(I, "Oper_Code")) = 1203)
+                   Assert.Equal("MASC STAFF", F.Msf.Item(R, "StaffName"))
+                   F.Msf.Row = R
+                   For I = 1 To 3 : Ui.Dialogs.Enqueue(AddressOf Ok) : Next   ' page setup, printer, preview
+                   Press(F.Msf, Keys.P)
+                   Ui.Dialogs.Enqueue(Answer(Xls))
+                   Press(F.Msf, Keys.F4)
+                   Application.OpenForms.Cast(Of Form).First(Function(X) X.Text = "Excel").Close()
+                   Ui.Dialogs.Enqueue(Answer("7500")) : Ui.Answers.Enqueue("Yes") : Ui.Dialogs.Enqueue(AddressOf Ok) : Ui.Answers.Enqueue("No")
+                   Press(F.Msf, Keys.F3)                           ' this staff member's bank amount from today
+                   Ui.Answers.Enqueue("No")
+                   Press(F.Msf, Keys.F1)
+                   Assert.Equal(3, F.MsfSalView.Rows.Count)         ' the retired row and the new one
+                   F.Close()
+               End Sub)
+        Assert.True(IO.File.Exists(Xls))
+        IO.File.Delete(Xls)
+        Assert.Equal({"Retired Staff Only", "Order by Designation Wise", "Are You UpDate Bank Amount 7500", "All Staff UpDate Bank Amount", "Salary Master SAVED ", "All Staff "}, Ui.Messages)
+        Assert.Equal(7500D, CDec(Sql("Main", "SELECT BankAmt FROM SalaryMaster WHERE Oper_Code=1203 AND De='N'")))
+        Assert.Equal(9000D, CDec(Sql("Main", "SELECT Basic FROM SalaryMaster WHERE Oper_Code=1203 AND De='N'")))
     End Sub
 End Class
