@@ -36,6 +36,7 @@ Public Class SalaryTests
     ' A staff member with an operator row, a customer account and a SalaryMaster row.
     Private Sub Staff(ByVal Code As Integer, ByVal Name As String, ByVal Basic As Integer, Optional ByVal Master As Boolean = True)
         Sql("Main", "INSERT INTO Operator (Oper_Code, OperName, CusCode, Active, Branch, DesignationCode, DepartmentCode, AttnCode, JDate) VALUES (" & Code & ",'" & Name & "'," & Code & ",'Y',1,1,1,'" & Code & "','2020-01-01')")
+        Sql("Main", "INSERT INTO OperDepartment (Oper_Code, Branch, DepartmentCode, DesignationCode, De) VALUES (" & Code & ",1,1,1,'N')")
         Sql("Main", "INSERT INTO Customer (CusCode, CusName, Category, Cell, De) VALUES (" & Code & ",'" & Name & "','STAFF','98400" & Code & "','N')")
         If Master Then Sql("Main", "INSERT INTO SalaryMaster (Oper_Code, Post, DesignationCode, Basic, Da, HRA, PFDeduct, ESIDeduct, PF, ESI, Total, NetAmt, LeavePerMonth, LeaveBonusPerDay, Active, De, CusCode, BankAmt, FromDate, ToDate, UpDated) VALUES (" &
             Code & ",'STAFF',1," & Basic & ",1000,500,300,100,300,100," & Basic + 1900 & "," & Basic + 1100 & ",2,50,'Y','N'," & Code & ",0,'2020-01-01','2099-12-31','2020-01-01')")
@@ -186,5 +187,47 @@ Public Class SalaryTests
         Assert.Equal({"Retired Staff Only", "Order by Designation Wise", "Are You UpDate Bank Amount 7500", "All Staff UpDate Bank Amount", "Salary Master SAVED ", "All Staff "}, Ui.Messages)
         Assert.Equal(7500D, CDec(Sql("Main", "SELECT BankAmt FROM SalaryMaster WHERE Oper_Code=1203 AND De='N'")))
         Assert.Equal(9000D, CDec(Sql("Main", "SELECT Basic FROM SalaryMaster WHERE Oper_Code=1203 AND De='N'")))
+    End Sub
+
+    Private Shared ReadOnly Month1 As Date = New Date(Today.Year, Today.Month, 1).AddMonths(-1)
+
+    ' Last month's attendance (24 present, 4 off, 2 days' leave), a late-pay cut, an advance of the month before, this
+    ' month's salary adjustment and a fine for a staff member.
+    Private Sub Month(ByVal Code As Integer)
+        Dim D = Function(X As Date) "'" & X.ToString("yyyy-MM-dd") & "'"
+        Sql("Main", "INSERT INTO StaffAttndDetailss (Oper_Code, FrDate, ToDate, Present, W_Off, Extra, De) VALUES (" & Code & "," & D(Month1) & "," & D(Month1.AddMonths(1).AddDays(-1)) & ",24,4,-2,'N')")
+        Sql("Main", "INSERT INTO StaffLatePay (Oper_Code, RDate, Wages, De) VALUES (" & Code & "," & D(Month1.AddDays(3)) & ",100,'N')")
+        Sql("Tran", "INSERT INTO OutStanding (CusCode, RDate, BillNo, Amount, RecIss, De) VALUES (" & Code & "," & D(Month1.AddDays(-5)) & ",'A" & Code & "',1000,'I','N')")
+        Sql("Tran", "INSERT INTO OutStanding (CusCode, RDate, BillNo, Amount, RecIss, Remarks, De) VALUES (" & Code & "," & D(Month1.AddDays(27)) & ",'A" & Code & "',400,'R','SALARY ADJT','N')")
+        Sql("Tran", "INSERT INTO FineTrans (CusCode, RDate, Amount, RecIss, De) VALUES (" & Code & "," & D(Month1.AddDays(9)) & ",200,'I','N')")
+    End Sub
+
+    <Fact>
+    Public Sub SalaryReportsGeneratesTheMonthAndPostsTheMarkedRows()
+        Staff(1301, "REPA STAFF", 15000) : Month(1301)
+        Staff(1302, "REPB STAFF", 9000)
+        Dim Cells = Ui.Run(Function()
+                               Click(Forms.MainForm.MnuSalaryReport)
+                               Dim F = Forms.FrmSalaryReports
+                               Ui.Messages.Clear()
+                               TypeInto(F.cboStaff, "")
+                               F.DtpFrDate.Value = Month1 : F.DtpToDate.Value = Month1.AddMonths(1).AddDays(-1)
+                               Click(F.Button1)
+                               Dim R = Enumerable.Range(1, F.Msf.Rows.Count - 1).First(Function(I) Val(F.Msf.Item(I, 16)) = 1301)
+                               Dim Row = String.Join(",", Enumerable.Range(6, 10).Select(Function(C) F.Msf.Item(R, C) & ""))
+                               F.Msf.Row = R
+                               Press(F.Msf, Keys.Space)
+                               Ui.Answers.Enqueue("OK") : Ui.Answers.Enqueue("Yes") : Ui.Dialogs.Enqueue(Answer("*2"))
+                               Press(F.Msf, Keys.F3)                   ' a wrong password first
+                               Ui.Answers.Enqueue("OK") : Ui.Answers.Enqueue("Yes") : Ui.Dialogs.Enqueue(Answer("*1"))
+                               Press(F.Msf, Keys.F3)
+                               F.Close()
+                               Return Row
+                           End Function)
+        ' N.Days, Salary, Beta, GrossPay, Leave.Ded (500 a day x -2), Fine, P/F, Incentive, Adv.Ret, NetPay
+        Assert.Equal("28,15000,-100,14900,-1000,200,300,,400,12900", Cells)
+        Assert.Equal({"1 Records Selected", "Do You Want UpDate", "Invalid  Password", "1 Records Selected", "Do You Want UpDate", "UpDate Records Count =1"}, Ui.Messages)
+        Assert.Equal(1, CInt(Sql("Main", "SELECT COUNT(*) FROM StaffSalary WHERE Oper_Code=1301 AND De IS NULL")))
+        Assert.Equal(0, CInt(Sql("Main", "SELECT COUNT(*) FROM StaffSalary WHERE Oper_Code=1302")))
     End Sub
 End Class
