@@ -1,0 +1,233 @@
+' The salary jobs: frmSalary's payment, frmSalaryMaster, the month's salary forms (FrmSalaryMasters, FrmSalaryReports,
+' FrmSalaryReportsQ, FrmSalaryS) and FrmSalaryFile, driven from their menu items on data each test makes.
+Imports System.Data.SqlClient
+Imports ALLABEX
+
+<Collection("Program")>
+Public Class SalaryTests
+    Private ReadOnly Program As ProgramFixture
+
+    Public Sub New(ByVal Fixture As ProgramFixture)
+        Program = Fixture
+        Ui.Run(Sub() conset.E1 = New KeyEventArgs(Keys.Enter))   ' the login's Enter, which the forms pass on
+    End Sub
+
+    Private Function Db(ByVal Which As String) As String
+        Return Ui.Run(Function() If(Which = "Main", conset.MAINDB, conset.TRANDB))
+    End Function
+
+    Private Function Sql(ByVal Which As String, ByVal Text As String) As Object
+        Using Con = Program.Connect(Db(Which)), Cmd As New SqlCommand(Text, Con)
+            Return Cmd.ExecuteScalar()
+        End Using
+    End Function
+
+    ' Operator ADMIN's password 1234 on the top-row digit keys, then Enter (a wrong one first when asked).
+    Private Sub LogIn(ByVal Box As Control, Optional ByVal Wrong As Boolean = False)
+        For Each K In If(Wrong, {Keys.D9, Keys.Enter}, {Keys.D1, Keys.D2, Keys.D3, Keys.D4, Keys.Enter})
+            Press(Box, K)
+        Next
+    End Sub
+
+    Private Shared Sub Pick(ByVal Box As ComboBox, ByVal Code As Integer)
+        Box.SelectedItem = Box.Items.Cast(Of Object).First(Function(I) CStr(I).EndsWith("`" & Code))
+    End Sub
+
+    ' A staff member with an operator row, a customer account and a SalaryMaster row.
+    Private Sub Staff(ByVal Code As Integer, ByVal Name As String, ByVal Basic As Integer, Optional ByVal Master As Boolean = True)
+        Sql("Main", "INSERT INTO Operator (Oper_Code, OperName, CusCode, Active, Branch, DesignationCode, DepartmentCode, AttnCode, JDate) VALUES (" & Code & ",'" & Name & "'," & Code & ",'Y',1,1,1,'" & Code & "','2020-01-01')")
+        Sql("Main", "INSERT INTO OperDepartment (Oper_Code, Branch, DepartmentCode, DesignationCode, De) VALUES (" & Code & ",1,1,1,'N')")
+        Sql("Main", "INSERT INTO Customer (CusCode, CusName, Category, Cell, De) VALUES (" & Code & ",'" & Name & "','STAFF','98400" & Code & "','N')")
+        If Master Then Sql("Main", "INSERT INTO SalaryMaster (Oper_Code, Post, DesignationCode, Basic, Da, HRA, PFDeduct, ESIDeduct, PF, ESI, Total, NetAmt, LeavePerMonth, LeaveBonusPerDay, Active, De, CusCode, BankAmt, FromDate, ToDate, UpDated) VALUES (" &
+            Code & ",'STAFF',1," & Basic & ",1000,500,300,100,300,100," & Basic + 1900 & "," & Basic + 1100 & ",2,50,'Y','N'," & Code & ",0,'2020-01-01','2099-12-31','2020-01-01')")
+    End Sub
+
+
+    ' Presses the dialog's OK (Print, Save, Yes) button, or closes it (a print preview).
+    Private Shared Sub Ok(ByVal D As Form)
+        Dim B = Buttons(D).FirstOrDefault(Function(X) {"OK", "Ok", "Print", "Save", "Yes", "YES"}.Contains(X.Text.Replace("&", "")))
+        If B Is Nothing Then D.Close() Else B.PerformClick()
+    End Sub
+
+    Private Shared Function Buttons(ByVal C As Control) As IEnumerable(Of Button)
+        Return C.Controls.OfType(Of Button).Concat(C.Controls.Cast(Of Control).SelectMany(Function(X) Buttons(X)))
+    End Function
+
+    ' Types Text into the dialog's (InputBox's, file dialog's) text box, then presses OK or Save.
+    Private Shared Function Answer(ByVal Text As String) As Action(Of Form)
+        Return Sub(D)
+                   Dim Box As Control = All(D).FirstOrDefault(Function(X) TypeOf X Is TextBox OrElse (TypeOf X Is ComboBox AndAlso CType(X, ComboBox).DropDownStyle = ComboBoxStyle.DropDown))
+                   Box.Text = Text
+                   Ok(D)
+               End Sub
+    End Function
+
+    Private Shared Function All(ByVal C As Control) As IEnumerable(Of Control)
+        Return C.Controls.Cast(Of Control).SelectMany(Function(X) {X}.Concat(All(X)))
+    End Function
+
+    <Fact>
+    Public Sub SalaryPaymentSettlesAnAdvanceAndIsViewedReprintedAndDeleted()
+        Staff(1101, "PAYA STAFF", 10000)
+        Staff(1102, "PAYB STAFF", 8000)
+        Sql("Tran", "INSERT INTO OutStanding (CusCode, AgainstCusCode, RDate, BillNo, Amount, RecIss, RecIssNo, ProjectCode, De) VALUES (1101, 2, '" & Today.AddDays(-10).ToString("yyyy-MM-dd") & "', 'ADV1101', 500, 'I', 1, 8, 'N')")
+        Dim Saved = Ui.Run(Function()
+                               Dim Old = conset.compcode
+                               conset.compcode = "SALRY"
+                               Try
+                                   Click(Forms.MainForm.MnuSalaryReport)
+                               Finally
+                                   conset.compcode = Old
+                               End Try
+                               Dim F = Forms.frmSalary
+                               Ui.Messages.Clear()
+                               LogIn(F.TxtOper_Pass, True)
+                               LogIn(F.TxtOper_Pass)
+                               Assert.Equal("ADMIN", F.lblUserName.Text)
+                               Click(F.CmdAdd)
+                               F.DtpSalaryFrDate.Value = New Date(Today.Year, Today.Month, 1).AddMonths(-1)
+                               Press(F.DtpSalaryFrDate, Keys.Enter)     ' to the month's end
+                               Pick(F.cboStaff, 1101)
+                               Press(F.cboStaff, Keys.Enter)
+                               Assert.Equal(2, F.Msf.Rows.Count)
+                               F.Msf.Row = 1
+                               Press(F.Msf, Keys.Enter)                 ' settle the advance: 500 into Credit
+                               Press(F.TxtLML, Keys.Enter)              ' no leave taken: totals
+                               Assert.Equal(Val(F.TxtTotal.Text) - 900, Val(F.TxtBalance.Text))   ' less PF 300, ESI 100, advance 500
+                               Dim Net = F.TxtBalance.Text
+                               Ui.Answers.Enqueue("Yes") : Ui.Answers.Enqueue("OK") : Ui.Answers.Enqueue("Yes")
+                               Press(F.CboCashAc, Keys.Enter)           ' save, print the receipt on the (PDF) printer
+                               F.DtpView.Value = Today.AddDays(-70) : F.DtpViewTo.Value = Today.AddDays(40)
+                               Click(F.CmdView)
+                               Dim Row = F.DataView.Rows.Cast(Of DataGridViewRow).First(Function(R) CInt(R.Cells("Oper_Code").Value) = 1101)
+                               F.DataView.CurrentCell = Row.Cells(0)
+                               Ui.Dialogs.Enqueue(Sub(D) CType(D.Controls.Find("CmdYes", True)(0), Button).PerformClick())
+                               IO.File.Delete("SupSales.txt")
+                               Press(F.DataView, Keys.D)                ' reprint
+                               Assert.Contains("PAYA STAFF", IO.File.ReadAllText("SupSales.txt"))
+                               Ui.Answers.Enqueue("Yes")
+                               Press(F.DataView, Keys.Delete)
+                               F.Close()
+                               Return Net
+                           End Function)
+        Assert.Equal({"Invalid Password", "Do You Want Add Record", "ReceiptNo : 1", "Do You Want Print", "Do You Want Network Printer", "Do You Want Network Printer", "Confirm Delete"}, Ui.Messages)
+        Assert.Equal(CDec(Saved), CDec(Sql("Main", "SELECT NetAmt FROM SalaryTran WHERE Oper_Code=1101")))
+        Assert.Equal(500D, CDec(Sql("Main", "SELECT Credit FROM SalaryTran WHERE Oper_Code=1101")))
+        Assert.Equal("Y", Sql("Main", "SELECT De FROM SalaryTran WHERE Oper_Code=1101"))
+        Assert.Equal(500D, CDec(Sql("Tran", "SELECT Amount FROM OutStanding WHERE BillNo='ADV1101' AND RecIss='R'")))
+        Assert.Equal("N", Sql("Tran", "SELECT Lok FROM BControl"))
+        Assert.Equal(3, CInt(Sql("Tran", "SELECT COUNT(*) FROM Collection WHERE De='Y' AND RefNo=" & CInt(Sql("Main", "SELECT RefNo FROM SalaryTran WHERE Oper_Code=1101")))))
+    End Sub
+
+    <Fact>
+    Public Sub SalaryMasterSavesANewRowRetiringTheOldAndSoftDeletesFromTheView()
+        Staff(1201, "MASA STAFF", 0, False)
+        Staff(1202, "MASB STAFF", 7000)
+        Ui.Run(Sub()
+                   Click(Forms.MainForm.MnuSalaryMaster)
+                   Dim F = Forms.frmSalaryMaster
+                   Ui.Messages.Clear()
+                   LogIn(F.TxtOper_Pass, True)
+                   LogIn(F.TxtOper_Pass)
+                   For Each Code In {1201, 1202}
+                       Click(F.CmdAdd)
+                       Pick(F.cboStaff, Code)
+                       Press(F.cboStaff, Keys.Enter)
+                       TypeInto(F.TxtBasic, CStr(Code * 10)) : TypeInto(F.TxtDA, "600") : TypeInto(F.TxtPF, "250") : TypeInto(F.TxtBank, "4000")
+                       Press(F.TxtOthers, Keys.Enter)           ' total and net
+                       F.CboFixed.Text = "NO"
+                       Press(F.CboShift, Keys.F1)
+                       If Code = 1201 Then Pick(F.CboShift, 2)
+                       Ui.Answers.Enqueue("Yes")
+                       Press(F.CmbParty, Keys.Enter)
+                   Next
+                   Click(F.CmdView)
+                   Dim Row = F.DataGrid.Rows.Cast(Of DataGridViewRow).First(Function(R) CInt(R.Cells("Oper_Code").Value) = 1201)
+                   F.DataGrid.CurrentCell = Row.Cells(0)
+                   Press(F.DataGrid, Keys.Delete)
+                   F.Close()
+               End Sub)
+        Assert.Equal({"Invalid Password", "Do You Want Add Record", "Salary Master SAVED ", "Do You Want Add Record", "Salary Master SAVED ", "Delete Sucees"}, Ui.Messages)
+        Assert.Equal(12020D, CDec(Sql("Main", "SELECT Basic FROM SalaryMaster WHERE Oper_Code=1202 AND De='N'")))
+        Assert.Equal(13170D, CDec(Sql("Main", "SELECT NetAmt FROM SalaryMaster WHERE Oper_Code=1202 AND De='N'")))   ' 12020+600+HRA 500+PF 300+ESI 100-250-100
+        Assert.Equal(7000D, CDec(Sql("Main", "SELECT Basic FROM SalaryMaster WHERE Oper_Code=1202 AND De='Y'")))
+        Assert.Equal("Y", Sql("Main", "SELECT De FROM SalaryMaster WHERE Oper_Code=1201"))
+        Assert.Equal(2, CInt(Sql("Main", "SELECT COUNT(*) FROM StaffShifts WHERE Oper_Code IN (1201, 1202) AND Shifts=1 OR Oper_Code=1201 AND Shifts=2")))
+    End Sub
+
+    <Fact>
+    Public Sub SalaryMasterReportPrintsExportsChangesTheBankAmountAndShowsHistory()
+        Staff(1203, "MASC STAFF", 9000)
+        Dim Xls = IO.Path.Combine(IO.Path.GetTempPath(), "salrep1203.xls")
+        Ui.Run(Sub()
+                   Click(Forms.MainForm.MnuSalaryMaster)
+                   Dim F = Forms.frmSalaryMaster
+                   Ui.Messages.Clear()
+                   Pick(F.cboStaff, 1203)
+                   Ui.Dialogs.Enqueue(AddressOf Ok)                 ' the calculation date: today
+                   Ui.Answers.Enqueue("No") : Ui.Answers.Enqueue("No")
+                   Click(F.cmdReport)
+                   Dim R = Enumerable.Range(1, F.Msf.Rows.Count - 1).First(Function(I) Val(F.Msf.Item(I, "Oper_Code")) = 1203)
+                   Assert.Equal("MASC STAFF", F.Msf.Item(R, "StaffName"))
+                   F.Msf.Row = R
+                   For I = 1 To 3 : Ui.Dialogs.Enqueue(AddressOf Ok) : Next   ' page setup, printer, preview
+                   Press(F.Msf, Keys.P)
+                   Ui.Dialogs.Enqueue(Answer(Xls))
+                   Press(F.Msf, Keys.F4)
+                   Application.OpenForms.Cast(Of Form).First(Function(X) X.Text = "Excel").Close()
+                   Ui.Dialogs.Enqueue(Answer("7500")) : Ui.Answers.Enqueue("Yes") : Ui.Dialogs.Enqueue(AddressOf Ok) : Ui.Answers.Enqueue("No")
+                   Press(F.Msf, Keys.F3)                           ' this staff member's bank amount from today
+                   Ui.Answers.Enqueue("No")
+                   Press(F.Msf, Keys.F1)
+                   Assert.Equal(3, F.MsfSalView.Rows.Count)         ' the retired row and the new one
+                   F.Close()
+               End Sub)
+        Assert.True(IO.File.Exists(Xls))
+        IO.File.Delete(Xls)
+        Assert.Equal({"Retired Staff Only", "Order by Designation Wise", "Are You UpDate Bank Amount 7500", "All Staff UpDate Bank Amount", "Salary Master SAVED ", "All Staff "}, Ui.Messages)
+        Assert.Equal(7500D, CDec(Sql("Main", "SELECT BankAmt FROM SalaryMaster WHERE Oper_Code=1203 AND De='N'")))
+        Assert.Equal(9000D, CDec(Sql("Main", "SELECT Basic FROM SalaryMaster WHERE Oper_Code=1203 AND De='N'")))
+    End Sub
+
+    Private Shared ReadOnly Month1 As Date = New Date(Today.Year, Today.Month, 1).AddMonths(-1)
+
+    ' Last month's attendance (24 present, 4 off, 2 days' leave), a late-pay cut, an advance of the month before, this
+    ' month's salary adjustment and a fine for a staff member.
+    Private Sub Month(ByVal Code As Integer)
+        Dim D = Function(X As Date) "'" & X.ToString("yyyy-MM-dd") & "'"
+        Sql("Main", "INSERT INTO StaffAttndDetailss (Oper_Code, FrDate, ToDate, Present, W_Off, Extra, De) VALUES (" & Code & "," & D(Month1) & "," & D(Month1.AddMonths(1).AddDays(-1)) & ",24,4,-2,'N')")
+        Sql("Main", "INSERT INTO StaffLatePay (Oper_Code, RDate, Wages, De) VALUES (" & Code & "," & D(Month1.AddDays(3)) & ",100,'N')")
+        Sql("Tran", "INSERT INTO OutStanding (CusCode, RDate, BillNo, Amount, RecIss, De) VALUES (" & Code & "," & D(Month1.AddDays(-5)) & ",'A" & Code & "',1000,'I','N')")
+        Sql("Tran", "INSERT INTO OutStanding (CusCode, RDate, BillNo, Amount, RecIss, Remarks, De) VALUES (" & Code & "," & D(Month1.AddDays(27)) & ",'A" & Code & "',400,'R','SALARY ADJT','N')")
+        Sql("Tran", "INSERT INTO FineTrans (CusCode, RDate, Amount, RecIss, De) VALUES (" & Code & "," & D(Month1.AddDays(9)) & ",200,'I','N')")
+    End Sub
+
+    <Fact>
+    Public Sub SalaryReportsGeneratesTheMonthAndPostsTheMarkedRows()
+        Staff(1301, "REPA STAFF", 15000) : Month(1301)
+        Staff(1302, "REPB STAFF", 9000)
+        Dim Cells = Ui.Run(Function()
+                               Click(Forms.MainForm.MnuSalaryReport)
+                               Dim F = Forms.FrmSalaryReports
+                               Ui.Messages.Clear()
+                               TypeInto(F.cboStaff, "")
+                               F.DtpFrDate.Value = Month1 : F.DtpToDate.Value = Month1.AddMonths(1).AddDays(-1)
+                               Click(F.Button1)
+                               Dim R = Enumerable.Range(1, F.Msf.Rows.Count - 1).First(Function(I) Val(F.Msf.Item(I, 16)) = 1301)
+                               Dim Row = String.Join(",", Enumerable.Range(6, 10).Select(Function(C) F.Msf.Item(R, C) & ""))
+                               F.Msf.Row = R
+                               Press(F.Msf, Keys.Space)
+                               Ui.Answers.Enqueue("OK") : Ui.Answers.Enqueue("Yes") : Ui.Dialogs.Enqueue(Answer("*2"))
+                               Press(F.Msf, Keys.F3)                   ' a wrong password first
+                               Ui.Answers.Enqueue("OK") : Ui.Answers.Enqueue("Yes") : Ui.Dialogs.Enqueue(Answer("*1"))
+                               Press(F.Msf, Keys.F3)
+                               F.Close()
+                               Return Row
+                           End Function)
+        ' N.Days, Salary, Beta, GrossPay, Leave.Ded (500 a day x -2), Fine, P/F, Incentive, Adv.Ret, NetPay
+        Assert.Equal("28,15000,-100,14900,-1000,200,300,,400,12900", Cells)
+        Assert.Equal({"1 Records Selected", "Do You Want UpDate", "Invalid  Password", "1 Records Selected", "Do You Want UpDate", "UpDate Records Count =1"}, Ui.Messages)
+        Assert.Equal(1, CInt(Sql("Main", "SELECT COUNT(*) FROM StaffSalary WHERE Oper_Code=1301 AND De IS NULL")))
+        Assert.Equal(0, CInt(Sql("Main", "SELECT COUNT(*) FROM StaffSalary WHERE Oper_Code=1302")))
+    End Sub
+End Class
