@@ -11,7 +11,7 @@ Partial Public Class FrmAdd
                 ' row. File number 1 is fixed and closed at the end.
                 FileOpen(1, SKCurDir & "\SupSalPrint.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
                 PrintLine(1, "RefNo" & Space(7) & ":" & Val(.Item("RefNo", .CurrentRow.Index).Value()))
-                PrintLine(1, "RecIssNo" & Space(4) & ":" & Val(.Item("REcIssNo", .CurrentRow.Index).Value()))
+                PrintLine(1, "RecIssNo" & Space(4) & ":" & Val(.Item("RecIssNo", .CurrentRow.Index).Value()))
                 PrintLine(1, "BillType" & Space(4) & ":" & "I")
                 PrintLine(1, "YearControl" & Space(1) & ":" & Trim(.Item("YearControl", .CurrentRow.Index).Value()))
                 PrintLine(1, "BillDate" & Space(4) & ":" & Format(.Item("RDate", .CurrentRow.Index).Value(), "dd/MMM/yyyy"))

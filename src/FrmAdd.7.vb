@@ -194,7 +194,7 @@ Partial Public Class FrmAdd
         ' when no customer matches.
         S = "Select Cuscode,RDate,convert(varchar, Rdate, 103) RecDate,convert(varchar, Billdate, 103) BillDate," & _
 "Amount,RecIss,(Select Top 1 CusName from " & MAINDB & ".Dbo.Customer where cuscode=o.cuscode) CusName," & _
-"RecIssno,ChqNo,ChqDate,YearControl,RefNo,CashCounterCode,Branch,Node_Id,Remarks,Remark1,Flag,BType" & _
+"RecIssNo,ChqNo,ChqDate,YearControl,RefNo,CashCounterCode,Branch,Node_Id,Remarks,Remark1,Flag,BType" & _
 " from FineTrans O where isnull(de,'')<>'Y' and Rdate between '" & Format(DtpView.Value, "dd/MMM/yyyy") & "' and '" & _
 Format(DtpViewTo.Value, "dd/MMM/yyyy") & "' and RecPay='M' and RecIss='R' and EntryPoint='ADD TRANS' "
 

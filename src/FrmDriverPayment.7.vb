@@ -72,7 +72,7 @@ Partial Public Class FrmDriverPayment
 
         ' Lists only rows with RecPay 'P', flag 'DRI' and de not 'Y'. BETWEEN includes both end
         ' dates. RecDate is style 103, dd/mm/yyyy, for display.
-        Str = "Select Cuscode,RDate,convert(varchar, Rdate, 103) RecDate,BillDate,Amount,RecIss,(Select Top 1 OperName from " & MAINDB & ".Dbo.Operator where cuscode=o.cuscode) CusName,RecIssno,ChqNo,ChqDate,YearControl,RefNo,CashCounterCode,Branch,Node_Id,Remarks,Remark1 from OutStanding O where isnull(de,'')<>'Y' and isnull(flag,'')='DRI'  and Rdate between '" & Format(DtpView.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpViewTo.Value, "dd/MMM/yyyy") & "' and RecPay='P' "
+        Str = "Select Cuscode,RDate,convert(varchar, Rdate, 103) RecDate,BillDate,Amount,RecIss,(Select Top 1 OperName from " & MAINDB & ".Dbo.Operator where cuscode=o.cuscode) CusName,RecIssNo,ChqNo,ChqDate,YearControl,RefNo,CashCounterCode,Branch,Node_Id,Remarks,Remark1 from OutStanding O where isnull(de,'')<>'Y' and isnull(flag,'')='DRI'  and Rdate between '" & Format(DtpView.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpViewTo.Value, "dd/MMM/yyyy") & "' and RecPay='P' "
         ' The bill range applies only when From is above zero. To is used as typed, so an empty To
         ' becomes 0 and the range matches no bill above 0.
         If Val(TxtSearchBillNo.Text) > 0 Then

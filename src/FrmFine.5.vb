@@ -233,7 +233,7 @@ Partial Public Class FrmFine
         & "convert(varchar, Billdate, 103) BillDate," _
         & "Amount,RecIss,(Select Top 1 CusName from " & MAINDB & ".Dbo.Customer where cuscode" & _
        "=o.cuscode) CusName" _
-        & ",RecIssno,ChqNo,ChqDate,YearControl,RefNo,CashCounterCode,Branch,Node_Id,Remarks,Remark1,Flag,BType from FineTrans O" _
+        & ",RecIssNo,ChqNo,ChqDate,YearControl,RefNo,CashCounterCode,Branch,Node_Id,Remarks,Remark1,Flag,BType from FineTrans O" _
         & " where isnull(de,'')<>'Y' and Rdate between '" & Format(DtpView.Value, "dd/MMM/yyyy") & "' and " _
         & "'" & Format(DtpViewTo.Value, "dd/MMM/yyyy") & "' and RecPay='M' " _
         & " and RecIss='I' and EntryPoint='FINE TRANS' "

@@ -12,7 +12,7 @@ Partial Public Class FrmFine
                 FileOpen(1, SKCurDir & "\SupSalPrint.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
                 ' Val turns a blank or non-numeric cell into 0.
                 PrintLine(1, "RefNo" & Space(7) & ":" & Val(.Item("RefNo", .CurrentRow.Index).Value))
-                PrintLine(1, "RecIssNo" & Space(4) & ":" & Val(.Item("REcIssNo", .CurrentRow.Index).Value))
+                PrintLine(1, "RecIssNo" & Space(4) & ":" & Val(.Item("RecIssNo", .CurrentRow.Index).Value))
                 PrintLine(1, "BillType" & Space(4) & ":" & "I")
                 PrintLine(1, "YearControl" & Space(1) & ":" & Trim(.Item("YearControl", .CurrentRow.Index).Value))
                 PrintLine(1, "BillDate" & Space(4) & ":" & Format(.Item("RDate", .CurrentRow.Index).Value, "dd/MMM/yyyy"))

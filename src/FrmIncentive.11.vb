@@ -18,7 +18,7 @@ Partial Public Class FrmIncentive
                 ' example, "RefNo" is 5 characters plus 7 spaces, and "YearControl" is 11
                 ' characters plus 1 space.
                 PrintLine(1, "RefNo" & Space(7) & ":" & Val(.Item("RefNo", .CurrentRow.Index).Value))
-                PrintLine(1, "RecIssNo" & Space(4) & ":" & Val(.Item("REcIssNo", .CurrentRow.Index).Value))
+                PrintLine(1, "RecIssNo" & Space(4) & ":" & Val(.Item("RecIssNo", .CurrentRow.Index).Value))
                 ' Bill type is always written as "I", whatever the row holds.
                 PrintLine(1, "BillType" + Space(4) + ":" + "I")
                 PrintLine(1, "YearControl" + Space(1) + ":" + Trim(.Item("YearControl", .CurrentRow.Index).Value))

@@ -27,7 +27,7 @@ Partial Public Class FrmOutStandingMulty
         ' raw for ordering, while style 103 gives dd/mm/yyyy display text.
         StrQ = "Select Cuscode,RDate,convert(varchar, Rdate, 103) RecDate,convert(varchar, Billdate, 103) BillDate," & _
             "Amount,RecIss,(Select Top 1 CusName from " & MAINDB & ".Dbo.Customer where cuscode=o.cuscode) CusName," & _
-            "RecIssno,ChqNo,ChqDate,YearControl,RefNo,CashCounterCode,Branch,Node_Id,Remarks,Remark1,Flag,BType from OutStanding O " & _
+            "RecIssNo,ChqNo,ChqDate,YearControl,RefNo,CashCounterCode,Branch,Node_Id,Remarks,Remark1,Flag,BType from OutStanding O " & _
             "where isnull(de,'')<>'Y' and Rdate between '" & Format(DtpView.Value, "dd/MMM/yyyy") & "' " & _
             "and '" & Format(DtpViewTo.Value, "dd/MMM/yyyy") & "' and RecPay='M' "
         ' The bill range applies only when the From number is above zero. A blank To reads as 0,

@@ -25,7 +25,7 @@ Partial Module conset
     Public FormCode, ViewCode, SeleProjectCode As Integer
     Public LicenseValidDays As Long, strwidth, strheight As Integer
     ' Passed as the event arguments when one handler calls another.
-    Public SKClick As New EventArgs, E1 As KeyEventArgs
+    Public SKClick As New EventArgs, E1 As New KeyEventArgs(Keys.Enter)
     Public StrToolTip As New ToolTip
     ' Values handed between a form and the dialog or form it opens.
     Public MsgMessage, MsgTitle, MsgShow, MsgReturn, MsgFocus As String
