@@ -65,7 +65,7 @@ Partial Class FrmOutStandingMulty
         Me.CboNode = New System.Windows.Forms.ComboBox
         Me.Label63 = New System.Windows.Forms.Label
         Me.DtpView = New System.Windows.Forms.DateTimePicker
-        Me.DataView = New System.Windows.Forms.DataGridView
+        Me.DataView = New System.Windows.Forms.DataGridView : NarrowColumns(Me.DataView)
         Me.Label64 = New System.Windows.Forms.Label
         Me.Label59 = New System.Windows.Forms.Label
         Me.ChkSummary = New System.Windows.Forms.CheckBox
