@@ -34,7 +34,7 @@ Partial Public Class FrmDriverPayment
         Loop
         FileClose(1)
 
-        Qry = "select (select Branch from " & mainDB & ".dbo.Branch where Branchcode=d.branch) BranchName,(select projectName from " & mainDB & ".dbo.project where projectcode=d.projectcode) ProjectName,projectcode,Remarks,Rdate,Cuscode,BillDate,Billno,Amount,RecIss,(select top 1 cusname from " & mainDB & ".dbo.customer where cuscode=d.cuscode) CusNAme from DPurchase D where refno=" & Val(vnobss) & " and RecIssNo=" & Val(RecNo) & " and yearcontrol='" & Replace(Trim(vyear), "'", "''") & "' and isnull(de,'')<>'D' and rdate='" & TranDate.ToString("dd/MMM/yyyy") & "' order by RecIss"
+        Qry = "select (select Branch from " & mainDB & ".dbo.Branch where Branchcode=d.branch) BranchName,(select projectName from " & mainDB & ".dbo.project where projectcode=d.projectcode) ProjectName,projectcode,Remarks,Rdate,Cuscode,BillDate,Billno,Amount,RecIss,(select top 1 cusname from " & mainDB & ".dbo.customer where cuscode=d.cuscode) CusNAme from Collection D where refno=" & Val(vnobss) & " and RecIssNo=" & Val(RecNo) & " and yearcontrol='" & Replace(Trim(vyear), "'", "''") & "' and isnull(de,'')<>'D' and rdate='" & TranDate.ToString("dd/MMM/yyyy") & "' order by RecIss"
         S = SKDATA(Qry, TranCon)
         FileOpen(1, SKCurDir + "\" + "ISSPrint.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
 
