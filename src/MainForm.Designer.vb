@@ -171,7 +171,7 @@ Partial Class MainForm
         Me.MnuRelease = New System.Windows.Forms.MenuItem
         Me.MenuItem223 = New System.Windows.Forms.MenuItem
         Me.MnuHelpFile = New System.Windows.Forms.MenuItem
-        Me.DataProduct = New System.Windows.Forms.DataGridView
+        Me.DataProduct = New System.Windows.Forms.DataGridView : NarrowColumns(Me.DataProduct)
         Me.DtpServerDate = New System.Windows.Forms.DateTimePicker
         Me.DtpFrDate = New System.Windows.Forms.DateTimePicker
         Me.DtpToDate = New System.Windows.Forms.DateTimePicker
