@@ -217,4 +217,134 @@ Public Class PaymentTests
         Assert.Equal({"Allow Branch Edit in With Out Summary Option", "Confirm Branch UpDate", "UpDate Success", "Confirm UpDate"}, Ui.Messages.Skip(Ui.Messages.Count - 6).Take(4))
         Assert.Equal("1,PB,Y,Type Change :", Rows(Kind, Code, "Branch,Flag,Edi,DelReason").Substring(0, 20))
     End Sub
+    ' The generator reads the savings (chit) company's databases that the code names for SRRM0; they are made here.
+    <Fact>
+    Public Sub IncentiveGeneratorPostsTheSelectedStaffBehindThePassword()
+        Staff(96, "620:GEN ILANGO", "621:GEN JAYA")
+        Dim Yy = Mid(conset.TRANDB, 6, 4), Day = "'" & Today.ToString("yyyy-MM-dd") & "'"
+        Using Con = Program.Connect("master")
+            Call New SqlCommand("CREATE DATABASE SRRI0MAIN;CREATE DATABASE SRRI0" & Yy, Con).ExecuteNonQuery()
+        End Using
+        Sql("SRRI0MAIN", "create table AgentMaster(AgentCode numeric(18,0),AgentName varchar(100));create table Operator(Oper_Code numeric(18,0),Oper_ShName varchar(50),CusCode numeric(18,0));create table Customer(CusCode numeric(18,0),AgentCode numeric(18,0));" &
+            "insert into AgentMaster values (5,'AGENT KANNAN');insert into Operator values (9,'GI',70);insert into Customer values (70,5)")
+        Sql("SRRI0" & Yy, "create table SavMaster(JDate datetime,Branch numeric(18,0),AgentCode numeric(18,0),Amount numeric(18,2),De varchar(10));insert into SavMaster values (" & Day & ",4,5,10000,'N')")
+        Sql(conset.MAINDB, "update Operator set Oper_ShName='GI' where Oper_Code=620;insert into StaffAttnd(Oper_Code,ADate,De) values (620," & Day & ",'N'),(621," & Day & ",'N')")
+        Dim Listed = "", Viewed = ""
+        Ui.Messages.Clear()
+        Ui.Run(Sub()
+                   Click(Forms.MainForm.MnuIncentive)
+                   Dim F = Forms.FrmIncentive
+                   conset.compcode = "SRRM0"
+                   Try
+                       Click(F.CmdIncentive)
+                       F.DtpFrDate.Value = Today.AddDays(-1) : F.DtpToDate.Value = Today
+                       Click(F.CmdGenerate)
+                       Sql(conset.MAINDB, "insert into ParamControl(ParamCode,ParamLong) values ('SAVINGSCODE',8)")
+                       Click(F.CmdGenerate)
+                       Dim G = F.MsfIncentive
+                       Listed = G.Item(Row(G, "Details", "CHIT"), "Name") & "/" & G.Item(Row(G, "Name", "GEN ILANGO [ GI ]"), "CommAmt")
+                       For R = 1 To G.Rows.Count - 1
+                           If G.Item(R, "Name") & "" Like "GEN *" Then G.Row = R : Press(G, Keys.Space)
+                       Next
+                       For Each Password In {"1234", "*1"}
+                           Answer("Yes")
+                           Ui.Dialogs.Enqueue(Sub(D)
+                                                  CType(D, FrmMsgBox).TxtInput.Text = Password : CType(D, FrmMsgBox).CmdOk.PerformClick()
+                                              End Sub)
+                           Press(G, Keys.F3)
+                       Next
+                       Click(F.cmdViewI)
+                       Viewed = G.Item(Row(G, "Name", "GEN JAYA"), "TOTAL") & ""
+                   Finally
+                       conset.compcode = "KPAYR"
+                   End Try
+                   F.Close()
+               End Sub)
+        Assert.Equal({"Please Set SAVINGSCODE in ParamControl", "Do You Want UpDate", "Invalid  Password", "Do You Want UpDate", "UpDate Success"}, Ui.Messages)
+        Assert.Equal("AGENT KANNAN [ GI ]/5000", Listed)
+        Assert.Equal("5000", Viewed)
+        Assert.Equal("5000.00,AUTO-GENERAL STAFF,R", Rows("INCENTIVE", 621))
+    End Sub
+
+    ' Drivers' bata bills (OutStanding, flag DRI, owed to the driver) as the travels billing leaves them, with the
+    ' travels bill of the first; Code's bill TB<Code>a has 100 paid of 500, TB<Code>b 300 open.
+    Private Sub Driver(ByVal Code As Integer, ByVal Name As String)
+        Staff(1, Code & ":" & Name)
+        Dim D = "'" & Today.AddDays(-5).ToString("yyyy-MM-dd") & "'", B = "'TB" & Code
+        Sql(conset.TRANDB, "insert into OutStanding(CusCode,AgainstCusCode,RDate,BillDate,BillNo,Amount,RefNo,RecIssNo,YearControl,InvoiceNo,ProjectCode,Flag,RecIss,De) values " &
+            "(" & Code & ",7," & D & "," & D & "," & B & "a',500,90,1,'1','T-1',9,'DRI','R','N'),(" & Code & ",7," & D & "," & D & "," & B & "a',100,91,2,'1','T-1',9,'DRI','I','N'),(" & Code & ",7," & D & "," & D & "," & B & "b',300,92,3,'1','T-2',9,'DRI','R','N');" &
+            "insert into TravelsBill(BillNo,RDate,RefNo,RecIssNo,YearControl,CusCode,StartPlace,endPlace,KM,De) values (" & B & "a'," & D & ",90,1,'1'," & Code & ",'CHENNAI','MADURAI',460,'N')")
+    End Sub
+
+    ' Picks the driver, pays every open bill in cash and prints the receipt once.
+    Private Shared Sub PayDriver(ByVal Name As String, ByVal Remarks As String, Optional ByVal Look As Action = Nothing)
+        Dim F = Forms.FrmDriverPayment
+        Click(F.CmdAdd)
+        Pick(F.CmbParty, Name) : Press(F.CmbParty, Keys.Enter)
+        If Look IsNot Nothing Then Look()
+        For R = 1 To F.Msf.Rows.Count - 1
+            F.Msf.Row = R : Press(F.Msf, Keys.Enter)
+        Next
+        Press(F.Msf, Keys.Multiply) : Press(F.CboColl, Keys.Enter) : Press(F.TxtAmount, Keys.Enter)
+        TypeInto(F.TxtRemarks, Remarks)
+        Answer("Yes", "", "Yes")
+        Press(F.TxtRemarks, Keys.Enter)
+    End Sub
+
+    <Fact>
+    Public Sub DriverPaymentPaysTheOpenBillsAndPrintsTheReceipt()
+        Driver(630, "DRIVER KUMAR")
+        Dim Issue = Val(Sql(conset.MAINDB, "select OutStandIssueNo from CashCounter where CashCounterCode=1")), Ref = Val(Sql(conset.TRANDB, "select RefNo from BControl"))
+        Dim Bills = "", Detail = "", Paid = ""
+        Ui.Messages.Clear()
+        Ui.Run(Sub()
+                   Click(Forms.MainForm.MnuCarToken)
+                   Dim F = Forms.FrmDriverPayment
+                   Click(F.CmdAdd) : Press(F.CmbParty, Keys.Enter)
+                   PayDriver("DRIVER KUMAR", "BATA SETTLED", Sub()
+                                                               Bills = String.Join(";", Enumerable.Range(1, F.Msf.Rows.Count - 1).Select(Function(R) F.Msf.Item(R, 7) & "=" & F.Msf.Item(R, 5)))
+                                                               F.Msf.Row = 1 : Click(F.Msf) : Press(F.Msf, Keys.S)
+                                                               Detail = F.LstDetails.Items.Count & "/" & F.C1FlexGrid2.Visible & "/" & Enumerable.Range(0, F.C1FlexGrid2.Rows.Count).Any(Function(R) F.C1FlexGrid2.Item(R, 0) & "" Like "*CHENNAI*") & "/" & (F.MSf1.Rows.Count - F.MSf1.Rows.Fixed)
+                                                           End Sub)
+                   Paid = F.CmbParty.Items.Cast(Of Object).Any(Function(I) I.ToString().StartsWith("DRIVER KUMAR")).ToString()
+                   F.Close()
+               End Sub)
+        Assert.Equal("Party Name Invalid", Ui.Messages(0))
+        Assert.Equal("TB630a=400.00;TB630b=300.00", Bills)
+        Assert.Equal("2/True/True/1", Detail)
+        Assert.Equal("False", Paid)
+        Using Con = Program.Connect(conset.TRANDB)
+            Assert.Equal(2, CInt(New SqlCommand("select count(*) from OutStanding where CusCode=630 and RecIss='I' and RecPay='P' and Flag='DRI' and EntryPoint='DriverBataPayment' and RecIssNo=" & Issue + 1 & " and RefNo=" & Ref + 1 & " and Amount in (400,300)", Con).ExecuteScalar()))
+            Assert.Equal(700, Val(New SqlCommand("select sum(Amount) from Collection where TCusCode=630 and CusCode=1 and RecIss='R'", Con).ExecuteScalar()))
+        End Using
+        Assert.Equal(Issue + 1, Val(Sql(conset.MAINDB, "select OutStandIssueNo from CashCounter where CashCounterCode=1")))
+        Dim Slip = IO.File.ReadAllText("ISSPrint.txt")
+        Assert.Contains("DRIVER BATA", Slip) : Assert.Contains("700.00", Slip) : Assert.Contains("BATA SETTLED", Slip)
+    End Sub
+
+    <Fact>
+    Public Sub DriverPaymentListSearchAndSoftDeleteWithAReason()
+        Driver(640, "DRIVER LAKSHMAN")
+        Dim Found = -1, Listed = -1
+        Ui.Messages.Clear()
+        Ui.Run(Sub()
+                   Click(Forms.MainForm.MnuCarToken)
+                   Dim F = Forms.FrmDriverPayment
+                   F.TxtSearch.Text = "DRIVER LAK"
+                   Found = F.DataSearch.Rows.Cast(Of DataGridViewRow).Count(Function(R) R.Cells("Name").Value & "" = "DRIVER LAKSHMAN")
+                   PayDriver("DRIVER LAKSHMAN", "TO BE CANCELLED")
+                   Click(F.CmdView)
+                   PickRow(F.DataView, "CusName", "DRIVER LAKSHMAN")
+                   Answer("Yes") : Reply("WRONG") : Press(F.DataView, Keys.Delete)
+                   Answer("Yes") : Reply("PAID TWICE BY MISTAKE") : Press(F.DataView, Keys.Delete)
+                   Listed = F.DataView.Rows.Cast(Of DataGridViewRow).Count(Function(R) R.Cells("CusName").Value & "" = "DRIVER LAKSHMAN")
+                   F.Close()
+               End Sub)
+        Assert.Equal(1, Found)
+        Assert.Contains("Reason Minimum 10 Letters", Ui.Messages)
+        Assert.Equal(0, Listed)
+        Using Con = Program.Connect(conset.TRANDB)
+            Assert.Equal("2/3", New SqlCommand("select cast((select count(*) from OutStanding where CusCode=640 and De='Y' and DelReason='PAID TWICE BY MISTAKE') as varchar)+'/'+cast((select count(*) from Collection where TCusCode=640 and De='Y') as varchar)", Con).ExecuteScalar())
+        End Using
+    End Sub
 End Class
