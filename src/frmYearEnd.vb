@@ -65,8 +65,7 @@ Public Class frmYearEnd
                 Next
             Next
             If Val(MasterRun("Select count(*) from sksunyear where FromDate=@P0", NewFrDate)) = 0 Then
-                Dim Rno As Object = MasterRun("Select isnull(max(Rno),0)+1 from sksunyear")
-                MasterRun("Insert into sksunyear(Rno,FromDate,ToDate,Active) values (@P0,@P1,@P2,'Y')", Rno, NewFrDate, NewToDate)
+                MasterRun("Insert into sksunyear(FromDate,ToDate,Active) values (@P0,@P1,'Y')", NewFrDate, NewToDate)
             End If
             MsgBox("Year End Finished " & NewName(TRANDB))
         Catch ex As Exception

@@ -8,7 +8,7 @@ CREATE TABLE AgentMaster (
   AgentCode numeric(18,0), BR1 varchar(10), DeDated datetime, DeTime datetime, Edidated datetime,
   EdiTime datetime, Transfered varchar(10));
 CREATE TABLE AreaMaster (
-  Active varchar(10), AreaCode numeric(18,0), AreaName varchar(100));
+  Active varchar(10), AreaCode numeric(18,0), AreaName varchar(100), De varchar(10));
 CREATE TABLE Attnd (
   MCode numeric(18,0), Adate datetime, ASLNO numeric(18,2), ATime datetime, AIFlg varchar(10),
   AInOut varchar(10), AFLAG varchar(10), ART_TIME numeric(18,2), ART_SHF numeric(18,2), SHFLAG varchar(10),
@@ -18,12 +18,12 @@ CREATE TABLE BackUpDataBases (
   UpStaff numeric(18,0), UpStatus varchar(50), Reason varchar(500), Release varchar(10), Active varchar(10),
   LEndTime1 datetime);
 CREATE TABLE BankMaster (
-  Active varchar(10), BankAcCode numeric(18,0), BankName varchar(100));
+  Active varchar(10), BankAcCode numeric(18,0), BankName varchar(100), De varchar(10));
 CREATE TABLE Branch (
   Active varchar(10), Branch varchar(100), BranchCode numeric(18,0), Cell varchar(50), CompCode varchar(20),
-  Email1 varchar(100), Flag varchar(10), ServerName varchar(100));
+  De varchar(10), Email1 varchar(100), Flag varchar(10), ServerName varchar(100));
 CREATE TABLE CashCounter (
-  Active varchar(10), BranchCode numeric(18,0), CashCounter varchar(100), CashCounterCode numeric(18,0),
+  Active varchar(10), BranchCode numeric(18,0), CashCounter varchar(100), CashCounterCode numeric(18,0), De varchar(10),
   Node_Id varchar(20), OutStandIssueNo numeric(18,0), OutStandReceiptNo numeric(18,0));
 CREATE TABLE Code (
   AgentCode numeric(18,0), CusCode numeric(18,0), Operator numeric(18,0));
@@ -109,7 +109,7 @@ CREATE TABLE OperDepartment (
   DeStaff numeric(18,0), DeTime datetime, Edidated datetime, EdiStaff numeric(18,0), EdiTime datetime,
   Transfered varchar(10));
 CREATE TABLE ParamControl (
-  ParamCode varchar(50), ParamLong numeric(18,2), ParamText varchar(500));
+  Active varchar(10), De varchar(10), ParamCode varchar(50), ParamLong numeric(18,2), ParamText varchar(500));
 CREATE TABLE Params (
   Active varchar(10), Area varchar(100), BloodGroup varchar(100), Category varchar(100), City varchar(100), Remarks varchar(100),
   Code numeric(18,0), IssBranch varchar(100), Member varchar(100), Occupation varchar(100), PinCode varchar(50),
@@ -147,7 +147,7 @@ CREATE TABLE SecurityMast (
   Access varchar(10), Active varchar(10), UpStaff numeric(18,0), UpDated datetime, UpTime datetime,
   Edi varchar(10), De varchar(10), MainMenuName varchar(100), SubMenuName varchar(100), MenuName varchar(100));
 CREATE TABLE Shifts (
-  ShiftCode numeric(18,0), ShiftName varchar(100));
+  Active varchar(10), De varchar(10), ShiftCode numeric(18,0), ShiftName varchar(100));
 CREATE TABLE sksunyear (
   Rno int IDENTITY(1,1) PRIMARY KEY, Active varchar(10), FromDate datetime, ToDate datetime);
 CREATE TABLE SMSTable (
