@@ -44,7 +44,7 @@ Partial Friend Class reportform
             app.Workbooks.Open(PreviousFile)
             app.Visible = True
         ElseIf e.KeyCode = System.Windows.Forms.Keys.F2 Then
-            MsgBox("No Of Records [ " & LstAll.Items.Count - 1 & " ]")
+            MsgBox("No Of Records [ " & LstAll.Items.Count & " ]")
         ElseIf e.KeyCode = System.Windows.Forms.Keys.Space Then
             ' Space needs at least one selected item, and only the first selected one is toggled.
             Cnt = LstAll.SelectedItems(0).Index

@@ -252,7 +252,9 @@ Friend Class Rw
     ' A value next to a date or a number takes that type, as SQL Server converts it ('' is 1900-01-01 or 0).
     Function AsType(t As String, e As ScalarExpression, text As String) As String
         If t = "date" Then Return DateWrap(e, text)
+        Dim d As Decimal
         If t = "num" AndAlso TypeOf e Is StringLiteral AndAlso CType(e, StringLiteral).Value.Trim() = "" Then Return "0"
+        If t = "num" AndAlso TypeOf e Is StringLiteral AndAlso Decimal.TryParse(CType(e, StringLiteral).Value, Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, d) Then Return d.ToString(Globalization.CultureInfo.InvariantCulture)
         Return text
     End Function
 
@@ -425,7 +427,7 @@ Friend Class Rw
         Add(t, Function()
                    Dim l As String = Nothing, a As String = Nothing, b As String = Nothing
                    Dim ty1 = Cmp(t.FirstExpression, t.SecondExpression, l, a)
-                   If ty1 = "date" Then b = DateWrap(t.ThirdExpression, Sq(t.ThirdExpression)) Else b = Sq(t.ThirdExpression)
+                   b = AsType(ty1, t.ThirdExpression, Sq(t.ThirdExpression))
                    Return "(" & l & ") COLLATE NOCASE " & If(t.TernaryExpressionType = BooleanTernaryExpressionType.NotBetween, "NOT ", "") & "BETWEEN " & a & " AND " & b
                End Function)
     End Sub

@@ -131,6 +131,7 @@ Public Class SqlServerStandInTests
             Assert.Equal("RAMU-1|6|0|4", One(c, "select Name + '-' + convert(varchar, Code) + '|' + convert(varchar, BillNo + Code) + '|' + convert(varchar, isnull((select Amt from Staff where Code = 3), 0)) + '|' + str(len(Name), 1) from Staff where Code = 1"))
             Assert.Equal(1, One(c, "select count(*) from Staff where name = 'ramu' and Name like 'r%'"))
             Assert.Equal(2, One(c, "select count(*) from Staff where RDate between '01/04/2026' and '02/Apr/2026'"))
+            Assert.Equal(1, One(c, "select count(*) from Staff where month(RDate) between '04' and '05' and day(RDate) = '01'"))
             Assert.Equal("3,2,1", String.Join(",", Table(c, "select Code from Staff order by RDate desc").Rows.Cast(Of DataRow).Select(Function(x) x(0))))
             Assert.Equal("01/04/2026 01 Apr 2026 09:05:00 20260401 2026/04/01 01-04-2026", One(c, "select convert(varchar, RDate, 103) + ' ' + convert(varchar(11), RDate, 106) + ' ' + convert(varchar, InTime, 108) + ' ' + convert(varchar, RDate, 112) + ' ' + convert(varchar, RDate, 111) + ' ' + convert(varchar, RDate, 105) from Staff where Code = 1"))
             Dim r = Table(c, "select datediff(day, RDate, '10/04/2026') A, datepart(weekday, RDate) B, datename(month, RDate) C, year(RDate) * 100 + month(RDate) D, day(dateadd(day, 30, RDate)) E, LTrim(Right(CONVERT(VARCHAR(20), InTime, 100), 7)) F, dateadd(mi, 5, InTime) G from Staff order by Code").Rows

@@ -246,6 +246,103 @@ Public Class StartAndUtilityTests
         Assert.Equal(1, Sql("KPAYRMAIN", "select count(*) from SecurityMast where Oper_Code=86 and ControlCode='MnuOperatorLogRelease' and MainMenuName='FILE'"))
     End Sub
 
+    Private Shared Customers As Boolean
+
+    ''' <summary>Two customers with family members (birthdays in April, weddings in May), and one deleted customer.</summary>
+    Private Sub AddCustomers()
+        If Customers Then Return
+        Customers = True
+        Sql("KPAYRMAIN", "insert into Customer (CusCode,CusName,Sof,Cof,DoorNo,Add1,Add2,Add3,Area,City,PinCode,Phone,Cell,Category,Email,De) values " &
+            "(801,'R8 ALPHA','R8 SOF','R8 COF','R8D1','R8 ADD1','R8 ADD2','R8 ADD3','R8 AREA','R8CITY','600001','R8PH1','9876500801','R8CAT','alpha@r8.test','N')," &
+            "(802,'R8 BETA',NULL,NULL,NULL,'R8 MAIN ST',NULL,NULL,NULL,'R8TOWN',NULL,NULL,'9876500802','R8CAT',NULL,'N'),(803,'R8 GONE','R8 GONE SOF',NULL,NULL,NULL,NULL,NULL,NULL,'R8GONECITY',NULL,NULL,NULL,NULL,NULL,'Y');" &
+            "insert into CustomerDetails (CusCode,Person,PersonName,DateOfBirth,WeddingDate,De) values (801,'SON','R8 SON','1990-04-10','2015-05-20','N')," &
+            "(801,'WIFE','R8 WIFE','1985-07-01','2015-05-21','N'),(802,'SELF','R8 BETA','1980-04-15',NULL,'N'),(803,'SELF','R8 GONE','1980-04-12',NULL,'N')")
+    End Sub
+
+    <Fact>
+    Public Sub AddressReportListsTheValuesOfItsKind()
+        AddCustomers()
+        Dim Kinds = {("MnuNameWise", 1, "R8 ALPHA"), ("MnuSofWise", 2, "R8 SOF"), ("MnuCofWise", 3, "R8 COF"), ("MnuDoorNoWise", 4, "R8D1"), ("MnuAddress1Wise", 5, "R8 ADD1"),
+                     ("MnuAddress2Wise", 6, "R8 ADD2"), ("MnuAddress3Wise", 7, "R8 ADD3"), ("MnuAreaWise", 8, "R8 AREA"), ("MnuCityWise", 9, "R8CITY"), ("MnuPhoneNoWise", 10, "R8PH1"),
+                     ("MnuCellNoWise", 11, "9876500801"), ("MnuCategoryWise", 12, "R8CAT"), ("MnuBirthDateWise", 13, "R8CITY"), ("MnuWeddingDateWise", 14, "R8CITY"),
+                     ("MnuPersonalDetails", 18, "R8 ALPHA"), ("MnuWedBirthReport", 19, "R8TOWN")}
+        Ui.Run(Sub()
+                   Dim Items = Leaves(Forms.MainForm.SKMainMenu.MenuItems).ToDictionary(Function(I) CStr(I.Tag))
+                   For Each K In Kinds
+                       Click(Items(K.Item1))
+                       Dim R = Forms.reportform, Names = R.LstName.Items.Cast(Of ListViewItem).Select(Function(I) I.Text).ToList()
+                       Assert.Equal(K.Item2, Forms.MainForm.rep)
+                       Assert.Equal("ALL", Names(0))
+                       Assert.Contains(K.Item3, Names)
+                       Assert.DoesNotContain(Names, Function(N) N.StartsWith("R8 GONE") OrElse N = "R8GONECITY")
+                       Assert.Equal(K.Item2 >= 13 AndAlso K.Item2 <> 18, R.FrameDate.Visible)
+                       Click(R.cmdExit)
+                       Assert.False(R.Visible)
+                   Next
+               End Sub)
+    End Sub
+
+    ''' <summary>Opens the report of Menu, ticks the cities and lists the family dates between From and To.</summary>
+    Private Shared Function DateReport(ByVal Menu As MenuItem, ByVal From As Date, ByVal [To] As Date, ParamArray Cities() As String) As reportform
+        Click(Menu)
+        Dim R = Forms.reportform
+        For Each I As ListViewItem In R.LstName.Items
+            I.Checked = Cities.Contains(I.Text)
+        Next
+        R.DtpFrDate.Value = From : R.DtpToDate.Value = [To]
+        Press(R.LstName, Keys.Enter)
+        Press(R.DtpFrDate, Keys.Enter)
+        Press(R.DtpToDate, Keys.Enter)
+        Return R
+    End Function
+
+    Private Shared Function Listed(ByVal R As reportform) As String
+        Return String.Join("|", R.LstAll.Items.Cast(Of ListViewItem).Select(Function(I) I.SubItems(1).Text & "," & I.SubItems(7).Text & "," & I.SubItems(14).Text & If(I.Checked, ",X", "")))
+    End Function
+
+    <Fact>
+    Public Sub BirthdayAndWeddingListsChooseByCityAndDateAndQueueGreetings()
+        AddCustomers()
+        Dim Y = Today.Year
+        Ui.Run(Sub()
+                   Dim M = Forms.MainForm
+                   Ui.Messages.Clear()
+                   Dim R = DateReport(M.MnuBirthDateWise, New Date(Y, 4, 1), New Date(Y, 5, 31))
+                   Assert.Equal({"Please Select Any Option"}, Ui.Messages)
+                   R = DateReport(M.MnuBirthDateWise, New Date(Y, 4, 1), New Date(Y, 5, 31), "R8CITY")
+                   Assert.Equal("R8 SON,10/Apr/1990,B", Listed(R))
+                   Assert.Equal("R8 SON", R.Msf(1, 1))
+                   R = DateReport(M.MnuWeddingDateWise, New Date(Y, 5, 20), New Date(Y, 5, 20), "R8CITY", "R8TOWN")
+                   Assert.Equal("R8 SON,20/May/2015,W", Listed(R))
+                   R = DateReport(M.MnuWedBirthReport, New Date(Y, 4, 11), New Date(Y, 5, 31), "R8CITY", "R8TOWN")
+                   Assert.Equal("R8 BETA,15/Apr/1980,B|R8 SON,20/May/2015,W|R8 WIFE,21/May/2015,W", Listed(R))
+                   Press(R.LstAll, Keys.A)
+                   Assert.Equal("R8 BETA,15/Apr/1980,B,X|R8 SON,20/May/2015,W,X|R8 WIFE,21/May/2015,W,X", Listed(R))
+                   Ui.Messages.Clear()
+                   Press(R.LstAll, Keys.F2)
+                   Press(R.LstAll, Keys.R)
+                   R.LstAll.Items(1).Selected = True
+                   Press(R.LstAll, Keys.Space)
+                   Assert.Equal("R8 BETA,15/Apr/1980,B|R8 SON,20/May/2015,W,X|R8 WIFE,21/May/2015,W", Listed(R))
+                   Press(R.LstAll, Keys.A)
+                   TypeInto(R.TxtSMSmsg, "Happy birthday R8") : TypeInto(R.TxtWedMsg, "Happy wedding day R8")
+                   Click(R.cmdSMS)
+                   Ui.Answers.Enqueue("Yes") : Ui.Answers.Enqueue("Yes")
+                   Ui.Dialogs.Enqueue(Sub(D)
+                                          D.Controls.OfType(Of TextBox).First().Text = "R8 season offer"
+                                          D.Controls.OfType(Of Button).First(Function(B) B.Text = "OK").PerformClick()
+                                      End Sub)
+                   Press(R.LstAll, Keys.C)
+                   Assert.Equal({"No Of Records [ 3 ]", "Finished SMS Send", "Are You Send SMS"}, Ui.Messages.Take(3))
+                   Assert.Contains("Message Length 15", Ui.Messages(3))
+                   Assert.Equal("[3] SMS SEND Kindly Start SMS in File Menu", Ui.Messages(4))
+                   Click(R.cmdExit)
+               End Sub)
+        Assert.Equal(1, Sql("KPAYRMAIN", "select count(*) from SMSTable where Mobile='9876500802' and Message='HAPPY BIRTHDAY R8' and Send='N' and Node_Id='0001' and CusCode=802"))
+        Assert.Equal(2, Sql("KPAYRMAIN", "select count(*) from SMSTable where Mobile='9876500801' and Message='HAPPY WEDDING DAY R8' and Send='N'"))
+        Assert.Equal(3, Sql("KPAYRMAIN", "select count(*) from SMSTable where Message='R8 season offer' and Send='N'"))
+    End Sub
+
     ''' <summary>Lets MainForm's clock show the logged-in operator, as it does once the login enables it.</summary>
     Private Shared Sub ShowUser()
         Ui.Run(Sub() Forms.MainForm.Timer1.Enabled = True)
