@@ -343,6 +343,79 @@ Public Class StartAndUtilityTests
         Assert.Equal(3, Sql("KPAYRMAIN", "select count(*) from SMSTable where Message='R8 season offer' and Send='N'"))
     End Sub
 
+    Private Shared Sub PressOk()
+        Ui.Dialogs.Enqueue(Sub(D) D.Controls.OfType(Of Button).First(Function(B) B.Text = "OK").PerformClick())
+    End Sub
+
+    <Fact>
+    Public Sub ReportGridExportsPrintsAndWritesAddressesAndStickers()
+        AddCustomers()
+        Dim Xls = Path.Combine(Program.Folder, "r8report.xls"), AddressFile = Path.Combine(Program.Folder, "Address.Txt")
+        Dim Pages As New Dictionary(Of String, Integer) From {{"grid", 0}, {"cards", 0}, {"dates", 0}}
+        Ui.Run(Sub()
+                   Dim R = DateReport(Forms.MainForm.MnuBirthDateWise, New Date(Today.Year, 4, 1), New Date(Today.Year, 5, 31), "R8CITY", "R8TOWN")
+                   AddHandler R.Msf.PrintParameters.PrintDocument.PrintPage, Sub(S, E) Pages("grid") += 1
+                   AddHandler R.SKPrint.PrintPage, Sub(S, E) Pages("cards") += 1
+                   AddHandler R.SKPrint1.PrintPage, Sub(S, E) Pages("dates") += 1
+                   Press(R.LstAll, Keys.A)
+                   Ui.Dialogs.Enqueue(Sub(D)
+                                          D.Controls.OfType(Of ComboBox).First(Function(C) C.Text = "").Text = Xls
+                                          D.Controls.OfType(Of Button).First(Function(B) B.Text = "Save").PerformClick()
+                                      End Sub)
+                   Press(R.LstAll, Keys.F4)
+                   Application.OpenForms.Cast(Of Form).Single(Function(W) W.Text = "Excel").Close()
+                   Ui.Answers.Enqueue("Yes")
+                   Press(R.LstAll, Keys.Control Or Keys.P)
+                   Press(R.LstAll, Keys.Control Or Keys.P)
+                   Assert.Contains("S/o.R8 SOF", File.ReadAllLines(AddressFile))
+                   Assert.Contains("9876500801   R8PH1", File.ReadAllLines(AddressFile))
+                   Press(R.LstAll, Keys.S)
+                   Assert.True(R.PanelStickerPrint.Visible)
+                   Click(R.CmdStickerPrint)
+                   Assert.Equal(Chr(18) & LSet("Mr/Mrs.R8 BETA", 40) & Space(6) & LSet("Mr/Mrs.R8 ALPHA", 40), File.ReadAllLines(AddressFile)(0))
+                   Assert.Equal(Chr(18) & LSet("R8 MAIN ST", 40) & Space(6) & LSet("R8D1, R8 ADD1", 40), File.ReadAllLines(AddressFile)(1))
+                   Ui.Answers.Enqueue("Yes") : PressOk()
+                   Click(R.CmdStickerPrint)
+                   PressOk()
+                   Press(R.LstAll, Keys.G)
+                   PressOk()
+                   Press(R.LstAll, Keys.I)
+                   Click(R.cmdExit)
+               End Sub)
+        Using S As New FileStream(Xls, FileMode.Open)
+            Dim Sheet = New NPOI.HSSF.UserModel.HSSFWorkbook(S).GetSheet("ADDRESSREPORT")
+            Dim Rows = Enumerable.Range(0, Sheet.LastRowNum + 1).Select(Function(I) String.Join(",", Sheet.GetRow(I).Cells.Select(Function(C) C.ToString()))).ToList()
+            Assert.Equal(2, Rows.Count)
+            Assert.Contains("R8 BETA,", Rows(0)) : Assert.Contains("R8 SON,", Rows(1))
+        End Using
+        Assert.Equal(1, Pages("grid"))
+        Assert.Equal(3, Pages("cards"))
+        Assert.Equal(2, Pages("dates"))
+    End Sub
+
+    <Fact>
+    Public Sub GreetingsMailIsRefusedByAServerWithoutTls()
+        AddCustomers()
+        Using Mail As New SmtpServer
+            Sql("KPAYRMAIN", "update ParamControl set ParamText='" & Mail.Port & "' where ParamCode='EMAILSERVERPORTNO'")
+            Try
+                Ui.Run(Sub()
+                           Dim R = DateReport(Forms.MainForm.MnuBirthDateWise, New Date(Today.Year, 4, 1), New Date(Today.Year, 5, 31), "R8CITY", "R8TOWN")
+                           Press(R.LstAll, Keys.A)
+                           Ui.Messages.Clear()
+                           Click(R.cmdemail)
+                           Click(R.cmdExit)
+                       End Sub)
+            Finally
+                Sql("KPAYRMAIN", "update ParamControl set ParamText='2525' where ParamCode='EMAILSERVERPORTNO'")
+            End Try
+            Assert.Equal(2, Ui.Messages.Count)
+            Assert.Contains("SmtpException", Ui.Messages(0))
+            Assert.Equal("Finished EMAIL Send", Ui.Messages(1))
+            Assert.Empty(Mail.Mails)
+        End Using
+    End Sub
+
     ''' <summary>Lets MainForm's clock show the logged-in operator, as it does once the login enables it.</summary>
     Private Shared Sub ShowUser()
         Ui.Run(Sub() Forms.MainForm.Timer1.Enabled = True)
