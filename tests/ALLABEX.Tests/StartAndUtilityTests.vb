@@ -416,6 +416,104 @@ Public Class StartAndUtilityTests
         End Using
     End Sub
 
+    Private Shared ReadOnly BackDb As String = "KPAYRBK" & Right(CStr(If(Today.Month > 3, Today.Year, Today.Year - 1)), 2) & Right(CStr(If(Today.Month > 3, Today.Year + 1, Today.Year)), 2)
+
+    Private Shared Sub PickRow(ByVal Grid As DataGridView, ByVal Column As String, ByVal Value As String)
+        Grid.CurrentCell = Grid.Rows.Cast(Of DataGridViewRow).Single(Function(R) CStr(R.Cells(Column).Value) = Value).Cells(0)
+    End Sub
+
+    Private Shared Function Column(ByVal Grid As DataGridView, ByVal Name As String) As String
+        Return String.Join("|", Grid.Rows.Cast(Of DataGridViewRow).Where(Function(R) Not R.IsNewRow).Select(Function(R) CStr(R.Cells(Name).Value)))
+    End Function
+
+    <Fact>
+    Public Sub AuthenticationApprovesAndRejectsPendingRequests()
+        Sql(BackDb, "delete from Authentication; insert into Authentication (Oper_Code,Details,AgentName,Node_Id,InsertDate,InsertTime,AcceptYN) values " &
+            "(1,'R8 DISCOUNT 5%','R8 AGENT','0001','2026-04-02','10:00:00','N'),(1,'R8 CREDIT 2000','R8 AGENT','0001','2026-04-03','11:00:00',NULL),(1,'R8 OLD','R8 AGENT','0001','2026-04-01','09:00:00','Y')")
+        Ui.Run(Sub()
+                   Click(Forms.MainForm.MnuAuthentication)
+                   Dim F = Forms.FrmAuthentication
+                   Click(F.CmdGenerate)
+                   Assert.Equal("R8 DISCOUNT 5%|R8 CREDIT 2000", Column(F.DataProduct, "Details"))
+                   PickRow(F.DataProduct, "Details", "R8 DISCOUNT 5%")
+                   Press(F.DataProduct, Keys.Y)
+                   Assert.Equal("R8 CREDIT 2000", Column(F.DataProduct, "Details"))
+                   Ui.Messages.Clear()
+                   PickRow(F.DataProduct, "Details", "R8 CREDIT 2000")
+                   PressOk()
+                   Press(F.DataProduct, Keys.R)
+                   Assert.Equal({"Invalid Reason"}, Ui.Messages)
+                   Ui.Dialogs.Enqueue(Sub(D)
+                                          D.Controls.OfType(Of TextBox).First().Text = "R8 over limit"
+                                          D.Controls.OfType(Of Button).First(Function(B) B.Text = "OK").PerformClick()
+                                      End Sub)
+                   Press(F.DataProduct, Keys.R)
+                   Assert.Equal("", Column(F.DataProduct, "Details"))
+                   F.Close()
+               End Sub)
+        Assert.Equal("Y", Sql(BackDb, "select AcceptYN from Authentication where Details='R8 DISCOUNT 5%' and AcceptDate is not null"))
+        Assert.Equal("R|R8 over limit", Sql(BackDb, "select AcceptYN + '|' + RejectReason from Authentication where Details='R8 CREDIT 2000'"))
+    End Sub
+
+    <Fact>
+    Public Sub PendingMessagesShowFromTheTrayAndAreMarkedDone()
+        Sql(BackDb, "delete from LANVALIOMessage; insert into LANVALIOMessage (Message,Node_Id,InsertDate,InsertTime,Adjt) values ('R8 SALARY READY','0001','2026-04-02','10:00:00','N')," &
+            "('R8 CALL OFFICE','0001','2026-04-03','10:00:00',NULL),('R8 OTHER NODE','0002','2026-04-03','10:00:00',NULL),('R8 SEEN','0001','2026-04-01','10:00:00','Y')")
+        Ui.Run(Sub()
+                   Dim M = Forms.MainForm
+                   M.VISIBLES()
+                   Assert.True(M.LANVALIOMessages.Visible)
+                   Assert.Equal("LANVALIO SOFTWARE MESSAGE [ 2 ]", M.LANVALIOMessages.Text)
+                   Click(M.LANVALIOMessages.ContextMenu.MenuItems(0))
+                   Dim F = Forms.FrmPendingMessages
+                   Assert.Equal("R8 SALARY READY|R8 CALL OFFICE", Column(F.DataProduct, "Details"))
+                   PickRow(F.DataProduct, "Details", "R8 SALARY READY")
+                   Press(F.DataProduct, Keys.A)
+                   Assert.Equal("R8 CALL OFFICE", Column(F.DataProduct, "Details"))
+                   F.Close()
+                   Assert.Equal("LANVALIO SOFTWARE MESSAGE [ 1 ]", M.LANVALIOMessages.Text)
+               End Sub)
+        Assert.Equal("Y", Sql(BackDb, "select Adjt from LANVALIOMessage where Message='R8 SALARY READY' and AdjtDate is not null"))
+        Sql(BackDb, "update LANVALIOMessage set Adjt='Y'")
+        Ui.Run(Sub() Forms.MainForm.VISIBLES())
+    End Sub
+
+    <Fact>
+    Public Sub LogReleaseUnlocksAnOperatorWithASupervisorsPassword()
+        Sql("KPAYRMAIN", "insert into Operator (Oper_Code,OperName,OperPass,Active,Lok) values (87,'R8LOCKED','x','Y','Y'),(88,'R8FREE','x','Y','')")
+        Ui.Run(Sub()
+                   Click(Forms.MainForm.MnuOperatorLogRelease)
+                   Dim F = Forms.FrmOperLogRelease
+                   Ui.Messages.Clear()
+                   For Each Try_ In {("R8LOCKED`87", "9999"), ("R8LOCKED`87", "1234"), ("R8FREE`88", "1234")}
+                       F.CboOperator.Text = Try_.Item1
+                       Press(F.CboOperator, Keys.Enter)
+                       F.TxtOper_Pass.Focus()
+                       TypeKeys(F.TxtOper_Pass, Try_.Item2)
+                       Press(F.TxtOper_Pass, Keys.Enter)
+                   Next
+                   Assert.Equal({"Invalid Password", "Log Released", "This User [ R8FREE ] Not Exist in Log"}, Ui.Messages)
+                   Click(F.CmdExit)
+               End Sub)
+        Assert.Equal("", Sql("KPAYRMAIN", "select isnull(Lok,'') from Operator where Oper_Code=87"))
+        Assert.Equal(1, Sql("KPAYRMAIN", "select count(*) from OperatorLog where Oper_Code=87 and Remarks='LOGRELEASE' and ReleaseOper_Code=1"))
+    End Sub
+
+    <Fact>
+    Public Sub FindReturnsThePickedEntryOrNothing()
+        Ui.Run(Sub()
+                   For Each Key In {Keys.Enter, Keys.Escape}
+                       Dim F = Forms.FrmFind
+                       F.CboFind.Items.AddRange({"R8 FIRST", "R8 SECOND"})
+                       F.Show()
+                       F.CboFind.Text = "R8 SECOND"
+                       Press(F.CboFind, Key)
+                       Assert.False(F.Visible)
+                       Assert.Equal(If(Key = Keys.Enter, "R8 SECOND", ""), conset.FindResult)
+                   Next
+               End Sub)
+    End Sub
+
     ''' <summary>Lets MainForm's clock show the logged-in operator, as it does once the login enables it.</summary>
     Private Shared Sub ShowUser()
         Ui.Run(Sub() Forms.MainForm.Timer1.Enabled = True)
