@@ -359,11 +359,13 @@ Partial Friend Class Session
 
     ' ---- maintenance ----
     Sub Backup(b As BackupDatabaseStatement)
-        Dim nm = If(b.DatabaseName.Identifier IsNot Nothing, b.DatabaseName.Identifier.Value, Txt(b.DatabaseName.ValueExpression.ToString()))
+        ' The name and the file come as text or as parameters (@db, @d0).
+        Dim Value = Function(e As ScalarExpression) If(TypeOf e Is VariableReference, Txt(Params(CType(e, VariableReference).Name.ToLowerInvariant())), TryCast(e, StringLiteral)?.Value)
+        Dim nm = If(b.DatabaseName.Identifier IsNot Nothing, b.DatabaseName.Identifier.Value, Value(b.DatabaseName.ValueExpression))
         Dim f = Store.Find(nm)
         If f Is Nothing Then Throw New SqlErr(911, "Database '" & nm & "' does not exist. Make sure that the name is entered correctly.")
-        Dim dev = TryCast(b.Devices(0).PhysicalDevice, StringLiteral)
-        Dim target = If(dev Is Nothing, f & ".bak", dev.Value).Replace("\"c, "/"c)
+        Dim dev = Value(b.Devices(0).PhysicalDevice)
+        Dim target = If(dev Is Nothing, f & ".bak", dev).Replace("\"c, "/"c)
         Store.Attach(f)
         Try
             If File.Exists(target) Then File.Delete(target)

@@ -174,6 +174,11 @@ Public Class SqlServerStandInTests
             Call New SqlCommand("ALTER DATABASE [P6] SET RECOVERY SIMPLE WITH NO_WAIT", c).ExecuteNonQuery()
             Call New SqlCommand("BACKUP DATABASE [P6] TO DISK = N'" & bak & "' with format, name='P6.bak'", c).ExecuteNonQuery()
             Assert.True(File.Exists(bak) AndAlso info.Any(Function(m) m.Contains("BACKUP DATABASE successfully processed")))
+            Using k As New SqlCommand("BACKUP DATABASE @db TO DISK = @d0 WITH INIT, STATS = 1", c)
+                k.Parameters.AddWithValue("@db", "P6") : k.Parameters.AddWithValue("@d0", bak & "2")
+                k.ExecuteNonQuery()
+            End Using
+            Assert.True(File.Exists(bak & "2"))
             Assert.Equal("P6_log", One(c, "SELECT NAME FROM SYSFILES WHERE FILEID = 2"))
             Assert.True(CInt(One(c, "select sum(size) As size from [P6]..sysFILES where groupid = 1")) > 0)
             Assert.Equal(2, Table(c, "DBCC SHRINKFILE(N'P6_log', 1)").Rows(0)("FileId"))

@@ -514,6 +514,56 @@ Public Class StartAndUtilityTests
                End Sub)
     End Sub
 
+    <Fact>
+    Public Sub BackUpKeepsItsListClearsLogsBacksUpCopiesAndClearsReportDatabases()
+        Dim Bak = Path.Combine(Program.Folder, "Backup"), Bak2 = Path.Combine(Program.Folder, "Backup2"), RepDb = BackDb.Replace("BK", "Rep")
+        Directory.CreateDirectory(Bak2)
+        Sql("KPAYRMAIN", "delete from BackUpDataBases")
+        Sql(RepDb, "create table R8Scratch (x int)")
+        Ui.Run(Sub()
+                   Click(Forms.MainForm.MnuDataBaseUtility)
+                   Dim F = Forms.FrmBackUp, Names = Function() F.CboDatabase.Items.Cast(Of ListViewItem).Select(Function(I) I.Text).ToList()
+                   Assert.Contains("KPAYRMAIN", Names())
+                   Assert.Contains(RepDb, Names())
+                   Press(F.CboDatabase, Keys.Control Or Keys.R)
+                   Ui.Messages.Clear()
+                   Click(F.cmdLogFileClear)
+                   Press(F.CboDatabase, Keys.Control Or Keys.R)
+                   Click(F.cmdBackUp)
+                   For Each I As ListViewItem In F.CboDatabase.Items
+                       I.Checked = I.Text = "KPAYRMAIN" OrElse I.Text = BackDb
+                   Next
+                   Press(F.CboDatabase, Keys.U)
+                   Click(F.cmdLogFileClear)
+                   Assert.Equal({"KPAYRMAIN", BackDb}.OrderBy(Function(N) N), Names())
+                   TypeInto(F.TxtFile, "")
+                   Click(F.cmdBackUp)
+                   TypeInto(F.TxtFile, Bak & "\") : TypeInto(F.TxtFile1, Bak2)
+                   Click(F.cmdBackUp)
+                   F.ChkOld.Checked = True : F.RadioDay.Checked = True
+                   Click(F.cmdBackUp)
+                   Ui.Dialogs.Enqueue(Sub(D)
+                                          D.Controls.OfType(Of TextBox).First().Text = "REPORT"
+                                          D.Controls.OfType(Of Button).First(Function(B) B.Text = "OK").PerformClick()
+                                      End Sub)
+                   Click(F.cmdTempFileClear)
+                   Ui.Dialogs.Enqueue(Sub(D)
+                                          D.Controls.OfType(Of TextBox).First().Text = "rep"
+                                          D.Controls.OfType(Of Button).First(Function(B) B.Text = "OK").PerformClick()
+                                      End Sub)
+                   Click(F.cmdTempFileClear)
+                   Assert.Equal({"First Select Database", "Select Database First", "UpDate Success", "Please Fill Path", "Process (1) Over", "Backup Sucessfully", "Process (1) Over", "Backup Sucessfully",
+                                 "Invalid Password", "Kindly Close Application in All System", "Clear Succes"}, Ui.Messages)
+                   F.Close()
+               End Sub)
+        Dim Day = Today.ToString("ddd", Globalization.CultureInfo.InvariantCulture)
+        For Each Name In {"Sk" & Day & "KPAYRMAIN.bak", "Sk" & Day & BackDb & ".bak", "KPAYRMAIN" & Today.Day & ".bak"}
+            Assert.True(File.Exists(Path.Combine(Bak, Name)) AndAlso File.Exists(Path.Combine(Bak2, Name)), Name)
+        Next
+        Assert.Equal("C", Sql("KPAYRMAIN", "select UpStatus from BackUpDataBases where DataBaseName='KPAYRMAIN' and Active='Y'"))
+        Assert.Equal(0, Sql(RepDb, "select count(*) from sysobjects where name='R8Scratch'"))
+    End Sub
+
     ''' <summary>Lets MainForm's clock show the logged-in operator, as it does once the login enables it.</summary>
     Private Shared Sub ShowUser()
         Ui.Run(Sub() Forms.MainForm.Timer1.Enabled = True)
