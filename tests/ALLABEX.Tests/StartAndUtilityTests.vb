@@ -564,6 +564,72 @@ Public Class StartAndUtilityTests
         Assert.Equal(0, Sql(RepDb, "select count(*) from sysobjects where name='R8Scratch'"))
     End Sub
 
+    ''' <summary>Marks with Space the rows of the SMS grid whose Mobile is one of Mobiles.</summary>
+    Private Shared Sub MarkSms(ByVal F As FrmSMS, ParamArray Mobiles() As String)
+        For R = 1 To F.Msf.Rows.Count - 1
+            If Mobiles.Contains(CStr(F.Msf(R, "Mobile"))) Then F.Msf.Row = R : Press(F.Msf, Keys.Space)
+        Next
+    End Sub
+
+    Private Shared Function SmsMobiles(ByVal F As FrmSMS) As String
+        Return String.Join("|", Enumerable.Range(1, F.Msf.Rows.Count - 1).Select(Function(R) CStr(F.Msf(R, "Mobile"))).Where(Function(M) M.StartsWith("98765009")).OrderBy(Function(M) M))
+    End Function
+
+    ''' <summary>The SMS sender, run as a company whose gateway it serves (SRR09): for any other code, KPAYR too, the
+    ''' loop says "Your Company Not Authorised" and ends the program.</summary>
+    <Fact>
+    Public Sub SmsSenderSendsPendingRowsMarksThemAndArchivesThem()
+        Dim Long_ = "R8 LONG " & New String("X"c, 160)
+        Sql("KPAYRMAIN", "insert into SMSTable (Message,Mobile,Send,Node_Id,InsertDate,InsertTime,UpStaff) values ('R8 HELLO','9876500901','N','0001','2026-04-01','10:00:00',1)," &
+            "('" & Long_ & "','9876500902','N','0001','2026-04-01','10:01:00',1),('R8 HELLO','9876500909','N','0001','2026-04-01','10:02:00',1),('R8 DROP','9876500903','N','0001','2026-04-01','10:03:00',1)")
+        Dim Proxy = Net.WebRequest.DefaultWebProxy, Was = conset.compcode
+        Using Gateway As New SmsGateway
+            Gateway.Reply = Function(Url) If(Url.Contains("9876500909"), "Invalid Number", "The messages has been sent. Message Id_" & Gateway.Requests.Count)
+            Net.WebRequest.DefaultWebProxy = New Net.WebProxy(Gateway.ProxyUrl)
+            conset.compcode = "SRR09"
+            Try
+                Ui.Run(Sub()
+                           Click(Forms.MainForm.MnuSMS)
+                           Dim F = Forms.FrmSMS
+                           Click(F.cmdPend)
+                           Assert.Equal("9876500901|9876500902|9876500903|9876500909", SmsMobiles(F))
+                           Ui.Messages.Clear()
+                           MarkSms(F, "9876500903")
+                           Press(F.Msf, Keys.Delete)
+                           Click(F.CmdStart)
+                       End Sub)
+                Ui.Wait(2500)
+                Ui.Run(Sub()
+                           Dim F = Forms.FrmSMS
+                           Click(F.CmdStop)
+                           Click(F.CmdSendSMS)
+                           Assert.Equal("9876500901|9876500902", SmsMobiles(F))
+                           Click(F.cmdError)
+                           Assert.Equal("9876500909", SmsMobiles(F))
+                           Press(F.Msf, Keys.Delete)
+                           MarkSms(F, "9876500909")
+                           Press(F.Msf, Keys.S)
+                           Forms.frmRENVARA.lblusercode.Text = "0"
+                           Click(F.cmdRemove)
+                           Forms.frmRENVARA.lblusercode.Text = "1"
+                           Ui.Answers.Enqueue("Yes")
+                           Click(F.cmdRemove)
+                           Assert.Equal({"Delete Finished", "Delete Allow Only Pending Records", "ReSend Finished", "You Are Not Authorised Kindly ReEnter Password", "Do You Want Clear the SMS Database", "Remove Succes"}, Ui.Messages)
+                           F.Close()
+                       End Sub)
+            Finally
+                conset.compcode = Was
+                Net.WebRequest.DefaultWebProxy = Proxy
+            End Try
+            Assert.Contains(Gateway.Requests, Function(U) U.StartsWith("http://www.smsjust.com/sms/user/urlsms.php?") AndAlso U.Contains("dest_mobileno=9876500901&message=R8%20HELLO&"))
+            Assert.Equal(2, Gateway.Requests.Where(Function(U) U.Contains("9876500902")).Count())
+        End Using
+        Assert.Equal("N|", Sql("KPAYRMAIN", "select Send + '|' + isnull(ErrMsg,'') from SMSTable where Mobile='9876500909'"))
+        Assert.Equal(0, Sql("KPAYRMAIN", "select count(*) from SMSTable where Mobile in ('9876500901','9876500902','9876500903')"))
+        Assert.Equal(3, Sql(BackDb, "select count(*) from SMSTable where Mobile in ('9876500901','9876500902','9876500903') and Transfered='Y'"))
+        Assert.Equal(1, Sql(BackDb, "select count(*) from SMSTable where Mobile='9876500903' and De='Y' and isnull(Send,'')='N'"))
+    End Sub
+
     ''' <summary>Lets MainForm's clock show the logged-in operator, as it does once the login enables it.</summary>
     Private Shared Sub ShowUser()
         Ui.Run(Sub() Forms.MainForm.Timer1.Enabled = True)
