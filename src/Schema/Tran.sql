@@ -129,7 +129,7 @@ CREATE TABLE WorkTran (
   DueMailSend varchar(10), DueSend varchar(10), DueTime datetime, Finisheddate datetime,
   FinishedPerson numeric(18,0), FinishedRemarks varchar(500), Finishedtime datetime,
   WorkBranchMailSend varchar(10), WorkDepartmentMailSend varchar(10), WorkMailSend varchar(10),
-  WorkSend varchar(10), WorkTime datetime);
+  WorkSend varchar(10), WorkTime datetime, RemainType varchar(10), RemainDays numeric(18,0));
 INSERT INTO BControl (Lok, RefNo, YearControl, SalaryPayNo, WorkTranID) VALUES
 ('N', 0, '1', 0, 0);
 INSERT INTO AcHeadMaster (CusCode, AcGroup, AcSubGroup, Branch, UpStaff, UpDated, Edi, De) VALUES

@@ -575,33 +575,51 @@ Public Class StartAndUtilityTests
         Return String.Join("|", Enumerable.Range(1, F.Msf.Rows.Count - 1).Select(Function(R) CStr(F.Msf(R, "Mobile"))).Where(Function(M) M.StartsWith("98765009")).OrderBy(Function(M) M))
     End Function
 
-    ''' <summary>The SMS sender, run as a company whose gateway it serves (SRR09): for any other code, KPAYR too, the
-    ''' loop says "Your Company Not Authorised" and ends the program.</summary>
+    ''' <summary>Runs Work as a company whose gateway the SMS sender serves, the SMS gateway stand-in answering Reply;
+    ''' returns the requests it got. (For any other code, KPAYR too, the sending loop says "Your Company Not Authorised"
+    ''' and ends the program.)</summary>
+    Private Shared Function AsSmsCompany(ByVal Code As String, ByVal Reply As Func(Of String, String), ByVal Work As Action) As List(Of String)
+        Dim Proxy = Net.WebRequest.DefaultWebProxy, Was = conset.compcode
+        Using Gateway As New SmsGateway With {.Reply = Reply}
+            Net.WebRequest.DefaultWebProxy = New Net.WebProxy(Gateway.ProxyUrl)
+            conset.compcode = Code
+            Try
+                Work()
+            Finally
+                conset.compcode = Was
+                Net.WebRequest.DefaultWebProxy = Proxy
+            End Try
+            Return Gateway.Requests
+        End Using
+    End Function
+
+    ''' <summary>Opens the SMS sender from its menu item and lets its loop run for a while.</summary>
+    Private Shared Sub RunSmsLoop(ByVal Before As Action(Of FrmSMS))
+        Ui.Run(Sub()
+                   Click(Forms.MainForm.MnuSMS)
+                   Before(Forms.FrmSMS)
+                   Click(Forms.FrmSMS.CmdStart)
+               End Sub)
+        Ui.Wait(2500)
+        Ui.Run(Sub() Click(Forms.FrmSMS.CmdStop))
+    End Sub
+
     <Fact>
     Public Sub SmsSenderSendsPendingRowsMarksThemAndArchivesThem()
         Dim Long_ = "R8 LONG " & New String("X"c, 160)
         Sql("KPAYRMAIN", "insert into SMSTable (Message,Mobile,Send,Node_Id,InsertDate,InsertTime,UpStaff) values ('R8 HELLO','9876500901','N','0001','2026-04-01','10:00:00',1)," &
             "('" & Long_ & "','9876500902','N','0001','2026-04-01','10:01:00',1),('R8 HELLO','9876500909','N','0001','2026-04-01','10:02:00',1),('R8 DROP','9876500903','N','0001','2026-04-01','10:03:00',1)")
-        Dim Proxy = Net.WebRequest.DefaultWebProxy, Was = conset.compcode
-        Using Gateway As New SmsGateway
-            Gateway.Reply = Function(Url) If(Url.Contains("9876500909"), "Invalid Number", "The messages has been sent. Message Id_" & Gateway.Requests.Count)
-            Net.WebRequest.DefaultWebProxy = New Net.WebProxy(Gateway.ProxyUrl)
-            conset.compcode = "SRR09"
-            Try
-                Ui.Run(Sub()
-                           Click(Forms.MainForm.MnuSMS)
-                           Dim F = Forms.FrmSMS
-                           Click(F.cmdPend)
-                           Assert.Equal("9876500901|9876500902|9876500903|9876500909", SmsMobiles(F))
-                           Ui.Messages.Clear()
-                           MarkSms(F, "9876500903")
-                           Press(F.Msf, Keys.Delete)
-                           Click(F.CmdStart)
-                       End Sub)
-                Ui.Wait(2500)
+        Dim Requests = AsSmsCompany("SRR09", Function(Url) If(Url.Contains("9876500909"), "Invalid Number", "The messages has been sent. Message Id_1"),
+            Sub()
+                RunSmsLoop(Sub(F)
+                               Click(F.cmdPend)
+                               Assert.Equal("9876500901|9876500902|9876500903|9876500909", SmsMobiles(F))
+                               Ui.Messages.Clear()
+                               MarkSms(F, "9876500903")
+                               Press(F.Msf, Keys.Delete)
+                           End Sub)
                 Ui.Run(Sub()
                            Dim F = Forms.FrmSMS
-                           Click(F.CmdStop)
                            Click(F.CmdSendSMS)
                            Assert.Equal("9876500901|9876500902", SmsMobiles(F))
                            Click(F.cmdError)
@@ -617,17 +635,40 @@ Public Class StartAndUtilityTests
                            Assert.Equal({"Delete Finished", "Delete Allow Only Pending Records", "ReSend Finished", "You Are Not Authorised Kindly ReEnter Password", "Do You Want Clear the SMS Database", "Remove Succes"}, Ui.Messages)
                            F.Close()
                        End Sub)
-            Finally
-                conset.compcode = Was
-                Net.WebRequest.DefaultWebProxy = Proxy
-            End Try
-            Assert.Contains(Gateway.Requests, Function(U) U.StartsWith("http://www.smsjust.com/sms/user/urlsms.php?") AndAlso U.Contains("dest_mobileno=9876500901&message=R8%20HELLO&"))
-            Assert.Equal(2, Gateway.Requests.Where(Function(U) U.Contains("9876500902")).Count())
-        End Using
+            End Sub)
+        Assert.Contains(Requests, Function(U) U.StartsWith("http://www.smsjust.com/sms/user/urlsms.php?") AndAlso U.Contains("dest_mobileno=9876500901&message=R8%20HELLO&"))
+        Assert.Equal(2, Requests.Where(Function(U) U.Contains("9876500902")).Count())
         Assert.Equal("N|", Sql("KPAYRMAIN", "select Send + '|' + isnull(ErrMsg,'') from SMSTable where Mobile='9876500909'"))
         Assert.Equal(0, Sql("KPAYRMAIN", "select count(*) from SMSTable where Mobile in ('9876500901','9876500902','9876500903')"))
         Assert.Equal(3, Sql(BackDb, "select count(*) from SMSTable where Mobile in ('9876500901','9876500902','9876500903') and Transfered='Y'"))
         Assert.Equal(1, Sql(BackDb, "select count(*) from SMSTable where Mobile='9876500903' and De='Y' and isnull(Send,'')='N'"))
+    End Sub
+
+    <Fact>
+    Public Sub SmsSenderMailsAndTextsTheDueWorkScheduleAndRollsItOn()
+        Dim TranDb = BackDb.Replace("BK", ""), Due = Now.AddHours(-2).ToString("yyyy-MM-dd HH:mm:ss"), Work = Now.AddHours(-1).ToString("yyyy-MM-dd HH:mm:ss")
+        Sql(TranDb, "insert into WorkTran (TranDate,DueDate,WorkDetail,DueTime,WorkTime,PersonMail,PersonMailID,PersonSMS,PersonCell,RemainType,UpStaff) values " &
+            "('" & Work & "','" & Due & "','R8 AUDIT','" & Due & "','" & Work & "','Y','r8boss@r8.test','Y','9876500951','D',1)")
+        Using Mail As New SmtpServer
+            Sql("KPAYRMAIN", "update ParamControl set ParamText='" & Mail.Port & "' where ParamCode='EMAILSERVERPORTNO'")
+            Dim Requests As List(Of String)
+            Try
+                Requests = AsSmsCompany("AEJ12", Function(Url) "<STATUS>OK</STATUS><MESSAGE>SENT</MESSAGE>", Sub() RunSmsLoop(Sub(F) Return))
+                Ui.Run(Sub() Forms.FrmSMS.Close())
+            Finally
+                Sql("KPAYRMAIN", "update ParamControl set ParamText='2525' where ParamCode='EMAILSERVERPORTNO'")
+            End Try
+            Assert.Equal(2, Mail.Mails.Count)
+            Assert.All(Mail.Mails, Sub(M)
+                                       Assert.Equal({"r8boss@r8.test"}, M.To)
+                                       Assert.Contains("Subject: WORK SCHEDULE", M.Data)
+                                       Assert.Contains("-R8 AUDIT By ADMIN", M.Data)
+                                   End Sub)
+            Assert.Equal(2, Requests.Where(Function(U) U.StartsWith("http://api.cutesms.in/sms.aspx?") AndAlso U.Contains("to=9876500951")).Count())
+        End Using
+        Assert.Equal(2, Sql("KPAYRMAIN", "select count(*) from SMSTable where Mobile='9876500951' and Send='Y' and Message like '%-R8 AUDIT By ADMIN'"))
+        Assert.Equal("YY", Sql(TranDb, "select DueSend + WorkSend from WorkTran where WorkDetail='R8 AUDIT' and DueTime='" & Due & "'"))
+        Assert.Equal(1, Sql(TranDb, "select count(*) from WorkTran where WorkDetail='R8 AUDIT' and DueTime=dateadd(day,1,'" & Due & "') and isnull(DueSend,'')=''"))
     End Sub
 
     ''' <summary>Lets MainForm's clock show the logged-in operator, as it does once the login enables it.</summary>
