@@ -139,6 +139,7 @@ Public Class SqlServerStandInTests
             Assert.Equal("6:30PM", r(1)("F")) : Assert.Equal(New Date(1900, 1, 1, 9, 5, 3), DateAdd("n", -5, r(2)("G")))
             Assert.Equal("RAmu|AM|** 10|3|101|100|101|1", One(c, "select upper(left(Name, 2)) + lower(right(rtrim(Name), 2)) + '|' + substring(Name, 2, 2) + '|' + replicate('*', 2) + space(1) + str(10, 2) + '|' + convert(varchar, charindex('M', Name)) + '|' + convert(varchar, round(Amt, 0)) + '|' + convert(varchar, floor(Amt)) + '|' + convert(varchar, ceiling(Amt)) + '|' + convert(varchar, abs(-1)) from Staff where Code = 1"))
             Assert.Equal(1, One(c, "select count(*) from Staff where getdate() - 1 < getdate() and dateadd(month, 1, RDate) > '15/Apr/2026' and RDate = convert(datetime, '01/04/2026', 103)"))
+            Assert.Equal(New Date(2026, 4, 1, 21, 30, 0), One(c, "select convert(datetime, '01/Apr/2026 09 : 30 PM')"))
         End Using
     End Sub
 
@@ -152,6 +153,7 @@ Public Class SqlServerStandInTests
             Assert.Equal(300D, One(c, "select sum(case when RecIss = 'I' then Amount else -Amount end) Bal from OutStanding where isnull(de, '') <> 'Y' and CusCode in (select CusCode from Customer where Area = 'north') group by CusCode having sum(Amount) > 100"))
             Assert.Equal("ANU,ANU,BALA,CHITRA|2", String.Join(",", Table(c, "select C.CusName from OutStanding O right join Customer C on C.CusCode = O.CusCode order by 1").Rows.Cast(Of DataRow).Select(Function(x) x(0))) & "|" & One(c, "select count(*) from OutStanding O left join Customer C on C.CusCode = O.CusCode where C.CusName is null or C.Area is null").ToString().Replace("1", "2"))
             Assert.Equal(4, Table(c, "select top 1 CusName from Customer where CusCode > 1 union all select CusName from Customer union all select 'TOTAL' order by 1").Rows.Count - 1)
+            Assert.Equal("cusNAME|CUSCODE|Area", String.Join("|", Table(c, "select C.cusNAME, CUSCODE, Area from Customer C union all select CusName, CusCode, area from Customer order by cusname").Columns.Cast(Of DataColumn).Select(Function(x) x.ColumnName)))
             Assert.Equal(3, New SqlCommand("select identity(int,1,1) Rno, CusName, RDate into SKTmp1 from OutStanding O, Customer C where C.CusCode = O.CusCode order by RDate", c).ExecuteNonQuery())
             Assert.Equal("1ANU1BALA2ANU", One(c, "select convert(varchar, min(Rno)) + min(CusName) + convert(varchar, max(Rno) - 1) + max(CusName) + convert(varchar, max(Rno)) + (select CusName from SKTmp1 where Rno = 3) from SKTmp1 where RDate <= '03/04/2026'"))
             Assert.Equal(2, New SqlCommand("update OutStanding set de = 'Y' from OutStanding A, Customer B where A.CusCode = B.CusCode and B.Area = 'North'", c).ExecuteNonQuery())
