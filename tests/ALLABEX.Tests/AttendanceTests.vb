@@ -363,4 +363,47 @@ Public Class AttendanceTests
         Assert.Equal(3, CInt(Scalar("select count(*) from SMSTable where Send='N' and Message like 'Staff Attnd Manual - ATTN ANAND IN %ON TIME By ADMIN'")))
         Assert.Equal(6, CInt(Scalar("select count(*) from SMSTable where Message like 'Staff Attnd OnDuty - ATTN BALU %CLIENT VISIT By ADMIN'")))
     End Sub
+    <Fact>
+    Public Sub AttendanceEntryViewPrintExcelFlipAndDeleteWithAReason()
+        Staff()
+        Dim D = Format(Today, "dd/MMM/yyyy"), Printed As New List(Of String), Xls As String = Nothing
+        Using Con = Program.Connect("KPAYRMAIN")
+            Call New SqlCommand("insert into StaffAttnd (Oper_Code,DesignationCode,InOut,AInOut,Shifts,ADate,ATime,Remarks,AutoManual,De) values " &
+                "(901,1,'I','I',1,'" & D & "','" & D & " 09:00 AM','ATTN V1','M','N'),(901,1,'I','I',1,'" & D & "','" & D & " 06:00 PM','ATTN V2','M','N')," &
+                "(902,1,'I','I',1,'" & D & "','" & D & " 09:30 AM','ATTN V3','M','N')", Con).ExecuteNonQuery()
+        End Using
+        Ui.Run(Sub()
+                   Click(Forms.MainForm.MnuAttendanceTransactions)
+                   Dim F = Forms.FrmAttendanceTran
+                   Login(F.TxtOper_Pass)
+                   F.DtpFrDate.Value = Today : F.DtpToDate.Value = Today : TypeInto(F.cboDepartment, "ATTN DEPT`91")
+                   Click(F.CmdView)
+                   Dim Rows = Enumerable.Range(1, F.DataGrid.Rows.Count - 1).Where(Function(R) CStr(F.DataGrid(R, "Details")).Contains("ATTN V")).ToList()
+                   Assert.Equal({"M   ATTN V1|9:00AM", "M   ATTN V2|6:00PM", "M   ATTN V3|9:30AM"}, Rows.Select(Function(R) F.DataGrid(R, "Details") & "|" & F.DataGrid(R, "Atn_Time")))
+                   Ui.Messages.Clear()
+                   F.DataGrid.Row = Rows(1)
+                   Press(F.DataGrid, Keys.O)
+                   Press(F.DataGrid, Keys.O)
+                   Assert.Equal("O", F.DataGrid(Rows(1), "InOu"))
+                   F.DataGrid.Row = Rows(2)
+                   Ui.Dialogs.Enqueue(Sub(B) B.Close())
+                   Press(F.DataGrid, Keys.Delete)
+                   Ui.Dialogs.Enqueue(Sub(B)
+                                          B.Controls.OfType(Of TextBox).First().Text = "ATTN WRONG ENTRY"
+                                          B.Controls.OfType(Of Button).First(Function(X) X.Text = "OK").PerformClick()
+                                      End Sub)
+                   Press(F.DataGrid, Keys.Delete)
+                   Assert.Equal({"Already Out", "Invalid Reason"}, Ui.Messages)
+                   Assert.DoesNotContain("M   ATTN V3", Enumerable.Range(1, F.DataGrid.Rows.Count - 1).Select(Function(R) CStr(F.DataGrid(R, "Details"))))
+                   Ui.Answers.Enqueue("Yes") : PrintInto(Printed)
+                   Press(F.DataGrid, Keys.P)
+                   Xls = SaveAs()
+                   Press(F.DataGrid, Keys.F4)
+                   F.Close()
+               End Sub)
+        Assert.StartsWith("ATTENDANCE-", Printed.Single())
+        Assert.Matches("^ATTENDANCE:Department,.*\|ATTN DEPT,ATTN ANAND,STAFF,.*,6:00PM,SHIFT-1,O,M   ATTN V2,", Sheet(Xls))
+        Assert.Equal("O|O", Scalar("select InOut + '|' + AInOut from StaffAttnd where Remarks='ATTN V2'"))
+        Assert.Equal("Y|ATTN WRONG ENTRY", Scalar("select De + '|' + DelReason from StaffAttnd where Remarks='ATTN V3'"))
+    End Sub
 End Class
