@@ -129,7 +129,7 @@ Partial Public Class FrmSalaryReports
 
                         dd = " BATA"
                         Strmyr = Strmyr & dd
-                        dd = IIf(Val(.Item(i, "NIGHTS") & "") = 0, "", Format(Val(.Item(i, "NIGHTS") & ""), "0.0") & " @ 5")
+                        dd = IIf(Val(.Item(i, "Incentive") & "") = 0, "", Format(Val(.Item(i, "Incentive") & ""), "0.0") & " @ 5")
                         Strmyr = Strmyr & dd
                         dd = ": " & IIf(Val(.Item(i, "BATAAMT") & "") = 0, "", Format(Val(.Item(i, "BATAAMT") & ""), "0"))
                         Strmyr = Strmyr & dd

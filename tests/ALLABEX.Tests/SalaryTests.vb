@@ -202,6 +202,14 @@ Public Class SalaryTests
         Sql("Tran", "INSERT INTO FineTrans (CusCode, RDate, Amount, RecIss, De) VALUES (" & Code & "," & D(Month1.AddDays(9)) & ",200,'I','N')")
     End Sub
 
+    ' Last month's salary as posted (F3) for a staff member: StaffSalary, StaffPerfomance and StaffESIPF rows.
+    Private Sub Posted(ByVal Code As Integer, ByVal Net As Integer)
+        Dim Period = "'" & Month1.ToString("yyyy-MM-dd") & "','" & Month1.AddMonths(1).AddDays(-1).ToString("yyyy-MM-dd") & "'"
+        Sql("Main", "INSERT INTO StaffSalary (Oper_Code, FrDate, ToDate, Branch, Designation, Basic, Salary, TotalSalary, AdjtBank, Balance, DepartmentCode, DA, LeaveAmt) VALUES (" & Code & "," & Period & ",1,'STAFF'," & Net + 500 & "," & Net + 500 & "," & Net + 500 & "," & Net & "," & Net & ",1,0,-500)")
+        Sql("Main", "INSERT INTO StaffPerfomance (Oper_Code, FrDate, ToDate, Branch, Designation, BasicAmt, AdjtP, AdjtM, SalPerDay, LeaveAmt, BataAmt, OpeLeave, CurLeave, Cash, Bank, TotalM) VALUES (" & Code & "," & Period & ",1,'STAFF'," & Net + 500 & ",0,1,500,0,-100,29,-1,0," & Net & ",500)")
+        Sql("Main", "INSERT INTO StaffESIPF (Oper_Code, FrDate, ToDate, Branch, Designation, Basic, EMPLOYEE_PF, EMPLOYERE_ESI, Salary, Payment, Paid, Bank, Cash, CusCode) VALUES (" & Code & "," & Period & ",1,'STAFF'," & Net + 500 & ",0,0," & Net + 500 & "," & Net & "," & Net & "," & Net & ",0," & Code & ")")
+    End Sub
+
     <Fact>
     Public Sub SalaryReportsGeneratesTheMonthAndPostsTheMarkedRows()
         Staff(1301, "REPA STAFF", 15000) : Month(1301)
@@ -229,5 +237,48 @@ Public Class SalaryTests
         Assert.Equal({"1 Records Selected", "Do You Want UpDate", "Invalid  Password", "1 Records Selected", "Do You Want UpDate", "UpDate Records Count =1"}, Ui.Messages)
         Assert.Equal(1, CInt(Sql("Main", "SELECT COUNT(*) FROM StaffSalary WHERE Oper_Code=1301 AND De IS NULL")))
         Assert.Equal(0, CInt(Sql("Main", "SELECT COUNT(*) FROM StaffSalary WHERE Oper_Code=1302")))
+    End Sub
+
+    <Fact>
+    Public Sub SalarySlipsTakeAMobileNumberSendThePaySmsAndPrintTheNetPayInWords()
+        Staff(1401, "SLIPA STAFF", 12000) : Posted(1401, 12000)
+        Staff(1402, "SLIPB STAFF", 8000) : Posted(1402, 8000)
+        Dim Ps = IO.Path.Combine(IO.Path.GetTempPath(), "slip1401.ps")
+        Using Gateway As New SmsGateway
+            Dim Proxy = Net.WebRequest.DefaultWebProxy
+            Net.WebRequest.DefaultWebProxy = New Net.WebProxy(Gateway.ProxyUrl)
+            Ui.Run(Sub()
+                       Dim Old = conset.compcode
+                       conset.compcode = "SRR34"
+                       Try
+                           Click(Forms.MainForm.MnuSalaryReport)
+                           Dim F = Forms.FrmSalaryReports
+                           Ui.Messages.Clear()
+                           TypeInto(F.cboStaff, "") : TypeInto(F.TxtDA, "1")
+                           F.DtpFrDate.Value = Month1 : F.DtpToDate.Value = Month1.AddMonths(1).AddDays(-1)
+                           Ui.Answers.Enqueue("No")
+                           Click(F.CmdSalarySlip)
+                           F.MsfReport.Row = Enumerable.Range(1, F.MsfReport.Rows.Count - 2).First(Function(I) Val(F.MsfReport.Item(I, "Oper_Code")) = 1401)
+                           Press(F.MsfReport, Keys.Space)
+                           Ui.Dialogs.Enqueue(Answer("9876501401"))
+                           Press(F.MsfReport, Keys.M)
+                           Press(F.MsfReport, Keys.S)
+                           F.SKPrint.PrinterSettings.PrintToFile = True : F.SKPrint.PrinterSettings.PrintFileName = Ps
+                           Ui.Answers.Enqueue("Yes") : Ui.Answers.Enqueue("OK") : Ui.Answers.Enqueue("No") : Ui.Dialogs.Enqueue(AddressOf Ok)
+                           Press(F.MsfReport, Keys.P)
+                           F.Close()
+                       Finally
+                           conset.compcode = Old
+                       End Try
+                   End Sub)
+            Net.WebRequest.DefaultWebProxy = Proxy
+            Assert.Equal("9876501401", Sql("Main", "SELECT Cell FROM Operator WHERE Oper_Code=1401"))
+            Assert.Equal(1, Gateway.Requests.Count)
+            Assert.Contains("mobile=9876501401", Gateway.Requests(0))
+            Assert.Contains("NET.PAY: 12000", Uri.UnescapeDataString(Gateway.Requests(0)))
+        End Using
+        Assert.Equal({"Ascending By Department Wise", "Cell No UpDate Success", "Salary Slip Print", "[1] Records Selected", "Cover Print"}, Ui.Messages)
+        Assert.StartsWith("%!PS", IO.File.ReadAllText(Ps))              ' one slip page for the marked row
+        IO.File.Delete(Ps)
     End Sub
 End Class
