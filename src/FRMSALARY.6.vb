@@ -297,7 +297,7 @@ Partial Public Class frmSalary
         SKDtss = "Select " & _
                 "(" & _
                 "Select Top 1 OperName from Operator where Oper_Code=o.oper_code" & _
-                ") StaffName,convert(varchar, FromDate, 103) FDate,convert(varchar, ToDate, 103) TDate,Post,Total,NetAmt,isnull(Total,0)-isnull(NetAmt,0) Deduct,Basic,DA,HRA,PF,ESI,Others,ReasonAdd,Conveyance,LeaveSalary,Credit,PfDeduct,ESIDeduct,OtherDuDuct,ReasonDeduct,LeaveTakenCl,LeaveTakenSL,LeaveTakenEl,LeaveTakenMl,LeaveCl,LeaveSl,LeaveEl,LeaveMl,Oper_Code,CusCode,Rno,RefNo,YearControl,FromDate,Todate,Node_Id,CashCounterCode,RecIssNo,Branch,Rdate,BillDate,BillNo,Salary " & _
+                ") StaffName,convert(varchar, FromDate, 103) FDate,convert(varchar, ToDate, 103) TDate,Post,Total,NetAmt,isnull(Total,0)-isnull(NetAmt,0) Deduct,Basic,DA,HRA,PF,ESI,Others,ReasonAdd,Conveyance,LeaveSalary,Credit,PfDeduct,ESIDeduct,OtherDuDuct,ReasonDeduct,LeaveTakenCl,LeaveTakenSL,LeaveTakenEl,LeaveTakenMl,LeaveCl,LeaveSl,LeaveEl,LeaveMl,Oper_Code,CusCode,RNo,RefNo,YearControl,FromDate,Todate,Node_Id,CashCounterCode,RecIssNo,Branch,RDate,BillDate,BillNo,Salary " & _
                 "from SalaryTran O where isnull(de,'')<>'Y' and (FromDate between '" & Format(DtpView.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpViewTo.Value, "dd/MMM/yyyy") & "' " & _
                 "or ToDate between '" & Format(DtpView.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpViewTo.Value, "dd/MMM/yyyy") & "')"
         ' The staff id is the number after the backtick, so "Name`12" gives 12. With no backtick,

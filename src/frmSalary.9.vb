@@ -92,7 +92,7 @@ Partial Public Class frmSalary
                 ' cleared. Rows already marked are skipped. Each later update runs only when the
                 ' previous one returns True, and updates already made are not undone when a later
                 ' one fails.
-                If SKCREATE("Update SalaryTran set Transfered='',de='Y',destaff=" & Val(Trim(frmRENVARA.lblusercode.Text)) & ",dedated='" & Now.ToString("dd/MMM/yyyy") & "',detime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where rno=" & Val(DataView.Item("Rno", DataView.CurrentRow.Index).Value) & " and isnull(de,'')<>'Y' ", MainCon) = True Then
+                If SKCREATE("Update SalaryTran set Transfered='',de='Y',destaff=" & Val(Trim(frmRENVARA.lblusercode.Text)) & ",dedated='" & Now.ToString("dd/MMM/yyyy") & "',detime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where rno=" & Val(DataView.Item("RNo", DataView.CurrentRow.Index).Value) & " and isnull(de,'')<>'Y' ", MainCon) = True Then
                     ' SalaryTran is updated on MainCon and the linked tables on TranCon. Rows are
                     ' matched on the full key RefNo, RecIssNo, Branch, YearControl, RDate, cash
                     ' counter and node, with single quotes doubled in text values.

@@ -159,6 +159,7 @@ Public Class SalaryTests
     Public Sub SalaryMasterReportPrintsExportsChangesTheBankAmountAndShowsHistory()
         Staff(1203, "MASC STAFF", 9000)
         Dim Xls = IO.Path.Combine(IO.Path.GetTempPath(), "salrep1203.xls")
+        IO.File.Delete(Xls)
         Ui.Run(Sub()
                    Click(Forms.MainForm.MnuSalaryMaster)
                    Dim F = Forms.frmSalaryMaster
@@ -223,7 +224,10 @@ Public Class SalaryTests
                                Click(F.Button1)
                                Dim R = Enumerable.Range(1, F.Msf.Rows.Count - 1).First(Function(I) Val(F.Msf.Item(I, 16)) = 1301)
                                Dim Row = String.Join(",", Enumerable.Range(6, 10).Select(Function(C) F.Msf.Item(R, C) & ""))
-                               F.Msf.Row = R
+                               F.Msf.Row = 1
+                               TypeInto(F.TxtName, "repa")
+                               Press(F.TxtName, Keys.Enter)             ' find by name
+                               Assert.Equal(R, F.Msf.Row)
                                Press(F.Msf, Keys.Space)
                                Ui.Answers.Enqueue("OK") : Ui.Answers.Enqueue("Yes") : Ui.Dialogs.Enqueue(Answer("*2"))
                                Press(F.Msf, Keys.F3)                   ' a wrong password first
@@ -280,5 +284,55 @@ Public Class SalaryTests
         Assert.Equal({"Ascending By Department Wise", "Cell No UpDate Success", "Salary Slip Print", "[1] Records Selected", "Cover Print"}, Ui.Messages)
         Assert.StartsWith("%!PS", IO.File.ReadAllText(Ps))              ' one slip page for the marked row
         IO.File.Delete(Ps)
+    End Sub
+
+    <Fact>
+    Public Sub SalaryReportsViewsBankListReportAndBetaListWithAWagesChange()
+        Staff(1501, "VIEWA STAFF", 11000) : Posted(1501, 11000)
+        Staff(1502, "VIEWB STAFF", 7000) : Posted(1502, 7000)
+        Sql("Main", "INSERT INTO StaffLatePay (Oper_Code, AttnCode, RDate, Branch, Department, Designation, DepartmentCode, Wages, ActWages, De) VALUES (1501,'1501','" & Month1.AddDays(4).ToString("yyyy-MM-dd") & "',1,'GENERAL','STAFF',1,60,60,'N')")
+        Dim Xls = IO.Path.Combine(IO.Path.GetTempPath(), "bank1501.xls")
+        IO.File.Delete(Xls)
+        Dim Shown = Ui.Run(Function()
+                               Click(Forms.MainForm.MnuSalaryReport)
+                               Dim F = Forms.FrmSalaryReports
+                               Ui.Messages.Clear()
+                               TypeInto(F.cboStaff, "") : TypeInto(F.TxtDA, "1")
+                               F.DtpFrDate.Value = Month1 : F.DtpToDate.Value = Month1.AddMonths(1).AddDays(-1)
+                               Dim Names = Function(G As C1.Win.C1FlexGrid.C1FlexGrid, Col As Object) String.Join(",", Enumerable.Range(1, G.Rows.Count - 1).Select(Function(I) G.Item(I, Col) & "").Where(Function(N) N.Contains("VIEW") OrElse N = "TOTAL"))
+                               Dim Seen As New List(Of String)
+                               For Each Choice In {"Yes", "No", "Cancel"}                 ' performance, ESI-PF, summary
+                                   Ui.Answers.Enqueue(Choice) : Click(F.CmdView) : Seen.Add(Names(F.MsfReport, "Name"))
+                               Next
+                               For Each B In {F.CmdESIPF, F.CmdPerfomance, F.cmdSummary}
+                                   Click(B) : Seen.Add(Names(F.MsfReport, "Name"))
+                               Next
+                               For I = 1 To 3 : Ui.Dialogs.Enqueue(AddressOf Ok) : Next
+                               Press(F.MsfReport, Keys.P)
+                               Click(F.cmdBank)
+                               Seen.Add(String.Join(",", Enumerable.Range(1, F.MsfReport1.Rows.Count - 1).Where(Function(I) (F.MsfReport1.Item(I, 3) & "").Contains("VIEW")).Select(Function(I) F.MsfReport1.Item(I, 3) & "=" & F.MsfReport1.Item(I, 4))))
+                               Ui.Dialogs.Enqueue(Answer(Xls))
+                               Press(F.MsfReport1, Keys.F4)
+                               Application.OpenForms.Cast(Of Form).First(Function(X) X.Text = "Excel").Close()
+                               Click(F.cmdReport)
+                               Seen.Add(Names(F.Msf, 3))
+                               Ui.Answers.Enqueue("No")
+                               Click(F.cmdBataList)
+                               F.MsfBata.Row = Enumerable.Range(1, F.MsfBata.Rows.Count - 1).First(Function(I) F.MsfBata.Item(I, "StaffName") & "" = "VIEWA STAFF")
+                               Ui.Dialogs.Enqueue(Answer("75")) : Ui.Answers.Enqueue("Yes")
+                               Press(F.MsfBata, Keys.C)
+                               Ui.Answers.Enqueue("Yes")
+                               Click(F.cmdBataList)
+                               Dim Abstract = Enumerable.Range(0, F.MsfBetaAbstruct.Rows.Count).SelectMany(Function(R) Enumerable.Range(0, F.MsfBetaAbstruct.Cols.Count).Select(Function(C) F.MsfBetaAbstruct.Item(R, C) & "")).ToList()
+                               Seen.Add(CStr(Abstract.Contains("VIEWA STAFF") AndAlso Abstract.Contains("75")))   ' the day-wise abstract
+                               Ui.Dialogs.Enqueue(AddressOf Ok)
+                               Click(F.cmdPrintSettings)
+                               Seen.Add(CStr(F.comboPaperSize.Items.Count > 1))
+                               F.Close()
+                               Return Seen
+                           End Function)
+        Assert.True(IO.File.Exists(Xls)) : IO.File.Delete(Xls)
+        Assert.Equal({"VIEWA STAFF,VIEWB STAFF,TOTAL", "VIEWA STAFF,VIEWB STAFF,TOTAL", "VIEWA STAFF,VIEWB STAFF,TOTAL", "VIEWA STAFF,VIEWB STAFF,TOTAL", "VIEWA STAFF,VIEWB STAFF,TOTAL", "VIEWA STAFF,VIEWB STAFF,TOTAL", "VIEWA STAFF=11000.00,VIEWB STAFF=7000.00", "VIEWA STAFF,VIEWB STAFF,TOTAL", "True", "True"}, Shown)
+        Assert.Equal(75D, CDec(Sql("Main", "SELECT Wages FROM StaffLatePay WHERE Oper_Code=1501")))
     End Sub
 End Class
