@@ -335,4 +335,45 @@ Public Class SalaryTests
         Assert.Equal({"VIEWA STAFF,VIEWB STAFF,TOTAL", "VIEWA STAFF,VIEWB STAFF,TOTAL", "VIEWA STAFF,VIEWB STAFF,TOTAL", "VIEWA STAFF,VIEWB STAFF,TOTAL", "VIEWA STAFF,VIEWB STAFF,TOTAL", "VIEWA STAFF,VIEWB STAFF,TOTAL", "VIEWA STAFF=11000.00,VIEWB STAFF=7000.00", "VIEWA STAFF,VIEWB STAFF,TOTAL", "True", "True"}, Shown)
         Assert.Equal(75D, CDec(Sql("Main", "SELECT Wages FROM StaffLatePay WHERE Oper_Code=1501")))
     End Sub
+
+    <Fact>
+    Public Sub SalaryReportsQGeneratesPostsAndPrintsTheSlipOfTheMarkedRow()
+        Staff(1601, "QREPA STAFF", 15000) : Month(1601)
+        Staff(1602, "QREPB STAFF", 9000)
+        Dim Ps = IO.Path.Combine(IO.Path.GetTempPath(), "slip1601.ps")
+        Dim Cells = Ui.Run(Function()
+                               Dim Old = conset.compcode
+                               conset.compcode = "SRR74"
+                               Try
+                                   Click(Forms.MainForm.MnuSalaryReport)
+                                   Dim F = Forms.FrmSalaryReportsQ
+                                   Ui.Messages.Clear()
+                                   TypeInto(F.cboStaff, "")
+                                   F.DtpFrDate.Value = Month1 : F.DtpToDate.Value = Month1.AddMonths(1).AddDays(-1)
+                                   Click(F.Button1)
+                                   F.Msf.Row = Enumerable.Range(1, F.Msf.Rows.Count - 1).First(Function(I) Val(F.Msf.Item(I, 15)) = 1601)
+                                   Dim Row = String.Join(",", Enumerable.Range(6, 9).Select(Function(C) F.Msf.Item(F.Msf.Row, C) & ""))
+                                   Press(F.Msf, Keys.Space)
+                                   F.Msf.Row = Enumerable.Range(1, F.Msf.Rows.Count - 1).First(Function(I) Val(F.Msf.Item(I, 15)) = 1602)
+                                   Press(F.Msf, Keys.Space)
+                                   Ui.Answers.Enqueue("OK") : Ui.Answers.Enqueue("Yes") : Ui.Dialogs.Enqueue(Answer("*1"))
+                                   Press(F.Msf, Keys.F3)
+                                   Click(F.CmdSalarySlip)
+                                   F.MsfReport.Row = Enumerable.Range(1, F.MsfReport.Rows.Count - 2).First(Function(I) Val(F.MsfReport.Item(I, "Oper_Code")) = 1601)
+                                   Press(F.MsfReport, Keys.Space)
+                                   F.SKPrint.PrinterSettings.PrintToFile = True : F.SKPrint.PrinterSettings.PrintFileName = Ps
+                                   Ui.Answers.Enqueue("Yes") : Ui.Answers.Enqueue("OK") : Ui.Answers.Enqueue("No") : Ui.Dialogs.Enqueue(AddressOf Ok)
+                                   Press(F.MsfReport, Keys.P)
+                                   F.Close()
+                                   Return Row
+                               Finally
+                                   conset.compcode = Old
+                               End Try
+                           End Function)
+        Assert.Equal("28,15000,-100,14000,-1000,200,300,400,12100", Cells)   ' gross = 28 days x 500
+        Assert.Equal({"2 Records Selected", "Do You Want UpDate", "UpDate Records Count =2", "Salary Slip Print", "[1] Records Selected", "Cover Print"}, Ui.Messages)
+        Assert.Equal("1601", Sql("Main", "SELECT AttnCode FROM StaffSalary WHERE Oper_Code=1601 AND De IS NULL"))
+        Assert.StartsWith("%!PS", IO.File.ReadAllText(Ps))
+        IO.File.Delete(Ps)
+    End Sub
 End Class
