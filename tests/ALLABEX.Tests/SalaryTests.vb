@@ -286,54 +286,73 @@ Public Class SalaryTests
         IO.File.Delete(Ps)
     End Sub
 
-    <Fact>
-    Public Sub SalaryReportsViewsBankListReportAndBetaListWithAWagesChange()
-        Staff(1501, "VIEWA STAFF", 11000) : Posted(1501, 11000)
-        Staff(1502, "VIEWB STAFF", 7000) : Posted(1502, 7000)
-        Sql("Main", "INSERT INTO StaffLatePay (Oper_Code, AttnCode, RDate, Branch, Department, Designation, DepartmentCode, Wages, ActWages, De) VALUES (1501,'1501','" & Month1.AddDays(4).ToString("yyyy-MM-dd") & "',1,'GENERAL','STAFF',1,60,60,'N')")
-        Dim Xls = IO.Path.Combine(IO.Path.GetTempPath(), "bank1501.xls")
+    ' FrmSalaryReports (KPAYR) and its copy FrmSalaryReportsQ (SRR74), each on its own two staff.
+    <Theory>
+    <InlineData("KPAYR", 1501)>
+    <InlineData("SRR74", 1701)>
+    Public Sub SalaryReportsViewsBankListReportAndBetaListWithAWagesChange(ByVal Company As String, ByVal Code As Integer)
+        Dim P = If(Company = "KPAYR", "K", "Q")                          ' the staff names' prefix
+        Staff(Code, P & "VIEWA STAFF", 11000) : Posted(Code, 11000)
+        Staff(Code + 1, P & "VIEWB STAFF", 7000) : Posted(Code + 1, 7000)
+        Sql("Main", "INSERT INTO StaffLatePay (Oper_Code, AttnCode, RDate, Branch, Department, Designation, DepartmentCode, Wages, ActWages, De) VALUES (" & Code & ",'" & Code & "','" & Month1.AddDays(4).ToString("yyyy-MM-dd") & "',1,'GENERAL','STAFF',1,60,60,'N')")
+        Dim Xls = IO.Path.Combine(IO.Path.GetTempPath(), "bank" & Code & ".xls")
         IO.File.Delete(Xls)
         Dim Shown = Ui.Run(Function()
-                               Click(Forms.MainForm.MnuSalaryReport)
-                               Dim F = Forms.FrmSalaryReports
-                               Ui.Messages.Clear()
-                               TypeInto(F.cboStaff, "") : TypeInto(F.TxtDA, "1")
-                               F.DtpFrDate.Value = Month1 : F.DtpToDate.Value = Month1.AddMonths(1).AddDays(-1)
-                               Dim Names = Function(G As C1.Win.C1FlexGrid.C1FlexGrid, Col As Object) String.Join(",", Enumerable.Range(1, G.Rows.Count - 1).Select(Function(I) G.Item(I, Col) & "").Where(Function(N) N.Contains("VIEW") OrElse N = "TOTAL"))
-                               Dim Seen As New List(Of String)
-                               For Each Choice In {"Yes", "No", "Cancel"}                 ' performance, ESI-PF, summary
-                                   Ui.Answers.Enqueue(Choice) : Click(F.CmdView) : Seen.Add(Names(F.MsfReport, "Name"))
-                               Next
-                               For Each B In {F.CmdESIPF, F.CmdPerfomance, F.cmdSummary}
-                                   Click(B) : Seen.Add(Names(F.MsfReport, "Name"))
-                               Next
-                               For I = 1 To 3 : Ui.Dialogs.Enqueue(AddressOf Ok) : Next
-                               Press(F.MsfReport, Keys.P)
-                               Click(F.cmdBank)
-                               Seen.Add(String.Join(",", Enumerable.Range(1, F.MsfReport1.Rows.Count - 1).Where(Function(I) (F.MsfReport1.Item(I, 3) & "").Contains("VIEW")).Select(Function(I) F.MsfReport1.Item(I, 3) & "=" & F.MsfReport1.Item(I, 4))))
-                               Ui.Dialogs.Enqueue(Answer(Xls))
-                               Press(F.MsfReport1, Keys.F4)
-                               Application.OpenForms.Cast(Of Form).First(Function(X) X.Text = "Excel").Close()
-                               Click(F.cmdReport)
-                               Seen.Add(Names(F.Msf, 3))
-                               Ui.Answers.Enqueue("No")
-                               Click(F.cmdBataList)
-                               F.MsfBata.Row = Enumerable.Range(1, F.MsfBata.Rows.Count - 1).First(Function(I) F.MsfBata.Item(I, "StaffName") & "" = "VIEWA STAFF")
-                               Ui.Dialogs.Enqueue(Answer("75")) : Ui.Answers.Enqueue("Yes")
-                               Press(F.MsfBata, Keys.C)
-                               Ui.Answers.Enqueue("Yes")
-                               Click(F.cmdBataList)
-                               Dim Abstract = Enumerable.Range(0, F.MsfBetaAbstruct.Rows.Count).SelectMany(Function(R) Enumerable.Range(0, F.MsfBetaAbstruct.Cols.Count).Select(Function(C) F.MsfBetaAbstruct.Item(R, C) & "")).ToList()
-                               Seen.Add(CStr(Abstract.Contains("VIEWA STAFF") AndAlso Abstract.Contains("75")))   ' the day-wise abstract
-                               Ui.Dialogs.Enqueue(AddressOf Ok)
-                               Click(F.cmdPrintSettings)
-                               Seen.Add(CStr(F.comboPaperSize.Items.Count > 1))
-                               F.Close()
-                               Return Seen
+                               Dim Old = conset.compcode
+                               conset.compcode = Company
+                               Try
+                                   Click(Forms.MainForm.MnuSalaryReport)
+                                   Dim F As Form = If(Company = "KPAYR", CType(Forms.FrmSalaryReports, Form), Forms.FrmSalaryReportsQ)
+                                   Dim C = Function(Name As String) As Object
+                                               Return F.Controls.Find(Name, True)(0)             ' the forms' controls by name
+                                           End Function
+                                   TypeInto(C("cboStaff"), "") : TypeInto(C("TxtDA"), "1")
+                                   C("DtpFrDate").Value = Month1 : C("DtpToDate").Value = Month1.AddMonths(1).AddDays(-1)
+                                   Dim Names = Function(G As C1.Win.C1FlexGrid.C1FlexGrid, Col As Object) String.Join(",", Enumerable.Range(1, G.Rows.Count - 1).Select(Function(I) G.Item(I, Col) & "").Where(Function(N) N.StartsWith(P & "VIEW") OrElse N = "TOTAL"))
+                                   Dim Seen As New List(Of String)
+                                   For Each Choice In {"Yes", "No", "Cancel"}                 ' performance, ESI-PF, summary
+                                       Ui.Answers.Enqueue(Choice) : Click(C("CmdView")) : Seen.Add(Names(C("MsfReport"), "Name"))
+                                   Next
+                                   For Each B In {C("CmdESIPF"), C("CmdPerfomance"), C("cmdSummary")}
+                                       Click(B) : Seen.Add(Names(C("MsfReport"), "Name"))
+                                   Next
+                                   For I = 1 To 3 : Ui.Dialogs.Enqueue(AddressOf Ok) : Next
+                                   Press(C("MsfReport"), Keys.P)
+                                   Click(C("cmdBank"))
+                                   Dim Bank As C1.Win.C1FlexGrid.C1FlexGrid = C("MsfReport1")
+                                   Seen.Add(String.Join(",", Enumerable.Range(1, Bank.Rows.Count - 1).Where(Function(I) (Bank.Item(I, 3) & "").StartsWith(P & "VIEW")).Select(Function(I) Bank.Item(I, 3) & "=" & Val(Bank.Item(I, 4)))))
+                                   Ui.Dialogs.Enqueue(Answer(Xls))
+                                   Press(C("MsfReport1"), Keys.F4)
+                                   Application.OpenForms.Cast(Of Form).First(Function(X) X.Text = "Excel").Close()
+                                   If Company = "KPAYR" Then Click(C("cmdReport")) : Seen.Add(Names(C("Msf"), 3))
+                                   Ui.Answers.Enqueue("No")
+                                   Click(C("cmdBataList"))
+                                   Dim Bata As C1.Win.C1FlexGrid.C1FlexGrid = C("MsfBata")
+                                   Bata.Row = Enumerable.Range(1, Bata.Rows.Count - 1).First(Function(I) Bata.Item(I, "StaffName") & "" = P & "VIEWA STAFF")
+                                   Ui.Dialogs.Enqueue(Answer("75")) : Ui.Answers.Enqueue("Yes")
+                                   Press(Bata, Keys.C)
+                                   Ui.Answers.Enqueue("Yes")
+                                   Click(C("cmdBataList"))
+                                   Dim Abs As C1.Win.C1FlexGrid.C1FlexGrid = C("MsfBetaAbstruct")
+                                   Dim Abstract = Enumerable.Range(0, Abs.Rows.Count).SelectMany(Function(R) Enumerable.Range(0, Abs.Cols.Count).Select(Function(K) Abs.Item(R, K) & "")).ToList()
+                                   Seen.Add(CStr(Abstract.Contains(P & "VIEWA STAFF") AndAlso Abstract.Contains("75")))   ' the day-wise abstract
+                                   Ui.Dialogs.Enqueue(AddressOf Ok)
+                                   Click(C("cmdPrintSettings"))
+                                   Seen.Add(CStr(C("comboPaperSize").Items.Count > 1))
+                                   F.Close()
+                                   Return Seen
+                               Finally
+                                   conset.compcode = Old
+                               End Try
                            End Function)
         Assert.True(IO.File.Exists(Xls)) : IO.File.Delete(Xls)
-        Assert.Equal({"VIEWA STAFF,VIEWB STAFF,TOTAL", "VIEWA STAFF,VIEWB STAFF,TOTAL", "VIEWA STAFF,VIEWB STAFF,TOTAL", "VIEWA STAFF,VIEWB STAFF,TOTAL", "VIEWA STAFF,VIEWB STAFF,TOTAL", "VIEWA STAFF,VIEWB STAFF,TOTAL", "VIEWA STAFF=11000.00,VIEWB STAFF=7000.00", "VIEWA STAFF,VIEWB STAFF,TOTAL", "True", "True"}, Shown)
-        Assert.Equal(75D, CDec(Sql("Main", "SELECT Wages FROM StaffLatePay WHERE Oper_Code=1501")))
+        Dim Both = P & "VIEWA STAFF," & P & "VIEWB STAFF,TOTAL"
+        Dim Expected As New List(Of String)(Enumerable.Repeat(Both, 6))
+        Expected.Add(P & "VIEWA STAFF=11000," & P & "VIEWB STAFF=7000")
+        If Company = "KPAYR" Then Expected.Add(Both)
+        Expected.AddRange({"True", "True"})
+        Assert.Equal(Expected, Shown)
+        Assert.Equal(75D, CDec(Sql("Main", "SELECT Wages FROM StaffLatePay WHERE Oper_Code=" & Code)))
     End Sub
 
     <Fact>
