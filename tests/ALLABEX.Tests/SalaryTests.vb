@@ -395,4 +395,55 @@ Public Class SalaryTests
         Assert.StartsWith("%!PS", IO.File.ReadAllText(Ps))
         IO.File.Delete(Ps)
     End Sub
+
+    <Fact>
+    Public Sub SalaryMastersGeneratesPostsViewsAndPrintsSlips()
+        Staff(1801, "MSTA STAFF", 15000) : Month(1801)
+        Staff(1802, "MSTB STAFF", 9000)
+        Dim Ps = IO.Path.Combine(IO.Path.GetTempPath(), "slip1801.ps")
+        Dim Seen = Ui.Run(Function()
+                              Dim Old = conset.compcode
+                              conset.compcode = "ANNAI"
+                              Try
+                                  Click(Forms.MainForm.MnuSalaryReport)
+                                  Dim F = Forms.FrmSalaryMasters
+                                  Ui.Messages.Clear()
+                                  TypeInto(F.cboStaff, "")
+                                  F.DtpFrDate.Value = Month1 : F.DtpToDate.Value = Month1.AddMonths(1).AddDays(-1)
+                                  Click(F.Button1)
+                                  Dim Shown As New List(Of String)
+                                  Dim R = Enumerable.Range(1, F.Msf.Rows.Count - 1).First(Function(I) Val(F.Msf.Item(I, 19)) = 1801)
+                                  Shown.Add(F.Msf.Item(R, 3) & "=" & F.Msf.Item(R, 6))
+                                  F.Msf.Row = R
+                                  TypeInto(F.TxtName, "msta")
+                                  Ui.Answers.Enqueue("Yes")
+                                  Press(F.TxtName, Keys.Enter)                 ' not below: found again from the top
+                                  Shown.Add(CStr(F.Msf.Row = R))
+                                  Press(F.Msf, Keys.Space)
+                                  Ui.Answers.Enqueue("Yes") : Ui.Dialogs.Enqueue(Answer("*1"))
+                                  Press(F.Msf, Keys.F3)
+                                  For Each B In {F.CmdESIPF, F.CmdPerfomance, F.cmdSummary}
+                                      Click(B)
+                                      Shown.Add(String.Join(",", Enumerable.Range(1, F.MsfReport.Rows.Count - 1).Select(Function(I) F.MsfReport.Item(I, "Name") & "").Where(Function(N) N.StartsWith("MST"))))
+                                  Next
+                                  Ui.Answers.Enqueue("Yes")
+                                  Click(F.CmdView)
+                                  Click(F.cmdBank)
+                                  Click(F.CmdSalarySlip)
+                                  Shown.Add(String.Join(",", Enumerable.Range(1, F.MsfReport.Rows.Count - 1).Select(Function(I) F.MsfReport.Item(I, "StaffName") & "").Where(Function(N) N.StartsWith("MST"))))
+                                  F.SKPrint.PrinterSettings.PrintToFile = True : F.SKPrint.PrinterSettings.PrintFileName = Ps
+                                  Ui.Dialogs.Enqueue(AddressOf Ok)
+                                  Press(F.MsfReport, Keys.P)
+                                  F.Close()
+                                  Return Shown
+                              Finally
+                                  conset.compcode = Old
+                              End Try
+                          End Function)
+        Assert.Equal({"MSTA STAFF=15000", "True", "MSTA STAFF", "MSTA STAFF", "MSTA STAFF", "MSTA STAFF"}, Seen)
+        Assert.Equal({"No Record Found Are You Find First", "Do You Want UpDate", "UpDate Records Count =1", "PERFOMANCE   [YES]     ESI PF  [NO]     SUMMARY [CANCEL]"}, Ui.Messages)
+        Assert.Equal(0, CInt(Sql("Main", "SELECT COUNT(*) FROM StaffSalary WHERE Oper_Code=1802")))
+        Assert.StartsWith("%!PS", IO.File.ReadAllText(Ps))
+        IO.File.Delete(Ps)
+    End Sub
 End Class
