@@ -446,4 +446,61 @@ Public Class SalaryTests
         Assert.StartsWith("%!PS", IO.File.ReadAllText(Ps))
         IO.File.Delete(Ps)
     End Sub
+
+    <Fact>
+    Public Sub SalarySGeneratesPostsAndGivesItsStatutoryReportsAndSlips()
+        Staff(1901, "STATA STAFF", 15000) : Month(1901)
+        Staff(1902, "STATB STAFF", 9000)
+        Dim Ps = IO.Path.Combine(IO.Path.GetTempPath(), "slip1901.ps")
+        Dim Seen = Ui.Run(Function()
+                              Dim Old = conset.compcode
+                              conset.compcode = "SRR34"
+                              Try
+                                  Click(Forms.MainForm.MnuSalarys)
+                                  Dim F = Forms.FrmSalaryS
+                                  Ui.Messages.Clear()
+                                  TypeInto(F.cboStaff, "") : TypeInto(F.TxtDA, "")
+                                  F.DtpFrDate.Value = Month1 : F.DtpToDate.Value = Month1.AddMonths(1).AddDays(-1)
+                                  Click(F.Button1)
+                                  Dim Shown As New List(Of String)
+                                  Dim R = Enumerable.Range(1, F.Msf.Rows.Count - 1).First(Function(I) Val(F.Msf.Item(I, 19)) = 1901)
+                                  Shown.Add(F.Msf.Item(R, 3) & "=" & F.Msf.Item(R, 6))
+                                  F.Msf.Row = R
+                                  TypeInto(F.TxtName, "stata")
+                                  Ui.Answers.Enqueue("Yes")
+                                  Press(F.TxtName, Keys.Enter)
+                                  Shown.Add(CStr(F.Msf.Row = R))
+                                  Press(F.Msf, Keys.Space)
+                                  Ui.Answers.Enqueue("Yes") : Ui.Dialogs.Enqueue(Answer("*1"))
+                                  Press(F.Msf, Keys.F3)
+                                  Dim Names = Function(Col As String) String.Join(",", Enumerable.Range(1, F.MsfReport.Rows.Count - 1).Select(Function(I) F.MsfReport.Item(I, Col) & "").Where(Function(N) N.StartsWith("STAT")))
+                                  For Each B In {F.CmdESIPF, F.CmdPerfomance, F.cmdSummary}
+                                      Click(B) : Shown.Add(Names("Name"))
+                                  Next
+                                  Ui.Answers.Enqueue("Yes")
+                                  Click(F.CmdView) : Shown.Add(Names("Name"))
+                                  Ui.Dialogs.Enqueue(Answer("445566")) : Ui.Dialogs.Enqueue(AddressOf Ok)   ' cheque number and date
+                                  Click(F.cmdBank)
+                                  Shown.Add(CStr(Enumerable.Range(0, F.MsfReport1.Rows.Count).Any(Function(I) (F.MsfReport1.Item(I, 1) & "").Contains("Cheque bearing No. 445566"))))
+                                  For Each B In {F.CmdPFSummary, F.cmdMaster, F.CmdConsultant}
+                                      Click(B) : Shown.Add(CStr(F.MsfReport.Rows.Count > 1))
+                                  Next
+                                  Click(F.cmdProTax)
+                                  Shown.Add(CStr(F.MsfReport1.Rows.Count > 1))
+                                  Click(F.CmdSalarySlip)
+                                  Shown.Add(Names("StaffName"))
+                                  F.SKPrint.PrinterSettings.PrintToFile = True : F.SKPrint.PrinterSettings.PrintFileName = Ps
+                                  Ui.Dialogs.Enqueue(AddressOf Ok)
+                                  Press(F.MsfReport, Keys.P)
+                                  F.Close()
+                                  Return Shown
+                              Finally
+                                  conset.compcode = Old
+                              End Try
+                          End Function)
+        Assert.Equal({"STATA STAFF=15000", "True", "STATA STAFF", "STATA STAFF", "STATA STAFF", "STATA STAFF", "True", "True", "True", "True", "True", "STATA STAFF"}, Seen)
+        Assert.Equal({"No Record Found Are You Find First", "Do You Want UpDate", "UpDate Records Count =1", "PERFOMANCE   [YES]     ESI PF  [NO]     SUMMARY [CANCEL]"}, Ui.Messages)
+        Assert.StartsWith("%!PS", IO.File.ReadAllText(Ps))
+        IO.File.Delete(Ps)
+    End Sub
 End Class
