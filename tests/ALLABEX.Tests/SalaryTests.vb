@@ -503,4 +503,58 @@ Public Class SalaryTests
         Assert.StartsWith("%!PS", IO.File.ReadAllText(Ps))
         IO.File.Delete(Ps)
     End Sub
+
+    ' A salary sheet as FrmSalaryFile reads it: a heading row, then per staff member the attendance code, name, pay
+    ' columns, join date, relation, post and the mark column (19).
+    Private Shared Function Sheet(ByVal File As String, ByVal ParamArray Rows()() As Object) As String
+        Dim Book As New NPOI.HSSF.UserModel.HSSFWorkbook, Page = Book.CreateSheet("Sheet1")
+        Dim Head = Page.CreateRow(0)
+        For C = 0 To 19
+            Head.CreateCell(C).SetCellValue(Split("Code,Name,BasicDA,HRA,Convey,Extra,C6,C7,PF,ESI,C10,C11,Total,C13,C14,C15,JDate,FName,Post,Mark", ",")(C))
+        Next
+        For R = 0 To Rows.Length - 1
+            Dim Row = Page.CreateRow(R + 1)
+            For C = 0 To Rows(R).Length - 1
+                If TypeOf Rows(R)(C) Is String Then Row.CreateCell(C).SetCellValue(CStr(Rows(R)(C))) Else Row.CreateCell(C).SetCellValue(CDbl(Rows(R)(C)))
+            Next
+        Next
+        Using S = IO.File.Create(File)
+            Book.Write(S)
+        End Using
+        Return File
+    End Function
+
+    <Fact>
+    Public Sub SalaryFileLoadsTheSheetPrintsMarkedSlipsAndImportsBasicAndDA()
+        Staff(2001, "FILEA STAFF", 5000)
+        Staff(2002, "FILEB STAFF", 6000)
+        Dim Xls = Sheet(IO.Path.Combine(IO.Path.GetTempPath(), "salary2001.xls"),
+                        New Object() {2001, "FILEA STAFF", 1500, 12000, 0, 0, 0, 0, 300, 100, 0, 0, 13500, 0, 0, 0, "01/01/2020", "RAMAN", "STAFF", ""},
+                        New Object() {2002, "FILEB STAFF", 900, 8000, 0, 0, 0, 0, 200, 50, 0, 0, 8900, 0, 0, 0, "01/01/2021", "KUMAR", "STAFF", ""})
+        Dim Ps = IO.Path.Combine(IO.Path.GetTempPath(), "slip2002.ps")
+        Ui.Run(Sub()
+                   Click(Forms.MainForm.MnuSalaryFile)
+                   Dim F = Forms.FrmSalaryFile
+                   Ui.Messages.Clear()
+                   Click(F.CmdView)                                 ' no file yet
+                   TypeInto(F.TxtFileName, Xls) : TypeInto(F.TxtSheetName, "Sheet1") : TypeInto(F.TxtSalaryPeriod, "APRIL 2026")
+                   Ui.Dialogs.Enqueue(AddressOf Ok)
+                   Press(F.TxtSalaryPeriod, Keys.Enter)             ' load the sheet and the print settings
+                   Assert.True(F.comboPaperSize.Items.Count > 1)
+                   F.DataGrid.CurrentCell = F.DataGrid.Item(1, 1)
+                   Press(F.DataGrid, Keys.Space)                    ' mark FILEB
+                   F.SKPrint.PrinterSettings.PrintToFile = True : F.SKPrint.PrinterSettings.PrintFileName = Ps
+                   Ui.Dialogs.Enqueue(Answer("1")) : Ui.Dialogs.Enqueue(Answer("1"))
+                   Click(F.cmdPrint)
+                   Click(F.Button1)                                 ' basic and DA into the salary master
+                   F.Close()
+               End Sub)
+        Assert.Equal({"Invalid File Name", "UpDate Over"}, Ui.Messages)
+        Assert.StartsWith("%!PS", IO.File.ReadAllText(Ps))
+        IO.File.Delete(Ps) : IO.File.Delete(Xls)
+        Assert.Equal(8000D, CDec(Sql("Main", "SELECT Basic FROM SalaryMaster WHERE Oper_Code=2002 AND De='N'")))
+        Assert.Equal(900D, CDec(Sql("Main", "SELECT Da FROM SalaryMaster WHERE Oper_Code=2002 AND De='N'")))
+        Assert.Equal(6000D, CDec(Sql("Main", "SELECT Basic FROM SalaryMaster WHERE Oper_Code=2002 AND De='Y'")))
+        Assert.Equal(12000D, CDec(Sql("Main", "SELECT Basic FROM SalaryMaster WHERE Oper_Code=2001 AND De='N'")))
+    End Sub
 End Class
