@@ -215,6 +215,8 @@ Public Class SalaryTests
     Public Sub SalaryReportsGeneratesTheMonthAndPostsTheMarkedRows()
         Staff(1301, "REPA STAFF", 15000) : Month(1301)
         Staff(1302, "REPB STAFF", 9000)
+        Dim Xls = IO.Path.Combine(IO.Path.GetTempPath(), "month1301.xls")
+        IO.File.Delete(Xls)
         Dim Cells = Ui.Run(Function()
                                Click(Forms.MainForm.MnuSalaryReport)
                                Dim F = Forms.FrmSalaryReports
@@ -233,12 +235,19 @@ Public Class SalaryTests
                                Press(F.Msf, Keys.F3)                   ' a wrong password first
                                Ui.Answers.Enqueue("OK") : Ui.Answers.Enqueue("Yes") : Ui.Dialogs.Enqueue(Answer("*1"))
                                Press(F.Msf, Keys.F3)
+                               Press(F.Msf, Keys.F1)                   ' this month's salary adjustments
+                               For I = 1 To 3 : Ui.Dialogs.Enqueue(AddressOf Ok) : Next
+                               Press(F.Msf, Keys.P)
+                               Ui.Dialogs.Enqueue(Answer(Xls))
+                               Press(F.Msf, Keys.F4)
+                               Application.OpenForms.Cast(Of Form).First(Function(X) X.Text = "Excel").Close()
                                F.Close()
                                Return Row
                            End Function)
         ' N.Days, Salary, Beta, GrossPay, Leave.Ded (500 a day x -2), Fine, P/F, Incentive, Adv.Ret, NetPay
         Assert.Equal("28,15000,-100,14900,-1000,200,300,,400,12900", Cells)
-        Assert.Equal({"1 Records Selected", "Do You Want UpDate", "Invalid  Password", "1 Records Selected", "Do You Want UpDate", "UpDate Records Count =1"}, Ui.Messages)
+        Assert.Equal({"1 Records Selected", "Do You Want UpDate", "Invalid  Password", "1 Records Selected", "Do You Want UpDate", "UpDate Records Count =1", "Cash Adjt : 400" & vbCrLf & " Bank Adjt : 0"}, Ui.Messages)
+        Assert.True(IO.File.Exists(Xls)) : IO.File.Delete(Xls)
         Assert.Equal(1, CInt(Sql("Main", "SELECT COUNT(*) FROM StaffSalary WHERE Oper_Code=1301 AND De IS NULL")))
         Assert.Equal(0, CInt(Sql("Main", "SELECT COUNT(*) FROM StaffSalary WHERE Oper_Code=1302")))
     End Sub
@@ -451,7 +460,8 @@ Public Class SalaryTests
     Public Sub SalarySGeneratesPostsAndGivesItsStatutoryReportsAndSlips()
         Staff(1901, "STATA STAFF", 15000) : Month(1901)
         Staff(1902, "STATB STAFF", 9000)
-        Dim Ps = IO.Path.Combine(IO.Path.GetTempPath(), "slip1901.ps")
+        Dim Ps = IO.Path.Combine(IO.Path.GetTempPath(), "slip1901.ps"), Xls = IO.Path.Combine(IO.Path.GetTempPath(), "protax1901.xls")
+        IO.File.Delete(Xls)
         Dim Seen = Ui.Run(Function()
                               Dim Old = conset.compcode
                               conset.compcode = "SRR34"
@@ -487,6 +497,9 @@ Public Class SalaryTests
                                   Next
                                   Click(F.cmdProTax)
                                   Shown.Add(CStr(F.MsfReport1.Rows.Count > 1))
+                                  Ui.Dialogs.Enqueue(Answer(Xls))
+                                  Press(F.MsfReport1, Keys.F4)
+                                  Application.OpenForms.Cast(Of Form).First(Function(X) X.Text = "Excel").Close()
                                   Click(F.CmdSalarySlip)
                                   Shown.Add(Names("StaffName"))
                                   F.SKPrint.PrinterSettings.PrintToFile = True : F.SKPrint.PrinterSettings.PrintFileName = Ps
@@ -501,6 +514,7 @@ Public Class SalaryTests
         Assert.Equal({"STATA STAFF=15000", "True", "STATA STAFF", "STATA STAFF", "STATA STAFF", "STATA STAFF", "True", "True", "True", "True", "True", "STATA STAFF"}, Seen)
         Assert.Equal({"No Record Found Are You Find First", "Do You Want UpDate", "UpDate Records Count =1", "PERFOMANCE   [YES]     ESI PF  [NO]     SUMMARY [CANCEL]"}, Ui.Messages)
         Assert.StartsWith("%!PS", IO.File.ReadAllText(Ps))
+        Assert.True(IO.File.Exists(Xls)) : IO.File.Delete(Xls)
         IO.File.Delete(Ps)
     End Sub
 
