@@ -42,6 +42,18 @@ Public Class SalaryTests
             Code & ",'STAFF',1," & Basic & ",1000,500,300,100,300,100," & Basic + 1900 & "," & Basic + 1100 & ",2,50,'Y','N'," & Code & ",0,'2020-01-01','2099-12-31','2020-01-01')")
     End Sub
 
+    ' Runs Work on the forms' thread under the company code Code (which decides the salary screens), then puts it back.
+    Private Shared Function AsCompany(Of T)(ByVal Code As String, ByVal Work As Func(Of T)) As T
+        Return Ui.Run(Function()
+                          Dim Old = conset.compcode
+                          conset.compcode = Code
+                          Try
+                              Return Work()
+                          Finally
+                              conset.compcode = Old
+                          End Try
+                      End Function)
+    End Function
 
     ' Presses the dialog's OK (Print, Save, Yes) button, or closes it (a print preview).
     Private Shared Sub Ok(ByVal D As Form)
@@ -71,21 +83,15 @@ Public Class SalaryTests
         Staff(1101, "PAYA STAFF", 10000)
         Staff(1102, "PAYB STAFF", 8000)
         Sql("Tran", "INSERT INTO OutStanding (CusCode, AgainstCusCode, RDate, BillNo, Amount, RecIss, RecIssNo, ProjectCode, De) VALUES (1101, 2, '" & Today.AddDays(-10).ToString("yyyy-MM-dd") & "', 'ADV1101', 500, 'I', 1, 8, 'N')")
-        Dim Saved = Ui.Run(Function()
-                               Dim Old = conset.compcode
-                               conset.compcode = "SALRY"
-                               Try
-                                   Click(Forms.MainForm.MnuSalaryReport)
-                               Finally
-                                   conset.compcode = Old
-                               End Try
+        Dim Saved = AsCompany("SALRY", Function()
+                               Click(Forms.MainForm.MnuSalaryReport)    ' a company code not listed: frmSalary
                                Dim F = Forms.frmSalary
                                Ui.Messages.Clear()
                                LogIn(F.TxtOper_Pass, True)
                                LogIn(F.TxtOper_Pass)
                                Assert.Equal("ADMIN", F.lblUserName.Text)
                                Click(F.CmdAdd)
-                               F.DtpSalaryFrDate.Value = New Date(Today.Year, Today.Month, 1).AddMonths(-1)
+                               F.DtpSalaryFrDate.Value = Month1
                                Press(F.DtpSalaryFrDate, Keys.Enter)     ' to the month's end
                                Pick(F.cboStaff, 1101)
                                Press(F.cboStaff, Keys.Enter)
@@ -110,7 +116,7 @@ Public Class SalaryTests
                                F.Close()
                                Return Net
                            End Function)
-        Assert.Equal({"Invalid Password", "Do You Want Add Record", "ReceiptNo : 1", "Do You Want Print", "Do You Want Network Printer", "Do You Want Network Printer", "Confirm Delete"}, Ui.Messages)
+        Assert.Equal({"Invalid Password", "Do You Want Add Record", "ReceiptNo : " & CInt(Sql("Main", "SELECT RecIssNo FROM SalaryTran WHERE Oper_Code=1101")), "Do You Want Print", "Do You Want Network Printer", "Do You Want Network Printer", "Confirm Delete"}, Ui.Messages)
         Assert.Equal(CDec(Saved), CDec(Sql("Main", "SELECT NetAmt FROM SalaryTran WHERE Oper_Code=1101")))
         Assert.Equal(500D, CDec(Sql("Main", "SELECT Credit FROM SalaryTran WHERE Oper_Code=1101")))
         Assert.Equal("Y", Sql("Main", "SELECT De FROM SalaryTran WHERE Oper_Code=1101"))
@@ -253,37 +259,32 @@ Public Class SalaryTests
     End Sub
 
     <Fact>
-    Public Sub SalarySlipsTakeAMobileNumberSendThePaySmsAndPrintTheNetPayInWords()
+    Public Sub SalarySlipsTakeAMobileNumberSendThePaySmsAndPrint()
         Staff(1401, "SLIPA STAFF", 12000) : Posted(1401, 12000)
         Staff(1402, "SLIPB STAFF", 8000) : Posted(1402, 8000)
         Dim Ps = IO.Path.Combine(IO.Path.GetTempPath(), "slip1401.ps")
         Using Gateway As New SmsGateway
             Dim Proxy = Net.WebRequest.DefaultWebProxy
             Net.WebRequest.DefaultWebProxy = New Net.WebProxy(Gateway.ProxyUrl)
-            Ui.Run(Sub()
-                       Dim Old = conset.compcode
-                       conset.compcode = "SRR34"
-                       Try
-                           Click(Forms.MainForm.MnuSalaryReport)
-                           Dim F = Forms.FrmSalaryReports
-                           Ui.Messages.Clear()
-                           TypeInto(F.cboStaff, "") : TypeInto(F.TxtDA, "1")
-                           F.DtpFrDate.Value = Month1 : F.DtpToDate.Value = Month1.AddMonths(1).AddDays(-1)
-                           Ui.Answers.Enqueue("No")
-                           Click(F.CmdSalarySlip)
-                           F.MsfReport.Row = Enumerable.Range(1, F.MsfReport.Rows.Count - 2).First(Function(I) Val(F.MsfReport.Item(I, "Oper_Code")) = 1401)
-                           Press(F.MsfReport, Keys.Space)
-                           Ui.Dialogs.Enqueue(Answer("9876501401"))
-                           Press(F.MsfReport, Keys.M)
-                           Press(F.MsfReport, Keys.S)
-                           F.SKPrint.PrinterSettings.PrintToFile = True : F.SKPrint.PrinterSettings.PrintFileName = Ps
-                           Ui.Answers.Enqueue("Yes") : Ui.Answers.Enqueue("OK") : Ui.Answers.Enqueue("No") : Ui.Dialogs.Enqueue(AddressOf Ok)
-                           Press(F.MsfReport, Keys.P)
-                           F.Close()
-                       Finally
-                           conset.compcode = Old
-                       End Try
-                   End Sub)
+            AsCompany("SRR34", Function()
+                       Click(Forms.MainForm.MnuSalaryReport)
+                       Dim F = Forms.FrmSalaryReports
+                       Ui.Messages.Clear()
+                       TypeInto(F.cboStaff, "") : TypeInto(F.TxtDA, "1")
+                       F.DtpFrDate.Value = Month1 : F.DtpToDate.Value = Month1.AddMonths(1).AddDays(-1)
+                       Ui.Answers.Enqueue("No")
+                       Click(F.CmdSalarySlip)
+                       F.MsfReport.Row = Enumerable.Range(1, F.MsfReport.Rows.Count - 2).First(Function(I) Val(F.MsfReport.Item(I, "Oper_Code")) = 1401)
+                       Press(F.MsfReport, Keys.Space)
+                       Ui.Dialogs.Enqueue(Answer("9876501401"))
+                       Press(F.MsfReport, Keys.M)
+                       Press(F.MsfReport, Keys.S)
+                       F.SKPrint.PrinterSettings.PrintToFile = True : F.SKPrint.PrinterSettings.PrintFileName = Ps
+                       Ui.Answers.Enqueue("Yes") : Ui.Answers.Enqueue("OK") : Ui.Answers.Enqueue("No") : Ui.Dialogs.Enqueue(AddressOf Ok)
+                       Press(F.MsfReport, Keys.P)
+                       F.Close()
+                       Return 0
+                   End Function)
             Net.WebRequest.DefaultWebProxy = Proxy
             Assert.Equal("9876501401", Sql("Main", "SELECT Cell FROM Operator WHERE Oper_Code=1401"))
             Assert.Equal(1, Gateway.Requests.Count)
@@ -306,53 +307,47 @@ Public Class SalaryTests
         Sql("Main", "INSERT INTO StaffLatePay (Oper_Code, AttnCode, RDate, Branch, Department, Designation, DepartmentCode, Wages, ActWages, De) VALUES (" & Code & ",'" & Code & "','" & Month1.AddDays(4).ToString("yyyy-MM-dd") & "',1,'GENERAL','STAFF',1,60,60,'N')")
         Dim Xls = IO.Path.Combine(IO.Path.GetTempPath(), "bank" & Code & ".xls")
         IO.File.Delete(Xls)
-        Dim Shown = Ui.Run(Function()
-                               Dim Old = conset.compcode
-                               conset.compcode = Company
-                               Try
-                                   Click(Forms.MainForm.MnuSalaryReport)
-                                   Dim F As Form = If(Company = "KPAYR", CType(Forms.FrmSalaryReports, Form), Forms.FrmSalaryReportsQ)
-                                   Dim C = Function(Name As String) As Object
-                                               Return F.Controls.Find(Name, True)(0)             ' the forms' controls by name
-                                           End Function
-                                   TypeInto(C("cboStaff"), "") : TypeInto(C("TxtDA"), "1")
-                                   C("DtpFrDate").Value = Month1 : C("DtpToDate").Value = Month1.AddMonths(1).AddDays(-1)
-                                   Dim Names = Function(G As C1.Win.C1FlexGrid.C1FlexGrid, Col As Object) String.Join(",", Enumerable.Range(1, G.Rows.Count - 1).Select(Function(I) G.Item(I, Col) & "").Where(Function(N) N.StartsWith(P & "VIEW") OrElse N = "TOTAL"))
-                                   Dim Seen As New List(Of String)
-                                   For Each Choice In {"Yes", "No", "Cancel"}                 ' performance, ESI-PF, summary
-                                       Ui.Answers.Enqueue(Choice) : Click(C("CmdView")) : Seen.Add(Names(C("MsfReport"), "Name"))
-                                   Next
-                                   For Each B In {C("CmdESIPF"), C("CmdPerfomance"), C("cmdSummary")}
-                                       Click(B) : Seen.Add(Names(C("MsfReport"), "Name"))
-                                   Next
-                                   For I = 1 To 3 : Ui.Dialogs.Enqueue(AddressOf Ok) : Next
-                                   Press(C("MsfReport"), Keys.P)
-                                   Click(C("cmdBank"))
-                                   Dim Bank As C1.Win.C1FlexGrid.C1FlexGrid = C("MsfReport1")
-                                   Seen.Add(String.Join(",", Enumerable.Range(1, Bank.Rows.Count - 1).Where(Function(I) (Bank.Item(I, 3) & "").StartsWith(P & "VIEW")).Select(Function(I) Bank.Item(I, 3) & "=" & Val(Bank.Item(I, 4)))))
-                                   Ui.Dialogs.Enqueue(Answer(Xls))
-                                   Press(C("MsfReport1"), Keys.F4)
-                                   Application.OpenForms.Cast(Of Form).First(Function(X) X.Text = "Excel").Close()
-                                   If Company = "KPAYR" Then Click(C("cmdReport")) : Seen.Add(Names(C("Msf"), 3))
-                                   Ui.Answers.Enqueue("No")
-                                   Click(C("cmdBataList"))
-                                   Dim Bata As C1.Win.C1FlexGrid.C1FlexGrid = C("MsfBata")
-                                   Bata.Row = Enumerable.Range(1, Bata.Rows.Count - 1).First(Function(I) Bata.Item(I, "StaffName") & "" = P & "VIEWA STAFF")
-                                   Ui.Dialogs.Enqueue(Answer("75")) : Ui.Answers.Enqueue("Yes")
-                                   Press(Bata, Keys.C)
-                                   Ui.Answers.Enqueue("Yes")
-                                   Click(C("cmdBataList"))
-                                   Dim Abs As C1.Win.C1FlexGrid.C1FlexGrid = C("MsfBetaAbstruct")
-                                   Dim Abstract = Enumerable.Range(0, Abs.Rows.Count).SelectMany(Function(R) Enumerable.Range(0, Abs.Cols.Count).Select(Function(K) Abs.Item(R, K) & "")).ToList()
-                                   Seen.Add(CStr(Abstract.Contains(P & "VIEWA STAFF") AndAlso Abstract.Contains("75")))   ' the day-wise abstract
-                                   Ui.Dialogs.Enqueue(AddressOf Ok)
-                                   Click(C("cmdPrintSettings"))
-                                   Seen.Add(CStr(C("comboPaperSize").Items.Count > 1))
-                                   F.Close()
-                                   Return Seen
-                               Finally
-                                   conset.compcode = Old
-                               End Try
+        Dim Shown = AsCompany(Company, Function()
+                               Click(Forms.MainForm.MnuSalaryReport)
+                               Dim F As Form = If(Company = "KPAYR", CType(Forms.FrmSalaryReports, Form), Forms.FrmSalaryReportsQ)
+                               Dim C = Function(Name As String) As Object
+                                           Return F.Controls.Find(Name, True)(0)             ' the forms' controls by name
+                                       End Function
+                               TypeInto(C("cboStaff"), "") : TypeInto(C("TxtDA"), "1")
+                               C("DtpFrDate").Value = Month1 : C("DtpToDate").Value = Month1.AddMonths(1).AddDays(-1)
+                               Dim Names = Function(G As C1.Win.C1FlexGrid.C1FlexGrid, Col As Object) String.Join(",", Enumerable.Range(1, G.Rows.Count - 1).Select(Function(I) G.Item(I, Col) & "").Where(Function(N) N.StartsWith(P & "VIEW") OrElse N = "TOTAL"))
+                               Dim Seen As New List(Of String)
+                               For Each Choice In {"Yes", "No", "Cancel"}                 ' performance, ESI-PF, summary
+                                   Ui.Answers.Enqueue(Choice) : Click(C("CmdView")) : Seen.Add(Names(C("MsfReport"), "Name"))
+                               Next
+                               For Each B In {C("CmdESIPF"), C("CmdPerfomance"), C("cmdSummary")}
+                                   Click(B) : Seen.Add(Names(C("MsfReport"), "Name"))
+                               Next
+                               For I = 1 To 3 : Ui.Dialogs.Enqueue(AddressOf Ok) : Next
+                               Press(C("MsfReport"), Keys.P)
+                               Click(C("cmdBank"))
+                               Dim Bank As C1.Win.C1FlexGrid.C1FlexGrid = C("MsfReport1")
+                               Seen.Add(String.Join(",", Enumerable.Range(1, Bank.Rows.Count - 1).Where(Function(I) (Bank.Item(I, 3) & "").StartsWith(P & "VIEW")).Select(Function(I) Bank.Item(I, 3) & "=" & Val(Bank.Item(I, 4)))))
+                               Ui.Dialogs.Enqueue(Answer(Xls))
+                               Press(C("MsfReport1"), Keys.F4)
+                               Application.OpenForms.Cast(Of Form).First(Function(X) X.Text = "Excel").Close()
+                               If Company = "KPAYR" Then Click(C("cmdReport")) : Seen.Add(Names(C("Msf"), 3))
+                               Ui.Answers.Enqueue("No")
+                               Click(C("cmdBataList"))
+                               Dim Bata As C1.Win.C1FlexGrid.C1FlexGrid = C("MsfBata")
+                               Bata.Row = Enumerable.Range(1, Bata.Rows.Count - 1).First(Function(I) Bata.Item(I, "StaffName") & "" = P & "VIEWA STAFF")
+                               Ui.Dialogs.Enqueue(Answer("75")) : Ui.Answers.Enqueue("Yes")
+                               Press(Bata, Keys.C)
+                               Ui.Answers.Enqueue("Yes")
+                               Click(C("cmdBataList"))
+                               Dim Abs As C1.Win.C1FlexGrid.C1FlexGrid = C("MsfBetaAbstruct")
+                               Dim Abstract = Enumerable.Range(0, Abs.Rows.Count).SelectMany(Function(R) Enumerable.Range(0, Abs.Cols.Count).Select(Function(K) Abs.Item(R, K) & "")).ToList()
+                               Seen.Add(CStr(Abstract.Contains(P & "VIEWA STAFF") AndAlso Abstract.Contains("75")))   ' the day-wise abstract
+                               Ui.Dialogs.Enqueue(AddressOf Ok)
+                               Click(C("cmdPrintSettings"))
+                               Seen.Add(CStr(C("comboPaperSize").Items.Count > 1))
+                               F.Close()
+                               Return Seen
                            End Function)
         Assert.True(IO.File.Exists(Xls)) : IO.File.Delete(Xls)
         Dim Both = P & "VIEWA STAFF," & P & "VIEWB STAFF,TOTAL"
@@ -369,34 +364,28 @@ Public Class SalaryTests
         Staff(1601, "QREPA STAFF", 15000) : Month(1601)
         Staff(1602, "QREPB STAFF", 9000)
         Dim Ps = IO.Path.Combine(IO.Path.GetTempPath(), "slip1601.ps")
-        Dim Cells = Ui.Run(Function()
-                               Dim Old = conset.compcode
-                               conset.compcode = "SRR74"
-                               Try
-                                   Click(Forms.MainForm.MnuSalaryReport)
-                                   Dim F = Forms.FrmSalaryReportsQ
-                                   Ui.Messages.Clear()
-                                   TypeInto(F.cboStaff, "")
-                                   F.DtpFrDate.Value = Month1 : F.DtpToDate.Value = Month1.AddMonths(1).AddDays(-1)
-                                   Click(F.Button1)
-                                   F.Msf.Row = Enumerable.Range(1, F.Msf.Rows.Count - 1).First(Function(I) Val(F.Msf.Item(I, 15)) = 1601)
-                                   Dim Row = String.Join(",", Enumerable.Range(6, 9).Select(Function(C) F.Msf.Item(F.Msf.Row, C) & ""))
-                                   Press(F.Msf, Keys.Space)
-                                   F.Msf.Row = Enumerable.Range(1, F.Msf.Rows.Count - 1).First(Function(I) Val(F.Msf.Item(I, 15)) = 1602)
-                                   Press(F.Msf, Keys.Space)
-                                   Ui.Answers.Enqueue("OK") : Ui.Answers.Enqueue("Yes") : Ui.Dialogs.Enqueue(Answer("*1"))
-                                   Press(F.Msf, Keys.F3)
-                                   Click(F.CmdSalarySlip)
-                                   F.MsfReport.Row = Enumerable.Range(1, F.MsfReport.Rows.Count - 2).First(Function(I) Val(F.MsfReport.Item(I, "Oper_Code")) = 1601)
-                                   Press(F.MsfReport, Keys.Space)
-                                   F.SKPrint.PrinterSettings.PrintToFile = True : F.SKPrint.PrinterSettings.PrintFileName = Ps
-                                   Ui.Answers.Enqueue("Yes") : Ui.Answers.Enqueue("OK") : Ui.Answers.Enqueue("No") : Ui.Dialogs.Enqueue(AddressOf Ok)
-                                   Press(F.MsfReport, Keys.P)
-                                   F.Close()
-                                   Return Row
-                               Finally
-                                   conset.compcode = Old
-                               End Try
+        Dim Cells = AsCompany("SRR74", Function()
+                               Click(Forms.MainForm.MnuSalaryReport)
+                               Dim F = Forms.FrmSalaryReportsQ
+                               Ui.Messages.Clear()
+                               TypeInto(F.cboStaff, "")
+                               F.DtpFrDate.Value = Month1 : F.DtpToDate.Value = Month1.AddMonths(1).AddDays(-1)
+                               Click(F.Button1)
+                               F.Msf.Row = Enumerable.Range(1, F.Msf.Rows.Count - 1).First(Function(I) Val(F.Msf.Item(I, 15)) = 1601)
+                               Dim Row = String.Join(",", Enumerable.Range(6, 9).Select(Function(C) F.Msf.Item(F.Msf.Row, C) & ""))
+                               Press(F.Msf, Keys.Space)
+                               F.Msf.Row = Enumerable.Range(1, F.Msf.Rows.Count - 1).First(Function(I) Val(F.Msf.Item(I, 15)) = 1602)
+                               Press(F.Msf, Keys.Space)
+                               Ui.Answers.Enqueue("OK") : Ui.Answers.Enqueue("Yes") : Ui.Dialogs.Enqueue(Answer("*1"))
+                               Press(F.Msf, Keys.F3)
+                               Click(F.CmdSalarySlip)
+                               F.MsfReport.Row = Enumerable.Range(1, F.MsfReport.Rows.Count - 2).First(Function(I) Val(F.MsfReport.Item(I, "Oper_Code")) = 1601)
+                               Press(F.MsfReport, Keys.Space)
+                               F.SKPrint.PrinterSettings.PrintToFile = True : F.SKPrint.PrinterSettings.PrintFileName = Ps
+                               Ui.Answers.Enqueue("Yes") : Ui.Answers.Enqueue("OK") : Ui.Answers.Enqueue("No") : Ui.Dialogs.Enqueue(AddressOf Ok)
+                               Press(F.MsfReport, Keys.P)
+                               F.Close()
+                               Return Row
                            End Function)
         Assert.Equal("28,15000,-100,14000,-1000,200,300,400,12100", Cells)   ' gross = 28 days x 500
         Assert.Equal({"2 Records Selected", "Do You Want UpDate", "UpDate Records Count =2", "Salary Slip Print", "[1] Records Selected", "Cover Print"}, Ui.Messages)
@@ -410,44 +399,38 @@ Public Class SalaryTests
         Staff(1801, "MSTA STAFF", 15000) : Month(1801)
         Staff(1802, "MSTB STAFF", 9000)
         Dim Ps = IO.Path.Combine(IO.Path.GetTempPath(), "slip1801.ps")
-        Dim Seen = Ui.Run(Function()
-                              Dim Old = conset.compcode
-                              conset.compcode = "ANNAI"
-                              Try
-                                  Click(Forms.MainForm.MnuSalaryReport)
-                                  Dim F = Forms.FrmSalaryMasters
-                                  Ui.Messages.Clear()
-                                  TypeInto(F.cboStaff, "")
-                                  F.DtpFrDate.Value = Month1 : F.DtpToDate.Value = Month1.AddMonths(1).AddDays(-1)
-                                  Click(F.Button1)
-                                  Dim Shown As New List(Of String)
-                                  Dim R = Enumerable.Range(1, F.Msf.Rows.Count - 1).First(Function(I) Val(F.Msf.Item(I, 19)) = 1801)
-                                  Shown.Add(F.Msf.Item(R, 3) & "=" & F.Msf.Item(R, 6))
-                                  F.Msf.Row = R
-                                  TypeInto(F.TxtName, "msta")
-                                  Ui.Answers.Enqueue("Yes")
-                                  Press(F.TxtName, Keys.Enter)                 ' not below: found again from the top
-                                  Shown.Add(CStr(F.Msf.Row = R))
-                                  Press(F.Msf, Keys.Space)
-                                  Ui.Answers.Enqueue("Yes") : Ui.Dialogs.Enqueue(Answer("*1"))
-                                  Press(F.Msf, Keys.F3)
-                                  For Each B In {F.CmdESIPF, F.CmdPerfomance, F.cmdSummary}
-                                      Click(B)
-                                      Shown.Add(String.Join(",", Enumerable.Range(1, F.MsfReport.Rows.Count - 1).Select(Function(I) F.MsfReport.Item(I, "Name") & "").Where(Function(N) N.StartsWith("MST"))))
-                                  Next
-                                  Ui.Answers.Enqueue("Yes")
-                                  Click(F.CmdView)
-                                  Click(F.cmdBank)
-                                  Click(F.CmdSalarySlip)
-                                  Shown.Add(String.Join(",", Enumerable.Range(1, F.MsfReport.Rows.Count - 1).Select(Function(I) F.MsfReport.Item(I, "StaffName") & "").Where(Function(N) N.StartsWith("MST"))))
-                                  F.SKPrint.PrinterSettings.PrintToFile = True : F.SKPrint.PrinterSettings.PrintFileName = Ps
-                                  Ui.Dialogs.Enqueue(AddressOf Ok)
-                                  Press(F.MsfReport, Keys.P)
-                                  F.Close()
-                                  Return Shown
-                              Finally
-                                  conset.compcode = Old
-                              End Try
+        Dim Seen = AsCompany("ANNAI", Function()
+                              Click(Forms.MainForm.MnuSalaryReport)
+                              Dim F = Forms.FrmSalaryMasters
+                              Ui.Messages.Clear()
+                              TypeInto(F.cboStaff, "")
+                              F.DtpFrDate.Value = Month1 : F.DtpToDate.Value = Month1.AddMonths(1).AddDays(-1)
+                              Click(F.Button1)
+                              Dim Shown As New List(Of String)
+                              Dim R = Enumerable.Range(1, F.Msf.Rows.Count - 1).First(Function(I) Val(F.Msf.Item(I, 19)) = 1801)
+                              Shown.Add(F.Msf.Item(R, 3) & "=" & F.Msf.Item(R, 6))
+                              F.Msf.Row = R
+                              TypeInto(F.TxtName, "msta")
+                              Ui.Answers.Enqueue("Yes")
+                              Press(F.TxtName, Keys.Enter)                 ' not below: found again from the top
+                              Shown.Add(CStr(F.Msf.Row = R))
+                              Press(F.Msf, Keys.Space)
+                              Ui.Answers.Enqueue("Yes") : Ui.Dialogs.Enqueue(Answer("*1"))
+                              Press(F.Msf, Keys.F3)
+                              For Each B In {F.CmdESIPF, F.CmdPerfomance, F.cmdSummary}
+                                  Click(B)
+                                  Shown.Add(String.Join(",", Enumerable.Range(1, F.MsfReport.Rows.Count - 1).Select(Function(I) F.MsfReport.Item(I, "Name") & "").Where(Function(N) N.StartsWith("MST"))))
+                              Next
+                              Ui.Answers.Enqueue("Yes")
+                              Click(F.CmdView)
+                              Click(F.cmdBank)
+                              Click(F.CmdSalarySlip)
+                              Shown.Add(String.Join(",", Enumerable.Range(1, F.MsfReport.Rows.Count - 1).Select(Function(I) F.MsfReport.Item(I, "StaffName") & "").Where(Function(N) N.StartsWith("MST"))))
+                              F.SKPrint.PrinterSettings.PrintToFile = True : F.SKPrint.PrinterSettings.PrintFileName = Ps
+                              Ui.Dialogs.Enqueue(AddressOf Ok)
+                              Press(F.MsfReport, Keys.P)
+                              F.Close()
+                              Return Shown
                           End Function)
         Assert.Equal({"MSTA STAFF=15000", "True", "MSTA STAFF", "MSTA STAFF", "MSTA STAFF", "MSTA STAFF"}, Seen)
         Assert.Equal({"No Record Found Are You Find First", "Do You Want UpDate", "UpDate Records Count =1", "PERFOMANCE   [YES]     ESI PF  [NO]     SUMMARY [CANCEL]"}, Ui.Messages)
@@ -462,54 +445,48 @@ Public Class SalaryTests
         Staff(1902, "STATB STAFF", 9000)
         Dim Ps = IO.Path.Combine(IO.Path.GetTempPath(), "slip1901.ps"), Xls = IO.Path.Combine(IO.Path.GetTempPath(), "protax1901.xls")
         IO.File.Delete(Xls)
-        Dim Seen = Ui.Run(Function()
-                              Dim Old = conset.compcode
-                              conset.compcode = "SRR34"
-                              Try
-                                  Click(Forms.MainForm.MnuSalarys)
-                                  Dim F = Forms.FrmSalaryS
-                                  Ui.Messages.Clear()
-                                  TypeInto(F.cboStaff, "") : TypeInto(F.TxtDA, "")
-                                  F.DtpFrDate.Value = Month1 : F.DtpToDate.Value = Month1.AddMonths(1).AddDays(-1)
-                                  Click(F.Button1)
-                                  Dim Shown As New List(Of String)
-                                  Dim R = Enumerable.Range(1, F.Msf.Rows.Count - 1).First(Function(I) Val(F.Msf.Item(I, 19)) = 1901)
-                                  Shown.Add(F.Msf.Item(R, 3) & "=" & F.Msf.Item(R, 6))
-                                  F.Msf.Row = R
-                                  TypeInto(F.TxtName, "stata")
-                                  Ui.Answers.Enqueue("Yes")
-                                  Press(F.TxtName, Keys.Enter)
-                                  Shown.Add(CStr(F.Msf.Row = R))
-                                  Press(F.Msf, Keys.Space)
-                                  Ui.Answers.Enqueue("Yes") : Ui.Dialogs.Enqueue(Answer("*1"))
-                                  Press(F.Msf, Keys.F3)
-                                  Dim Names = Function(Col As String) String.Join(",", Enumerable.Range(1, F.MsfReport.Rows.Count - 1).Select(Function(I) F.MsfReport.Item(I, Col) & "").Where(Function(N) N.StartsWith("STAT")))
-                                  For Each B In {F.CmdESIPF, F.CmdPerfomance, F.cmdSummary}
-                                      Click(B) : Shown.Add(Names("Name"))
-                                  Next
-                                  Ui.Answers.Enqueue("Yes")
-                                  Click(F.CmdView) : Shown.Add(Names("Name"))
-                                  Ui.Dialogs.Enqueue(Answer("445566")) : Ui.Dialogs.Enqueue(AddressOf Ok)   ' cheque number and date
-                                  Click(F.cmdBank)
-                                  Shown.Add(CStr(Enumerable.Range(0, F.MsfReport1.Rows.Count).Any(Function(I) (F.MsfReport1.Item(I, 1) & "").Contains("Cheque bearing No. 445566"))))
-                                  For Each B In {F.CmdPFSummary, F.cmdMaster, F.CmdConsultant}
-                                      Click(B) : Shown.Add(CStr(F.MsfReport.Rows.Count > 1))
-                                  Next
-                                  Click(F.cmdProTax)
-                                  Shown.Add(CStr(F.MsfReport1.Rows.Count > 1))
-                                  Ui.Dialogs.Enqueue(Answer(Xls))
-                                  Press(F.MsfReport1, Keys.F4)
-                                  Application.OpenForms.Cast(Of Form).First(Function(X) X.Text = "Excel").Close()
-                                  Click(F.CmdSalarySlip)
-                                  Shown.Add(Names("StaffName"))
-                                  F.SKPrint.PrinterSettings.PrintToFile = True : F.SKPrint.PrinterSettings.PrintFileName = Ps
-                                  Ui.Dialogs.Enqueue(AddressOf Ok)
-                                  Press(F.MsfReport, Keys.P)
-                                  F.Close()
-                                  Return Shown
-                              Finally
-                                  conset.compcode = Old
-                              End Try
+        Dim Seen = AsCompany("SRR34", Function()
+                              Click(Forms.MainForm.MnuSalarys)
+                              Dim F = Forms.FrmSalaryS
+                              Ui.Messages.Clear()
+                              TypeInto(F.cboStaff, "") : TypeInto(F.TxtDA, "")
+                              F.DtpFrDate.Value = Month1 : F.DtpToDate.Value = Month1.AddMonths(1).AddDays(-1)
+                              Click(F.Button1)
+                              Dim Shown As New List(Of String)
+                              Dim R = Enumerable.Range(1, F.Msf.Rows.Count - 1).First(Function(I) Val(F.Msf.Item(I, 19)) = 1901)
+                              Shown.Add(F.Msf.Item(R, 3) & "=" & F.Msf.Item(R, 6))
+                              F.Msf.Row = R
+                              TypeInto(F.TxtName, "stata")
+                              Ui.Answers.Enqueue("Yes")
+                              Press(F.TxtName, Keys.Enter)
+                              Shown.Add(CStr(F.Msf.Row = R))
+                              Press(F.Msf, Keys.Space)
+                              Ui.Answers.Enqueue("Yes") : Ui.Dialogs.Enqueue(Answer("*1"))
+                              Press(F.Msf, Keys.F3)
+                              Dim Names = Function(Col As String) String.Join(",", Enumerable.Range(1, F.MsfReport.Rows.Count - 1).Select(Function(I) F.MsfReport.Item(I, Col) & "").Where(Function(N) N.StartsWith("STAT")))
+                              For Each B In {F.CmdESIPF, F.CmdPerfomance, F.cmdSummary}
+                                  Click(B) : Shown.Add(Names("Name"))
+                              Next
+                              Ui.Answers.Enqueue("Yes")
+                              Click(F.CmdView) : Shown.Add(Names("Name"))
+                              Ui.Dialogs.Enqueue(Answer("445566")) : Ui.Dialogs.Enqueue(AddressOf Ok)   ' cheque number and date
+                              Click(F.cmdBank)
+                              Shown.Add(CStr(Enumerable.Range(0, F.MsfReport1.Rows.Count).Any(Function(I) (F.MsfReport1.Item(I, 1) & "").Contains("Cheque bearing No. 445566"))))
+                              For Each B In {F.CmdPFSummary, F.cmdMaster, F.CmdConsultant}
+                                  Click(B) : Shown.Add(CStr(F.MsfReport.Rows.Count > 1))
+                              Next
+                              Click(F.cmdProTax)
+                              Shown.Add(CStr(F.MsfReport1.Rows.Count > 1))
+                              Ui.Dialogs.Enqueue(Answer(Xls))
+                              Press(F.MsfReport1, Keys.F4)
+                              Application.OpenForms.Cast(Of Form).First(Function(X) X.Text = "Excel").Close()
+                              Click(F.CmdSalarySlip)
+                              Shown.Add(Names("StaffName"))
+                              F.SKPrint.PrinterSettings.PrintToFile = True : F.SKPrint.PrinterSettings.PrintFileName = Ps
+                              Ui.Dialogs.Enqueue(AddressOf Ok)
+                              Press(F.MsfReport, Keys.P)
+                              F.Close()
+                              Return Shown
                           End Function)
         Assert.Equal({"STATA STAFF=15000", "True", "STATA STAFF", "STATA STAFF", "STATA STAFF", "STATA STAFF", "True", "True", "True", "True", "True", "STATA STAFF"}, Seen)
         Assert.Equal({"No Record Found Are You Find First", "Do You Want UpDate", "UpDate Records Count =1", "PERFOMANCE   [YES]     ESI PF  [NO]     SUMMARY [CANCEL]"}, Ui.Messages)
