@@ -10,7 +10,7 @@ Friend NotInheritable Class Ui
     Public Shared ReadOnly Messages As New List(Of String)
     ''' <summary>The buttons to press on the next message boxes, in order ("Yes", "No", "OK"); an empty queue closes them.</summary>
     Public Shared ReadOnly Answers As New Queue(Of String)
-    ''' <summary>What to do with the next modal forms that are not message boxes, in order.</summary>
+    ''' <summary>What to do with the next modal forms that are not message boxes, in order; with none queued they are closed.</summary>
     Public Shared ReadOnly Dialogs As New Queue(Of Action(Of Form))
 
     Private Shared Sub Start()
@@ -61,19 +61,24 @@ Friend NotInheritable Class Ui
         Loop
     End Sub
 
+    ' Answers the newest modal form: a message box with the next queued button, another form with the next queued
+    ' action, or, when nothing is queued for it, closes it and notes its title in Messages.
     Private Shared Sub Answer(ByVal sender As Object, ByVal e As EventArgs)
-        For Each Shown As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If Not Shown.Modal OrElse Not Shown.Visible Then Continue For
-            Dim TextField = Shown.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-            If TextField Is Nothing Then
-                If Dialogs.Count > 0 Then Dialogs.Dequeue()(Shown)
-                Return
+        Dim Shown = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(F) F.Modal AndAlso F.Visible)
+        If Shown Is Nothing Then Return
+        Dim TextField = Shown.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+        If TextField Is Nothing Then
+            If Dialogs.Count > 0 Then
+                Dialogs.Dequeue()(Shown)
+            Else
+                Messages.Add(Shown.Text)
+                Shown.Close()
             End If
-            Messages.Add(CStr(TextField.GetValue(Shown)))
-            Dim Wanted = If(Answers.Count > 0, Answers.Dequeue(), "")
-            Dim Pressed = Shown.Controls.OfType(Of Button).FirstOrDefault(Function(B) B.Text.Replace("&", "") = Wanted)
-            If Pressed IsNot Nothing Then Pressed.PerformClick() Else Shown.Close()
             Return
-        Next
+        End If
+        Messages.Add(CStr(TextField.GetValue(Shown)))
+        Dim Wanted = If(Answers.Count > 0, Answers.Dequeue(), "")
+        Dim Pressed = Shown.Controls.OfType(Of Button).FirstOrDefault(Function(B) B.Text.Replace("&", "") = Wanted)
+        If Pressed IsNot Nothing Then Pressed.PerformClick() Else Shown.Close()
     End Sub
 End Class
