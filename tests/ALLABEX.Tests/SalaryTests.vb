@@ -538,7 +538,7 @@ Public Class SalaryTests
                    Ui.Dialogs.Enqueue(Answer("1")) : Ui.Dialogs.Enqueue(Answer("1"))
                    Click(F.cmdPrint)
                    Click(F.Button1)                                 ' basic and DA into the salary master
-                   F.Close()
+                   F.Close() : conset.VFrmSalaryFile = False           ' the form has no close box: logout closes it so
                End Sub)
         Assert.Equal({"Invalid File Name", "UpDate Over"}, Ui.Messages)
         Assert.StartsWith("%!PS", IO.File.ReadAllText(Ps))
