@@ -69,7 +69,9 @@ Friend NotInheritable Class Ui
         Dim TextField = Shown.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
         If TextField Is Nothing Then
             If Dialogs.Count > 0 Then
-                Dialogs.Dequeue()(Shown)
+                ' Run after this tick: what the action sets off may open a message box that the next ticks answer.
+                Dim Action = Dialogs.Dequeue()
+                Host.BeginInvoke(Sub() Action(Shown))
             Else
                 Messages.Add(Shown.Text)
                 Shown.Close()
