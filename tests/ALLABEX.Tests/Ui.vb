@@ -6,6 +6,7 @@ Imports System.Threading
 Friend NotInheritable Class Ui
     Private Shared UiThread As Thread
     Private Shared Host As Form
+    Private Shared Starting As Boolean
     ''' <summary>The text of every message box shown, in order.</summary>
     Public Shared ReadOnly Messages As New List(Of String)
     ''' <summary>The buttons to press on the next message boxes, in order ("Yes", "No", "OK"); an empty queue closes them.</summary>
@@ -65,13 +66,17 @@ Friend NotInheritable Class Ui
     ' action, or, when nothing is queued for it, closes it and notes its title in Messages.
     Private Shared Sub Answer(ByVal sender As Object, ByVal e As EventArgs)
         Dim Shown = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(F) F.Modal AndAlso F.Visible)
-        If Shown Is Nothing Then Return
+        If Shown Is Nothing OrElse Starting Then Return
         Dim TextField = Shown.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
         If TextField Is Nothing Then
             If Dialogs.Count > 0 Then
                 ' Run after this tick: what the action sets off may open a message box that the next ticks answer.
                 Dim Action = Dialogs.Dequeue()
-                Host.BeginInvoke(Sub() Action(Shown))
+                Starting = True
+                Host.BeginInvoke(Sub()
+                                     Starting = False
+                                     Action(Shown)
+                                 End Sub)
             Else
                 Messages.Add(Shown.Text)
                 Shown.Close()
