@@ -32,10 +32,13 @@ Namespace Global.SKWEBCAMARA
                 Select Case wMsg
                     Case WM_CAP_DRIVER_DISCONNECT : Connected(hWnd) = False
                     Case WM_CAP_FILE_SAVEDIB
-                        Using Frame As New Drawing.Bitmap(320, 240), G As Drawing.Graphics = Drawing.Graphics.FromImage(Frame), F As New IO.FileStream(CStr(lParam), IO.FileMode.Create)
-                            G.Clear(Drawing.Color.Gray)
-                            Frame.Save(F, Drawing.Imaging.ImageFormat.Bmp)
-                        End Using
+                        ' Windows reads the frame back under any case of its name; the callers use the extension in lower case.
+                        For Each Name In {CStr(lParam), IO.Path.ChangeExtension(CStr(lParam), IO.Path.GetExtension(CStr(lParam)).ToLowerInvariant())}
+                            Using Frame As New Drawing.Bitmap(320, 240), G As Drawing.Graphics = Drawing.Graphics.FromImage(Frame), F As New IO.FileStream(Name, IO.FileMode.Create)
+                                G.Clear(Drawing.Color.Gray)
+                                Frame.Save(F, Drawing.Imaging.ImageFormat.Bmp)
+                            End Using
+                        Next
                     Case WM_CAP_SET_PREVIEW, WM_CAP_SET_PREVIEWRATE
                     Case Else : Return 0
                 End Select

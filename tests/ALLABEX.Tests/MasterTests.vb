@@ -184,4 +184,76 @@ Public Class MasterTests
         Assert.Equal("SALEM|மரம்|SUNDRY DEBTORS|SBI 1001", Scalar("KPAYRMAIN", "select c.City+'|'+c.NameT+'|'+a.AcSubGroup+'|'+b.BankName+' '+b.BankAcNo from Customer c join " & TranDb & ".dbo.AcHeadMaster a on a.CusCode=c.CusCode join LinkAcBankDetails b on b.CusCode=c.CusCode and b.Active='Y' where c.CusName='HEAD HAZEL'"))
         Assert.Equal("Y|Y|4", Scalar("KPAYRMAIN", "select c.De+'|'+a.De+'|'+cast((select count(*) from LinkAcHead l where l.CusCode=c.CusCode) as varchar) from Customer c join " & TranDb & ".dbo.AcHeadMaster a on a.CusCode=c.CusCode where c.CusName='HEAD HOLLY'"))
     End Sub
+    ''' <summary>Types Digits on the top-row keys into a password box that reads the keys, then Enter.</summary>
+    Private Shared Sub Password(ByVal Box As Control, ByVal Digits As String)
+        For Each D In Digits
+            Press(Box, Keys.D0 + AscW(D) - 48)
+        Next
+        Press(Box, Keys.Enter)
+    End Sub
+
+    ''' <summary>Runs cp or rm on two paths or one: the names Mono's native picture loader reads for the code's "folder\picture" paths are written outside Mono's path mapping.</summary>
+    Private Shared Sub Shell(ByVal Command As String, ByVal ParamArray Paths() As String)
+        Process.Start(Command, String.Join(" ", Paths.Select(Function(P) "'" & P & "'"))).WaitForExit()
+    End Sub
+
+    <Fact>
+    Public Sub OperatorAddsWithPhotosEditsSearchesAndKeepsMasterTimes()
+        Ui.Messages.Clear()
+        Ui.Run(Sub()
+                   Click(Forms.MainForm.MnuOperator)
+                   Dim F = Forms.frmOperator
+                   Dim Literals = {Program.Folder & "\0001OpDr.jpg", Program.Folder & "/Pictures\Staff\", Program.Folder & "/Pictures\Staff", "-rf"}
+                   Shell("cp", Program.Folder & "/sksun.jpg", Literals(0))
+                   Click(F.CmdAdd)
+                   TypeInto(F.TxtLunchHrs, "45")
+                   Ui.Answers.Enqueue("Yes")
+                   Click(F.CmdMaster)
+                   For Each Staff In {"STAFF SAGE`56", "STAFF SORREL`78"}
+                       Click(F.CmdAdd)
+                       Assert.Equal("45.00", F.TxtLunchHrs.Text)
+                       TypeInto(F.TxtOper_Name, Staff.Split("`"c)(0))
+                       TypeInto(F.CboCity, "ERODE")
+                       For Each Box In {F.CboBranch, F.CboDepartment, F.CboDesignation}
+                           Box.SelectedIndex = 0
+                       Next
+                       Password(F.TxtOper_Pass, "1234")
+                       Password(F.TxtOper_Pass, Staff.Split("`"c)(1))
+                       If Staff.StartsWith("STAFF SAGE") Then
+                           Click(F.cmdCamara)
+                           Click(F.cmdSnap)
+                       Else
+                           ' An empty folder to open in: Mono's dialog hangs stopping the thumbnails of a folder of pictures.
+                           F.SKOpenFileDialog.InitialDirectory = IO.Directory.CreateDirectory(IO.Path.Combine(Program.Folder, "Empty")).FullName
+                           Ui.Dialogs.Enqueue(Sub(D)
+                                                  D.Controls.OfType(Of ComboBox).First(Function(C) C.DropDownStyle = ComboBoxStyle.DropDown).Text = IO.Path.Combine(Program.Folder, "sksun.jpg")
+                                                  D.Controls.OfType(Of Button).First(Function(B) B.Text = "Open").PerformClick()
+                                              End Sub)
+                           Click(F.cmdFile)
+                       End If
+                       Click(F.CmdSave)
+                       Password(F.TxtUser_Pass, "9")
+                       Ui.Answers.Enqueue("Yes")
+                       Password(F.TxtUser_Pass, "1234")
+                   Next
+                   Click(F.CmdView)
+                   Literals(1) &= CStr(Scalar("KPAYRMAIN", "select Pictpath from Operator where OperName='STAFF SORREL'"))
+                   Shell("cp", Program.Folder & "/sksun.jpg", Literals(1))
+                   TypeInto(F.TxtOper_Name, "STAFF S")
+                   Assert.Equal(2, F.cusflx.Items.Count)
+                   F.cusflx.Items(1).Selected = True
+                   Press(F.cusflx, Keys.Enter)
+                   TypeInto(F.CboCity, "SALEM")
+                   Click(F.CmdSave)
+                   Ui.Answers.Enqueue("Yes")
+                   Password(F.TxtUser_Pass, "1234")
+                   F.Close()
+                   Shell("rm", Literals)
+               End Sub)
+        Assert.Equal({"Saved", "Password is Too Weak", "Sorry Invalid Password/User ", "Saved", "Password is Too Weak", "Sorry Invalid Password/User ", "Saved", "Already Picture Set Are You Replace", "Edit Sucess"}, Shown())
+        Assert.Equal("SALEM|45|STAFF SORREL|Y", Scalar("KPAYRMAIN", "select o.City+'|'+cast(cast(o.LunchHrs as int) as varchar)+'|'+c.CusName+'|'+d.De from Operator o join Customer c on c.CusCode=o.CusCode join OperDepartment d on d.Oper_Code=o.Oper_Code where o.OperName='STAFF SORREL' order by d.De desc"))
+        For Each Staff In {"STAFF SAGE", "STAFF SORREL"}
+            Assert.True(IO.File.Exists(IO.Path.Combine(Program.Folder, "Pictures", "Staff", CStr(Scalar("KPAYRMAIN", "select Pictpath from Operator where OperName='" & Staff & "'")))))
+        Next
+    End Sub
 End Class
