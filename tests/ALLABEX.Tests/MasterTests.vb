@@ -256,4 +256,44 @@ Public Class MasterTests
             Assert.True(IO.File.Exists(IO.Path.Combine(Program.Folder, "Pictures", "Staff", CStr(Scalar("KPAYRMAIN", "select Pictpath from Operator where OperName='" & Staff & "'")))))
         Next
     End Sub
+    <Fact>
+    Public Sub OperatorReportShowsLiveStaffPrintsAndExportsToExcel()
+        Dim Xls = IO.Path.Combine(Program.Folder, "operators.xls"), Printed As String = ""
+        ' Mono's file dialog opens in the desktop folder when the folder it last used is gone.
+        IO.Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory))
+        Ui.Messages.Clear()
+        Ui.Run(Sub()
+                   Click(Forms.MainForm.MnuOperator)
+                   Dim F = Forms.frmOperator
+                   Ui.Answers.Enqueue("Yes")
+                   Click(F.CmdReport)
+                   Assert.Contains("ADMIN", Enumerable.Range(1, F.Msf.Rows.Count - 1).Select(Function(R) CStr(F.Msf(R, 3))))
+                   Ui.Dialogs.Enqueue(Sub(D)
+                                          D.Controls.OfType(Of ComboBox).First(Function(C) C.Text = "").Text = Xls
+                                          D.Controls.OfType(Of Button).First(Function(B) B.Text = "Save").PerformClick()
+                                      End Sub)
+                   Press(F.Msf, Keys.F4)
+                   For Each W In Application.OpenForms.Cast(Of Form).Where(Function(X) X.Text = "Excel").ToList()
+                       W.Close()
+                   Next
+                   For Each Dialog In {"PageSetupDialog", "PrintDialog"}
+                       Ui.Dialogs.Enqueue(Sub(D) D.Controls.OfType(Of Button).First(Function(B) B.Text = "OK").PerformClick())
+                   Next
+                   Ui.Dialogs.Enqueue(Sub(D)
+                                          Printed = CType(D, PrintPreviewDialog).Document.DocumentName
+                                          D.Close()
+                                      End Sub)
+                   Press(F.Msf, Keys.P)
+                   Press(F.Msf, Keys.Escape)
+                   Assert.False(F.Msf.Visible)
+                   F.Close()
+               End Sub)
+        Assert.Equal("OPERATOR REPORT", Printed)
+        Assert.Equal({"LIVE Staff ONLY [YES]  Retired Staff ONLY [NO]  ALL STAFF [CANCEL] "}, Shown())
+        Using S As New IO.FileStream(Xls, IO.FileMode.Open)
+            Dim Sheet = New NPOI.HSSF.UserModel.HSSFWorkbook(S).GetSheetAt(0)
+            Assert.Equal("OPERATORREPORT", Sheet.SheetName)
+            Assert.Contains("ADMIN", Enumerable.Range(1, Sheet.LastRowNum).Select(Function(R) Sheet.GetRow(R).GetCell(3).ToString()))
+        End Using
+    End Sub
 End Class
