@@ -296,4 +296,49 @@ Public Class MasterTests
             Assert.Contains("ADMIN", Enumerable.Range(1, Sheet.LastRowNum).Select(Function(R) Sheet.GetRow(R).GetCell(3).ToString()))
         End Using
     End Sub
+    ''' <summary>Picks the item of a look-up list whose code (after the backtick) is Code.</summary>
+    Private Shared Sub Pick(ByVal Box As ComboBox, ByVal Code As Integer)
+        Box.SelectedItem = Box.Items.Cast(Of String).First(Function(S) Val(Mid(S, InStr(S, "`") + 1)) = Code)
+    End Sub
+
+    <Fact>
+    Public Sub OperDepartmentMovesStaffToAnotherDepartmentAndDesignation()
+        Using Con = Program.Connect("KPAYRMAIN")
+            Call New SqlCommand("insert into Department (DepartmentCode,Department,Active) values (93,'STATUS DEPT','Y');insert into Designation (DesignationCode,Designation,Active) values (93,'STATUS DESG','Y');" &
+                "insert into Operator (Oper_Code,OperName,Active,Retd,Branch,DepartmentCode,DesignationCode,JDate,De) values (931,'STATUS SELVI','Y','N',1,1,1,'2026-04-01','N'),(932,'STATUS SUDHA','Y','N',1,1,1,'2026-04-01','N');" &
+                "insert into OperDepartment (Oper_Code,Branch,DepartmentCode,DesignationCode,Active,JDate,De) values (931,1,1,1,'Y','2026-04-01','N'),(932,1,1,1,'Y','2026-04-01','N')", Con).ExecuteNonQuery()
+        End Using
+        Ui.Messages.Clear()
+        Ui.Run(Sub()
+                   Click(Forms.MainForm.MnuOperDepartment)
+                   Dim F = Forms.FrmOperDepartMent
+                   For Each Staff In {"STATUS SELVI", "STATUS SUDHA"}
+                       Click(F.CmdView)
+                       TypeInto(F.TxtOper_Name, Staff)
+                       F.cusflx.Items(0).Selected = True
+                       Press(F.cusflx, Keys.Enter)
+                       Press(F.CboDepartment, Keys.F1)
+                       Pick(F.CboDepartment, 93)
+                       Press(F.CboDepartment, Keys.Enter)
+                       Press(F.CboDesignation, Keys.F1)
+                       Pick(F.CboDesignation, 93)
+                       Press(F.CboDesignation, Keys.Enter)
+                       Press(F.CboBranch, Keys.F1)
+                       Pick(F.CboBranch, 1)
+                       Press(F.CboBranch, Keys.Enter)
+                       F.DtpEndDate.Value = New Date(2026, 10, 1)
+                       Press(F.DtpEndDate, Keys.Enter)
+                       Password(F.TxtUser_Pass, "9")
+                       Ui.Answers.Enqueue("Yes")
+                       Password(F.TxtUser_Pass, "1234")
+                   Next
+                   F.Close()
+                   conset.VFrmOperDepartMent = False
+               End Sub)
+        Assert.Equal({"Sorry Invalid Password/User ", "Edit Sucess", "Sorry Invalid Password/User ", "Edit Sucess"}, Shown())
+        For Each Code In {931, 932}
+            Assert.Equal("93|93|2", Scalar("KPAYRMAIN", "select cast(cast(DepartmentCode as int) as varchar)+'|'+cast(cast(DesignationCode as int) as varchar)+'|'+(select cast(count(*) as varchar) from OperDepartment where Oper_Code=o.Oper_Code) from Operator o where Oper_Code=" & Code))
+            Assert.Equal("01/10/2026 93|01/10/2026 1", Scalar("KPAYRMAIN", "select (select convert(varchar,JDate,103)+' '+cast(cast(DepartmentCode as int) as varchar) from OperDepartment where Oper_Code=" & Code & " and EndDate is null)+'|'+(select convert(varchar,EndDate,103)+' '+cast(cast(DepartmentCode as int) as varchar) from OperDepartment where Oper_Code=" & Code & " and EndDate is not null)"))
+        Next
+    End Sub
 End Class
