@@ -197,6 +197,17 @@ Public Class MasterTests
         Process.Start(Command, String.Join(" ", Paths.Select(Function(P) "'" & P & "'"))).WaitForExit()
     End Sub
 
+    ''' <summary>Answers the open-file dialog with a picture alone in a folder, under a name that is no picture's: Mono's dialog hangs stopping the thumbnails it makes of pictures.</summary>
+    Private Sub OpenPicture(ByVal Dialog As OpenFileDialog)
+        Dim Pick = IO.Directory.CreateDirectory(IO.Path.Combine(Program.Folder, "Pick")).FullName
+        IO.File.Copy(IO.Path.Combine(Program.Folder, "sksun.jpg"), IO.Path.Combine(Pick, "photo.pic"), True)
+        Dialog.InitialDirectory = Pick
+        Ui.Dialogs.Enqueue(Sub(D)
+                               D.Controls.OfType(Of ComboBox).First(Function(C) C.DropDownStyle = ComboBoxStyle.DropDown).Text = IO.Path.Combine(Pick, "photo.pic")
+                               D.Controls.OfType(Of Button).First(Function(B) B.Text = "Open").PerformClick()
+                           End Sub)
+    End Sub
+
     <Fact>
     Public Sub OperatorAddsWithPhotosEditsSearchesAndKeepsMasterTimes()
         Ui.Messages.Clear()
@@ -223,12 +234,7 @@ Public Class MasterTests
                            Click(F.cmdCamara)
                            Click(F.cmdSnap)
                        Else
-                           ' An empty folder to open in: Mono's dialog hangs stopping the thumbnails of a folder of pictures.
-                           F.SKOpenFileDialog.InitialDirectory = IO.Directory.CreateDirectory(IO.Path.Combine(Program.Folder, "Empty")).FullName
-                           Ui.Dialogs.Enqueue(Sub(D)
-                                                  D.Controls.OfType(Of ComboBox).First(Function(C) C.DropDownStyle = ComboBoxStyle.DropDown).Text = IO.Path.Combine(Program.Folder, "sksun.jpg")
-                                                  D.Controls.OfType(Of Button).First(Function(B) B.Text = "Open").PerformClick()
-                                              End Sub)
+                           OpenPicture(F.SKOpenFileDialog)
                            Click(F.cmdFile)
                        End If
                        Click(F.CmdSave)
@@ -339,6 +345,64 @@ Public Class MasterTests
         For Each Code In {931, 932}
             Assert.Equal("93|93|2", Scalar("KPAYRMAIN", "select cast(cast(DepartmentCode as int) as varchar)+'|'+cast(cast(DesignationCode as int) as varchar)+'|'+(select cast(count(*) as varchar) from OperDepartment where Oper_Code=o.Oper_Code) from Operator o where Oper_Code=" & Code))
             Assert.Equal("01/10/2026 93|01/10/2026 1", Scalar("KPAYRMAIN", "select (select convert(varchar,JDate,103)+' '+cast(cast(DepartmentCode as int) as varchar) from OperDepartment where Oper_Code=" & Code & " and EndDate is null)+'|'+(select convert(varchar,EndDate,103)+' '+cast(cast(DepartmentCode as int) as varchar) from OperDepartment where Oper_Code=" & Code & " and EndDate is not null)"))
+        Next
+    End Sub
+    <Fact>
+    Public Sub DriverMasterSavesDriversWithLicencePicturesListsAndEdits()
+        Ui.Messages.Clear()
+        Ui.Run(Sub()
+                   Click(Forms.MainForm.MnuDriverMaster)
+                   Dim F = Forms.FrmDriverMaster
+                   Dim Literals As New List(Of String) From {Program.Folder & "\0001.jpg", Program.Folder & "\Jewel0001.jpg", Program.Folder & "/Pictures\Staff", "-rf"}
+                   Shell("cp", Program.Folder & "/sksun.jpg", Literals(0))
+                   Shell("cp", Program.Folder & "/sksun.jpg", Literals(1))
+                   For Each Driver In {"DRIVER DEVAN", "DRIVER DHANA"}
+                       Click(F.CmdAdd)
+                       TypeInto(F.TxtOper_Name, Driver)
+                       TypeInto(F.TxtAttnCode, "D77")
+                       TypeInto(F.TxtLMV, "LMV " & Driver)
+                       F.DtpLMV.Value = New Date(2030, 5, 31)
+                       For Each Box In {F.CboBranch, F.CboDepartment, F.CboDesignation}
+                           Box.SelectedIndex = 0
+                       Next
+                       If Driver = "DRIVER DEVAN" Then
+                           Click(F.cmdCamara) : Click(F.cmdSnap)
+                           Click(F.CmdJewelCamara) : Click(F.CmdJewelSnap)
+                       Else
+                           For Each Button In {F.cmdFile, F.CmdJewelFile}
+                               OpenPicture(F.SKOpenFileDialog)
+                               Click(Button)
+                           Next
+                       End If
+                       Password(F.TxtUser_Pass, "9")
+                       Ui.Answers.Enqueue("Yes")
+                       Password(F.TxtUser_Pass, "1234")
+                       TypeInto(F.TxtAttnCode, "D78")
+                   Next
+                   Ui.Answers.Enqueue("Yes")
+                   Password(F.TxtUser_Pass, "1234")
+                   Click(F.CmdView)
+                   TypeInto(F.TxtOper_Name, "DRIVER D")
+                   Assert.Equal(2, F.cusflx.Items.Count)
+                   For Each Name In {"OpDr.jpg", "License.jpg"}
+                       Literals.Add(Program.Folder & "/Pictures\Staff\" & F.cusflx.Items(0).SubItems(5).Text & Name)
+                       Shell("cp", Program.Folder & "/sksun.jpg", Literals.Last())
+                   Next
+                   F.cusflx.Items(0).Selected = True
+                   Press(F.cusflx, Keys.Enter)
+                   Assert.Equal("LMV DRIVER DEVAN", F.TxtLMV.Text)
+                   TypeInto(F.TxtLMV, "LMV RENEWED")
+                   Ui.Answers.Enqueue("Yes")
+                   Password(F.TxtUser_Pass, "1234")
+                   F.Close()
+                   conset.VFrmDriverMaster = False
+                   Shell("rm", Literals.ToArray())
+               End Sub)
+        Assert.Equal({"Sorry Invalid Password/User ", "Saved", "Sorry Invalid Password/User ", "This AttnCode Already Exist", "Saved", "Already Picture Set Are You Replace", "Already License Picture Set Are You Replace", "Edit Sucess"}, Shown())
+        Assert.Equal("LMV RENEWED|31/05/2030|DRIVER|DRIVER DEVAN", Scalar("KPAYRMAIN", "select o.LMV+'|'+convert(varchar,o.LMVDate,103)+'|'+o.OperType+'|'+c.CusName from Operator o join Customer c on c.CusCode=o.CusCode where o.OperName='DRIVER DEVAN'"))
+        For Each Name In {"DRIVER DEVAN", "DRIVER DHANA"}
+            Assert.True(IO.File.Exists(IO.Path.Combine(Program.Folder, "Pictures", "Staff", CStr(Scalar("KPAYRMAIN", "select LicensePath from Operator where OperName='" & Name & "'")))))
+            Assert.Equal(1, CInt(Scalar("KPAYRMAIN", "select count(*) from OperDepartment d join Operator o on o.Oper_Code=d.Oper_Code where o.OperName='" & Name & "' and d.De='N'")))
         Next
     End Sub
 End Class
