@@ -411,4 +411,16 @@ Public Class MasterTests
             Assert.Equal(1, CInt(Scalar("KPAYRMAIN", "select count(*) from OperDepartment d join Operator o on o.Oper_Code=d.Oper_Code where o.OperName='" & Name & "' and d.De='N'")))
         Next
     End Sub
+    <Fact>
+    Public Sub StaffDetailsOpensFromItsMenuOnce()
+        Ui.Run(Sub()
+                   Click(Forms.MainForm.MnuStaffDetails)
+                   Dim F = Forms.FrmStaffDetails
+                   Assert.True(F.Visible)
+                   Click(Forms.MainForm.MnuStaffDetails)
+                   Assert.Equal(1, Application.OpenForms.OfType(Of FrmStaffDetails).Count())
+                   F.Close()
+                   conset.VFrmStaffDetails = False
+               End Sub)
+    End Sub
 End Class
