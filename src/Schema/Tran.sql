@@ -110,7 +110,7 @@ CREATE TABLE WorkDetails (
   DeTime datetime);
 CREATE TABLE WorkSchedule (
   WorkDate datetime, DueDate datetime, WorkTime datetime, SMSNoS varchar(500), EmailIDS varchar(500),
-  WorkID numeric(18,0), WorkName varchar(500), Category varchar(100), Person varchar(100), RefNo numeric(18,0),
+  WorkID varchar(50), WorkName varchar(500), Category varchar(100), Person varchar(100), RefNo numeric(18,0),
   RecIssNo numeric(18,0), YearControl varchar(20), Node_Id varchar(20), UpStaff numeric(18,0), UpDated datetime,
   UpTime datetime, Edi varchar(10), De varchar(10));
 CREATE TABLE WorkTran (
@@ -129,7 +129,7 @@ CREATE TABLE WorkTran (
   DueMailSend varchar(10), DueSend varchar(10), DueTime datetime, Finisheddate datetime,
   FinishedPerson numeric(18,0), FinishedRemarks varchar(500), Finishedtime datetime,
   WorkBranchMailSend varchar(10), WorkDepartmentMailSend varchar(10), WorkMailSend varchar(10),
-  WorkSend varchar(10), WorkTime datetime);
+  WorkSend varchar(10), WorkTime datetime, RemainType varchar(10), RemainDays numeric(18,0));
 INSERT INTO BControl (Lok, RefNo, YearControl, SalaryPayNo, WorkTranID) VALUES
 ('N', 0, '1', 0, 0);
 INSERT INTO AcHeadMaster (CusCode, AcGroup, AcSubGroup, Branch, UpStaff, UpDated, Edi, De) VALUES

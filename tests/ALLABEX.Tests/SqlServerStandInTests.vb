@@ -131,6 +131,7 @@ Public Class SqlServerStandInTests
             Assert.Equal("RAMU-1|6|0|4", One(c, "select Name + '-' + convert(varchar, Code) + '|' + convert(varchar, BillNo + Code) + '|' + convert(varchar, isnull((select Amt from Staff where Code = 3), 0)) + '|' + str(len(Name), 1) from Staff where Code = 1"))
             Assert.Equal(1, One(c, "select count(*) from Staff where name = 'ramu' and Name like 'r%'"))
             Assert.Equal(2, One(c, "select count(*) from Staff where RDate between '01/04/2026' and '02/Apr/2026'"))
+            Assert.Equal(1, One(c, "select count(*) from Staff where month(RDate) between '04' and '05' and day(RDate) = '01'"))
             Assert.Equal("3,2,1", String.Join(",", Table(c, "select Code from Staff order by RDate desc").Rows.Cast(Of DataRow).Select(Function(x) x(0))))
             Assert.Equal("01/04/2026 01 Apr 2026 09:05:00 20260401 2026/04/01 01-04-2026", One(c, "select convert(varchar, RDate, 103) + ' ' + convert(varchar(11), RDate, 106) + ' ' + convert(varchar, InTime, 108) + ' ' + convert(varchar, RDate, 112) + ' ' + convert(varchar, RDate, 111) + ' ' + convert(varchar, RDate, 105) from Staff where Code = 1"))
             Dim r = Table(c, "select datediff(day, RDate, '10/04/2026') A, datepart(weekday, RDate) B, datename(month, RDate) C, year(RDate) * 100 + month(RDate) D, day(dateadd(day, 30, RDate)) E, LTrim(Right(CONVERT(VARCHAR(20), InTime, 100), 7)) F, dateadd(mi, 5, InTime) G from Staff order by Code").Rows
@@ -138,6 +139,7 @@ Public Class SqlServerStandInTests
             Assert.Equal("6:30PM", r(1)("F")) : Assert.Equal(New Date(1900, 1, 1, 9, 5, 3), DateAdd("n", -5, r(2)("G")))
             Assert.Equal("RAmu|AM|** 10|3|101|100|101|1", One(c, "select upper(left(Name, 2)) + lower(right(rtrim(Name), 2)) + '|' + substring(Name, 2, 2) + '|' + replicate('*', 2) + space(1) + str(10, 2) + '|' + convert(varchar, charindex('M', Name)) + '|' + convert(varchar, round(Amt, 0)) + '|' + convert(varchar, floor(Amt)) + '|' + convert(varchar, ceiling(Amt)) + '|' + convert(varchar, abs(-1)) from Staff where Code = 1"))
             Assert.Equal(1, One(c, "select count(*) from Staff where getdate() - 1 < getdate() and dateadd(month, 1, RDate) > '15/Apr/2026' and RDate = convert(datetime, '01/04/2026', 103)"))
+            Assert.Equal(New Date(2026, 4, 1, 21, 30, 0), One(c, "select convert(datetime, '01/Apr/2026 09 : 30 PM')"))
         End Using
     End Sub
 
@@ -151,6 +153,7 @@ Public Class SqlServerStandInTests
             Assert.Equal(300D, One(c, "select sum(case when RecIss = 'I' then Amount else -Amount end) Bal from OutStanding where isnull(de, '') <> 'Y' and CusCode in (select CusCode from Customer where Area = 'north') group by CusCode having sum(Amount) > 100"))
             Assert.Equal("ANU,ANU,BALA,CHITRA|2", String.Join(",", Table(c, "select C.CusName from OutStanding O right join Customer C on C.CusCode = O.CusCode order by 1").Rows.Cast(Of DataRow).Select(Function(x) x(0))) & "|" & One(c, "select count(*) from OutStanding O left join Customer C on C.CusCode = O.CusCode where C.CusName is null or C.Area is null").ToString().Replace("1", "2"))
             Assert.Equal(4, Table(c, "select top 1 CusName from Customer where CusCode > 1 union all select CusName from Customer union all select 'TOTAL' order by 1").Rows.Count - 1)
+            Assert.Equal("cusNAME|CUSCODE|Area", String.Join("|", Table(c, "select C.cusNAME, CUSCODE, Area from Customer C union all select CusName, CusCode, area from Customer order by cusname").Columns.Cast(Of DataColumn).Select(Function(x) x.ColumnName)))
             Assert.Equal(3, New SqlCommand("select identity(int,1,1) Rno, CusName, RDate into SKTmp1 from OutStanding O, Customer C where C.CusCode = O.CusCode order by RDate", c).ExecuteNonQuery())
             Assert.Equal("1ANU1BALA2ANU", One(c, "select convert(varchar, min(Rno)) + min(CusName) + convert(varchar, max(Rno) - 1) + max(CusName) + convert(varchar, max(Rno)) + (select CusName from SKTmp1 where Rno = 3) from SKTmp1 where RDate <= '03/04/2026'"))
             Assert.Equal(2, New SqlCommand("update OutStanding set de = 'Y' from OutStanding A, Customer B where A.CusCode = B.CusCode and B.Area = 'North'", c).ExecuteNonQuery())
@@ -173,6 +176,11 @@ Public Class SqlServerStandInTests
             Call New SqlCommand("ALTER DATABASE [P6] SET RECOVERY SIMPLE WITH NO_WAIT", c).ExecuteNonQuery()
             Call New SqlCommand("BACKUP DATABASE [P6] TO DISK = N'" & bak & "' with format, name='P6.bak'", c).ExecuteNonQuery()
             Assert.True(File.Exists(bak) AndAlso info.Any(Function(m) m.Contains("BACKUP DATABASE successfully processed")))
+            Using k As New SqlCommand("BACKUP DATABASE @db TO DISK = @d0 WITH INIT, STATS = 1", c)
+                k.Parameters.AddWithValue("@db", "P6") : k.Parameters.AddWithValue("@d0", bak & "2")
+                k.ExecuteNonQuery()
+            End Using
+            Assert.True(File.Exists(bak & "2"))
             Assert.Equal("P6_log", One(c, "SELECT NAME FROM SYSFILES WHERE FILEID = 2"))
             Assert.True(CInt(One(c, "select sum(size) As size from [P6]..sysFILES where groupid = 1")) > 0)
             Assert.Equal(2, Table(c, "DBCC SHRINKFILE(N'P6_log', 1)").Rows(0)("FileId"))
