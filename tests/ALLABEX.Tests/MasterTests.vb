@@ -423,4 +423,40 @@ Public Class MasterTests
                    conset.VFrmStaffDetails = False
                End Sub)
     End Sub
+    <Fact>
+    Public Sub AcMasterKeepsTheOpeningBalanceOfCompanySRR06()
+        Ui.Messages.Clear()
+        Dim Company = conset.compcode
+        Try
+            conset.compcode = "SRR06"
+            Ui.Run(Sub()
+                       Click(Forms.MainForm.MnuAcBankDetails)
+                       Dim F = Forms.FrmAcMaster
+                       Assert.True(F.TxtOpening.Visible)
+                       Click(F.CmdAdd)
+                       TypeInto(F.CboGroup, "ASSETS")
+                       TypeInto(F.TxtName, "HEAD OPAL")
+                       F.CboProject.Items(0).Checked = True
+                       F.LstBranch.Items(0).Checked = True
+                       TypeInto(F.TxtOpening, "500")
+                       TypeInto(F.CboOpeningType, "DEBIT")
+                       Ui.Answers.Enqueue("Yes")
+                       Click(F.CmdSave)
+                       TypeInto(F.TxtName, "HEAD OP")
+                       F.cusflx.Items(0).Selected = True
+                       Press(F.cusflx, Keys.Enter)
+                       Assert.Equal("500|DEBIT", F.TxtOpening.Text & "|" & F.CboOpeningType.Text)
+                       TypeInto(F.TxtOpening, "700")
+                       TypeInto(F.CboOpeningType, "CREDIT")
+                       Ui.Answers.Enqueue("Yes")
+                       Click(F.CmdSave)
+                       F.Close()
+                       conset.VFrmAcMaster = False
+                   End Sub)
+        Finally
+            conset.compcode = Company
+        End Try
+        Assert.Equal({"Saved Customer Code #", "Edit Sucess"}, Shown())
+        Assert.Equal("I 500.00 Y|R 700.00 N", Scalar(TranDb, "select (select RecIss+' '+cast(Amount as varchar)+' '+De from OpeningBal where CusCode=c.CusCode and De='Y')+'|'+(select RecIss+' '+cast(Amount as varchar)+' '+De from OpeningBal where CusCode=c.CusCode and De='N') from KPAYRMAIN.dbo.Customer c where c.CusName='HEAD OPAL'"))
+    End Sub
 End Class
