@@ -459,4 +459,32 @@ Public Class MasterTests
         Assert.Equal({"Saved Customer Code #", "Edit Sucess"}, Shown())
         Assert.Equal("I 500.00 Y|R 700.00 N", Scalar(TranDb, "select (select RecIss+' '+cast(Amount as varchar)+' '+De from OpeningBal where CusCode=c.CusCode and De='Y')+'|'+(select RecIss+' '+cast(Amount as varchar)+' '+De from OpeningBal where CusCode=c.CusCode and De='N') from KPAYRMAIN.dbo.Customer c where c.CusName='HEAD OPAL'"))
     End Sub
+    <Fact>
+    Public Sub MastersRefuseNamesAndShortNamesThatExist()
+        Using Con = Program.Connect("KPAYRMAIN")
+            Call New SqlCommand("insert into Customer (CusCode,CusName,Oper_ShName,De) values (9301,'DUP DAISY','DSH','N');insert into AgentMaster (AgentCode,AgentName,De) values (9302,'DUP DAHLIA','N')", Con).ExecuteNonQuery()
+        End Using
+        Ui.Messages.Clear()
+        Ui.Run(Sub()
+                   Click(Forms.MainForm.MnuCustomer)
+                   Click(Forms.frmCustomerForm.CmdAdd)
+                   TypeInto(Forms.frmCustomerForm.TxtName, "DUP DAISY")
+                   Press(Forms.frmCustomerForm.TxtName, Keys.Enter)
+                   Assert.True(Forms.frmCustomerForm.TxtName.Focused)
+                   Forms.frmCustomerForm.Close()
+                   conset.VfrmCustomerForm = False
+                   Click(Forms.MainForm.MnuAgentMaster)
+                   Click(Forms.FrmAgentMaster.CmdAdd)
+                   TypeInto(Forms.FrmAgentMaster.TxtName, "DUP DAHLIA")
+                   Press(Forms.FrmAgentMaster.TxtName, Keys.Enter)
+                   Forms.FrmAgentMaster.Close()
+                   conset.VfrmAgentMaster = False
+                   Click(Forms.MainForm.MnuOperator)
+                   Click(Forms.frmOperator.CmdAdd)
+                   TypeInto(Forms.frmOperator.TxtShName, "DSH")
+                   Press(Forms.frmOperator.TxtShName, Keys.Enter)
+                   Forms.frmOperator.Close()
+               End Sub)
+        Assert.Equal({"Party_Name Already Exists", "AgentMaster Name Already Exists Do You Accept", "This ShortName Already Exist"}, Ui.Messages.ToArray())
+    End Sub
 End Class
