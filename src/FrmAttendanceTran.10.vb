@@ -256,9 +256,9 @@ Skip2:
             Dim OldDate As String = "hhhhhhhhhhhhhhhhh"
             R = 0
             Do Until rs.Read = False
-                ' The In/Out run restarts when Oper_Code changes or the dates in Oldtime and
-                ' OldDate differ. Oldtime starts empty and OldDate does not, so the first row
-                ' always starts a fresh run.
+                Oldtime = Format(rs!InTime, "dd/MMM/yyyy")
+                ' The In/Out run restarts when Oper_Code changes or the punch's date (Oldtime)
+                ' differs from the run's date (OldDate), so each staff's day starts with "I".
                 If Val(OriOper) <> Val(rs.Item("Oper_Code") & "") Or Trim(Oldtime) <> Trim(OldDate) Then
                     InOut = ""
                     OriOper = Val(rs.Item("Oper_Code") & "")
@@ -285,7 +285,6 @@ Skip2:
                     .Item(.Row, 5) = Val(rs.Item("Oper_Code") & "")
                     .Item(.Row, 6) = Val(rs.Item("DesignationCode") & "")
                 End With
-                Oldtime = Format(rs!InTime, "dd/MMM/yyyy")
             Loop
 
             On Error GoTo 0

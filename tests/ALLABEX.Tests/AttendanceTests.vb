@@ -18,6 +18,16 @@ Public Class AttendanceTests
         Press(Box, Keys.Enter)
     End Sub
 
+    Private Function Rows(ByVal Sql As String) As String
+        Using Con = Program.Connect("KPAYRMAIN"), R = New SqlCommand(Sql, Con).ExecuteReader()
+            Dim All As New List(Of String)
+            While R.Read()
+                All.Add(CStr(R(0)))
+            End While
+            Return String.Join("|", All)
+        End Using
+    End Function
+
     Private Function Scalar(ByVal Sql As String) As Object
         Using Con = Program.Connect("KPAYRMAIN")
             Return New SqlCommand(Sql, Con).ExecuteScalar()
@@ -44,11 +54,11 @@ Public Class AttendanceTests
     End Sub
 
     ' Answers the Excel export's save dialog with a new file; Sheet reads it back and closes the window Excel opened.
-    Private Shared Function SaveAs() As String
-        Dim Name = IO.Path.Combine(IO.Path.GetTempPath(), "attn" & Guid.NewGuid().ToString("N") & ".xls")
+    Private Shared Function SaveAs(Optional ByVal Name As String = Nothing, Optional ByVal Button As String = "Save") As String
+        If Name Is Nothing Then Name = IO.Path.Combine(IO.Path.GetTempPath(), "attn" & Guid.NewGuid().ToString("N") & ".xls")
         Ui.Dialogs.Enqueue(Sub(D)
-                               D.Controls.OfType(Of ComboBox).First(Function(C) C.Text = "").Text = Name
-                               D.Controls.OfType(Of Button).First(Function(B) B.Text = "Save").PerformClick()
+                               D.Controls.OfType(Of ComboBox).First(Function(C) C.DropDownStyle = ComboBoxStyle.DropDown).Text = Name
+                               D.Controls.OfType(Of Button).First(Function(B) B.Text = Button).PerformClick()
                            End Sub)
         Return Name
     End Function
@@ -405,5 +415,59 @@ Public Class AttendanceTests
         Assert.Matches("^ATTENDANCE:Department,.*\|ATTN DEPT,ATTN ANAND,STAFF,.*,6:00PM,SHIFT-1,O,M   ATTN V2,", Sheet(Xls))
         Assert.Equal("O|O", Scalar("select InOut + '|' + AInOut from StaffAttnd where Remarks='ATTN V2'"))
         Assert.Equal("Y|ATTN WRONG ENTRY", Scalar("select De + '|' + DelReason from StaffAttnd where Remarks='ATTN V3'"))
+    End Sub
+    <Fact>
+    Public Sub AttendanceEntryImportsTheDevicesCapFilesAndAnExcelSheet()
+        Staff()
+        Dim Caps = IO.Path.Combine(Program.Folder, "Attendance", "Caps"), D1 = Today.AddDays(-10), D2 = Today.AddDays(-9)
+        IO.Directory.CreateDirectory(Caps)
+        IO.File.WriteAllLines(IO.Path.Combine(Caps, D1.ToString("ddMMyyyy") & ".cap"), {"0001" & D1.ToString("MMddyyyy") & "090000000901", "0001" & D1.ToString("MMddyyyy") & "180000000901", "", "0001" & D1.ToString("MMddyyyy") & "093000000902"})
+        IO.File.WriteAllLines(IO.Path.Combine(Caps, D2.ToString("ddMMyyyy") & ".cap"), {"0001" & D2.ToString("MMddyyyy") & "084500000902", "0001" & D2.ToString("MMddyyyy") & "084500000999"})
+        Dim Xls = IO.Path.Combine(Program.Folder, "Attendance", "punches.xls"), D3 = Today.AddDays(-8)
+        Dim Book As New NPOI.HSSF.UserModel.HSSFWorkbook, Sh = Book.CreateSheet("Sheet1"), Day = Book.CreateCellStyle()
+        Day.DataFormat = Book.CreateDataFormat().GetFormat("dd/mm/yyyy")
+        For Each Line In {"Sno|Code|Name|Dept|Desg|Shift|PDate|F|G|Times", "1|901|A|X|Y|S|D|F|G|09:15:0017:45:00", "2|902|B|X|Y|S|D|F|G|10:00:00"}
+            Dim Row = Sh.CreateRow(Sh.PhysicalNumberOfRows)
+            For Each Cell In Line.Split("|"c).Select(Function(V, I) New With {V, I})
+                If Cell.V = "D" Then Row.CreateCell(Cell.I).SetCellValue(D3) : Row.GetCell(Cell.I).CellStyle = Day Else Row.CreateCell(Cell.I).SetCellValue(Cell.V)
+            Next
+        Next
+        Using S As New IO.FileStream(Xls, IO.FileMode.Create)
+            Book.Write(S)
+        End Using
+        Using Con = Program.Connect("KPAYRMAIN")
+            Call New SqlCommand("update ParamControl set ParamText='Attendance\Caps' where ParamCode='ATTENDANCEMDB'", Con).ExecuteNonQuery()
+        End Using
+        Try
+            For Each Round In {1, 2}
+                AsCompany("SRR09", Sub()
+                                       Click(Forms.MainForm.MnuAttendanceTransactions)
+                                       Dim F = Forms.FrmAttendanceTran
+                                       Login(F.TxtOper_Pass)
+                                       F.DtpFrDate.Value = D1 : F.DtpToDate.Value = D1.AddDays(2)
+                                       Ui.Messages.Clear()
+                                       Click(F.CmdImport)
+                                       Assert.Equal({"Cap File Not Exist Attendance\Caps\" & D1.AddDays(2).ToString("ddMMyyyy") & ".cap", "Attendance SAVED "}, Ui.Messages)
+                                       F.Close()
+                                   End Sub)
+            Next
+            AsCompany("SRRD2", Sub()
+                                   Click(Forms.MainForm.MnuAttendanceTransactions)
+                                   Dim F = Forms.FrmAttendanceTran
+                                   Login(F.TxtOper_Pass)
+                                   F.chkexcel.Checked = True
+                                   F.DtpFrDate.Value = D3 : F.DtpToDate.Value = D3
+                                   Ui.Answers.Enqueue("No") : SaveAs(Xls, "Open")
+                                   Click(F.CmdImport)
+                                   F.Close()
+                               End Sub)
+        Finally
+            Using Con = Program.Connect("KPAYRMAIN")
+                Call New SqlCommand("update ParamControl set ParamText='Attendance\Attendance.mdb' where ParamCode='ATTENDANCEMDB'", Con).ExecuteNonQuery()
+            End Using
+        End Try
+        Assert.Equal("901 I 09:00|901 O 18:00|902 I 09:30", Rows("select convert(varchar, Oper_Code) + ' ' + InOut + ' ' + convert(varchar(5), ATime, 108) from StaffAttnd where AutoManual='A' and ADate='" & Format(D1, "dd/MMM/yyyy") & "' order by Oper_Code, ATime"))
+        Assert.Equal("902 I 08:45", Rows("select convert(varchar, Oper_Code) + ' ' + InOut + ' ' + convert(varchar(5), ATime, 108) from StaffAttnd where AutoManual='A' and ADate='" & Format(D2, "dd/MMM/yyyy") & "' order by Oper_Code, ATime"))
+        Assert.Equal("901 I 09:15|901 O 17:45|902 I 10:00", Rows("select convert(varchar, Oper_Code) + ' ' + InOut + ' ' + convert(varchar(5), ATime, 108) from StaffAttnd where AutoManual='A' and ADate='" & Format(D3, "dd/MMM/yyyy") & "' order by Oper_Code, ATime"))
     End Sub
 End Class
