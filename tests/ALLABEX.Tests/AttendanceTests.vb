@@ -470,4 +470,30 @@ Public Class AttendanceTests
         Assert.Equal("902 I 08:45", Rows("select convert(varchar, Oper_Code) + ' ' + InOut + ' ' + convert(varchar(5), ATime, 108) from StaffAttnd where AutoManual='A' and ADate='" & Format(D2, "dd/MMM/yyyy") & "' order by Oper_Code, ATime"))
         Assert.Equal("901 I 09:15|901 O 17:45|902 I 10:00", Rows("select convert(varchar, Oper_Code) + ' ' + InOut + ' ' + convert(varchar(5), ATime, 108) from StaffAttnd where AutoManual='A' and ADate='" & Format(D3, "dd/MMM/yyyy") & "' order by Oper_Code, ATime"))
     End Sub
+    <Fact>
+    Public Sub AttendanceEntryBulkGridSavesTheTimesKeyedForEachStaff()
+        Staff()
+        AsCompany("YERCD", Sub()
+                               Click(Forms.MainForm.MnuAttendanceTransactions)
+                               Dim F = Forms.FrmAttendanceTran
+                               Login(F.TxtOper_Pass)
+                               Click(F.CmdAdd)
+                               TypeInto(F.TxtRemarks, "ATTN BULK")
+                               Click(F.cmdBulkAttnd)
+                               Dim G = F.MsfBulk, At = {"ATTN ANAND", "ATTN BALU"}.Select(Function(Who) Enumerable.Range(1, G.Rows.Count - 1).First(Function(R) G(R, 1) = Who)).ToList()
+                               For Each Row In At
+                                   G.Row = Row : G.Col = 3
+                                   Enter(F.DtpInTime) : F.DtpInTime.Value = Today.AddHours(9) : Press(F.DtpInTime, Keys.Enter)
+                                   If Row = At(0) Then F.DtpOutTime.Value = Today.AddHours(17.5) : Press(F.DtpOutTime, Keys.Enter)
+                               Next
+                               Assert.Equal({"09:00 am", "05:30 pm", "09:00 am"}, {G(At(0), 3), G(At(0), 4), G(At(1), 3)})
+                               G.Row = At(1) : Press(G, Keys.R)
+                               Assert.Equal({"", ""}, {G(At(1), 3), G(At(1), 4)})
+                               Ui.Messages.Clear() : Ui.Answers.Enqueue("Yes")
+                               Press(G, Keys.Escape)
+                               Assert.Equal({"Do You Want Add Record", "Attendance SAVED "}, Ui.Messages)
+                               F.Close()
+                           End Sub)
+        Assert.Equal("901 I 09:00|901 O 17:30", Rows("select convert(varchar, Oper_Code) + ' ' + InOut + ' ' + convert(varchar(5), ATime, 108) from StaffAttnd where Remarks='ATTN BULK' order by Oper_Code, ATime"))
+    End Sub
 End Class
