@@ -1,5 +1,6 @@
 ' The attendance forms' jobs driven from their menu items: holidays, permissions, shifts, punches, the device import,
 ' the reports and the work schedules.
+Imports System.Drawing
 Imports System.Data.SqlClient
 Imports ALLABEX
 
@@ -495,5 +496,35 @@ Public Class AttendanceTests
                                F.Close()
                            End Sub)
         Assert.Equal("901 I 09:00|901 O 17:30", Rows("select convert(varchar, Oper_Code) + ' ' + InOut + ' ' + convert(varchar(5), ATime, 108) from StaffAttnd where Remarks='ATTN BULK' order by Oper_Code, ATime"))
+    End Sub
+    <Fact>
+    Public Sub AttendanceEntryTakesThePhotoFromAFileOrTheCamera()
+        Dim Jpg = IO.Path.Combine(IO.Path.GetTempPath(), "attn" & Guid.NewGuid().ToString("N") & ".jpg")
+        Using B As New Bitmap(40, 30)
+            B.Save(Jpg, Drawing.Imaging.ImageFormat.Jpeg)
+        End Using
+        ' The native picture loader reads the code's "folder\0001.jpg" as one name: it is made a link to the photo.
+        Dim Link = Program.Folder & "\0001.jpg"
+        Process.Start("ln", "-sf '" & IO.Path.Combine(Program.Folder, "0001.jpg") & "' '" & Link & "'").WaitForExit()
+        Ui.Run(Sub()
+                   Click(Forms.MainForm.MnuAttendanceTransactions)
+                   Dim F = Forms.FrmAttendanceTran
+                   Ui.Dialogs.Enqueue(Sub(D) D.Close())
+                   Click(F.cmdFile)
+                   Assert.Equal(New Size(16, 16), F.PhotoPicture.Image.Size)
+                   SaveAs(Jpg, "Open")
+                   Click(F.cmdFile)
+                   Assert.Equal(New Size(40, 30), F.PhotoPicture.Image.Size)
+                   Assert.True(IO.File.Exists(IO.Path.Combine(Program.Folder, "0001.jpg")))
+                   Click(F.cmdCamara)
+                   Assert.True(F.PhotoPicture1.Visible)
+                   Click(F.cmdSnap)
+                   Assert.True(F.PhotoPicture.Visible And Not F.PhotoPicture1.Visible)
+                   F.Close()
+               End Sub)
+        Process.Start("rm", "-f '" & Link & "'").WaitForExit()
+        Using Frame = Image.FromFile(IO.Path.Combine(Program.Folder, "0001.JPG"))
+            Assert.Equal(New Size(320, 240), Frame.Size)
+        End Using
     End Sub
 End Class
