@@ -255,7 +255,8 @@ INSERT INTO ParamControl (ParamCode, ParamLong, ParamText) VALUES
 ('OPERPICTPATH', NULL, 'Pictures\Staff'), ('PICTUREPATH', NULL, 'Pictures'),
 ('CateloguePictPath', NULL, 'Pictures'), ('EMAILSERVERNAME', NULL, '127.0.0.1'),
 ('EMAILSERVERPORTNO', NULL, '2525'), ('EMAIL_ID', NULL, 'allabex@localhost'),
-('EMAIL_PASSWORD', NULL, 'allabex'), ('SMSSENDYESNO', NULL, 'Y');
+('EMAIL_PASSWORD', NULL, 'allabex'), ('SMSSENDYESNO', NULL, 'Y'),
+('ATTENDANCERESTRICTCODE', NULL, '0');
 INSERT INTO SecurityMast (Oper_Code, ControlCode, Visible, Access, Active) VALUES
 (1, 'SK1', 'Y', 'Y', 'Y'), (1, 'SK2', 'Y', 'Y', 'Y'), (1, 'SK3', 'Y', 'Y', 'Y'), (1, 'SK4', 'Y', 'Y', 'Y'),
 (1, 'SK5', 'Y', 'Y', 'Y'), (1, 'SK6', 'Y', 'Y', 'Y'), (1, 'SK7', 'Y', 'Y', 'Y'), (1, 'SK8', 'Y', 'Y', 'Y'),

@@ -86,6 +86,29 @@ Public Class AttendanceTests
         End Using
     End Function
 
+    ' The attendance device's .mdb (a SQLite file, stubs/OleDb/README.md): two staff, their designations and punches.
+    Private Function Device(ByVal D1 As Date) As String
+        Dim Name = IO.Path.Combine(Program.Folder, "Attendance", "device.mdb"), D = Function(N As Integer) "'" & D1.AddDays(N).ToString("yyyy-MM-dd") & "'"
+        IO.File.Delete(Name)
+        Using C As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & Name)
+            C.Open()
+            Call New Mono.Data.Sqlite.SqliteCommand("CREATE TABLE MATTD (Mcode TEXT COLLATE NOCASE, MName TEXT, MDept NUMERIC, MDesg NUMERIC, Empcd TEXT, MGRADE NUMERIC, MDIVI NUMERIC, shift_no NUMERIC, MATT_FLG TEXT, MATT_ANY TEXT, MATT_TIM NUMERIC," &
+                " MWEEK_OFF NUMERIC, DOCNO NUMERIC, RESIGNED TEXT, EUNIT NUMERIC, ETYPE TEXT, EBANK TEXT, EPAYT NUMERIC, EPFIND TEXT, EPFNO NUMERIC, EESINO NUMERIC, EEPFPER NUMERIC, EBLGRP TEXT, ESEX TEXT, EMART TEXT," &
+                " EUNION TEXT, EBIRTH DATETIME, EJOIN DATETIME, ECONFIRM DATETIME, ERESGDT DATETIME, EHRAPER NUMERIC, EHRACEL NUMERIC, EHRDPER NUMERIC, EESIFLG TEXT, F_NAME TEXT, EOTY_N TEXT, ESHFGY_N TEXT, MSECT NUMERIC," &
+                " EADD1 TEXT, EEDUQFY TEXT, ECHIDMA NUMERIC, ECHIDFE NUMERIC, ESPLTRN TEXT, ECATE TEXT, EAGE NUMERIC, RetDate DATETIME, Eptax TEXT, Econv TEXT, Btype TEXT, Bper1 NUMERIC, Bper2 NUMERIC, add1 TEXT, add2 TEXT," &
+                " Add3 TEXT, PAdd1 TEXT, PAdd2 TEXT, PAdd3 TEXT); CREATE TABLE Desg (DesCode NUMERIC, Design TEXT, Desflg TEXT); CREATE TABLE Dept (Mdept NUMERIC, DName TEXT, Dflag TEXT);" &
+                " CREATE TABLE Attnd (Mcode TEXT COLLATE NOCASE, Adate DATETIME, ASLNO NUMERIC, Atime TEXT, AIFlg TEXT, AInOut TEXT, AFLAG TEXT, ART_TIME NUMERIC, ART_SHF NUMERIC, SHFLAG TEXT, ardr NUMERIC);" &
+                " INSERT INTO MATTD (Mcode, MName, MDept, MDesg, MWEEK_OFF, EJOIN) VALUES ('101','ATTN RAVI',1,1,1,'2020-06-01'),('102','ATTN MALA',1,2,1,'2021-01-04');" &
+                " INSERT INTO Desg VALUES (1,'CLERK','Y'),(2,'DRIVER','Y'); INSERT INTO Dept VALUES (1,'OFFICE','Y');" &
+                " INSERT INTO Attnd (Mcode, Adate, ASLNO, Atime, AInOut) VALUES ('101'," & D(0) & ",1,'09:00','I'),('101'," & D(0) & ",2,'18:00','O'),('102'," & D(0) & ",3,'09:40','I'),('102'," & D(0) & ",4,'17:00','O')," &
+                " ('101'," & D(1) & ",5,'09:05','I'),('101'," & D(1) & ",6,'18:10','O'),('101'," & D(9) & ",7,'09:00','I')", C).ExecuteNonQuery()
+        End Using
+        Using Con = Program.Connect("KPAYRMAIN")
+            Call New SqlCommand("update ParamControl set ParamText='Attendance\device.mdb' where ParamCode='ATTENDANCEMDB'", Con).ExecuteNonQuery()
+        End Using
+        Return Name
+    End Function
+
     ' Runs Work as a company whose settings take the branch under test (the company code decides it), then goes back.
     Private Shared Sub AsCompany(ByVal Code As String, ByVal Work As Action)
         Dim Was = conset.compcode
@@ -526,5 +549,44 @@ Public Class AttendanceTests
         Using Frame = Image.FromFile(IO.Path.Combine(Program.Folder, "0001.JPG"))
             Assert.Equal(New Size(320, 240), Frame.Size)
         End Using
+    End Sub
+    ' A grid's shown rows, cells joined by "," and rows by "|".
+    Private Shared Function Shown(ByVal G As C1.Win.C1FlexGrid.C1FlexGrid, Optional ByVal From As Integer = 0) As String
+        Return String.Join("|", Enumerable.Range(From, G.Rows.Count - From).Select(Function(R) String.Join(",", Enumerable.Range(0, G.Cols.Count).Where(Function(C) G.Cols(C).Visible).Select(Function(C) G(R, C)))))
+    End Function
+
+    <Fact>
+    Public Sub AttendanceImportsTheDeviceAndRunsTheOldReports()
+        Dim D1 = Today.AddDays(-30 - Today.AddDays(-30).DayOfWeek)
+        Device(D1)
+        Dim Reports As New Dictionary(Of String, String)
+        Ui.Run(Sub()
+                   Click(Forms.MainForm.MnuAttendance)
+                   Dim F = Forms.FrmAttendance
+                   F.DtpFrDate.Value = D1 : F.DtpToDate.Value = D1.AddDays(1)
+                   Ui.Messages.Clear()
+                   Click(F.cmdMattdImport)
+                   Click(F.cmdAttndImport)
+                   F.ChkNewFormat.Checked = False
+                   Press(F.cboStaff, Keys.F1)
+                   Click(F.CmdOk)
+                   Assert.Equal({"2 Records Transfered", "6 Records Transfered", "Invalid Selection"}, Ui.Messages)
+                   F.cboStaff.Items(0).Checked = True
+                   For Each Report In {"List", "InOut", "Work", "Absent", "WeekOff"}
+                       F.ChkInOut.Checked = (Report = "InOut") : F.RadioWork.Checked = (Report = "Work") : F.RadioAbsent.Checked = (Report = "Absent") : F.RadioPresentofweekoff.Checked = (Report = "WeekOff")
+                       Ui.Answers.Enqueue("No")
+                       Click(F.CmdOk)
+                       Ui.Answers.Clear()
+                       Reports(Report) = Shown(F.C1FlexGrid1, 1)
+                   Next
+                   F.Close()
+               End Sub)
+        Assert.Equal("101,ATTN RAVI,CLERK|102,ATTN MALA,DRIVER", Reports("List"))
+        Dim Day = Function(N As Integer) D1.AddDays(N).ToString("dd/MM/yyyy")
+        Assert.Equal(Day(0) & ",102,ATTN MALA,09:40,17:00,09:40,17:00|" & Day(0) & ",101,ATTN RAVI,09:00,18:00,09:00,18:00|" & Day(1) & ",101,ATTN RAVI,09:05,18:10,09:05,18:10", Reports("InOut"))
+        Assert.Equal("102,ATTN MALA,2,0.5,1,-0.5|101,ATTN RAVI,2,2.0,1,1", Reports("Work"))
+        Assert.EndsWith("|102,ATTN MALA,DRIVER,A " & D1.AddDays(1).Day & ",,", Reports("Absent"))
+        Assert.EndsWith("|102,ATTN MALA,DRIVER,WeekOff,Present,|101,ATTN RAVI,CLERK,WeekOff,Present,", Reports("WeekOff"))
+        Assert.Equal("6|ATTN RAVI", Scalar("select convert(varchar, count(*)) + '|' + (select MName from Mattd where MCode=101) from Attnd"))
     End Sub
 End Class
