@@ -39,10 +39,12 @@ Public Class AttendanceTests
     Private Sub Staff()
         If CInt(Scalar("select count(*) from Operator where Oper_Code in (901,902)")) > 0 Then Return
         Using Con = Program.Connect("KPAYRMAIN")
-            Call New SqlCommand("insert into Operator (Oper_Code,OperName,OperPass,AttnCode,Active,Retd,Branch,DepartmentCode,DesignationCode,CusCode,Cell,JDate,De) values " &
-                "(901,'ATTN ANAND','x901','901','Y','N',1,91,1,901,'9000000901','2026-04-01','N'),(902,'ATTN BALU','x902','902','Y','N',1,91,1,902,'9000000902','2026-04-01','N');" &
+            Call New SqlCommand("insert into Operator (Oper_Code,OperName,OperPass,AttnCode,Active,Retd,Branch,DepartmentCode,DesignationCode,CusCode,Cell,JDate,De,WeekOff,LunchHrs,FInTime,FOutTime,SInTime,SOutTime) values " &
+                "(901,'ATTN ANAND','x901','901','Y','N',1,91,1,901,'9000000901','2024-04-01','N',1,1,'09:00','13:00','14:00','18:00')," &
+                "(902,'ATTN BALU','x902','902','Y','N',1,91,1,902,'9000000902','2024-04-01','N',1,1,'09:00','13:00','14:00','18:00');" &
                 "insert into OperDepartment (Oper_Code,Branch,DepartmentCode,DesignationCode,Active,JDate,De) values (901,1,91,1,'Y','2026-04-01','N'),(902,1,91,1,'Y','2026-04-01','N');" &
-                "insert into Department (DepartmentCode,Department,Active) values (91,'ATTN DEPT','Y')", Con).ExecuteNonQuery()
+                "insert into Department (DepartmentCode,Department,Active) values (91,'ATTN DEPT','Y');" &
+                "insert into Customer (CusCode,CusName,Category,Branch,De) values (901,'ATTN ANAND','STAFF',1,'N'),(902,'ATTN BALU','STAFF',1,'N')", Con).ExecuteNonQuery()
         End Using
     End Sub
 
@@ -588,5 +590,98 @@ Public Class AttendanceTests
         Assert.EndsWith("|102,ATTN MALA,DRIVER,A " & D1.AddDays(1).Day & ",,", Reports("Absent"))
         Assert.EndsWith("|102,ATTN MALA,DRIVER,WeekOff,Present,|101,ATTN RAVI,CLERK,WeekOff,Present,", Reports("WeekOff"))
         Assert.Equal("6|ATTN RAVI", Scalar("select convert(varchar, count(*)) + '|' + (select MName from Mattd where MCode=101) from Attnd"))
+    End Sub
+    ' Punches of this class's two staff in a past week (Sunday D0 is their week-off): Anand in on Sunday and late on Monday,
+    ' Balu in all Monday and half of Tuesday; then the attendance form opened on that week for their department, all staff ticked.
+    Private Function PunchedWeek() As Date
+        Staff()
+        Dim D0 = Today.AddDays(-50 - Today.AddDays(-50).DayOfWeek), Punch As New List(Of String)
+        If CInt(Scalar("select count(*) from StaffAttnd where Remarks='ATTN NEW'")) = 0 Then
+            For Each P In {"901|0|09:00|I", "901|0|18:00|O", "901|1|09:20|I", "901|1|13:00|O", "901|1|14:00|I", "901|1|18:00|O", "902|1|09:00|I", "902|1|13:00|O", "902|1|14:00|I", "902|1|18:00|O", "902|2|09:00|I", "902|2|18:00|O"}
+                Dim X = P.Split("|"c), D = Format(D0.AddDays(Val(X(1))), "dd/MMM/yyyy")
+                Punch.Add("(" & X(0) & ",1,'" & X(3) & "','" & X(3) & "',1,'" & D & "','" & D & " " & X(2) & "','ATTN NEW','A','N')")
+            Next
+            Using Con = Program.Connect("KPAYRMAIN")
+                Call New SqlCommand("insert into StaffAttnd (Oper_Code,DesignationCode,InOut,AInOut,Shifts,ADate,ATime,Remarks,AutoManual,De) values " & String.Join(",", Punch), Con).ExecuteNonQuery()
+            End Using
+        End If
+        Click(Forms.MainForm.MnuAttendance)
+        Dim F = Forms.FrmAttendance
+        F.DtpFrDate.Value = D0 : F.DtpToDate.Value = D0.AddDays(2)
+        F.ChkNewFormat.Checked = True
+        Press(F.CboDepartment, Keys.F1) : Pick(F.CboDepartment, "ATTN DEPT")
+        Press(F.cboStaff, Keys.F1)
+        F.cboStaff.Items(0).Checked = True
+        Return D0
+    End Function
+
+    Private Shared Sub Run(ByVal F As FrmAttendance, ByVal Report As RadioButton)
+        F.ChkInOut.Checked = False
+        Report.Checked = True
+        Click(F.CmdOk)
+    End Sub
+
+    <Fact>
+    Public Sub AttendanceNewReportsReadTheStaffPunches()
+        Dim Reports As New Dictionary(Of String, String), D0 As Date
+        Ui.Run(Sub()
+                   D0 = PunchedWeek()
+                   Dim F = Forms.FrmAttendance
+                   Run(F, F.RadioWork) : Reports("Work") = Shown(F.C1FlexGrid1)
+                   Run(F, F.RadioAbsent) : Reports("Absent") = Shown(F.C1FlexGrid1)
+                   Run(F, F.RadioPresentofweekoff) : Reports("WeekOff") = Shown(F.C1FlexGrid1)
+                   Run(F, F.RadioLate) : Reports("Late") = Shown(F.MsfAttnd)
+                   F.Close()
+               End Sub)
+        Dim Day = Function(N As Integer) Format(D0.AddDays(N), "dd/MMM/yyyy")
+        Assert.EndsWith("|901,HEAD OFFICE,ATTN ANAND,STAFF,3,1,1,,0,-1,-7,,,-7,0|902,HEAD OFFICE,ATTN BALU,STAFF,3,1,1,,0,-1,-5,,,-5,0", Reports("Work"))
+        Assert.Equal("MCode,Department,StaffName,Designation,Date,Absent,Half,WeekOff|901,ATTN DEPT,ATTN ANAND,STAFF," & Day(2) & ",ABSENT,,|902,ATTN DEPT,ATTN BALU,STAFF," & Day(2) & ",ABSENT,,|901,ATTN DEPT,ATTN ANAND,STAFF," & Day(0) & ",,,WEEK OFF|902,ATTN DEPT,ATTN BALU,STAFF," & Day(0) & ",,,WEEK OFF", Reports("Absent"))
+        Assert.EndsWith("|901,ATTN ANAND,,WeekOff,Present,", Reports("WeekOff"))
+        Assert.Contains("|" & Day(1) & ",ATTN DEPT,901,ATTN ANAND,-20,,-59,120,", Reports("Late"))
+    End Sub
+
+    <Fact>
+    Public Sub AttendanceGridKeysSelectAndSaveTheDetailsAndTheLatePay()
+        Dim Printed As New List(Of String), Xls As String = Nothing, D0 As Date
+        Ui.Run(Sub()
+                   D0 = PunchedWeek()
+                   Dim F = Forms.FrmAttendance, G = F.C1FlexGrid1
+                   Run(F, F.RadioWork)
+                   Ui.Messages.Clear()
+                   Press(G, Keys.F3)
+                   Press(G, Keys.A) : Press(G, Keys.R)
+                   G.Row = Enumerable.Range(1, G.Rows.Count - 1).First(Function(R) G(R, 14) & "" = "901")
+                   Press(G, Keys.Space)
+                   Ui.Answers.Enqueue("OK") : Ui.Answers.Enqueue("Yes") : Prompt("1*")
+                   Press(G, Keys.F3)
+                   Ui.Answers.Enqueue("OK") : Ui.Answers.Enqueue("Yes") : Prompt("*1")
+                   Press(G, Keys.F3)
+                   Assert.Equal({"No Records Selected", "1 Records Selected", "Do You Want Update", "Invalid  Password", "1 Records Selected", "Do You Want Update", "Insert Success"}, Ui.Messages)
+                   Ui.Dialogs.Enqueue(Sub(D) D.Controls.OfType(Of Button).First(Function(B) B.Text = "OK").PerformClick())
+                   PrintInto(Printed)
+                   Press(G, Keys.P)
+                   Xls = SaveAs()
+                   Press(G, Keys.F4)
+                   Press(G, Keys.F1)
+                   Assert.Contains("|" & Format(D0.AddDays(1), "dd/MM/yyyy") & ",901,901,09:20 am,01:00 pm,02:00 pm,06:00 pm,1,", Shown(F.MsfAttnd))
+                   Press(F.MsfAttnd, Keys.Escape)
+                   Run(F, F.RadioLate)
+                   Dim M = F.MsfAttnd
+                   M.Row = Enumerable.Range(1, M.Rows.Count - 1).First(Function(R) M(R, 2) & "" = "901")
+                   Ui.Dialogs.Enqueue(Sub(B)
+                                          B.Controls.OfType(Of TextBox).First().Text = "150"
+                                          B.Controls.OfType(Of Button).First(Function(X) X.Text = "OK").PerformClick()
+                                      End Sub)
+                   Press(M, Keys.C)
+                   Ui.Messages.Clear()
+                   Ui.Answers.Enqueue("Yes") : Prompt("UPD")
+                   Press(M, Keys.F3)
+                   Assert.Equal({"Do You Want UpDate", "Update Success"}, Ui.Messages)
+                   F.Close()
+               End Sub)
+        Assert.Equal("ABSENTLIST", Printed.Single())
+        Assert.Contains("|901,HEAD OFFICE,ATTN ANAND,STAFF,3,1,1,0,-1,-7,,-7,901,1,Y,0|", Sheet(Xls))
+        Assert.Equal("901 3.00 1.00", Rows("select convert(varchar, Oper_Code) + ' ' + convert(varchar, Dayss) + ' ' + convert(varchar, Present) from StaffAttndDetailss where isnull(De,'')<>'Y' and Oper_Code in (901,902)"))
+        Assert.Equal("901 150.00 -20.00|902 80.00 0.00", Rows("select convert(varchar, Oper_Code) + ' ' + convert(varchar, Wages) + ' ' + convert(varchar, AMLate) from StaffLatePay where isnull(De,'')<>'Y' and RDate='" & Format(D0.AddDays(1), "dd/MMM/yyyy") & "' order by Oper_Code"))
     End Sub
 End Class
