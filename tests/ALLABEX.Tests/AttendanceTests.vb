@@ -665,6 +665,12 @@ Public Class AttendanceTests
                    Press(G, Keys.F1)
                    Assert.Contains("|" & Format(D0.AddDays(1), "dd/MM/yyyy") & ",901,901,09:20 am,01:00 pm,02:00 pm,06:00 pm,1,", Shown(F.MsfAttnd))
                    Press(F.MsfAttnd, Keys.Escape)
+                   Press(G, Keys.F2)
+                   Assert.Contains("|" & Format(D0.AddDays(2), "dd/MM/yyyy") & ",902,902,09:00 am,06:00 pm,", Shown(F.MsfAttnd))
+                   Press(F.MsfAttnd, Keys.Escape)
+                   Press(G, Keys.F7)
+                   Assert.EndsWith("LateLess 0,,LateDays 0", Shown(F.MsfAttnd))
+                   Press(F.MsfAttnd, Keys.Escape)
                    Run(F, F.RadioLate)
                    Dim M = F.MsfAttnd
                    M.Row = Enumerable.Range(1, M.Rows.Count - 1).First(Function(R) M(R, 2) & "" = "901")
@@ -683,5 +689,30 @@ Public Class AttendanceTests
         Assert.Contains("|901,HEAD OFFICE,ATTN ANAND,STAFF,3,1,1,0,-1,-7,,-7,901,1,Y,0|", Sheet(Xls))
         Assert.Equal("901 3.00 1.00", Rows("select convert(varchar, Oper_Code) + ' ' + convert(varchar, Dayss) + ' ' + convert(varchar, Present) from StaffAttndDetailss where isnull(De,'')<>'Y' and Oper_Code in (901,902)"))
         Assert.Equal("901 150.00 -20.00|902 80.00 0.00", Rows("select convert(varchar, Oper_Code) + ' ' + convert(varchar, Wages) + ' ' + convert(varchar, AMLate) from StaffLatePay where isnull(De,'')<>'Y' and RDate='" & Format(D0.AddDays(1), "dd/MMM/yyyy") & "' order by Oper_Code"))
+    End Sub
+    <Fact>
+    Public Sub AttendanceAllSheetJoinsTheLateAbsentAndWeekOffListsAndClears()
+        Dim Printed As New List(Of String), Xls As String = Nothing, All As String = Nothing, D0 As Date
+        Ui.Run(Sub()
+                   D0 = PunchedWeek()
+                   Dim F = Forms.FrmAttendance
+                   Click(F.CmdAll)
+                   All = Shown(F.MsfWorking)
+                   Ui.Dialogs.Enqueue(Sub(D) D.Controls.OfType(Of Button).First(Function(B) B.Text = "OK").PerformClick())
+                   PrintInto(Printed)
+                   Press(F.MsfWorking, Keys.P)
+                   Xls = SaveAs()
+                   Press(F.MsfWorking, Keys.F4)
+                   Press(F.MsfWorking, Keys.Escape)
+                   Assert.False(F.MsfWorking.Visible)
+                   Ui.Messages.Clear()
+                   Click(F.Button1)
+                   Assert.Equal({"Clear Success"}, Ui.Messages)
+                   F.Close()
+               End Sub)
+        Dim Day = Function(N As Integer) Format(D0.AddDays(N), "dd/MMM/yyyy")
+        Assert.Matches("\|" & Day(1) & ",901,ATTN ANAND,09:20 am,01:00 pm,02:00 pm,06:00 pm,-20,.*\|,ABSENT LIST,.*\|" & Day(2) & ",ATTN DEPT,ATTN ANAND,ABSENT,.*\|,PRESENT OF WEEK OFF,.*\|Present,ATTN ANAND,ATTN ANAND,WeekOff,Present,", All)
+        Assert.StartsWith("ALL:Date,Department,MCode,EmpNo,StaffName", Sheet(Xls))
+        Assert.Equal("ALL", Printed.Single())
     End Sub
 End Class
