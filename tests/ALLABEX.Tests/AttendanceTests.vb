@@ -1,5 +1,6 @@
 ' The attendance forms' jobs driven from their menu items: holidays, permissions, shifts, punches, the device import,
 ' the reports and the work schedules.
+Imports System.Drawing
 Imports System.Data.SqlClient
 Imports ALLABEX
 
@@ -18,6 +19,16 @@ Public Class AttendanceTests
         Press(Box, Keys.Enter)
     End Sub
 
+    Private Function Rows(ByVal Sql As String) As String
+        Using Con = Program.Connect("KPAYRMAIN"), R = New SqlCommand(Sql, Con).ExecuteReader()
+            Dim All As New List(Of String)
+            While R.Read()
+                All.Add(CStr(R(0)))
+            End While
+            Return String.Join("|", All)
+        End Using
+    End Function
+
     Private Function Scalar(ByVal Sql As String) As Object
         Using Con = Program.Connect("KPAYRMAIN")
             Return New SqlCommand(Sql, Con).ExecuteScalar()
@@ -28,10 +39,12 @@ Public Class AttendanceTests
     Private Sub Staff()
         If CInt(Scalar("select count(*) from Operator where Oper_Code in (901,902)")) > 0 Then Return
         Using Con = Program.Connect("KPAYRMAIN")
-            Call New SqlCommand("insert into Operator (Oper_Code,OperName,OperPass,AttnCode,Active,Retd,Branch,DepartmentCode,DesignationCode,CusCode,Cell,JDate,De) values " &
-                "(901,'ATTN ANAND','x901','901','Y','N',1,91,1,901,'9000000901','2026-04-01','N'),(902,'ATTN BALU','x902','902','Y','N',1,91,1,902,'9000000902','2026-04-01','N');" &
+            Call New SqlCommand("insert into Operator (Oper_Code,OperName,OperPass,AttnCode,Active,Retd,Branch,DepartmentCode,DesignationCode,CusCode,Cell,JDate,De,WeekOff,LunchHrs,FInTime,FOutTime,SInTime,SOutTime) values " &
+                "(901,'ATTN ANAND','x901','901','Y','N',1,91,1,901,'9000000901','2024-04-01','N',1,1,'09:00','13:00','14:00','18:00')," &
+                "(902,'ATTN BALU','x902','902','Y','N',1,91,1,902,'9000000902','2024-04-01','N',1,1,'09:00','13:00','14:00','18:00');" &
                 "insert into OperDepartment (Oper_Code,Branch,DepartmentCode,DesignationCode,Active,JDate,De) values (901,1,91,1,'Y','2026-04-01','N'),(902,1,91,1,'Y','2026-04-01','N');" &
-                "insert into Department (DepartmentCode,Department,Active) values (91,'ATTN DEPT','Y')", Con).ExecuteNonQuery()
+                "insert into Department (DepartmentCode,Department,Active) values (91,'ATTN DEPT','Y');" &
+                "insert into Customer (CusCode,CusName,Category,Branch,De) values (901,'ATTN ANAND','STAFF',1,'N'),(902,'ATTN BALU','STAFF',1,'N')", Con).ExecuteNonQuery()
         End Using
     End Sub
 
@@ -44,11 +57,11 @@ Public Class AttendanceTests
     End Sub
 
     ' Answers the Excel export's save dialog with a new file; Sheet reads it back and closes the window Excel opened.
-    Private Shared Function SaveAs() As String
-        Dim Name = IO.Path.Combine(IO.Path.GetTempPath(), "attn" & Guid.NewGuid().ToString("N") & ".xls")
+    Private Shared Function SaveAs(Optional ByVal Name As String = Nothing, Optional ByVal Button As String = "Save") As String
+        If Name Is Nothing Then Name = IO.Path.Combine(IO.Path.GetTempPath(), "attn" & Guid.NewGuid().ToString("N") & ".xls")
         Ui.Dialogs.Enqueue(Sub(D)
-                               D.Controls.OfType(Of ComboBox).First(Function(C) C.Text = "").Text = Name
-                               D.Controls.OfType(Of Button).First(Function(B) B.Text = "Save").PerformClick()
+                               D.Controls.OfType(Of ComboBox).First(Function(C) C.DropDownStyle = ComboBoxStyle.DropDown).Text = Name
+                               D.Controls.OfType(Of Button).First(Function(B) B.Text = Button).PerformClick()
                            End Sub)
         Return Name
     End Function
@@ -73,6 +86,29 @@ Public Class AttendanceTests
         Using Con = Program.Connect("KPAYR" & Right(CStr(First), 2) & Right(CStr(First + 1), 2))
             Return New SqlCommand(Sql, Con).ExecuteScalar()
         End Using
+    End Function
+
+    ' The attendance device's .mdb (a SQLite file, stubs/OleDb/README.md): two staff, their designations and punches.
+    Private Function Device(ByVal D1 As Date) As String
+        Dim Name = IO.Path.Combine(Program.Folder, "Attendance", "device.mdb"), D = Function(N As Integer) "'" & D1.AddDays(N).ToString("yyyy-MM-dd") & "'"
+        IO.File.Delete(Name)
+        Using C As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & Name)
+            C.Open()
+            Call New Mono.Data.Sqlite.SqliteCommand("CREATE TABLE MATTD (Mcode TEXT COLLATE NOCASE, MName TEXT, MDept NUMERIC, MDesg NUMERIC, Empcd TEXT, MGRADE NUMERIC, MDIVI NUMERIC, shift_no NUMERIC, MATT_FLG TEXT, MATT_ANY TEXT, MATT_TIM NUMERIC," &
+                " MWEEK_OFF NUMERIC, DOCNO NUMERIC, RESIGNED TEXT, EUNIT NUMERIC, ETYPE TEXT, EBANK TEXT, EPAYT NUMERIC, EPFIND TEXT, EPFNO NUMERIC, EESINO NUMERIC, EEPFPER NUMERIC, EBLGRP TEXT, ESEX TEXT, EMART TEXT," &
+                " EUNION TEXT, EBIRTH DATETIME, EJOIN DATETIME, ECONFIRM DATETIME, ERESGDT DATETIME, EHRAPER NUMERIC, EHRACEL NUMERIC, EHRDPER NUMERIC, EESIFLG TEXT, F_NAME TEXT, EOTY_N TEXT, ESHFGY_N TEXT, MSECT NUMERIC," &
+                " EADD1 TEXT, EEDUQFY TEXT, ECHIDMA NUMERIC, ECHIDFE NUMERIC, ESPLTRN TEXT, ECATE TEXT, EAGE NUMERIC, RetDate DATETIME, Eptax TEXT, Econv TEXT, Btype TEXT, Bper1 NUMERIC, Bper2 NUMERIC, add1 TEXT, add2 TEXT," &
+                " Add3 TEXT, PAdd1 TEXT, PAdd2 TEXT, PAdd3 TEXT); CREATE TABLE Desg (DesCode NUMERIC, Design TEXT, Desflg TEXT); CREATE TABLE Dept (Mdept NUMERIC, DName TEXT, Dflag TEXT);" &
+                " CREATE TABLE Attnd (Mcode TEXT COLLATE NOCASE, Adate DATETIME, ASLNO NUMERIC, Atime TEXT, AIFlg TEXT, AInOut TEXT, AFLAG TEXT, ART_TIME NUMERIC, ART_SHF NUMERIC, SHFLAG TEXT, ardr NUMERIC);" &
+                " INSERT INTO MATTD (Mcode, MName, MDept, MDesg, MWEEK_OFF, EJOIN) VALUES ('101','ATTN RAVI',1,1,1,'2020-06-01'),('102','ATTN MALA',1,2,1,'2021-01-04');" &
+                " INSERT INTO Desg VALUES (1,'CLERK','Y'),(2,'DRIVER','Y'); INSERT INTO Dept VALUES (1,'OFFICE','Y');" &
+                " INSERT INTO Attnd (Mcode, Adate, ASLNO, Atime, AInOut) VALUES ('101'," & D(0) & ",1,'09:00','I'),('101'," & D(0) & ",2,'18:00','O'),('102'," & D(0) & ",3,'09:40','I'),('102'," & D(0) & ",4,'17:00','O')," &
+                " ('101'," & D(1) & ",5,'09:05','I'),('101'," & D(1) & ",6,'18:10','O'),('101'," & D(9) & ",7,'09:00','I')", C).ExecuteNonQuery()
+        End Using
+        Using Con = Program.Connect("KPAYRMAIN")
+            Call New SqlCommand("update ParamControl set ParamText='Attendance\device.mdb' where ParamCode='ATTENDANCEMDB'", Con).ExecuteNonQuery()
+        End Using
+        Return Name
     End Function
 
     ' Runs Work as a company whose settings take the branch under test (the company code decides it), then goes back.
@@ -405,5 +441,278 @@ Public Class AttendanceTests
         Assert.Matches("^ATTENDANCE:Department,.*\|ATTN DEPT,ATTN ANAND,STAFF,.*,6:00PM,SHIFT-1,O,M   ATTN V2,", Sheet(Xls))
         Assert.Equal("O|O", Scalar("select InOut + '|' + AInOut from StaffAttnd where Remarks='ATTN V2'"))
         Assert.Equal("Y|ATTN WRONG ENTRY", Scalar("select De + '|' + DelReason from StaffAttnd where Remarks='ATTN V3'"))
+    End Sub
+    <Fact>
+    Public Sub AttendanceEntryImportsTheDevicesCapFilesAndAnExcelSheet()
+        Staff()
+        Dim Caps = IO.Path.Combine(Program.Folder, "Attendance", "Caps"), D1 = Today.AddDays(-10), D2 = Today.AddDays(-9)
+        IO.Directory.CreateDirectory(Caps)
+        IO.File.WriteAllLines(IO.Path.Combine(Caps, D1.ToString("ddMMyyyy") & ".cap"), {"0001" & D1.ToString("MMddyyyy") & "090000000901", "0001" & D1.ToString("MMddyyyy") & "180000000901", "", "0001" & D1.ToString("MMddyyyy") & "093000000902"})
+        IO.File.WriteAllLines(IO.Path.Combine(Caps, D2.ToString("ddMMyyyy") & ".cap"), {"0001" & D2.ToString("MMddyyyy") & "084500000902", "0001" & D2.ToString("MMddyyyy") & "084500000999"})
+        Dim Xls = IO.Path.Combine(Program.Folder, "Attendance", "punches.xls"), D3 = Today.AddDays(-8)
+        Dim Book As New NPOI.HSSF.UserModel.HSSFWorkbook, Sh = Book.CreateSheet("Sheet1"), Day = Book.CreateCellStyle()
+        Day.DataFormat = Book.CreateDataFormat().GetFormat("dd/mm/yyyy")
+        For Each Line In {"Sno|Code|Name|Dept|Desg|Shift|PDate|F|G|Times", "1|901|A|X|Y|S|D|F|G|09:15:0017:45:00", "2|902|B|X|Y|S|D|F|G|10:00:00"}
+            Dim Row = Sh.CreateRow(Sh.PhysicalNumberOfRows)
+            For Each Cell In Line.Split("|"c).Select(Function(V, I) New With {V, I})
+                If Cell.V = "D" Then Row.CreateCell(Cell.I).SetCellValue(D3) : Row.GetCell(Cell.I).CellStyle = Day Else Row.CreateCell(Cell.I).SetCellValue(Cell.V)
+            Next
+        Next
+        Using S As New IO.FileStream(Xls, IO.FileMode.Create)
+            Book.Write(S)
+        End Using
+        Using Con = Program.Connect("KPAYRMAIN")
+            Call New SqlCommand("update ParamControl set ParamText='Attendance\Caps' where ParamCode='ATTENDANCEMDB'", Con).ExecuteNonQuery()
+        End Using
+        Try
+            For Each Round In {1, 2}
+                AsCompany("SRR09", Sub()
+                                       Click(Forms.MainForm.MnuAttendanceTransactions)
+                                       Dim F = Forms.FrmAttendanceTran
+                                       Login(F.TxtOper_Pass)
+                                       F.DtpFrDate.Value = D1 : F.DtpToDate.Value = D1.AddDays(2)
+                                       Ui.Messages.Clear()
+                                       Click(F.CmdImport)
+                                       Assert.Equal({"Cap File Not Exist Attendance\Caps\" & D1.AddDays(2).ToString("ddMMyyyy") & ".cap", "Attendance SAVED "}, Ui.Messages)
+                                       F.Close()
+                                   End Sub)
+            Next
+            AsCompany("SRRD2", Sub()
+                                   Click(Forms.MainForm.MnuAttendanceTransactions)
+                                   Dim F = Forms.FrmAttendanceTran
+                                   Login(F.TxtOper_Pass)
+                                   F.chkexcel.Checked = True
+                                   F.DtpFrDate.Value = D3 : F.DtpToDate.Value = D3
+                                   Ui.Answers.Enqueue("No") : SaveAs(Xls, "Open")
+                                   Click(F.CmdImport)
+                                   F.Close()
+                               End Sub)
+        Finally
+            Using Con = Program.Connect("KPAYRMAIN")
+                Call New SqlCommand("update ParamControl set ParamText='Attendance\Attendance.mdb' where ParamCode='ATTENDANCEMDB'", Con).ExecuteNonQuery()
+            End Using
+        End Try
+        Assert.Equal("901 I 09:00|901 O 18:00|902 I 09:30", Rows("select convert(varchar, Oper_Code) + ' ' + InOut + ' ' + convert(varchar(5), ATime, 108) from StaffAttnd where AutoManual='A' and ADate='" & Format(D1, "dd/MMM/yyyy") & "' order by Oper_Code, ATime"))
+        Assert.Equal("902 I 08:45", Rows("select convert(varchar, Oper_Code) + ' ' + InOut + ' ' + convert(varchar(5), ATime, 108) from StaffAttnd where AutoManual='A' and ADate='" & Format(D2, "dd/MMM/yyyy") & "' order by Oper_Code, ATime"))
+        Assert.Equal("901 I 09:15|901 O 17:45|902 I 10:00", Rows("select convert(varchar, Oper_Code) + ' ' + InOut + ' ' + convert(varchar(5), ATime, 108) from StaffAttnd where AutoManual='A' and ADate='" & Format(D3, "dd/MMM/yyyy") & "' order by Oper_Code, ATime"))
+    End Sub
+    <Fact>
+    Public Sub AttendanceEntryBulkGridSavesTheTimesKeyedForEachStaff()
+        Staff()
+        AsCompany("YERCD", Sub()
+                               Click(Forms.MainForm.MnuAttendanceTransactions)
+                               Dim F = Forms.FrmAttendanceTran
+                               Login(F.TxtOper_Pass)
+                               Click(F.CmdAdd)
+                               TypeInto(F.TxtRemarks, "ATTN BULK")
+                               Click(F.cmdBulkAttnd)
+                               Dim G = F.MsfBulk, At = {"ATTN ANAND", "ATTN BALU"}.Select(Function(Who) Enumerable.Range(1, G.Rows.Count - 1).First(Function(R) G(R, 1) = Who)).ToList()
+                               For Each Row In At
+                                   G.Row = Row : G.Col = 3
+                                   Enter(F.DtpInTime) : F.DtpInTime.Value = Today.AddHours(9) : Press(F.DtpInTime, Keys.Enter)
+                                   If Row = At(0) Then F.DtpOutTime.Value = Today.AddHours(17.5) : Press(F.DtpOutTime, Keys.Enter)
+                               Next
+                               Assert.Equal({"09:00 am", "05:30 pm", "09:00 am"}, {G(At(0), 3), G(At(0), 4), G(At(1), 3)})
+                               G.Row = At(1) : Press(G, Keys.R)
+                               Assert.Equal({"", ""}, {G(At(1), 3), G(At(1), 4)})
+                               Ui.Messages.Clear() : Ui.Answers.Enqueue("Yes")
+                               Press(G, Keys.Escape)
+                               Assert.Equal({"Do You Want Add Record", "Attendance SAVED "}, Ui.Messages)
+                               F.Close()
+                           End Sub)
+        Assert.Equal("901 I 09:00|901 O 17:30", Rows("select convert(varchar, Oper_Code) + ' ' + InOut + ' ' + convert(varchar(5), ATime, 108) from StaffAttnd where Remarks='ATTN BULK' order by Oper_Code, ATime"))
+    End Sub
+    <Fact>
+    Public Sub AttendanceEntryTakesThePhotoFromAFileOrTheCamera()
+        Dim Jpg = IO.Path.Combine(IO.Path.GetTempPath(), "attn" & Guid.NewGuid().ToString("N") & ".jpg")
+        Using B As New Bitmap(40, 30)
+            B.Save(Jpg, Drawing.Imaging.ImageFormat.Jpeg)
+        End Using
+        ' The native picture loader reads the code's "folder\0001.jpg" as one name: it is made a link to the photo.
+        Dim Link = Program.Folder & "\0001.jpg"
+        Process.Start("ln", "-sf '" & IO.Path.Combine(Program.Folder, "0001.jpg") & "' '" & Link & "'").WaitForExit()
+        Ui.Run(Sub()
+                   Click(Forms.MainForm.MnuAttendanceTransactions)
+                   Dim F = Forms.FrmAttendanceTran
+                   Ui.Dialogs.Enqueue(Sub(D) D.Close())
+                   Click(F.cmdFile)
+                   Assert.Equal(New Size(16, 16), F.PhotoPicture.Image.Size)
+                   SaveAs(Jpg, "Open")
+                   Click(F.cmdFile)
+                   Assert.Equal(New Size(40, 30), F.PhotoPicture.Image.Size)
+                   Assert.True(IO.File.Exists(IO.Path.Combine(Program.Folder, "0001.jpg")))
+                   Click(F.cmdCamara)
+                   Assert.True(F.PhotoPicture1.Visible)
+                   Click(F.cmdSnap)
+                   Assert.True(F.PhotoPicture.Visible And Not F.PhotoPicture1.Visible)
+                   F.Close()
+               End Sub)
+        Process.Start("rm", "-f '" & Link & "'").WaitForExit()
+        Using Frame = Image.FromFile(IO.Path.Combine(Program.Folder, "0001.JPG"))
+            Assert.Equal(New Size(320, 240), Frame.Size)
+        End Using
+    End Sub
+    ' A grid's shown rows, cells joined by "," and rows by "|".
+    Private Shared Function Shown(ByVal G As C1.Win.C1FlexGrid.C1FlexGrid, Optional ByVal From As Integer = 0) As String
+        Return String.Join("|", Enumerable.Range(From, G.Rows.Count - From).Select(Function(R) String.Join(",", Enumerable.Range(0, G.Cols.Count).Where(Function(C) G.Cols(C).Visible).Select(Function(C) G(R, C)))))
+    End Function
+
+    <Fact>
+    Public Sub AttendanceImportsTheDeviceAndRunsTheOldReports()
+        Dim D1 = Today.AddDays(-30 - Today.AddDays(-30).DayOfWeek)
+        Device(D1)
+        Dim Reports As New Dictionary(Of String, String)
+        Ui.Run(Sub()
+                   Click(Forms.MainForm.MnuAttendance)
+                   Dim F = Forms.FrmAttendance
+                   F.DtpFrDate.Value = D1 : F.DtpToDate.Value = D1.AddDays(1)
+                   Ui.Messages.Clear()
+                   Click(F.cmdMattdImport)
+                   Click(F.cmdAttndImport)
+                   F.ChkNewFormat.Checked = False
+                   Press(F.cboStaff, Keys.F1)
+                   Click(F.CmdOk)
+                   Assert.Equal({"2 Records Transfered", "6 Records Transfered", "Invalid Selection"}, Ui.Messages)
+                   F.cboStaff.Items(0).Checked = True
+                   For Each Report In {"List", "InOut", "Work", "Absent", "WeekOff"}
+                       F.ChkInOut.Checked = (Report = "InOut") : F.RadioWork.Checked = (Report = "Work") : F.RadioAbsent.Checked = (Report = "Absent") : F.RadioPresentofweekoff.Checked = (Report = "WeekOff")
+                       Ui.Answers.Enqueue("No")
+                       Click(F.CmdOk)
+                       Ui.Answers.Clear()
+                       Reports(Report) = Shown(F.C1FlexGrid1, 1)
+                   Next
+                   F.Close()
+               End Sub)
+        Assert.Equal("101,ATTN RAVI,CLERK|102,ATTN MALA,DRIVER", Reports("List"))
+        Dim Day = Function(N As Integer) D1.AddDays(N).ToString("dd/MM/yyyy")
+        Assert.Equal(Day(0) & ",102,ATTN MALA,09:40,17:00,09:40,17:00|" & Day(0) & ",101,ATTN RAVI,09:00,18:00,09:00,18:00|" & Day(1) & ",101,ATTN RAVI,09:05,18:10,09:05,18:10", Reports("InOut"))
+        Assert.Equal("102,ATTN MALA,2,0.5,1,-0.5|101,ATTN RAVI,2,2.0,1,1", Reports("Work"))
+        Assert.EndsWith("|102,ATTN MALA,DRIVER,A " & D1.AddDays(1).Day & ",,", Reports("Absent"))
+        Assert.EndsWith("|102,ATTN MALA,DRIVER,WeekOff,Present,|101,ATTN RAVI,CLERK,WeekOff,Present,", Reports("WeekOff"))
+        Assert.Equal("6|ATTN RAVI", Scalar("select convert(varchar, count(*)) + '|' + (select MName from Mattd where MCode=101) from Attnd"))
+    End Sub
+    ' Punches of this class's two staff in a past week (Sunday D0 is their week-off): Anand in on Sunday and late on Monday,
+    ' Balu in all Monday and half of Tuesday; then the attendance form opened on that week for their department, all staff ticked.
+    Private Function PunchedWeek() As Date
+        Staff()
+        Dim D0 = Today.AddDays(-50 - Today.AddDays(-50).DayOfWeek), Punch As New List(Of String)
+        If CInt(Scalar("select count(*) from StaffAttnd where Remarks='ATTN NEW'")) = 0 Then
+            For Each P In {"901|0|09:00|I", "901|0|18:00|O", "901|1|09:20|I", "901|1|13:00|O", "901|1|14:00|I", "901|1|18:00|O", "902|1|09:00|I", "902|1|13:00|O", "902|1|14:00|I", "902|1|18:00|O", "902|2|09:00|I", "902|2|18:00|O"}
+                Dim X = P.Split("|"c), D = Format(D0.AddDays(Val(X(1))), "dd/MMM/yyyy")
+                Punch.Add("(" & X(0) & ",1,'" & X(3) & "','" & X(3) & "',1,'" & D & "','" & D & " " & X(2) & "','ATTN NEW','A','N')")
+            Next
+            Using Con = Program.Connect("KPAYRMAIN")
+                Call New SqlCommand("insert into StaffAttnd (Oper_Code,DesignationCode,InOut,AInOut,Shifts,ADate,ATime,Remarks,AutoManual,De) values " & String.Join(",", Punch), Con).ExecuteNonQuery()
+            End Using
+        End If
+        Click(Forms.MainForm.MnuAttendance)
+        Dim F = Forms.FrmAttendance
+        F.DtpFrDate.Value = D0 : F.DtpToDate.Value = D0.AddDays(2)
+        F.ChkNewFormat.Checked = True
+        Press(F.CboDepartment, Keys.F1) : Pick(F.CboDepartment, "ATTN DEPT")
+        Press(F.cboStaff, Keys.F1)
+        F.cboStaff.Items(0).Checked = True
+        Return D0
+    End Function
+
+    Private Shared Sub Run(ByVal F As FrmAttendance, ByVal Report As RadioButton)
+        F.ChkInOut.Checked = False
+        Report.Checked = True
+        Click(F.CmdOk)
+    End Sub
+
+    <Fact>
+    Public Sub AttendanceNewReportsReadTheStaffPunches()
+        Dim Reports As New Dictionary(Of String, String), D0 As Date
+        Ui.Run(Sub()
+                   D0 = PunchedWeek()
+                   Dim F = Forms.FrmAttendance
+                   Run(F, F.RadioWork) : Reports("Work") = Shown(F.C1FlexGrid1)
+                   Run(F, F.RadioAbsent) : Reports("Absent") = Shown(F.C1FlexGrid1)
+                   Run(F, F.RadioPresentofweekoff) : Reports("WeekOff") = Shown(F.C1FlexGrid1)
+                   Run(F, F.RadioLate) : Reports("Late") = Shown(F.MsfAttnd)
+                   F.Close()
+               End Sub)
+        Dim Day = Function(N As Integer) Format(D0.AddDays(N), "dd/MMM/yyyy")
+        Assert.EndsWith("|901,HEAD OFFICE,ATTN ANAND,STAFF,3,1,1,,0,-1,-7,,,-7,0|902,HEAD OFFICE,ATTN BALU,STAFF,3,1,1,,0,-1,-5,,,-5,0", Reports("Work"))
+        Assert.Equal("MCode,Department,StaffName,Designation,Date,Absent,Half,WeekOff|901,ATTN DEPT,ATTN ANAND,STAFF," & Day(2) & ",ABSENT,,|902,ATTN DEPT,ATTN BALU,STAFF," & Day(2) & ",ABSENT,,|901,ATTN DEPT,ATTN ANAND,STAFF," & Day(0) & ",,,WEEK OFF|902,ATTN DEPT,ATTN BALU,STAFF," & Day(0) & ",,,WEEK OFF", Reports("Absent"))
+        Assert.EndsWith("|901,ATTN ANAND,,WeekOff,Present,", Reports("WeekOff"))
+        Assert.Contains("|" & Day(1) & ",ATTN DEPT,901,ATTN ANAND,-20,,-59,120,", Reports("Late"))
+    End Sub
+
+    <Fact>
+    Public Sub AttendanceGridKeysSelectAndSaveTheDetailsAndTheLatePay()
+        Dim Printed As New List(Of String), Xls As String = Nothing, D0 As Date
+        Ui.Run(Sub()
+                   D0 = PunchedWeek()
+                   Dim F = Forms.FrmAttendance, G = F.C1FlexGrid1
+                   Run(F, F.RadioWork)
+                   Ui.Messages.Clear()
+                   Press(G, Keys.F3)
+                   Press(G, Keys.A) : Press(G, Keys.R)
+                   G.Row = Enumerable.Range(1, G.Rows.Count - 1).First(Function(R) G(R, 14) & "" = "901")
+                   Press(G, Keys.Space)
+                   Ui.Answers.Enqueue("OK") : Ui.Answers.Enqueue("Yes") : Prompt("1*")
+                   Press(G, Keys.F3)
+                   Ui.Answers.Enqueue("OK") : Ui.Answers.Enqueue("Yes") : Prompt("*1")
+                   Press(G, Keys.F3)
+                   Assert.Equal({"No Records Selected", "1 Records Selected", "Do You Want Update", "Invalid  Password", "1 Records Selected", "Do You Want Update", "Insert Success"}, Ui.Messages)
+                   Ui.Dialogs.Enqueue(Sub(D) D.Controls.OfType(Of Button).First(Function(B) B.Text = "OK").PerformClick())
+                   PrintInto(Printed)
+                   Press(G, Keys.P)
+                   Xls = SaveAs()
+                   Press(G, Keys.F4)
+                   Press(G, Keys.F1)
+                   Assert.Contains("|" & Format(D0.AddDays(1), "dd/MM/yyyy") & ",901,901,09:20 am,01:00 pm,02:00 pm,06:00 pm,1,", Shown(F.MsfAttnd))
+                   Press(F.MsfAttnd, Keys.Escape)
+                   Press(G, Keys.F2)
+                   Assert.Contains("|" & Format(D0.AddDays(2), "dd/MM/yyyy") & ",902,902,09:00 am,06:00 pm,", Shown(F.MsfAttnd))
+                   Press(F.MsfAttnd, Keys.Escape)
+                   Press(G, Keys.F7)
+                   Assert.EndsWith("LateLess 0,,LateDays 0", Shown(F.MsfAttnd))
+                   Press(F.MsfAttnd, Keys.Escape)
+                   Run(F, F.RadioLate)
+                   Dim M = F.MsfAttnd
+                   M.Row = Enumerable.Range(1, M.Rows.Count - 1).First(Function(R) M(R, 2) & "" = "901")
+                   Ui.Dialogs.Enqueue(Sub(B)
+                                          B.Controls.OfType(Of TextBox).First().Text = "150"
+                                          B.Controls.OfType(Of Button).First(Function(X) X.Text = "OK").PerformClick()
+                                      End Sub)
+                   Press(M, Keys.C)
+                   Ui.Messages.Clear()
+                   Ui.Answers.Enqueue("Yes") : Prompt("UPD")
+                   Press(M, Keys.F3)
+                   Assert.Equal({"Do You Want UpDate", "Update Success"}, Ui.Messages)
+                   F.Close()
+               End Sub)
+        Assert.Equal("ABSENTLIST", Printed.Single())
+        Assert.Contains("|901,HEAD OFFICE,ATTN ANAND,STAFF,3,1,1,0,-1,-7,,-7,901,1,Y,0|", Sheet(Xls))
+        Assert.Equal("901 3.00 1.00", Rows("select convert(varchar, Oper_Code) + ' ' + convert(varchar, Dayss) + ' ' + convert(varchar, Present) from StaffAttndDetailss where isnull(De,'')<>'Y' and Oper_Code in (901,902)"))
+        Assert.Equal("901 150.00 -20.00|902 80.00 0.00", Rows("select convert(varchar, Oper_Code) + ' ' + convert(varchar, Wages) + ' ' + convert(varchar, AMLate) from StaffLatePay where isnull(De,'')<>'Y' and RDate='" & Format(D0.AddDays(1), "dd/MMM/yyyy") & "' order by Oper_Code"))
+    End Sub
+    <Fact>
+    Public Sub AttendanceAllSheetJoinsTheLateAbsentAndWeekOffListsAndClears()
+        Dim Printed As New List(Of String), Xls As String = Nothing, All As String = Nothing, D0 As Date
+        Ui.Run(Sub()
+                   D0 = PunchedWeek()
+                   Dim F = Forms.FrmAttendance
+                   Click(F.CmdAll)
+                   All = Shown(F.MsfWorking)
+                   Ui.Dialogs.Enqueue(Sub(D) D.Controls.OfType(Of Button).First(Function(B) B.Text = "OK").PerformClick())
+                   PrintInto(Printed)
+                   Press(F.MsfWorking, Keys.P)
+                   Xls = SaveAs()
+                   Press(F.MsfWorking, Keys.F4)
+                   Press(F.MsfWorking, Keys.Escape)
+                   Assert.False(F.MsfWorking.Visible)
+                   Ui.Messages.Clear()
+                   Click(F.Button1)
+                   Assert.Equal({"Clear Success"}, Ui.Messages)
+                   F.Close()
+               End Sub)
+        Dim Day = Function(N As Integer) Format(D0.AddDays(N), "dd/MMM/yyyy")
+        Assert.Matches("\|" & Day(1) & ",901,ATTN ANAND,09:20 am,01:00 pm,02:00 pm,06:00 pm,-20,.*\|,ABSENT LIST,.*\|" & Day(2) & ",ATTN DEPT,ATTN ANAND,ABSENT,.*\|,PRESENT OF WEEK OFF,.*\|Present,ATTN ANAND,ATTN ANAND,WeekOff,Present,", All)
+        Assert.StartsWith("ALL:Date,Department,MCode,EmpNo,StaffName", Sheet(Xls))
+        Assert.Equal("ALL", Printed.Single())
     End Sub
 End Class
