@@ -60,16 +60,19 @@ Public Class PaymentTests
         Return Enumerable.Range(1, Grid.Rows.Count - 1).First(Function(R) Grid.Item(R, Col) & "" = Text)
     End Function
 
-    ' P on a report grid: page setup and print dialogs answered OK, the preview closed; then F4 into a new .xls, and
+    ' P on a report grid: the page setup and print dialogs it opens answered OK, the preview closed; then F4 into a new .xls, and
     ' the Excel window closed. Returns the preview's document name and the file.
     Private Shared Function PrintAndExport(ByVal Grid As Control, Optional ByVal PrintKey As Keys = Keys.P) As String()
         Dim Doc = "", Xls = IO.Path.Combine(IO.Path.GetTempPath(), "pay" & Guid.NewGuid().ToString("N") & ".xls")
-        For I = 1 To 2
-            Ui.Dialogs.Enqueue(Sub(D) D.Controls.OfType(Of Button).First(Function(B) B.Text = "OK").PerformClick())
-        Next
-        Ui.Dialogs.Enqueue(Sub(D)
-                               Doc = CType(D, PrintPreviewDialog).Document.DocumentName : D.Close()
-                           End Sub)
+        Dim Answer As Action(Of Form) = Nothing
+        Answer = Sub(D)
+                     If TypeOf D Is PrintPreviewDialog Then
+                         Doc = CType(D, PrintPreviewDialog).Document.DocumentName : D.Close()
+                     Else
+                         D.Controls.OfType(Of Button).First(Function(B) B.Text = "OK").PerformClick() : Ui.Dialogs.Enqueue(Answer)
+                     End If
+                 End Sub
+        Ui.Dialogs.Enqueue(Answer)
         Press(Grid, PrintKey)
         Ui.Dialogs.Enqueue(Sub(D)
                                D.Controls.OfType(Of ComboBox).First(Function(K) K.Text = "").Text = Xls
@@ -346,5 +349,102 @@ Public Class PaymentTests
         Using Con = Program.Connect(conset.TRANDB)
             Assert.Equal("2/3", New SqlCommand("select cast((select count(*) from OutStanding where CusCode=640 and De='Y' and DelReason='PAID TWICE BY MISTAKE') as varchar)+'/'+cast((select count(*) from Collection where TCusCode=640 and De='Y') as varchar)", Con).ExecuteScalar())
         End Using
+    End Sub
+    ' An advance (PAYMENT) or its recovery (RECEIPT, against Bill when given) in cash, due in 30 days, printed once.
+    Private Shared Sub Advance(ByVal Party As String, ByVal Kind As String, ByVal Amount As String, ByVal Remarks As String, Optional ByVal Bill As String = "")
+        Dim F = Forms.FrmOutStandingMulty
+        Click(F.CmdAdd) : Press(F.DtpTranDate, Keys.Enter)
+        Pick(F.CmbParty, Party) : Press(F.CmbParty, Keys.Enter)
+        If Bill <> "" Then F.CboTranNo.Text = Bill : Press(F.CboTranNo, Keys.Enter)
+        TypeInto(F.TxtAmount, Amount) : Press(F.TxtAmount, Keys.Enter)
+        F.cboPayRec.Text = Kind : Press(F.cboPayRec, Keys.Enter)
+        Press(F.ChkSalary, Keys.Enter)
+        TypeInto(F.TxtRemarks, Remarks) : Press(F.TxtRemarks, Keys.Enter)
+        F.DtpDueDate.Value = Today.AddDays(30)
+        Answer("Yes", "", "Yes")
+        Press(F.DtpDueDate, Keys.Enter)
+    End Sub
+
+    Private Function Outstanding(ByVal CusCode As Integer, Optional ByVal Where As String = "isnull(De,'')<>'Y'") As String
+        Dim L As New List(Of String)
+        Using Con = Program.Connect(conset.TRANDB), R = New SqlCommand("select RecIss,Amount,BillNo,Remarks,convert(varchar,DueDate,103) from OutStanding where CusCode=" & CusCode & " and " & Where & " order by RefNo", Con).ExecuteReader()
+            While R.Read
+                L.Add(String.Join(",", Enumerable.Range(0, R.FieldCount).Select(Function(I) Trim(R(I).ToString()))))
+            End While
+        End Using
+        Return String.Join("|", L)
+    End Function
+
+    <Fact>
+    Public Sub AdvanceIsPaidRecoveredAgainstItsBillAndPrinted()
+        Staff(1, "650:ADV MANI", "651:ADV NIRMALA")
+        Dim Bills = "", Statement = ""
+        Ui.Messages.Clear()
+        Ui.Run(Sub()
+                   Click(Forms.MainForm.MnuAdvance)
+                   Dim F = Forms.FrmOutStandingMulty
+                   Click(F.CmdAdd) : Press(F.DtpTranDate, Keys.Enter) : Pick(F.CmbParty, "ADV MANI") : Press(F.CmbParty, Keys.Enter)
+                   Press(F.DtpDueDate, Keys.Enter)
+                   Advance("ADV MANI", "PAYMENT", "1000", "FESTIVAL ADVANCE")
+                   Advance("ADV NIRMALA", "PAYMENT", "500", "MEDICAL ADVANCE")
+                   Pick(F.CmbParty, "ADV MANI") : Press(F.CmbParty, Keys.Enter)
+                   Bills = String.Join(";", F.CboTranNo.Items.Cast(Of Object))
+                   Advance("ADV MANI", "RECEIPT", "300", "FIRST RECOVERY", F.CboTranNo.Items(1).ToString())
+                   Pick(F.CmbParty, "ADV MANI") : Press(F.CmbParty, Keys.Enter)
+                   Press(F.Msf, Keys.P)
+                   Statement = IO.File.ReadAllText("OutStandPrint.txt")
+                   F.Close()
+               End Sub)
+        Assert.Equal("Invalid Amount", Ui.Messages(0))
+        Dim Bill = Split(Bills, ";")(1)
+        Assert.Equal("NONE;" & Bill, Bills)
+        Dim Due = Today.AddDays(30).ToString("dd/MM/yyyy")
+        Assert.Equal("I,1000.00," & Bill & ",FESTIVAL ADVANCE," & Due & "|R,300.00," & Bill & ",SALARY ADJT," & Due, Outstanding(650))
+        Assert.Equal("I,500.00,", Outstanding(651).Substring(0, 9))
+        Assert.Contains("ADV MANI", Statement) : Assert.Contains("700.00", Statement)
+        Dim Slip = IO.File.ReadAllText("ISSPrint.txt")
+        Assert.Contains("ADV MANI", Slip) : Assert.Contains("300.00", Slip)
+    End Sub
+
+    <Fact>
+    Public Sub AdvanceListReprintSoftDeleteAndLedgerReport()
+        Staff(1, "660:ADV OVIYA", "661:ADV PRAKASH")
+        Dim Slip = "", Shown = "", Out As String() = Nothing
+        Ui.Messages.Clear()
+        Ui.Run(Sub()
+                   Click(Forms.MainForm.MnuTravelsOutStandGeneral)
+                   Dim F = Forms.FrmOutStandingMulty
+                   Advance("ADV OVIYA", "PAYMENT", "250", "GIVEN IN ERROR")
+                   Advance("ADV PRAKASH", "PAYMENT", "400", "SCHOOL FEES")
+                   IO.File.Delete("ISSPrint.txt")
+                   Click(F.CmdView)
+                   PickRow(F.DataView, "CusName", "ADV OVIYA")
+                   Ui.Dialogs.Enqueue(Sub(D) CType(D.Controls.Find("CmdYes", True)(0), Button).PerformClick())
+                   Answer("Yes") : Press(F.DataView, Keys.D)
+                   Slip = IO.File.ReadAllText("ISSPrint.txt")
+                   Answer("Yes") : Reply("ERROR") : Press(F.DataView, Keys.Delete)
+                   Answer("Yes") : Reply("GIVEN TO WRONG STAFF") : Press(F.DataView, Keys.Delete)
+                   Press(F.CmbParty1, Keys.F1) : Pick(F.CmbParty1, "ADV PRAKASH")
+                   F.ChkSummary.Checked = False : Click(F.cmdSummary)
+                   Dim G = F.MsfReport, R = Row(G, "Remarks", "SCHOOL FEES")
+                   Shown = G.Item(1, "CusName") & "/" & G.Item(R, "Payment") & "/" & G.Item(G.Rows.Count - 1, "Balance")
+                   Out = PrintAndExport(G)
+                   conset.compcode = "ANNAI"
+                   Try
+                       G.Row = R : Press(G, Keys.B)
+                       Pick(F.CboFind, "HEAD OFFICE") : Answer("Yes") : Press(F.CboFind, Keys.Enter)
+                       G.Row = Row(G, "Remarks", "SCHOOL FEES") : Answer("Yes", "No") : Press(G, Keys.T)
+                   Finally
+                       conset.compcode = "KPAYR"
+                   End Try
+                   F.Close()
+               End Sub)
+        Assert.Contains("ADV OVIYA", Slip) : Assert.Contains("250.00", Slip)
+        Assert.Contains("Reason Minimum 10 Letters", Ui.Messages)
+        Assert.Equal("I,250.00", Outstanding(660, "De='Y' and DelReason='GIVEN TO WRONG STAFF'").Substring(0, 8))
+        Assert.Equal("ADV PRAKASH/400/400", Shown)
+        Assert.Equal("OUTSTANDINGREPORT", Out(0)) : Assert.NotEqual("", Out(1))
+        Assert.Equal({"Confirm Branch UpDate", "UpDate Success", "Confirm UpDate"}, Ui.Messages.Skip(Ui.Messages.Count - 5).Take(3))
+        Assert.Equal("Y,", Sql(conset.TRANDB, "select isnull(Edi,'')+','+isnull(Flag,'') from OutStanding where CusCode=661"))
     End Sub
 End Class
