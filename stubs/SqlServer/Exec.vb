@@ -217,7 +217,8 @@ Partial Friend Class Session
             Case "money", "smallmoney" : c.K = "D"c : c.P = 19 : c.Sc = 4
             Case "datetime", "smalldatetime", "date", "datetime2", "time" : c.K = "T"c
             Case "image", "varbinary", "binary" : c.K = "X"c
-            Case "" : c.K = If(vals.Count = 0, If(hint = "num", "D"c, If(hint = "date", "T"c, "S"c)), If(vals.All(Function(v) TypeOf v Is Long), "I"c, If(vals.All(Function(v) IsNum(v)), "D"c, If(vals.All(AddressOf IsCanon), "T"c, If(vals.All(Function(v) TypeOf v Is Byte()), "X"c, "S"c)))))
+            Case "" : c.K = If(vals.Count = 0, If(hint = "num", "D"c, If(hint = "date", "T"c, "S"c)), If(vals.All(Function(v) TypeOf v Is Long), "I"c, If(vals.All(Function(v) IsNum(v)), "D"c, If(vals.Any(AddressOf IsCanon) AndAlso vals.All(Function(v) IsCanon(v) OrElse (TypeOf v Is String AndAlso ToDate(v).HasValue)), "T"c, If(vals.All(Function(v) TypeOf v Is Byte()), "X"c, "S"c)))))
+                ' Dates beside date text (a literal unioned with a datetime column) make a datetime column, as in SQL Server.
                 ' Numbers that SQLite computed in floating point go out as decimals, without the float noise.
                 If c.K = "D"c AndAlso vals.Any(Function(v) Math.Abs(Num(v)) > 1.0E+20) Then c.K = "F"c
                 If c.K = "D"c Then c.P = 38 : c.Sc = CByte(vals.DefaultIfEmpty(0.0).Max(Function(v) (Math.Round(CDec(Num(v)), 6).ToString("0.######", Inv) & ".").Split("."c)(1).Length))
