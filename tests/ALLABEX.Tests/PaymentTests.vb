@@ -447,4 +447,119 @@ Public Class PaymentTests
         Assert.Equal({"Confirm Branch UpDate", "UpDate Success", "Confirm UpDate"}, Ui.Messages.Skip(Ui.Messages.Count - 5).Take(3))
         Assert.Equal("Y,", Sql(conset.TRANDB, "select isnull(Edi,'')+','+isnull(Flag,'') from OutStanding where CusCode=661"))
     End Sub
+    ' Staff advance rows as the advance form leaves them: Rows are "RecIss,Amount,days ago,Flag,Remarks".
+    Private Sub Advances(ByVal CusCode As Integer, ByVal ParamArray Rows() As String)
+        For Each R In Rows
+            Dim V = Split(R, ",")
+            Sql(conset.TRANDB, "insert into OutStanding(CusCode,AgainstCusCode,RDate,BillDate,DueDate,BillNo,Amount,RefNo,RecIssNo,YearControl,Remarks,Node_Id,CashCounterCode,Branch,ProjectCode,RecPay,Flag,EntryPoint,RecIss,De) values (" &
+                CusCode & ",2,'" & Today.AddDays(-CInt(V(2))).ToString("yyyy-MM-dd") & "','" & Today.AddDays(-CInt(V(2))).ToString("yyyy-MM-dd") & "','" & Today.ToString("yyyy-MM-dd") & "','B" & CusCode & "'," & V(1) & "," & CusCode * 10 + Array.IndexOf(Rows, R) & ",1,'1','" & V(4) & "','0001',1,1,20,'M','" & V(3) & "','ADVANCE','" & V(0) & "','N')")
+        Next
+    End Sub
+
+    ' F4 with the save dialog cancelled: the grid's export refuses an empty file name.
+    Private Shared Sub CancelExport(ByVal Grid As Control)
+        Ui.Dialogs.Enqueue(Sub(D) D.Controls.OfType(Of Button).First(Function(B) B.Text = "Cancel").PerformClick())
+        Press(Grid, Keys.F4)
+    End Sub
+
+    <Fact>
+    Public Sub StaffAdvanceReportInDetailAndSummaryWithItsFilters()
+        Staff(1, "670:ADV RAJA", "671:ADV SUDHA")
+        Advances(670, "I,1000,40,PB,JUNE ADVANCE", "R,200,0,PB,JUNE RECOVERY")
+        Advances(671, "I,300,0,,JEWEL ADVANCE")
+        Dim Detail = "", PbOnly = "", Summary = "", Out As String() = Nothing
+        Ui.Messages.Clear()
+        Ui.Run(Sub()
+                   Click(Forms.MainForm.MnuAdvanceReport)
+                   Dim F = Forms.FrmStaffAdvanceReport, G = F.MsfReport
+                   F.DtpView.Value = Today.AddDays(-1) : F.DtpViewTo.Value = Today
+                   Press(F.CmbParty1, Keys.F1) : Pick(F.CmbParty1, "ADV RAJA")
+                   F.ChkSummary.Checked = False : Click(F.cmdSummary)
+                   Detail = String.Join(";", Enumerable.Range(1, G.Rows.Count - 1).Select(Function(R) G.Item(R, "CusName") & "," & G.Item(R, "Opening") & "," & G.Item(R, "Receipt") & "," & G.Item(R, "Balance") & "," & G.Item(R, "Remarks")))
+                   F.CmbParty1.Text = "ALL" : F.RadioPBView.Checked = True : F.ChkSummary.Checked = True : Click(F.cmdSummary)
+                   PbOnly = String.Join(";", Enumerable.Range(1, G.Rows.Count - 1).Select(Function(R) G.Item(R, "CusName") & "")).Contains("ADV SUDHA").ToString()
+                   F.RadioAllView.Checked = True : Click(F.cmdSummary)
+                   Dim Raja = Row(G, "CusName", "ADV RAJA")
+                   Summary = G.Item(Raja, "Opening") & "," & G.Item(Raja, "Payment") & "," & G.Item(Raja, "Receipt") & "," & G.Item(Raja, "Balance") & "/" & G.Item(Row(G, "CusName", "ADV SUDHA"), "Balance")
+                   Out = PrintAndExport(G)
+                   CancelExport(G)
+                   conset.compcode = "ANNAI"
+                   Try
+                       Press(G, Keys.B)
+                       Pick(F.CmbParty1, "ADV SUDHA") : F.ChkSummary.Checked = False : Click(F.cmdSummary)
+                       G.Row = Row(G, "Remarks", "JEWEL ADVANCE") : Press(G, Keys.B)
+                       Pick(F.CboFind, "HEAD OFFICE") : Answer("Yes") : Press(F.CboFind, Keys.Enter)
+                       G.Row = Row(G, "Remarks", "JEWEL ADVANCE") : Answer("Yes", "Yes") : Press(G, Keys.T)
+                   Finally
+                       conset.compcode = "KPAYR"
+                   End Try
+                   F.Close()
+               End Sub)
+        Assert.Equal("ADV RAJA,1000,,,;,,200,,JUNE RECOVERY;TOTAL,1000,200,800,;GRAND TOTAL,1000,200,800,", Detail)
+        Assert.Equal("False", PbOnly)
+        Assert.Equal("1000,0,200,800/300", Summary)
+        Assert.Equal("OUTSTANDINGREPORT", Out(0)) : Assert.NotEqual("", Out(1))
+        Assert.Equal({"InValid File", "Allow Branch Edit in With Out Summary Option", "Confirm Branch UpDate", "UpDate Success", "Confirm UpDate"}, Ui.Messages.Take(5))
+        Assert.Equal("PB,Y", Sql(conset.TRANDB, "select Flag+','+Edi from OutStanding where CusCode=671"))
+    End Sub
+
+    <Fact>
+    Public Sub OutstandingReportListsPartiesBillsStatementAndDrillsDown()
+        Staff(1, "680:OUT THANGAM")
+        Advances(680, "I,800,10,PB,FIRST BILL", "R,300,0,PB,PART PAID", "I,200,5,PB,SECOND BILL")
+        Sql(conset.TRANDB, "update OutStanding set BillNo='B680b' where CusCode=680 and Remarks='SECOND BILL'")
+        Dim Parties = False, Bills = "", Trans = "", Statement = "", OneBill = "", Drill = ""
+        Ui.Messages.Clear()
+        Ui.Run(Sub()
+                   Click(Forms.MainForm.MnuOutStandingReport)
+                   Dim F = Forms.FrmOutStandingReport, G = F.Msf
+                   Press(F.CmbParty, Keys.F3)
+                   Press(F.CmbParty, Keys.F1)
+                   Parties = F.CmbParty.Items.Cast(Of Object).Any(Function(I) I.ToString() = "OUT THANGAM`680")
+                   Pick(F.CmbParty, "OUT THANGAM") : Press(F.CmbParty, Keys.Enter)
+                   Bills = String.Join(";", Enumerable.Range(1, G.Rows.Count - 1).Select(Function(R) G.Item(R, 7) & "=" & G.Item(R, 5)))
+                   G.Row = 1 : Click(G)
+                   Drill = F.TxtTotDr1.Text & "/" & F.TxtTotCr1.Text & "/" & F.TxtTotBal1.Text
+                   F.DtpFrDate.Value = Today.AddDays(-7) : F.DtpToDate.Value = Today
+                   F.ChkTransaction.Checked = True : Answer("Yes") : Press(F.CmbParty, Keys.Enter)
+                   Trans = String.Join(";", Enumerable.Range(1, G.Rows.Count - 1).Select(Function(R) G.Item(R, 7) & "=" & G.Item(R, 3) & "/" & G.Item(R, 4)))
+                   F.ChkTransaction.Checked = False : Press(F.CmbParty, Keys.F3)
+                   Statement = String.Join(";", Enumerable.Range(1, G.Rows.Count - 1).Select(Function(R) G.Item(R, 2) & "=" & G.Item(R, 5)))
+                   F.TxtTranNo.Text = "B680b" : Press(F.CmbParty, Keys.F3)
+                   OneBill = String.Join(";", Enumerable.Range(1, G.Rows.Count - 1).Select(Function(R) G.Item(R, 7) & "=" & G.Item(R, 5)))
+                   F.Close()
+               End Sub)
+        Assert.Equal("Invalid Party", Ui.Messages(0))
+        Assert.True(Parties)
+        Assert.Equal("B680=-500.00;B680b=-200.00", Bills)
+        Assert.Equal("1000.00/300.00/-700.00", Drill)
+        Assert.Contains("With Opening", Ui.Messages)
+        Assert.Equal("=800.00/;B680b=200.00/;B680=/300.00", Trans)
+        Assert.Equal("CREDIT=-500.00;TOTAL=-500.00;CREDIT=-200.00;TOTAL=-200.00", Statement)
+        Assert.Equal("B680b=-200.00;=-200.00", OneBill)
+    End Sub
+
+    <Fact>
+    Public Sub CancelReportListsDeletedRecordsByDeletionOrTransactionDate()
+        Staff(1, "690:DEL UMA")
+        Dim Old = "'" & Today.AddDays(-10).ToString("yyyy-MM-dd") & "'", Day = "'" & Today.ToString("yyyy-MM-dd") & "'"
+        Sql(conset.TRANDB, "insert into FineTrans(CusCode,RDate,BillNo,Amount,RecIssNo,Branch,EntryPoint,RecIss,De,DeDated,DeTime,DeStaff,DelReason) values (690," & Old & ",'F690',50,1,1,'FINE TRANS','I','Y'," & Day & ",'10:15:00',1,'FINE RAISED BY MISTAKE');" &
+            "insert into StaffCommission(CusCode,RDate,BillNo,Amount,RecIssNo,Branch,EntryPoint,RecIss,De,DeDated,DeTime,DeStaff,DelReason) values (690," & Day & ",'S690',80,2,1,'INCENTIVE TRANS','R','Y'," & Day & ",'11:30:00',1,'INCENTIVE TWICE')")
+        Dim ByTran = "", ByDeletion = "", Out As String() = Nothing
+        Ui.Messages.Clear()
+        Ui.Run(Sub()
+                   Click(Forms.MainForm.MnuDeletedReportS)
+                   Dim F = Forms.FrmCancelReport, G = F.MsfReport
+                   Dim Mine = Function() String.Join(";", Enumerable.Range(1, G.Rows.Count - 1).Where(Function(R) G.Item(R, "Names") & "" = "DEL UMA").Select(Function(R) G.Item(R, "EntryPoint") & "," & G.Item(R, "Amount") & "," & G.Item(R, "DelReason")))
+                   F.ChkDeletedDate.Checked = False : Click(F.CmdView) : ByTran = Mine()
+                   F.ChkDeletedDate.Checked = True : Click(F.CmdView) : ByDeletion = Mine()
+                   Out = PrintAndExport(G, Keys.P Or Keys.Control)
+                   CancelExport(G)
+                   F.Close()
+               End Sub)
+        Assert.Equal("INCENTIVE TRANS,40,INCENTIVE TWICE", ByTran)
+        Assert.Equal("FINE TRANS,25,FINE RAISED BY MISTAKE;INCENTIVE TRANS,40,INCENTIVE TWICE", ByDeletion)
+        Assert.Equal("CANCELREPORT", Out(0)) : Assert.NotEqual("", Out(1))
+        Assert.Equal({"InValid File"}, Ui.Messages)
+    End Sub
 End Class
