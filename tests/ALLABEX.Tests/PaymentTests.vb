@@ -60,16 +60,19 @@ Public Class PaymentTests
         Return Enumerable.Range(1, Grid.Rows.Count - 1).First(Function(R) Grid.Item(R, Col) & "" = Text)
     End Function
 
-    ' P on a report grid: page setup and print dialogs answered OK, the preview closed; then F4 into a new .xls, and
+    ' P on a report grid: the page setup and print dialogs it opens answered OK, the preview closed; then F4 into a new .xls, and
     ' the Excel window closed. Returns the preview's document name and the file.
     Private Shared Function PrintAndExport(ByVal Grid As Control, Optional ByVal PrintKey As Keys = Keys.P) As String()
         Dim Doc = "", Xls = IO.Path.Combine(IO.Path.GetTempPath(), "pay" & Guid.NewGuid().ToString("N") & ".xls")
-        For I = 1 To 2
-            Ui.Dialogs.Enqueue(Sub(D) D.Controls.OfType(Of Button).First(Function(B) B.Text = "OK").PerformClick())
-        Next
-        Ui.Dialogs.Enqueue(Sub(D)
-                               Doc = CType(D, PrintPreviewDialog).Document.DocumentName : D.Close()
-                           End Sub)
+        Dim Answer As Action(Of Form) = Nothing
+        Answer = Sub(D)
+                     If TypeOf D Is PrintPreviewDialog Then
+                         Doc = CType(D, PrintPreviewDialog).Document.DocumentName : D.Close()
+                     Else
+                         D.Controls.OfType(Of Button).First(Function(B) B.Text = "OK").PerformClick() : Ui.Dialogs.Enqueue(Answer)
+                     End If
+                 End Sub
+        Ui.Dialogs.Enqueue(Answer)
         Press(Grid, PrintKey)
         Ui.Dialogs.Enqueue(Sub(D)
                                D.Controls.OfType(Of ComboBox).First(Function(K) K.Text = "").Text = Xls
@@ -346,5 +349,217 @@ Public Class PaymentTests
         Using Con = Program.Connect(conset.TRANDB)
             Assert.Equal("2/3", New SqlCommand("select cast((select count(*) from OutStanding where CusCode=640 and De='Y' and DelReason='PAID TWICE BY MISTAKE') as varchar)+'/'+cast((select count(*) from Collection where TCusCode=640 and De='Y') as varchar)", Con).ExecuteScalar())
         End Using
+    End Sub
+    ' An advance (PAYMENT) or its recovery (RECEIPT, against Bill when given) in cash, due in 30 days, printed once.
+    Private Shared Sub Advance(ByVal Party As String, ByVal Kind As String, ByVal Amount As String, ByVal Remarks As String, Optional ByVal Bill As String = "")
+        Dim F = Forms.FrmOutStandingMulty
+        Click(F.CmdAdd) : Press(F.DtpTranDate, Keys.Enter)
+        Pick(F.CmbParty, Party) : Press(F.CmbParty, Keys.Enter)
+        If Bill <> "" Then F.CboTranNo.Text = Bill : Press(F.CboTranNo, Keys.Enter)
+        TypeInto(F.TxtAmount, Amount) : Press(F.TxtAmount, Keys.Enter)
+        F.cboPayRec.Text = Kind : Press(F.cboPayRec, Keys.Enter)
+        Press(F.ChkSalary, Keys.Enter)
+        TypeInto(F.TxtRemarks, Remarks) : Press(F.TxtRemarks, Keys.Enter)
+        F.DtpDueDate.Value = Today.AddDays(30)
+        Answer("Yes", "", "Yes")
+        Press(F.DtpDueDate, Keys.Enter)
+    End Sub
+
+    Private Function Outstanding(ByVal CusCode As Integer, Optional ByVal Where As String = "isnull(De,'')<>'Y'") As String
+        Dim L As New List(Of String)
+        Using Con = Program.Connect(conset.TRANDB), R = New SqlCommand("select RecIss,Amount,BillNo,Remarks,convert(varchar,DueDate,103) from OutStanding where CusCode=" & CusCode & " and " & Where & " order by RefNo", Con).ExecuteReader()
+            While R.Read
+                L.Add(String.Join(",", Enumerable.Range(0, R.FieldCount).Select(Function(I) Trim(R(I).ToString()))))
+            End While
+        End Using
+        Return String.Join("|", L)
+    End Function
+
+    <Fact>
+    Public Sub AdvanceIsPaidRecoveredAgainstItsBillAndPrinted()
+        Staff(1, "650:ADV MANI", "651:ADV NIRMALA")
+        Dim Bills = "", Statement = ""
+        Ui.Messages.Clear()
+        Ui.Run(Sub()
+                   Click(Forms.MainForm.MnuAdvance)
+                   Dim F = Forms.FrmOutStandingMulty
+                   Click(F.CmdAdd) : Press(F.DtpTranDate, Keys.Enter) : Pick(F.CmbParty, "ADV MANI") : Press(F.CmbParty, Keys.Enter)
+                   Press(F.DtpDueDate, Keys.Enter)
+                   Advance("ADV MANI", "PAYMENT", "1000", "FESTIVAL ADVANCE")
+                   Advance("ADV NIRMALA", "PAYMENT", "500", "MEDICAL ADVANCE")
+                   Pick(F.CmbParty, "ADV MANI") : Press(F.CmbParty, Keys.Enter)
+                   Bills = String.Join(";", F.CboTranNo.Items.Cast(Of Object))
+                   Advance("ADV MANI", "RECEIPT", "300", "FIRST RECOVERY", F.CboTranNo.Items(1).ToString())
+                   Pick(F.CmbParty, "ADV MANI") : Press(F.CmbParty, Keys.Enter)
+                   Press(F.Msf, Keys.P)
+                   Statement = IO.File.ReadAllText("OutStandPrint.txt")
+                   F.Close()
+               End Sub)
+        Assert.Equal("Invalid Amount", Ui.Messages(0))
+        Dim Bill = Split(Bills, ";")(1)
+        Assert.Equal("NONE;" & Bill, Bills)
+        Dim Due = Today.AddDays(30).ToString("dd/MM/yyyy")
+        Assert.Equal("I,1000.00," & Bill & ",FESTIVAL ADVANCE," & Due & "|R,300.00," & Bill & ",SALARY ADJT," & Due, Outstanding(650))
+        Assert.Equal("I,500.00,", Outstanding(651).Substring(0, 9))
+        Assert.Contains("ADV MANI", Statement) : Assert.Contains("700.00", Statement)
+        Dim Slip = IO.File.ReadAllText("ISSPrint.txt")
+        Assert.Contains("ADV MANI", Slip) : Assert.Contains("300.00", Slip)
+    End Sub
+
+    <Fact>
+    Public Sub AdvanceListReprintSoftDeleteAndLedgerReport()
+        Staff(1, "660:ADV OVIYA", "661:ADV PRAKASH")
+        Dim Slip = "", Shown = "", Out As String() = Nothing
+        Ui.Messages.Clear()
+        Ui.Run(Sub()
+                   Click(Forms.MainForm.MnuTravelsOutStandGeneral)
+                   Dim F = Forms.FrmOutStandingMulty
+                   Advance("ADV OVIYA", "PAYMENT", "250", "GIVEN IN ERROR")
+                   Advance("ADV PRAKASH", "PAYMENT", "400", "SCHOOL FEES")
+                   IO.File.Delete("ISSPrint.txt")
+                   Click(F.CmdView)
+                   PickRow(F.DataView, "CusName", "ADV OVIYA")
+                   Ui.Dialogs.Enqueue(Sub(D) CType(D.Controls.Find("CmdYes", True)(0), Button).PerformClick())
+                   Answer("Yes") : Press(F.DataView, Keys.D)
+                   Slip = IO.File.ReadAllText("ISSPrint.txt")
+                   Answer("Yes") : Reply("ERROR") : Press(F.DataView, Keys.Delete)
+                   Answer("Yes") : Reply("GIVEN TO WRONG STAFF") : Press(F.DataView, Keys.Delete)
+                   Press(F.CmbParty1, Keys.F1) : Pick(F.CmbParty1, "ADV PRAKASH")
+                   F.ChkSummary.Checked = False : Click(F.cmdSummary)
+                   Dim G = F.MsfReport, R = Row(G, "Remarks", "SCHOOL FEES")
+                   Shown = G.Item(1, "CusName") & "/" & G.Item(R, "Payment") & "/" & G.Item(G.Rows.Count - 1, "Balance")
+                   Out = PrintAndExport(G)
+                   conset.compcode = "ANNAI"
+                   Try
+                       G.Row = R : Press(G, Keys.B)
+                       Pick(F.CboFind, "HEAD OFFICE") : Answer("Yes") : Press(F.CboFind, Keys.Enter)
+                       G.Row = Row(G, "Remarks", "SCHOOL FEES") : Answer("Yes", "No") : Press(G, Keys.T)
+                   Finally
+                       conset.compcode = "KPAYR"
+                   End Try
+                   F.Close()
+               End Sub)
+        Assert.Contains("ADV OVIYA", Slip) : Assert.Contains("250.00", Slip)
+        Assert.Contains("Reason Minimum 10 Letters", Ui.Messages)
+        Assert.Equal("I,250.00", Outstanding(660, "De='Y' and DelReason='GIVEN TO WRONG STAFF'").Substring(0, 8))
+        Assert.Equal("ADV PRAKASH/400/400", Shown)
+        Assert.Equal("OUTSTANDINGREPORT", Out(0)) : Assert.NotEqual("", Out(1))
+        Assert.Equal({"Confirm Branch UpDate", "UpDate Success", "Confirm UpDate"}, Ui.Messages.Skip(Ui.Messages.Count - 5).Take(3))
+        Assert.Equal("Y,", Sql(conset.TRANDB, "select isnull(Edi,'')+','+isnull(Flag,'') from OutStanding where CusCode=661"))
+    End Sub
+    ' Staff advance rows as the advance form leaves them: Rows are "RecIss,Amount,days ago,Flag,Remarks".
+    Private Sub Advances(ByVal CusCode As Integer, ByVal ParamArray Rows() As String)
+        For Each R In Rows
+            Dim V = Split(R, ",")
+            Sql(conset.TRANDB, "insert into OutStanding(CusCode,AgainstCusCode,RDate,BillDate,DueDate,BillNo,Amount,RefNo,RecIssNo,YearControl,Remarks,Node_Id,CashCounterCode,Branch,ProjectCode,RecPay,Flag,EntryPoint,RecIss,De) values (" &
+                CusCode & ",2,'" & Today.AddDays(-CInt(V(2))).ToString("yyyy-MM-dd") & "','" & Today.AddDays(-CInt(V(2))).ToString("yyyy-MM-dd") & "','" & Today.ToString("yyyy-MM-dd") & "','B" & CusCode & "'," & V(1) & "," & CusCode * 10 + Array.IndexOf(Rows, R) & ",1,'1','" & V(4) & "','0001',1,1,20,'M','" & V(3) & "','ADVANCE','" & V(0) & "','N')")
+        Next
+    End Sub
+
+    ' F4 with the save dialog cancelled: the grid's export refuses an empty file name.
+    Private Shared Sub CancelExport(ByVal Grid As Control)
+        Ui.Dialogs.Enqueue(Sub(D) D.Controls.OfType(Of Button).First(Function(B) B.Text = "Cancel").PerformClick())
+        Press(Grid, Keys.F4)
+    End Sub
+
+    <Fact>
+    Public Sub StaffAdvanceReportInDetailAndSummaryWithItsFilters()
+        Staff(1, "670:ADV RAJA", "671:ADV SUDHA")
+        Advances(670, "I,1000,40,PB,JUNE ADVANCE", "R,200,0,PB,JUNE RECOVERY")
+        Advances(671, "I,300,0,,JEWEL ADVANCE")
+        Dim Detail = "", PbOnly = "", Summary = "", Out As String() = Nothing
+        Ui.Messages.Clear()
+        Ui.Run(Sub()
+                   Click(Forms.MainForm.MnuAdvanceReport)
+                   Dim F = Forms.FrmStaffAdvanceReport, G = F.MsfReport
+                   F.DtpView.Value = Today.AddDays(-1) : F.DtpViewTo.Value = Today
+                   Press(F.CmbParty1, Keys.F1) : Pick(F.CmbParty1, "ADV RAJA")
+                   F.ChkSummary.Checked = False : Click(F.cmdSummary)
+                   Detail = String.Join(";", Enumerable.Range(1, G.Rows.Count - 1).Select(Function(R) G.Item(R, "CusName") & "," & G.Item(R, "Opening") & "," & G.Item(R, "Receipt") & "," & G.Item(R, "Balance") & "," & G.Item(R, "Remarks")))
+                   F.CmbParty1.Text = "ALL" : F.RadioPBView.Checked = True : F.ChkSummary.Checked = True : Click(F.cmdSummary)
+                   PbOnly = String.Join(";", Enumerable.Range(1, G.Rows.Count - 1).Select(Function(R) G.Item(R, "CusName") & "")).Contains("ADV SUDHA").ToString()
+                   F.RadioAllView.Checked = True : Click(F.cmdSummary)
+                   Dim Raja = Row(G, "CusName", "ADV RAJA")
+                   Summary = G.Item(Raja, "Opening") & "," & G.Item(Raja, "Payment") & "," & G.Item(Raja, "Receipt") & "," & G.Item(Raja, "Balance") & "/" & G.Item(Row(G, "CusName", "ADV SUDHA"), "Balance")
+                   Out = PrintAndExport(G)
+                   CancelExport(G)
+                   conset.compcode = "ANNAI"
+                   Try
+                       Press(G, Keys.B)
+                       Pick(F.CmbParty1, "ADV SUDHA") : F.ChkSummary.Checked = False : Click(F.cmdSummary)
+                       G.Row = Row(G, "Remarks", "JEWEL ADVANCE") : Press(G, Keys.B)
+                       Pick(F.CboFind, "HEAD OFFICE") : Answer("Yes") : Press(F.CboFind, Keys.Enter)
+                       G.Row = Row(G, "Remarks", "JEWEL ADVANCE") : Answer("Yes", "Yes") : Press(G, Keys.T)
+                   Finally
+                       conset.compcode = "KPAYR"
+                   End Try
+                   F.Close()
+               End Sub)
+        Assert.Equal("ADV RAJA,1000,,,;,,200,,JUNE RECOVERY;TOTAL,1000,200,800,;GRAND TOTAL,1000,200,800,", Detail)
+        Assert.Equal("False", PbOnly)
+        Assert.Equal("1000,0,200,800/300", Summary)
+        Assert.Equal("OUTSTANDINGREPORT", Out(0)) : Assert.NotEqual("", Out(1))
+        Assert.Equal({"InValid File", "Allow Branch Edit in With Out Summary Option", "Confirm Branch UpDate", "UpDate Success", "Confirm UpDate"}, Ui.Messages.Take(5))
+        Assert.Equal("PB,Y", Sql(conset.TRANDB, "select Flag+','+Edi from OutStanding where CusCode=671"))
+    End Sub
+
+    <Fact>
+    Public Sub OutstandingReportListsPartiesBillsStatementAndDrillsDown()
+        Staff(1, "680:OUT THANGAM")
+        Advances(680, "I,800,10,PB,FIRST BILL", "R,300,0,PB,PART PAID", "I,200,5,PB,SECOND BILL")
+        Sql(conset.TRANDB, "update OutStanding set BillNo='B680b' where CusCode=680 and Remarks='SECOND BILL'")
+        Dim Parties = False, Bills = "", Trans = "", Statement = "", OneBill = "", Drill = ""
+        Ui.Messages.Clear()
+        Ui.Run(Sub()
+                   Click(Forms.MainForm.MnuOutStandingReport)
+                   Dim F = Forms.FrmOutStandingReport, G = F.Msf
+                   Press(F.CmbParty, Keys.F3)
+                   Press(F.CmbParty, Keys.F1)
+                   Parties = F.CmbParty.Items.Cast(Of Object).Any(Function(I) I.ToString() = "OUT THANGAM`680")
+                   Pick(F.CmbParty, "OUT THANGAM") : Press(F.CmbParty, Keys.Enter)
+                   Bills = String.Join(";", Enumerable.Range(1, G.Rows.Count - 1).Select(Function(R) G.Item(R, 7) & "=" & G.Item(R, 5)))
+                   G.Row = 1 : Click(G)
+                   Drill = F.TxtTotDr1.Text & "/" & F.TxtTotCr1.Text & "/" & F.TxtTotBal1.Text
+                   F.DtpFrDate.Value = Today.AddDays(-7) : F.DtpToDate.Value = Today
+                   F.ChkTransaction.Checked = True : Answer("Yes") : Press(F.CmbParty, Keys.Enter)
+                   Trans = String.Join(";", Enumerable.Range(1, G.Rows.Count - 1).Select(Function(R) G.Item(R, 7) & "=" & G.Item(R, 3) & "/" & G.Item(R, 4)))
+                   F.ChkTransaction.Checked = False : Press(F.CmbParty, Keys.F3)
+                   Statement = String.Join(";", Enumerable.Range(1, G.Rows.Count - 1).Select(Function(R) G.Item(R, 2) & "=" & G.Item(R, 5)))
+                   F.TxtTranNo.Text = "B680b" : Press(F.CmbParty, Keys.F3)
+                   OneBill = String.Join(";", Enumerable.Range(1, G.Rows.Count - 1).Select(Function(R) G.Item(R, 7) & "=" & G.Item(R, 5)))
+                   F.Close()
+               End Sub)
+        Assert.Equal("Invalid Party", Ui.Messages(0))
+        Assert.True(Parties)
+        Assert.Equal("B680=-500.00;B680b=-200.00", Bills)
+        Assert.Equal("1000.00/300.00/-700.00", Drill)
+        Assert.Contains("With Opening", Ui.Messages)
+        Assert.Equal("=800.00/;B680b=200.00/;B680=/300.00", Trans)
+        Assert.Equal("CREDIT=-500.00;TOTAL=-500.00;CREDIT=-200.00;TOTAL=-200.00", Statement)
+        Assert.Equal("B680b=-200.00;=-200.00", OneBill)
+    End Sub
+
+    <Fact>
+    Public Sub CancelReportListsDeletedRecordsByDeletionOrTransactionDate()
+        Staff(1, "690:DEL UMA")
+        Dim Old = "'" & Today.AddDays(-10).ToString("yyyy-MM-dd") & "'", Day = "'" & Today.ToString("yyyy-MM-dd") & "'"
+        Sql(conset.TRANDB, "insert into FineTrans(CusCode,RDate,BillNo,Amount,RecIssNo,Branch,EntryPoint,RecIss,De,DeDated,DeTime,DeStaff,DelReason) values (690," & Old & ",'F690',50,1,1,'FINE TRANS','I','Y'," & Day & ",'10:15:00',1,'FINE RAISED BY MISTAKE');" &
+            "insert into StaffCommission(CusCode,RDate,BillNo,Amount,RecIssNo,Branch,EntryPoint,RecIss,De,DeDated,DeTime,DeStaff,DelReason) values (690," & Day & ",'S690',80,2,1,'INCENTIVE TRANS','R','Y'," & Day & ",'11:30:00',1,'INCENTIVE TWICE')")
+        Dim ByTran = "", ByDeletion = "", Out As String() = Nothing
+        Ui.Messages.Clear()
+        Ui.Run(Sub()
+                   Click(Forms.MainForm.MnuDeletedReportS)
+                   Dim F = Forms.FrmCancelReport, G = F.MsfReport
+                   Dim Mine = Function() String.Join(";", Enumerable.Range(1, G.Rows.Count - 1).Where(Function(R) G.Item(R, "Names") & "" = "DEL UMA").Select(Function(R) G.Item(R, "EntryPoint") & "," & G.Item(R, "Amount") & "," & G.Item(R, "DelReason")))
+                   F.ChkDeletedDate.Checked = False : Click(F.CmdView) : ByTran = Mine()
+                   F.ChkDeletedDate.Checked = True : Click(F.CmdView) : ByDeletion = Mine()
+                   Out = PrintAndExport(G, Keys.P Or Keys.Control)
+                   CancelExport(G)
+                   F.Close()
+               End Sub)
+        Assert.Equal("INCENTIVE TRANS,40,INCENTIVE TWICE", ByTran)
+        Assert.Equal("FINE TRANS,25,FINE RAISED BY MISTAKE;INCENTIVE TRANS,40,INCENTIVE TWICE", ByDeletion)
+        Assert.Equal("CANCELREPORT", Out(0)) : Assert.NotEqual("", Out(1))
+        Assert.Equal({"InValid File"}, Ui.Messages)
     End Sub
 End Class
