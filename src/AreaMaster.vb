@@ -3,60 +3,13 @@
 ''' The areas (AreaMaster) that the customer and driver forms name by AreaCode.
 ''' </summary>
 Public Class AreaMaster
+    Inherits MasterForm
+
     Public Sub New()
-        InitializeComponent()
-        Me.MdiParent = MainForm
+        MyBase.New("AREA MASTER", "CODE,AREA NAME", "AreaMaster", "AreaCode", "AreaName", "RU", "Area Name Empty")
     End Sub
 
-    Private Sub AreaMaster_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
-        VAreaMaster = True
-        SkTimer.Enabled = True
-        ShowRows()
-    End Sub
-
-    Private Sub AreaMaster_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
-        MainForm.Picture1.Visible = True
-        VAreaMaster = False
-        MainForm.ViewSet()
-    End Sub
-
-    Private Sub SkTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles SkTimer.Tick
-        If MainForm.DtpFrDate.Value > MainForm.DtpToDate.Value Then
-            SkTimer.Enabled = False
-            MsgBox("License Expired")
-            End
-        End If
-    End Sub
-
-    Private Sub ShowRows()
-        MasterList(DataProduct, "Select AreaCode,AreaName from AreaMaster where isnull(Active,'')<>'N' order by AreaCode")
-    End Sub
-
-    Private Sub DataProduct_CellClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles DataProduct.CellClick
-        MasterPick(DataProduct, TxtCode, TxtName)
-    End Sub
-
-    Private Sub CmdAdd_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CmdAdd.Click
-        MasterClear(TxtCode, TxtName)
-        TxtName.Focus()
-    End Sub
-
-    Private Sub CmdSave_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CmdSave.Click
-        If Trim(TxtName.Text) = "" Then MsgBox("Area Name Empty") : TxtName.Focus() : Exit Sub
-        If MasterSave("AreaMaster", "AreaCode", TxtCode.Text, "AreaName", UCase(Trim(TxtName.Text))) Then
-            CmdAdd_Click(CmdAdd, SKClick)
-            ShowRows()
-        End If
-    End Sub
-
-    Private Sub CmdDelete_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CmdDelete.Click
-        If MasterDelete("AreaMaster", "AreaCode", TxtCode.Text) Then
-            CmdAdd_Click(CmdAdd, SKClick)
-            ShowRows()
-        End If
-    End Sub
-
-    Private Sub CmdExit_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CmdExit.Click
-        Me.Close()
+    Protected Overrides Sub SetOpen(ByVal Open As Boolean)
+        VAreaMaster = Open
     End Sub
 End Class

@@ -3,61 +3,14 @@
 ''' The departments (Department) of the staff. frmCustomerForm opens it as frmDEPARTMENT under VfrmDepositBook.
 ''' </summary>
 Public Class FrmDepartMent
+    Inherits MasterForm
+
     Public Sub New()
-        InitializeComponent()
-        Me.MdiParent = MainForm
+        MyBase.New("DEPARTMENT MASTER", "CODE,DEPARTMENT", "Department", "DepartmentCode", "Department", "RU", "Department Name Empty")
     End Sub
 
-    Private Sub FrmDepartMent_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
-        VFrmDepartMent = True
-        SkTimer.Enabled = True
-        ShowRows()
-    End Sub
-
-    Private Sub FrmDepartMent_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
-        MainForm.Picture1.Visible = True
-        VFrmDepartMent = False
-        VfrmDepositBook = False
-        MainForm.ViewSet()
-    End Sub
-
-    Private Sub SkTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles SkTimer.Tick
-        If MainForm.DtpFrDate.Value > MainForm.DtpToDate.Value Then
-            SkTimer.Enabled = False
-            MsgBox("License Expired")
-            End
-        End If
-    End Sub
-
-    Private Sub ShowRows()
-        MasterList(DataProduct, "Select DepartmentCode,Department from Department where isnull(Active,'')<>'N' order by DepartmentCode")
-    End Sub
-
-    Private Sub DataProduct_CellClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles DataProduct.CellClick
-        MasterPick(DataProduct, TxtCode, TxtName)
-    End Sub
-
-    Private Sub CmdAdd_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CmdAdd.Click
-        MasterClear(TxtCode, TxtName)
-        TxtName.Focus()
-    End Sub
-
-    Private Sub CmdSave_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CmdSave.Click
-        If Trim(TxtName.Text) = "" Then MsgBox("Department Name Empty") : TxtName.Focus() : Exit Sub
-        If MasterSave("Department", "DepartmentCode", TxtCode.Text, "Department", UCase(Trim(TxtName.Text))) Then
-            CmdAdd_Click(CmdAdd, SKClick)
-            ShowRows()
-        End If
-    End Sub
-
-    Private Sub CmdDelete_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CmdDelete.Click
-        If MasterDelete("Department", "DepartmentCode", TxtCode.Text) Then
-            CmdAdd_Click(CmdAdd, SKClick)
-            ShowRows()
-        End If
-    End Sub
-
-    Private Sub CmdExit_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CmdExit.Click
-        Me.Close()
+    Protected Overrides Sub SetOpen(ByVal Open As Boolean)
+        VFrmDepartMent = Open
+        If Not Open Then VfrmDepositBook = False
     End Sub
 End Class

@@ -3,60 +3,13 @@
 ''' The shifts (Shifts) that the staff shift and attendance forms list by ShiftCode.
 ''' </summary>
 Public Class FrmShift
+    Inherits MasterForm
+
     Public Sub New()
-        InitializeComponent()
-        Me.MdiParent = MainForm
+        MyBase.New("SHIFT MASTER", "CODE,SHIFT NAME", "Shifts", "ShiftCode", "ShiftName", "RU", "Shift Name Empty")
     End Sub
 
-    Private Sub FrmShift_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
-        VFrmShift = True
-        SkTimer.Enabled = True
-        ShowRows()
-    End Sub
-
-    Private Sub FrmShift_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
-        MainForm.Picture1.Visible = True
-        VFrmShift = False
-        MainForm.ViewSet()
-    End Sub
-
-    Private Sub SkTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles SkTimer.Tick
-        If MainForm.DtpFrDate.Value > MainForm.DtpToDate.Value Then
-            SkTimer.Enabled = False
-            MsgBox("License Expired")
-            End
-        End If
-    End Sub
-
-    Private Sub ShowRows()
-        MasterList(DataProduct, "Select ShiftCode,ShiftName from Shifts where isnull(Active,'')<>'N' order by ShiftCode")
-    End Sub
-
-    Private Sub DataProduct_CellClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles DataProduct.CellClick
-        MasterPick(DataProduct, TxtCode, TxtName)
-    End Sub
-
-    Private Sub CmdAdd_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CmdAdd.Click
-        MasterClear(TxtCode, TxtName)
-        TxtName.Focus()
-    End Sub
-
-    Private Sub CmdSave_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CmdSave.Click
-        If Trim(TxtName.Text) = "" Then MsgBox("Shift Name Empty") : TxtName.Focus() : Exit Sub
-        If MasterSave("Shifts", "ShiftCode", TxtCode.Text, "ShiftName", UCase(Trim(TxtName.Text))) Then
-            CmdAdd_Click(CmdAdd, SKClick)
-            ShowRows()
-        End If
-    End Sub
-
-    Private Sub CmdDelete_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CmdDelete.Click
-        If MasterDelete("Shifts", "ShiftCode", TxtCode.Text) Then
-            CmdAdd_Click(CmdAdd, SKClick)
-            ShowRows()
-        End If
-    End Sub
-
-    Private Sub CmdExit_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CmdExit.Click
-        Me.Close()
+    Protected Overrides Sub SetOpen(ByVal Open As Boolean)
+        VFrmShift = Open
     End Sub
 End Class

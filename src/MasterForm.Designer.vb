@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class FrmDesignation
+Partial Class MasterForm
     Inherits System.Windows.Forms.Form
 
     'Form overrides dispose to clean up the component list.
@@ -20,10 +20,14 @@ Partial Class FrmDesignation
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
-        Me.Label1 = New System.Windows.Forms.Label With {.Name = "Label1", .Text = "CODE", .AutoSize = True, .BackColor = Color.Transparent, .ForeColor = Color.Blue, .Location = New Point(12, 15)}
-        Me.TxtCode = New System.Windows.Forms.TextBox With {.Name = "TxtCode", .Location = New Point(110, 12), .Size = New Size(100, 22), .TabIndex = 0, .ReadOnly = True}
-        Me.Label2 = New System.Windows.Forms.Label With {.Name = "Label2", .Text = "DESIGNATION", .AutoSize = True, .BackColor = Color.Transparent, .ForeColor = Color.Blue, .Location = New Point(12, 43)}
+        Me.Label1 = New System.Windows.Forms.Label With {.Name = "Label1", .AutoSize = True, .BackColor = Color.Transparent, .ForeColor = Color.Blue, .Location = New Point(12, 15)}
+        Me.TxtCode = New System.Windows.Forms.TextBox With {.Name = "TxtCode", .Location = New Point(110, 12), .Size = New Size(100, 22), .TabIndex = 0}
+        Me.Label2 = New System.Windows.Forms.Label With {.Name = "Label2", .AutoSize = True, .BackColor = Color.Transparent, .ForeColor = Color.Blue, .Location = New Point(12, 43)}
         Me.TxtName = New System.Windows.Forms.TextBox With {.Name = "TxtName", .Location = New Point(110, 40), .Size = New Size(300, 22), .TabIndex = 1}
+        Me.Label3 = New System.Windows.Forms.Label With {.Name = "Label3", .AutoSize = True, .BackColor = Color.Transparent, .ForeColor = Color.Blue, .Location = New Point(12, 71)}
+        Me.TxtField2 = New System.Windows.Forms.TextBox With {.Name = "TxtField2", .Location = New Point(110, 68), .Size = New Size(300, 22), .TabIndex = 2}
+        Me.Label4 = New System.Windows.Forms.Label With {.Name = "Label4", .AutoSize = True, .BackColor = Color.Transparent, .ForeColor = Color.Blue, .Location = New Point(12, 99)}
+        Me.TxtField3 = New System.Windows.Forms.TextBox With {.Name = "TxtField3", .Location = New Point(110, 96), .Size = New Size(300, 22), .TabIndex = 3}
         Me.CmdAdd = New System.Windows.Forms.Button With {.Name = "CmdAdd", .Text = "&ADD", .FlatStyle = FlatStyle.Flat, .ForeColor = Color.Blue, .Location = New Point(430, 12), .Size = New Size(91, 24), .TabIndex = 10}
         Me.CmdSave = New System.Windows.Forms.Button With {.Name = "CmdSave", .Text = "&SAVE", .FlatStyle = FlatStyle.Flat, .ForeColor = Color.Blue, .Location = New Point(430, 40), .Size = New Size(91, 24), .TabIndex = 11}
         Me.CmdDelete = New System.Windows.Forms.Button With {.Name = "CmdDelete", .Text = "&DELETE", .FlatStyle = FlatStyle.Flat, .ForeColor = Color.Blue, .Location = New Point(430, 68), .Size = New Size(91, 24), .TabIndex = 12}
@@ -35,16 +39,18 @@ Partial Class FrmDesignation
         Me.BackgroundImage = My.Resources.Resources._30
         Me.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
         Me.ClientSize = New System.Drawing.Size(535, 442)
-        Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.Label1, Me.TxtCode, Me.Label2, Me.TxtName, Me.CmdAdd, Me.CmdSave, Me.CmdDelete, Me.CmdExit, Me.DataProduct})
+        Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.Label1, Me.TxtCode, Me.Label2, Me.TxtName, Me.Label3, Me.TxtField2, Me.Label4, Me.TxtField3, Me.CmdAdd, Me.CmdSave, Me.CmdDelete, Me.CmdExit, Me.DataProduct})
         Me.DoubleBuffered = True
-        Me.Name = "FrmDesignation"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
-        Me.Text = "DESIGNATION MASTER"
     End Sub
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents TxtCode As System.Windows.Forms.TextBox
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents TxtName As System.Windows.Forms.TextBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents TxtField2 As System.Windows.Forms.TextBox
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents TxtField3 As System.Windows.Forms.TextBox
     Friend WithEvents CmdAdd As System.Windows.Forms.Button
     Friend WithEvents CmdSave As System.Windows.Forms.Button
     Friend WithEvents CmdDelete As System.Windows.Forms.Button
