@@ -109,7 +109,7 @@ CREATE TABLE OperDepartment (
   DeStaff numeric(18,0), DeTime datetime, Edidated datetime, EdiStaff numeric(18,0), EdiTime datetime,
   Transfered varchar(10));
 CREATE TABLE ParamControl (
-  ParamCode varchar(50), ParamLong numeric(18,2), ParamText varchar(500));
+  Active varchar(10), De varchar(10), ParamCode varchar(50), ParamLong numeric(18,2), ParamText varchar(500));
 CREATE TABLE Params (
   Active varchar(10), Area varchar(100), BloodGroup varchar(100), Category varchar(100), City varchar(100), Remarks varchar(100),
   Code numeric(18,0), IssBranch varchar(100), Member varchar(100), Occupation varchar(100), PinCode varchar(50),
@@ -147,7 +147,7 @@ CREATE TABLE SecurityMast (
   Access varchar(10), Active varchar(10), UpStaff numeric(18,0), UpDated datetime, UpTime datetime,
   Edi varchar(10), De varchar(10), MainMenuName varchar(100), SubMenuName varchar(100), MenuName varchar(100));
 CREATE TABLE Shifts (
-  ShiftCode numeric(18,0), ShiftName varchar(100));
+  Active varchar(10), De varchar(10), ShiftCode numeric(18,0), ShiftName varchar(100));
 CREATE TABLE sksunyear (
   Rno int IDENTITY(1,1) PRIMARY KEY, Active varchar(10), FromDate datetime, ToDate datetime);
 CREATE TABLE SMSTable (

@@ -12,6 +12,14 @@ Public Class StartAndUtilityTests
 
     Public Sub New(ByVal Fixture As ProgramFixture)
         Program = Fixture
+        ' Starts from a clean screen whatever an earlier failure left: no queued answers, no open file 1, no open form.
+        Ui.Answers.Clear() : Ui.Dialogs.Clear()
+        Ui.Run(Sub()
+                   conset.SKFileClose(1)
+                   For Each F In Shown().Where(Function(X) X.MdiParent IsNot Nothing).ToList()
+                       F.Close()
+                   Next
+               End Sub)
     End Sub
 
     Private Function Sql(ByVal Db As String, ByVal Text As String) As Object
@@ -38,7 +46,7 @@ Public Class StartAndUtilityTests
 
     ''' <summary>Runs Work and then puts back the open flags and the menu items' visibility as they were.</summary>
     Private Shared Sub KeepState(ByVal Work As Action)
-        Dim Flags = GetType(conset).GetFields().Where(Function(F) F.FieldType Is GetType(Boolean) AndAlso F.Name.StartsWith("V")).ToDictionary(Function(F) F, Function(F) F.GetValue(Nothing))
+        Dim Flags = OpenFlags().ToDictionary(Function(F) F, Function(F) F.GetValue(Nothing))
         Dim Items As New List(Of MenuItem), Stack As New Stack(Of Menu)({Forms.MainForm.SKMainMenu})
         Do While Stack.Count > 0
             For Each Item As MenuItem In Stack.Pop().MenuItems
@@ -55,6 +63,11 @@ Public Class StartAndUtilityTests
         End Try
     End Sub
 
+    ''' <summary>conset's open flags (VFrmSMS...): True while their form is open.</summary>
+    Private Shared Function OpenFlags() As IEnumerable(Of FieldInfo)
+        Return GetType(conset).GetFields().Where(Function(F) F.FieldType Is GetType(Boolean) AndAlso F.Name.StartsWith("V"))
+    End Function
+
     Private Shared Sub CloseNew(ByVal Before As List(Of Form))
         For Each F In Shown().Except(Before).ToList()
             F.Close()
@@ -69,6 +82,9 @@ Public Class StartAndUtilityTests
         Dim Failed As Threading.ThreadExceptionEventHandler = Sub(S, E) Failures.Add(E.Exception.Message)
         Ui.Run(Sub()
                    AddHandler Application.ThreadException, Failed
+                   For Each F In OpenFlags() ' no form is open now, so no flag stays set
+                       F.SetValue(Nothing, False)
+                   Next
                    For Each Item In Leaves(Forms.MainForm.SKMainMenu.MenuItems).Where(Function(I) Not Skip.Contains(CStr(I.Tag))).ToList()
                        KeepState(Sub()
                                      Dim Before = Shown()
@@ -159,7 +175,7 @@ Public Class StartAndUtilityTests
         Dim FirstYear = If(Today.Month > 3, Today.Year, Today.Year - 1), Prior = FirstYear - 1
         Dim Years = Function(Y As Integer) Right(CStr(Y), 2) & Right(CStr(Y + 1), 2)
         For Each Db In {"KPAYR", "KPAYRBK", "KPAYRRep"}
-            Sql("master", "CREATE DATABASE " & Db & Years(Prior))
+            If Sql("master", "select count(*) from sysdatabases where name='" & Db & Years(Prior) & "'") = 0 Then Sql("master", "CREATE DATABASE " & Db & Years(Prior))
         Next
         Sql("KPAYRMAIN", "insert into sksunyear (FromDate,ToDate,Active) values ('" & Prior & "-04-01','" & FirstYear & "-03-31','Y'),('2019-04-01','2020-03-31','Y')")
         Dim Pick = Sub(Y As Integer)
