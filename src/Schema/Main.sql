@@ -8,7 +8,7 @@ CREATE TABLE AgentMaster (
   AgentCode numeric(18,0), BR1 varchar(10), DeDated datetime, DeTime datetime, Edidated datetime,
   EdiTime datetime, Transfered varchar(10));
 CREATE TABLE AreaMaster (
-  Active varchar(10), AreaCode numeric(18,0), AreaName varchar(100));
+  Active varchar(10), AreaCode numeric(18,0), AreaName varchar(100), De varchar(10));
 CREATE TABLE Attnd (
   MCode numeric(18,0), Adate datetime, ASLNO numeric(18,2), ATime datetime, AIFlg varchar(10),
   AInOut varchar(10), AFLAG varchar(10), ART_TIME numeric(18,2), ART_SHF numeric(18,2), SHFLAG varchar(10),
@@ -18,12 +18,12 @@ CREATE TABLE BackUpDataBases (
   UpStaff numeric(18,0), UpStatus varchar(50), Reason varchar(500), Release varchar(10), Active varchar(10),
   LEndTime1 datetime);
 CREATE TABLE BankMaster (
-  Active varchar(10), BankAcCode numeric(18,0), BankName varchar(100));
+  Active varchar(10), BankAcCode numeric(18,0), BankName varchar(100), De varchar(10));
 CREATE TABLE Branch (
   Active varchar(10), Branch varchar(100), BranchCode numeric(18,0), Cell varchar(50), CompCode varchar(20),
-  Email1 varchar(100), Flag varchar(10), ServerName varchar(100));
+  De varchar(10), Email1 varchar(100), Flag varchar(10), ServerName varchar(100));
 CREATE TABLE CashCounter (
-  Active varchar(10), BranchCode numeric(18,0), CashCounter varchar(100), CashCounterCode numeric(18,0),
+  Active varchar(10), BranchCode numeric(18,0), CashCounter varchar(100), CashCounterCode numeric(18,0), De varchar(10),
   Node_Id varchar(20), OutStandIssueNo numeric(18,0), OutStandReceiptNo numeric(18,0));
 CREATE TABLE Code (
   AgentCode numeric(18,0), CusCode numeric(18,0), Operator numeric(18,0));
@@ -255,7 +255,8 @@ INSERT INTO ParamControl (ParamCode, ParamLong, ParamText) VALUES
 ('OPERPICTPATH', NULL, 'Pictures\Staff'), ('PICTUREPATH', NULL, 'Pictures'),
 ('CateloguePictPath', NULL, 'Pictures'), ('EMAILSERVERNAME', NULL, '127.0.0.1'),
 ('EMAILSERVERPORTNO', NULL, '2525'), ('EMAIL_ID', NULL, 'allabex@localhost'),
-('EMAIL_PASSWORD', NULL, 'allabex'), ('SMSSENDYESNO', NULL, 'Y');
+('EMAIL_PASSWORD', NULL, 'allabex'), ('SMSSENDYESNO', NULL, 'Y'),
+('ATTENDANCERESTRICTCODE', NULL, '0');
 INSERT INTO SecurityMast (Oper_Code, ControlCode, Visible, Access, Active) VALUES
 (1, 'SK1', 'Y', 'Y', 'Y'), (1, 'SK2', 'Y', 'Y', 'Y'), (1, 'SK3', 'Y', 'Y', 'Y'), (1, 'SK4', 'Y', 'Y', 'Y'),
 (1, 'SK5', 'Y', 'Y', 'Y'), (1, 'SK6', 'Y', 'Y', 'Y'), (1, 'SK7', 'Y', 'Y', 'Y'), (1, 'SK8', 'Y', 'Y', 'Y'),

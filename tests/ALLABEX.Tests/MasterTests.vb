@@ -184,4 +184,307 @@ Public Class MasterTests
         Assert.Equal("SALEM|மரம்|SUNDRY DEBTORS|SBI 1001", Scalar("KPAYRMAIN", "select c.City+'|'+c.NameT+'|'+a.AcSubGroup+'|'+b.BankName+' '+b.BankAcNo from Customer c join " & TranDb & ".dbo.AcHeadMaster a on a.CusCode=c.CusCode join LinkAcBankDetails b on b.CusCode=c.CusCode and b.Active='Y' where c.CusName='HEAD HAZEL'"))
         Assert.Equal("Y|Y|4", Scalar("KPAYRMAIN", "select c.De+'|'+a.De+'|'+cast((select count(*) from LinkAcHead l where l.CusCode=c.CusCode) as varchar) from Customer c join " & TranDb & ".dbo.AcHeadMaster a on a.CusCode=c.CusCode where c.CusName='HEAD HOLLY'"))
     End Sub
+    ''' <summary>Types Digits on the top-row keys into a password box that reads the keys, then Enter.</summary>
+    Private Shared Sub Password(ByVal Box As Control, ByVal Digits As String)
+        For Each D In Digits
+            Press(Box, Keys.D0 + AscW(D) - 48)
+        Next
+        Press(Box, Keys.Enter)
+    End Sub
+
+    ''' <summary>Runs cp or rm on two paths or one: the names Mono's native picture loader reads for the code's "folder\picture" paths are written outside Mono's path mapping.</summary>
+    Private Shared Sub Shell(ByVal Command As String, ByVal ParamArray Paths() As String)
+        Process.Start(Command, String.Join(" ", Paths.Select(Function(P) "'" & P & "'"))).WaitForExit()
+    End Sub
+
+    ''' <summary>Answers the open-file dialog with a picture alone in a folder, under a name that is no picture's: Mono's dialog hangs stopping the thumbnails it makes of pictures.</summary>
+    Private Sub OpenPicture(ByVal Dialog As OpenFileDialog)
+        Dim Pick = IO.Directory.CreateDirectory(IO.Path.Combine(Program.Folder, "Pick")).FullName
+        IO.File.Copy(IO.Path.Combine(Program.Folder, "sksun.jpg"), IO.Path.Combine(Pick, "photo.pic"), True)
+        Dialog.InitialDirectory = Pick
+        Ui.Dialogs.Enqueue(Sub(D)
+                               D.Controls.OfType(Of ComboBox).First(Function(C) C.DropDownStyle = ComboBoxStyle.DropDown).Text = IO.Path.Combine(Pick, "photo.pic")
+                               D.Controls.OfType(Of Button).First(Function(B) B.Text = "Open").PerformClick()
+                           End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub OperatorAddsWithPhotosEditsSearchesAndKeepsMasterTimes()
+        Ui.Messages.Clear()
+        Dim Literals As New List(Of String) From {Program.Folder & "\0001OpDr.jpg", Program.Folder & "/Pictures\Staff\", Program.Folder & "/Pictures\Staff", "-rf"}
+        Try
+            Ui.Run(Sub()
+                       Click(Forms.MainForm.MnuOperator)
+                       Dim F = Forms.frmOperator
+                       Shell("cp", Program.Folder & "/sksun.jpg", Literals(0))
+                       Click(F.CmdAdd)
+                       TypeInto(F.TxtLunchHrs, "45")
+                       Ui.Answers.Enqueue("Yes")
+                       Click(F.CmdMaster)
+                       For Each Staff In {"STAFF SAGE`56", "STAFF SORREL`78"}
+                           Click(F.CmdAdd)
+                           Assert.Equal("45.00", F.TxtLunchHrs.Text)
+                           TypeInto(F.TxtOper_Name, Staff.Split("`"c)(0))
+                           TypeInto(F.CboCity, "ERODE")
+                           For Each Box In {F.CboBranch, F.CboDepartment, F.CboDesignation}
+                               Box.SelectedIndex = 0
+                           Next
+                           Password(F.TxtOper_Pass, "1234")
+                           Password(F.TxtOper_Pass, Staff.Split("`"c)(1))
+                           If Staff.StartsWith("STAFF SAGE") Then
+                               Click(F.cmdCamara)
+                               Click(F.cmdSnap)
+                           Else
+                               OpenPicture(F.SKOpenFileDialog)
+                               Click(F.cmdFile)
+                           End If
+                           Click(F.CmdSave)
+                           Password(F.TxtUser_Pass, "9")
+                           Ui.Answers.Enqueue("Yes")
+                           Password(F.TxtUser_Pass, "1234")
+                       Next
+                       Click(F.CmdView)
+                       Literals(1) &= CStr(Scalar("KPAYRMAIN", "select Pictpath from Operator where OperName='STAFF SORREL'"))
+                       Shell("cp", Program.Folder & "/sksun.jpg", Literals(1))
+                       TypeInto(F.TxtOper_Name, "STAFF S")
+                       Assert.Equal(2, F.cusflx.Items.Count)
+                       F.cusflx.Items(1).Selected = True
+                       Press(F.cusflx, Keys.Enter)
+                       TypeInto(F.CboCity, "SALEM")
+                       Click(F.CmdSave)
+                       Ui.Answers.Enqueue("Yes")
+                       Password(F.TxtUser_Pass, "1234")
+                       F.Close()
+                   End Sub)
+        Finally
+            Shell("rm", Literals.ToArray())
+        End Try
+        Assert.Equal({"Saved", "Password is Too Weak", "Sorry Invalid Password/User ", "Saved", "Password is Too Weak", "Sorry Invalid Password/User ", "Saved", "Already Picture Set Are You Replace", "Edit Sucess"}, Shown())
+        Assert.Equal("SALEM|45|STAFF SORREL|Y", Scalar("KPAYRMAIN", "select o.City+'|'+cast(cast(o.LunchHrs as int) as varchar)+'|'+c.CusName+'|'+d.De from Operator o join Customer c on c.CusCode=o.CusCode join OperDepartment d on d.Oper_Code=o.Oper_Code where o.OperName='STAFF SORREL' order by d.De desc"))
+        For Each Staff In {"STAFF SAGE", "STAFF SORREL"}
+            Assert.True(IO.File.Exists(IO.Path.Combine(Program.Folder, "Pictures", "Staff", CStr(Scalar("KPAYRMAIN", "select Pictpath from Operator where OperName='" & Staff & "'")))))
+        Next
+    End Sub
+    <Fact>
+    Public Sub OperatorReportShowsLiveStaffPrintsAndExportsToExcel()
+        Dim Xls = IO.Path.Combine(Program.Folder, "operators.xls"), Printed As String = ""
+        ' Mono's file dialog opens in the desktop folder when the folder it last used is gone.
+        IO.Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory))
+        Ui.Messages.Clear()
+        Ui.Run(Sub()
+                   Click(Forms.MainForm.MnuOperator)
+                   Dim F = Forms.frmOperator
+                   Ui.Answers.Enqueue("Yes")
+                   Click(F.CmdReport)
+                   Assert.Contains("ADMIN", Enumerable.Range(1, F.Msf.Rows.Count - 1).Select(Function(R) CStr(F.Msf(R, 3))))
+                   Ui.Dialogs.Enqueue(Sub(D)
+                                          D.Controls.OfType(Of ComboBox).First(Function(C) C.Text = "").Text = Xls
+                                          D.Controls.OfType(Of Button).First(Function(B) B.Text = "Save").PerformClick()
+                                      End Sub)
+                   Press(F.Msf, Keys.F4)
+                   For Each W In Application.OpenForms.Cast(Of Form).Where(Function(X) X.Text = "Excel").ToList()
+                       W.Close()
+                   Next
+                   For Each Dialog In {"PageSetupDialog", "PrintDialog"}
+                       Ui.Dialogs.Enqueue(Sub(D) D.Controls.OfType(Of Button).First(Function(B) B.Text = "OK").PerformClick())
+                   Next
+                   Ui.Dialogs.Enqueue(Sub(D)
+                                          Printed = CType(D, PrintPreviewDialog).Document.DocumentName
+                                          D.Close()
+                                      End Sub)
+                   Press(F.Msf, Keys.P)
+                   Press(F.Msf, Keys.Escape)
+                   Assert.False(F.Msf.Visible)
+                   F.Close()
+               End Sub)
+        Assert.Equal("OPERATOR REPORT", Printed)
+        Assert.Equal({"LIVE Staff ONLY [YES]  Retired Staff ONLY [NO]  ALL STAFF [CANCEL] "}, Shown())
+        Using S As New IO.FileStream(Xls, IO.FileMode.Open)
+            Dim Sheet = New NPOI.HSSF.UserModel.HSSFWorkbook(S).GetSheetAt(0)
+            Assert.Equal("OPERATORREPORT", Sheet.SheetName)
+            Assert.Contains("ADMIN", Enumerable.Range(1, Sheet.LastRowNum).Select(Function(R) Sheet.GetRow(R).GetCell(3).ToString()))
+        End Using
+    End Sub
+    ''' <summary>Picks the item of a look-up list whose code (after the backtick) is Code.</summary>
+    Private Shared Sub Pick(ByVal Box As ComboBox, ByVal Code As Integer)
+        Box.SelectedItem = Box.Items.Cast(Of String).First(Function(S) Val(Mid(S, InStr(S, "`") + 1)) = Code)
+    End Sub
+
+    <Fact>
+    Public Sub OperDepartmentMovesStaffToAnotherDepartmentAndDesignation()
+        Using Con = Program.Connect("KPAYRMAIN")
+            Call New SqlCommand("insert into Department (DepartmentCode,Department,Active) values (93,'STATUS DEPT','Y');insert into Designation (DesignationCode,Designation,Active) values (93,'STATUS DESG','Y');" &
+                "insert into Operator (Oper_Code,OperName,Active,Retd,Branch,DepartmentCode,DesignationCode,JDate,De) values (931,'STATUS SELVI','Y','N',1,1,1,'2026-04-01','N'),(932,'STATUS SUDHA','Y','N',1,1,1,'2026-04-01','N');" &
+                "insert into OperDepartment (Oper_Code,Branch,DepartmentCode,DesignationCode,Active,JDate,De) values (931,1,1,1,'Y','2026-04-01','N'),(932,1,1,1,'Y','2026-04-01','N')", Con).ExecuteNonQuery()
+        End Using
+        Ui.Messages.Clear()
+        Ui.Run(Sub()
+                   Click(Forms.MainForm.MnuOperDepartment)
+                   Dim F = Forms.FrmOperDepartMent
+                   For Each Staff In {"STATUS SELVI", "STATUS SUDHA"}
+                       Click(F.CmdView)
+                       TypeInto(F.TxtOper_Name, Staff)
+                       F.cusflx.Items(0).Selected = True
+                       Press(F.cusflx, Keys.Enter)
+                       Press(F.CboDepartment, Keys.F1)
+                       Pick(F.CboDepartment, 93)
+                       Press(F.CboDepartment, Keys.Enter)
+                       Press(F.CboDesignation, Keys.F1)
+                       Pick(F.CboDesignation, 93)
+                       Press(F.CboDesignation, Keys.Enter)
+                       Press(F.CboBranch, Keys.F1)
+                       Pick(F.CboBranch, 1)
+                       Press(F.CboBranch, Keys.Enter)
+                       F.DtpEndDate.Value = New Date(2026, 10, 1)
+                       Press(F.DtpEndDate, Keys.Enter)
+                       Password(F.TxtUser_Pass, "9")
+                       Ui.Answers.Enqueue("Yes")
+                       Password(F.TxtUser_Pass, "1234")
+                   Next
+                   F.Close()
+                   conset.VFrmOperDepartMent = False
+               End Sub)
+        Assert.Equal({"Sorry Invalid Password/User ", "Edit Sucess", "Sorry Invalid Password/User ", "Edit Sucess"}, Shown())
+        For Each Code In {931, 932}
+            Assert.Equal("93|93|2", Scalar("KPAYRMAIN", "select cast(cast(DepartmentCode as int) as varchar)+'|'+cast(cast(DesignationCode as int) as varchar)+'|'+(select cast(count(*) as varchar) from OperDepartment where Oper_Code=o.Oper_Code) from Operator o where Oper_Code=" & Code))
+            Assert.Equal("01/10/2026 93|01/10/2026 1", Scalar("KPAYRMAIN", "select (select convert(varchar,JDate,103)+' '+cast(cast(DepartmentCode as int) as varchar) from OperDepartment where Oper_Code=" & Code & " and EndDate is null)+'|'+(select convert(varchar,EndDate,103)+' '+cast(cast(DepartmentCode as int) as varchar) from OperDepartment where Oper_Code=" & Code & " and EndDate is not null)"))
+        Next
+    End Sub
+    <Fact>
+    Public Sub DriverMasterSavesDriversWithLicencePicturesListsAndEdits()
+        Ui.Messages.Clear()
+        Dim Literals As New List(Of String) From {Program.Folder & "\0001.jpg", Program.Folder & "\Jewel0001.jpg", Program.Folder & "/Pictures\Staff", "-rf"}
+        Try
+            Ui.Run(Sub()
+                       Click(Forms.MainForm.MnuDriverMaster)
+                       Dim F = Forms.FrmDriverMaster
+                       Shell("cp", Program.Folder & "/sksun.jpg", Literals(0))
+                       Shell("cp", Program.Folder & "/sksun.jpg", Literals(1))
+                       For Each Driver In {"DRIVER DEVAN", "DRIVER DHANA"}
+                           Click(F.CmdAdd)
+                           TypeInto(F.TxtOper_Name, Driver)
+                           TypeInto(F.TxtAttnCode, "D77")
+                           TypeInto(F.TxtLMV, "LMV " & Driver)
+                           F.DtpLMV.Value = New Date(2030, 5, 31)
+                           For Each Box In {F.CboBranch, F.CboDepartment, F.CboDesignation}
+                               Box.SelectedIndex = 0
+                           Next
+                           If Driver = "DRIVER DEVAN" Then
+                               Click(F.cmdCamara) : Click(F.cmdSnap)
+                               Click(F.CmdJewelCamara) : Click(F.CmdJewelSnap)
+                           Else
+                               For Each Button In {F.cmdFile, F.CmdJewelFile}
+                                   OpenPicture(F.SKOpenFileDialog)
+                                   Click(Button)
+                               Next
+                           End If
+                           Password(F.TxtUser_Pass, "9")
+                           Ui.Answers.Enqueue("Yes")
+                           Password(F.TxtUser_Pass, "1234")
+                           TypeInto(F.TxtAttnCode, "D78")
+                       Next
+                       Ui.Answers.Enqueue("Yes")
+                       Password(F.TxtUser_Pass, "1234")
+                       Click(F.CmdView)
+                       TypeInto(F.TxtOper_Name, "DRIVER D")
+                       Assert.Equal(2, F.cusflx.Items.Count)
+                       For Each Name In {"OpDr.jpg", "License.jpg"}
+                           Literals.Add(Program.Folder & "/Pictures\Staff\" & F.cusflx.Items(0).SubItems(5).Text & Name)
+                           Shell("cp", Program.Folder & "/sksun.jpg", Literals.Last())
+                       Next
+                       F.cusflx.Items(0).Selected = True
+                       Press(F.cusflx, Keys.Enter)
+                       Assert.Equal("LMV DRIVER DEVAN", F.TxtLMV.Text)
+                       TypeInto(F.TxtLMV, "LMV RENEWED")
+                       Ui.Answers.Enqueue("Yes")
+                       Password(F.TxtUser_Pass, "1234")
+                       F.Close()
+                       conset.VFrmDriverMaster = False
+                   End Sub)
+        Finally
+            Shell("rm", Literals.ToArray())
+        End Try
+        Assert.Equal({"Sorry Invalid Password/User ", "Saved", "Sorry Invalid Password/User ", "This AttnCode Already Exist", "Saved", "Already Picture Set Are You Replace", "Already License Picture Set Are You Replace", "Edit Sucess"}, Shown())
+        Assert.Equal("LMV RENEWED|31/05/2030|DRIVER|DRIVER DEVAN", Scalar("KPAYRMAIN", "select o.LMV+'|'+convert(varchar,o.LMVDate,103)+'|'+o.OperType+'|'+c.CusName from Operator o join Customer c on c.CusCode=o.CusCode where o.OperName='DRIVER DEVAN'"))
+        For Each Name In {"DRIVER DEVAN", "DRIVER DHANA"}
+            Assert.True(IO.File.Exists(IO.Path.Combine(Program.Folder, "Pictures", "Staff", CStr(Scalar("KPAYRMAIN", "select LicensePath from Operator where OperName='" & Name & "'")))))
+            Assert.Equal(1, CInt(Scalar("KPAYRMAIN", "select count(*) from OperDepartment d join Operator o on o.Oper_Code=d.Oper_Code where o.OperName='" & Name & "' and d.De='N'")))
+        Next
+    End Sub
+    <Fact>
+    Public Sub StaffDetailsOpensFromItsMenuOnce()
+        Ui.Run(Sub()
+                   Click(Forms.MainForm.MnuStaffDetails)
+                   Dim F = Forms.FrmStaffDetails
+                   Assert.True(F.Visible)
+                   Click(Forms.MainForm.MnuStaffDetails)
+                   Assert.Equal(1, Application.OpenForms.OfType(Of FrmStaffDetails).Count())
+                   F.Close()
+                   conset.VFrmStaffDetails = False
+               End Sub)
+    End Sub
+    <Fact>
+    Public Sub AcMasterKeepsTheOpeningBalanceOfCompanySRR06()
+        Ui.Messages.Clear()
+        Dim Company = conset.compcode
+        Try
+            conset.compcode = "SRR06"
+            Ui.Run(Sub()
+                       Click(Forms.MainForm.MnuAcBankDetails)
+                       Dim F = Forms.FrmAcMaster
+                       Assert.True(F.TxtOpening.Visible)
+                       Click(F.CmdAdd)
+                       TypeInto(F.CboGroup, "ASSETS")
+                       TypeInto(F.TxtName, "HEAD OPAL")
+                       F.CboProject.Items(0).Checked = True
+                       F.LstBranch.Items(0).Checked = True
+                       TypeInto(F.TxtOpening, "500")
+                       TypeInto(F.CboOpeningType, "DEBIT")
+                       Ui.Answers.Enqueue("Yes")
+                       Click(F.CmdSave)
+                       TypeInto(F.TxtName, "HEAD OP")
+                       F.cusflx.Items(0).Selected = True
+                       Press(F.cusflx, Keys.Enter)
+                       Assert.Equal("500|DEBIT", F.TxtOpening.Text & "|" & F.CboOpeningType.Text)
+                       TypeInto(F.TxtOpening, "700")
+                       TypeInto(F.CboOpeningType, "CREDIT")
+                       Ui.Answers.Enqueue("Yes")
+                       Click(F.CmdSave)
+                       F.Close()
+                       conset.VFrmAcMaster = False
+                   End Sub)
+        Finally
+            conset.compcode = Company
+        End Try
+        Assert.Equal({"Saved Customer Code #", "Edit Sucess"}, Shown())
+        Assert.Equal("I 500.00 Y|R 700.00 N", Scalar(TranDb, "select (select RecIss+' '+cast(Amount as varchar)+' '+De from OpeningBal where CusCode=c.CusCode and De='Y')+'|'+(select RecIss+' '+cast(Amount as varchar)+' '+De from OpeningBal where CusCode=c.CusCode and De='N') from KPAYRMAIN.dbo.Customer c where c.CusName='HEAD OPAL'"))
+    End Sub
+    <Fact>
+    Public Sub MastersRefuseNamesAndShortNamesThatExist()
+        Using Con = Program.Connect("KPAYRMAIN")
+            Call New SqlCommand("insert into Customer (CusCode,CusName,Oper_ShName,De) values (9301,'DUP DAISY','DSH','N');insert into AgentMaster (AgentCode,AgentName,De) values (9302,'DUP DAHLIA','N')", Con).ExecuteNonQuery()
+        End Using
+        Ui.Messages.Clear()
+        Ui.Run(Sub()
+                   Click(Forms.MainForm.MnuCustomer)
+                   Click(Forms.frmCustomerForm.CmdAdd)
+                   TypeInto(Forms.frmCustomerForm.TxtName, "DUP DAISY")
+                   Press(Forms.frmCustomerForm.TxtName, Keys.Enter)
+                   Assert.True(Forms.frmCustomerForm.TxtName.Focused)
+                   Forms.frmCustomerForm.Close()
+                   conset.VfrmCustomerForm = False
+                   Click(Forms.MainForm.MnuAgentMaster)
+                   Click(Forms.FrmAgentMaster.CmdAdd)
+                   TypeInto(Forms.FrmAgentMaster.TxtName, "DUP DAHLIA")
+                   Press(Forms.FrmAgentMaster.TxtName, Keys.Enter)
+                   Forms.FrmAgentMaster.Close()
+                   conset.VfrmAgentMaster = False
+                   Click(Forms.MainForm.MnuOperator)
+                   Click(Forms.frmOperator.CmdAdd)
+                   TypeInto(Forms.frmOperator.TxtShName, "DSH")
+                   Press(Forms.frmOperator.TxtShName, Keys.Enter)
+                   Forms.frmOperator.Close()
+               End Sub)
+        Assert.Equal({"Party_Name Already Exists", "AgentMaster Name Already Exists Do You Accept", "This ShortName Already Exist"}, Ui.Messages.ToArray())
+    End Sub
 End Class
