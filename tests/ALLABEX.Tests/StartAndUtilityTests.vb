@@ -181,7 +181,7 @@ Public Class StartAndUtilityTests
         Dim Pick = Sub(Y As Integer)
                        Dim F = LoginScreen()
                        Click(Forms.MainForm.MnuYearSelect)
-                       F.LSTYEAR.Items.Cast(Of ListViewItem).Single(Function(I) I.SubItems(1).Text = "01/Apr/" & Y).Selected = True
+                       F.LSTYEAR.Items.Cast(Of ListViewItem).First(Function(I) I.SubItems(1).Text = "01/Apr/" & Y).Selected = True
                        Ui.Messages.Clear()
                        Click(F.cmdyearselect)
                    End Sub
@@ -209,6 +209,7 @@ Public Class StartAndUtilityTests
 
     <Fact>
     Public Sub LoginChecksThePasswordLogsInAndLocksTheOperator()
+        Dim Logins = "select count(*) from OperatorLog where Oper_Code=1 and Remarks='LOGIN' and InOut='I' and Node_Id='0001'", Before = Sql("KPAYRMAIN", Logins)
         Sql("KPAYRMAIN", "update Operator set Lok='' where Oper_Code=1")
         Ui.Run(Sub() KeepState(Sub()
                                    Dim F = LoginScreen()
@@ -227,7 +228,7 @@ Public Class StartAndUtilityTests
                                    Forms.MainForm.Timer1.Enabled = False
                                    F.panellogin.Visible = True
                                End Sub))
-        Assert.Equal(1, Sql("KPAYRMAIN", "select count(*) from OperatorLog where Oper_Code=1 and Remarks='LOGIN' and InOut='I' and Node_Id='0001'"))
+        Assert.Equal(Before + 1, Sql("KPAYRMAIN", Logins))
         Assert.Equal("Y", Sql("KPAYRMAIN", "select Lok from Operator where Oper_Code=1"))
         Assert.NotEqual("", File.ReadAllText(Path.Combine(Program.Folder, "operator.txt")).Trim())
         Sql("KPAYRMAIN", "update Operator set Lok='' where Oper_Code=1")
@@ -501,11 +502,11 @@ Public Class StartAndUtilityTests
                    Click(Forms.MainForm.MnuOperatorLogRelease)
                    Dim F = Forms.FrmOperLogRelease
                    Ui.Messages.Clear()
-                   For Each Try_ In {("R8LOCKED`87", "9999"), ("R8LOCKED`87", "1234"), ("R8FREE`88", "1234")}
-                       F.CboOperator.Text = Try_.Item1
+                   For Each Attempt In {("R8LOCKED`87", "9999"), ("R8LOCKED`87", "1234"), ("R8FREE`88", "1234")}
+                       F.CboOperator.Text = Attempt.Item1
                        Press(F.CboOperator, Keys.Enter)
                        F.TxtOper_Pass.Focus()
-                       TypeKeys(F.TxtOper_Pass, Try_.Item2)
+                       TypeKeys(F.TxtOper_Pass, Attempt.Item2)
                        Press(F.TxtOper_Pass, Keys.Enter)
                    Next
                    Assert.Equal({"Invalid Password", "Log Released", "This User [ R8FREE ] Not Exist in Log"}, Ui.Messages)
@@ -622,9 +623,9 @@ Public Class StartAndUtilityTests
 
     <Fact>
     Public Sub SmsSenderSendsPendingRowsMarksThemAndArchivesThem()
-        Dim Long_ = "R8 LONG " & New String("X"c, 160)
+        Dim LongText = "R8 LONG " & New String("X"c, 160)
         Sql("KPAYRMAIN", "insert into SMSTable (Message,Mobile,Send,Node_Id,InsertDate,InsertTime,UpStaff) values ('R8 HELLO','9876500901','N','0001','2026-04-01','10:00:00',1)," &
-            "('" & Long_ & "','9876500902','N','0001','2026-04-01','10:01:00',1),('R8 HELLO','9876500909','N','0001','2026-04-01','10:02:00',1),('R8 DROP','9876500903','N','0001','2026-04-01','10:03:00',1)")
+            "('" & LongText & "','9876500902','N','0001','2026-04-01','10:01:00',1),('R8 HELLO','9876500909','N','0001','2026-04-01','10:02:00',1),('R8 DROP','9876500903','N','0001','2026-04-01','10:03:00',1)")
         Dim Requests = AsSmsCompany("SRR09", Function(Url) If(Url.Contains("9876500909"), "Invalid Number", "The messages has been sent. Message Id_1"),
             Sub()
                 RunSmsLoop(Sub(F)
@@ -711,6 +712,7 @@ Public Class StartAndUtilityTests
                                        Click(Item)
                                    Next
                                    Forms.FrmDepartMent.Close() : Forms.FrmOperLogRelease.Close()
+                                   ' Reopening a view logs it again under the next code, so it moves to the end of the list.
                                    Click(M.MnuPrevious)
                                    Assert.True(Forms.FrmDepartMent.Visible)
                                    Forms.FrmDepartMent.Close()
