@@ -60,8 +60,8 @@ Public Class PaymentTests
         Return Enumerable.Range(1, Grid.Rows.Count - 1).First(Function(R) Grid.Item(R, Col) & "" = Text)
     End Function
 
-    ' P on a report grid: the page setup and print dialogs it opens answered OK, the preview closed; then F4 into a new .xls, and
-    ' the Excel window closed. Returns the preview's document name and the file.
+    ' P on a report grid: the page setup and print dialogs it opens answered OK, the preview closed; then F4 into a new
+    ' .xls, and the Excel window closed. Returns the preview's document name and the file.
     Private Shared Function PrintAndExport(ByVal Grid As Control, Optional ByVal PrintKey As Keys = Keys.P) As String()
         Dim Doc = "", Xls = IO.Path.Combine(IO.Path.GetTempPath(), "pay" & Guid.NewGuid().ToString("N") & ".xls")
         Dim Answer As Action(Of Form) = Nothing
