@@ -140,7 +140,7 @@ Public Class PaymentTests
         Dim Slip = IO.File.ReadAllText("ISSPrint.txt")
         Assert.Contains(Kind & " BALU", Slip) : Assert.Contains("75.00", Slip) : Assert.Contains("SECOND " & Kind, Slip)
     End Sub
-    <Theory, InlineData("FINE", 540, 94), InlineData("INCENTIVE", 550, 95)>
+    <Theory, InlineData("FINE", 540, 594), InlineData("INCENTIVE", 550, 595)>
     Public Sub BulkEntryPostsOneAmountForEveryStaffOfTheDepartment(ByVal Kind As String, ByVal Code As Integer, ByVal Dept As Integer)
         Staff(Dept, Code & ":" & Kind & " CHANDRAN", Code + 1 & ":" & Kind & " DEVI")
         Ui.Messages.Clear()
@@ -223,7 +223,7 @@ Public Class PaymentTests
     ' The generator reads the savings (chit) company's databases that the code names for SRRM0; they are made here.
     <Fact>
     Public Sub IncentiveGeneratorPostsTheSelectedStaffBehindThePassword()
-        Staff(96, "620:GEN ILANGO", "621:GEN JAYA")
+        Staff(596, "620:GEN ILANGO", "621:GEN JAYA")
         Dim Yy = Mid(conset.TRANDB, 6, 4), Day = "'" & Today.ToString("yyyy-MM-dd") & "'"
         Using Con = Program.Connect("master")
             Call New SqlCommand("CREATE DATABASE SRRI0MAIN;CREATE DATABASE SRRI0" & Yy, Con).ExecuteNonQuery()
