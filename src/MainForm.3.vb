@@ -273,11 +273,11 @@ Partial Public Class MainForm
             .Refresh()
             .Top = 150
             .Height = 550
-            ' Columns 1 and 2 are hidden, so ViewName and ViewCode stay in the row data
+            ' Columns 1 and 2 get zero width, so ViewName and ViewCode stay in the row data
             ' without taking space.
             .Columns(0).Width = 325
-            .Columns(1).Visible = False
-            .Columns(2).Visible = False
+            .Columns(1).Width = 0
+            .Columns(2).Width = 0
             ' This scrolls so the last row is at the top.
             .FirstDisplayedScrollingRowIndex = .RowCount - 1
             .Focus()
