@@ -161,7 +161,7 @@ Partial Public Class FrmWorkScheduleTran
             DataGridTran.Columns(4).Width = 75
             DataGridTran.Columns(5).Width = 50
             DataGridTran.Columns(6).Width = 50
-            DataGridTran.Columns(7).Visible = False
+            DataGridTran.Columns(7).Width = 0
             DataGridTran.Columns(8).Width = 50
             DataGridTran.Columns(9).Width = 50
             DataGridTran.Columns(10).Width = 50

@@ -157,14 +157,14 @@ Partial Public Class FrmWorkScheduleTran
             .Refresh()
             ' Width 0 hides Rno (0) and RefNo (7). The indexes follow the select list order, so
             ' changing that list means changing these indexes too.
-            .Columns(0).Visible = False
+            .Columns(0).Width = 0
             .Columns(1).Width = 75
             .Columns(2).Width = 75
             .Columns(3).Width = 500
             .Columns(4).Width = 75
             .Columns(5).Width = 50
             .Columns(6).Width = 50
-            .Columns(7).Visible = False
+            .Columns(7).Width = 0
             .Columns(8).Width = 50
             .Columns(9).Width = 50
             .Columns(10).Width = 50
