@@ -37,6 +37,8 @@ Public Class ProgramFixture
         CreateDatabase("KPAYR" & Years, "Tran.sql")
         CreateDatabase("KPAYRBK" & Years, "Back.sql")
         CreateDatabase("KPAYRRep" & Years, "Rep.sql")
+        ' The file dialogs open on the desktop folder when the one they remember is gone.
+        Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory))
         Environment.SetEnvironmentVariable("SKID", "NODE0001")
         ChDir(Folder)
         Ui.Run(Sub()
