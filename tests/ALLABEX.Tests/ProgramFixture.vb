@@ -37,8 +37,13 @@ Public Class ProgramFixture
         CreateDatabase("KPAYR" & Years, "Tran.sql")
         CreateDatabase("KPAYRBK" & Years, "Back.sql")
         CreateDatabase("KPAYRRep" & Years, "Rep.sql")
-        ' The file dialogs open on the desktop folder when the one they remember is gone.
-        Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory))
+        ' The file dialogs start in the (empty) desktop folder: in a folder of pictures Mono's dialog makes thumbnails,
+        ' and closing it while it does so hangs.
+        Dim Desktop = Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory)
+        Directory.CreateDirectory(Desktop)
+        Directory.CreateDirectory(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), ".mono"))
+        File.WriteAllText(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), ".mono", "mwf_config"),
+                          "<MWFConfig><FileDialog><value name=""LastFolder"" type=""string"">" & Security.SecurityElement.Escape(Desktop) & "</value></FileDialog></MWFConfig>")
         Environment.SetEnvironmentVariable("SKID", "NODE0001")
         ChDir(Folder)
         Ui.Run(Sub()
