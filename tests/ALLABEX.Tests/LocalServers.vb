@@ -1,8 +1,10 @@
 ' Test-side stand-ins for the outside servers the program talks to, on 127.0.0.1 at a free port: the SMS gateways
-' (reached as an HTTP proxy, so the program's own gateway URLs stay as they are) and the SMTP mail server (no TLS).
+' (reached as an HTTP proxy, so the program's own gateway URLs stay as they are) and the SMTP mail server (with STARTTLS).
 Imports System.IO
 Imports System.Net
+Imports System.Net.Security
 Imports System.Net.Sockets
+Imports System.Security.Cryptography.X509Certificates
 Imports System.Text
 Imports System.Threading
 
@@ -33,6 +35,7 @@ Friend MustInherit Class LocalServer
             Try
                 Serve(New StreamReader(S, Encoding.UTF8), New StreamWriter(S, New UTF8Encoding(False)) With {.NewLine = vbCrLf, .AutoFlush = True})
             Catch ex As IOException
+            Catch ex As System.Security.Authentication.AuthenticationException
             End Try
         End Using
     End Sub
@@ -72,8 +75,9 @@ Friend Class SmsGateway
     End Sub
 End Class
 
-' A mail server: takes each mail (HELO/EHLO, MAIL, RCPT, DATA, RSET, QUIT) and keeps it in Mails. Offers no AUTH and
-' no STARTTLS, so a client with EnableSsl = True is refused as a real server without TLS would refuse it.
+' A mail server: takes each mail (HELO/EHLO, STARTTLS, MAIL, RCPT, DATA, RSET, QUIT) and keeps it in Mails. Offers no
+' AUTH. STARTTLS uses a self-signed localhost certificate made by openssl: a client must trust it through
+' ServicePointManager.ServerCertificateValidationCallback.
 Friend Class SmtpServer
     Inherits LocalServer
     Friend Class Mail
@@ -88,7 +92,12 @@ Friend Class SmtpServer
             Dim L As String = R.ReadLine()
             If L Is Nothing Then Exit Do
             Select Case UCase(Split(L & " ")(0))
-                Case "EHLO", "HELO" : W.WriteLine("250 localhost")
+                Case "EHLO", "HELO" : W.WriteLine(If(TypeOf R.BaseStream Is SslStream, "250 localhost", "250-localhost" & vbCrLf & "250 STARTTLS"))
+                Case "STARTTLS"
+                    W.WriteLine("220 Ready to start TLS")
+                    Dim T As New SslStream(R.BaseStream)
+                    T.AuthenticateAsServer(Cert.Value)
+                    R = New StreamReader(T, Encoding.UTF8) : W = New StreamWriter(T, New UTF8Encoding(False)) With {.NewLine = vbCrLf, .AutoFlush = True}
                 Case "MAIL" : M = New Mail With {.From = Addr(L)} : W.WriteLine("250 OK")
                 Case "RCPT" : M.To.Add(Addr(L)) : W.WriteLine("250 OK")
                 Case "RSET" : M = New Mail : W.WriteLine("250 OK")
@@ -110,6 +119,21 @@ Friend Class SmtpServer
             End Select
         Loop
     End Sub
+
+    Private Shared ReadOnly Cert As New Lazy(Of X509Certificate2)(
+        Function()
+            Dim D As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+            Directory.CreateDirectory(D)
+            For Each A In {"req -x509 -newkey rsa:2048 -nodes -subj /CN=localhost -days 1 -keyout key.pem -out cert.pem",
+                           "pkcs12 -export -passout pass:x -keypbe PBE-SHA1-3DES -certpbe PBE-SHA1-3DES -macalg sha1 -inkey key.pem -in cert.pem -out cert.pfx"}
+                Using P As Process = Process.Start(New ProcessStartInfo("openssl", A) With {.WorkingDirectory = D, .UseShellExecute = False, .RedirectStandardError = True})
+                    P.StandardError.ReadToEnd() : P.WaitForExit()
+                End Using
+            Next
+            Dim C As New X509Certificate2(Path.Combine(D, "cert.pfx"), "x", X509KeyStorageFlags.Exportable)
+            Directory.Delete(D, True)
+            Return C
+        End Function)
 
     Private Shared Function Addr(ByVal Line As String) As String
         Return If(InStr(Line, "<") > 0, Split(Split(Line, "<", 2)(1), ">")(0), Trim(Mid(Line, InStr(Line, ":") + 1)))

@@ -411,25 +411,31 @@ Public Class StartAndUtilityTests
     End Sub
 
     <Fact>
-    Public Sub GreetingsMailIsRefusedByAServerWithoutTls()
+    Public Sub GreetingsMailGoesOutOverTls()
         AddCustomers()
+        Dim Trust = Net.ServicePointManager.ServerCertificateValidationCallback
         Using Mail As New SmtpServer
             Sql("KPAYRMAIN", "update ParamControl set ParamText='" & Mail.Port & "' where ParamCode='EMAILSERVERPORTNO'")
+            Net.ServicePointManager.ServerCertificateValidationCallback = Function(S, C, Ch, E) True
             Try
                 Ui.Run(Sub()
                            Dim R = DateReport(Forms.MainForm.MnuBirthDateWise, New Date(Today.Year, 4, 1), New Date(Today.Year, 5, 31), "R8CITY", "R8TOWN")
                            Press(R.LstAll, Keys.A)
+                           TypeInto(R.TxtSMSmsg, "R8 MANY HAPPY RETURNS")
                            Ui.Messages.Clear()
                            Click(R.cmdemail)
                            Click(R.cmdExit)
                        End Sub)
             Finally
+                Net.ServicePointManager.ServerCertificateValidationCallback = Trust
                 Sql("KPAYRMAIN", "update ParamControl set ParamText='2525' where ParamCode='EMAILSERVERPORTNO'")
             End Try
-            Assert.Equal(2, Ui.Messages.Count)
-            Assert.Contains("SmtpException", Ui.Messages(0))
-            Assert.Equal("Finished EMAIL Send", Ui.Messages(1))
-            Assert.Empty(Mail.Mails)
+            Assert.Equal({"Finished EMAIL Send"}, Ui.Messages)
+            Dim M = Assert.Single(Mail.Mails)
+            Assert.Equal("allabex@localhost", M.From)
+            Assert.Equal({"alpha@r8.test"}, M.To)
+            Assert.Contains("Subject: BIRTH DAY GREETINGS", M.Data)
+            Assert.Contains("R8 MANY HAPPY RETURNS", M.Data)
         End Using
     End Sub
 
