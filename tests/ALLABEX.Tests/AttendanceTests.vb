@@ -640,6 +640,39 @@ Public Class AttendanceTests
         Assert.Contains("|" & Day(1) & ",ATTN DEPT,901,ATTN ANAND,-20,,-59,120,", Reports("Late"))
     End Sub
 
+    ' The new-format In/Out report reads the time-clock database through the linked server that the server setting names.
+    <Fact>
+    Public Sub AttendanceNewInOutReadsTheTimeClockThroughTheLinkedServer()
+        Dim D0 = Today.AddDays(-50 - Today.AddDays(-50).DayOfWeek), T = Function(N As Integer, H As String) "'" & Format(D0.AddDays(N), "yyyy-MM-dd") & " " & H & "'"
+        Using Con = Program.Connect("master")
+            If CInt(New SqlCommand("select count(*) from sysdatabases where name='etimetracklite1'", Con).ExecuteScalar()) = 0 Then
+                Call New SqlCommand("create database etimetracklite1", Con).ExecuteNonQuery()
+                Con.ChangeDatabase("etimetracklite1")
+                Call New SqlCommand("create table Companies (CompanyId int, CompanySName varchar(50)) create table Employees (EmployeeCode int, EmployeeName varchar(50), Designation varchar(50), Gender varchar(10), CompanyId int)" &
+                    " create table PunchTimeDetails (TktNo int, [Date] datetime) insert into Companies values (1,'CLOCK CO') insert into Employees values (901,'CLOCK ANAND','FITTER','Male',1),(902,'CLOCK BALU','WELDER','Male',1)" &
+                    " insert into PunchTimeDetails values (901," & T(1, "09:20") & "),(901," & T(1, "13:00") & "),(901," & T(1, "14:00") & "),(901," & T(1, "18:00") & "),(902," & T(1, "09:00") & "),(902," & T(1, "18:00") & ")", Con).ExecuteNonQuery()
+            End If
+        End Using
+        Dim Was = conset.server, Grid = ""
+        conset.server = "TIMECLOCK"
+        Try
+            Ui.Run(Sub()
+                       PunchedWeek()
+                       Dim F = Forms.FrmAttendance
+                       F.ChkInOut.Checked = True
+                       Ui.Messages.Clear()
+                       Click(F.CmdOk)
+                       Grid = Shown(F.MsfAttnd, 1)
+                       Assert.Equal("Completed", Ui.Messages.Last())
+                       F.Close()
+                   End Sub)
+        Finally
+            conset.server = Was
+        End Try
+        Dim Day = Format(D0.AddDays(1), "dd/MM/yyyy")
+        Assert.Equal(Day & ",CLOCK CO,901,CLOCK ANAND,FITTER,09:20,13:00,14:00,18:00,0|,CLOCK CO,901,CLOCK ANAND,FITTER,Total,,,,0|" & Day & ",CLOCK CO,902,CLOCK BALU,WELDER,09:00,,,18:00,0|,CLOCK CO,902,CLOCK BALU,WELDER,Total,,,,0", Grid)
+    End Sub
+
     <Fact>
     Public Sub AttendanceGridKeysSelectAndSaveTheDetailsAndTheLatePay()
         Dim Printed As New List(Of String), Xls As String = Nothing, D0 As Date
