@@ -93,12 +93,7 @@ Partial Friend Class Session
             Case TypeOf st Is SelectStatement
                 Dim s = CType(st, SelectStatement), r = RwOf(s)
                 If s.Into IsNot Nothing Then SelectInto(s, r) : Return
-                Dim q = s.QueryExpression
-                While TypeOf q Is BinaryQueryExpression
-                    q = CType(q, BinaryQueryExpression).FirstQueryExpression
-                End While
-                Dim els = TryCast(q, QuerySpecification)?.SelectElements
-                SendResult(Query(r.Sq(s), If(els IsNot Nothing AndAlso els.All(Function(x) TypeOf x Is SelectScalarExpression), els.Select(Function(x) r.Ty(CType(x, SelectScalarExpression).Expression)).ToList(), Nothing)), SelectCmd)
+                SendResult(Query(r.Sq(s), Hints(s, r)), SelectCmd)
                 Return
             Case TypeOf st Is InsertStatement, TypeOf st Is UpdateStatement, TypeOf st Is DeleteStatement
                 If FmtOnly Then Exit Select
@@ -325,8 +320,18 @@ Partial Friend Class Session
         Store.Run("CREATE TRIGGER " & Q(db) & "." & Q(t & "~u") & " AFTER UPDATE OF " & String.Join(", ", dates) & " ON " & Q(t) & body)
     End Sub
 
+    ' The kind (num, date, text) of each selected expression, for the columns whose values are all NULL.
+    Shared Function Hints(s As SelectStatement, r As Rw) As List(Of String)
+        Dim q = s.QueryExpression
+        While TypeOf q Is BinaryQueryExpression
+            q = CType(q, BinaryQueryExpression).FirstQueryExpression
+        End While
+        Dim els = TryCast(q, QuerySpecification)?.SelectElements
+        Return If(els IsNot Nothing AndAlso els.All(Function(x) TypeOf x Is SelectScalarExpression), els.Select(Function(x) r.Ty(CType(x, SelectScalarExpression).Expression)).ToList(), Nothing)
+    End Function
+
     Sub SelectInto(s As SelectStatement, r As Rw)
-        Dim qn = r.QName(s.Into), res = Query(r.Sq(s))
+        Dim qn = r.QName(s.Into), res = Query(r.Sq(s), Hints(s, r))
         Dim defs = res.Cols.Select(Function(c) ColDef(c.Name, If(c.Decl <> "" AndAlso c.Decl <> "INTEGER", c.Decl, KindDecl(c)), False, Nothing, c.Name = r.Ident AndAlso r.Ident IsNot Nothing))
         Store.Run("CREATE TABLE " & qn & " (" & String.Join(", ", defs) & ")")
         Dim ins = "INSERT INTO " & qn & " VALUES (" & String.Join(", ", res.Cols.Select(Function(c, i) "@c" & i)) & ")"

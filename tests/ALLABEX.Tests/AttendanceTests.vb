@@ -640,9 +640,8 @@ Public Class AttendanceTests
         Assert.Contains("|" & Day(1) & ",ATTN DEPT,901,ATTN ANAND,-20,,-59,120,", Reports("Late"))
     End Sub
 
-    ' The new-format In/Out report reads the time-clock database through the linked server that the server setting names.
-    <Fact>
-    Public Sub AttendanceNewInOutReadsTheTimeClockThroughTheLinkedServer()
+    ' The time-clock program's database (etimetracklite1): its company, two staff and their punches on Monday of PunchedWeek.
+    Private Sub TimeClock()
         Dim D0 = Today.AddDays(-50 - Today.AddDays(-50).DayOfWeek), T = Function(N As Integer, H As String) "'" & Format(D0.AddDays(N), "yyyy-MM-dd") & " " & H & "'"
         Using Con = Program.Connect("master")
             If CInt(New SqlCommand("select count(*) from sysdatabases where name='etimetracklite1'", Con).ExecuteScalar()) = 0 Then
@@ -653,6 +652,13 @@ Public Class AttendanceTests
                     " insert into PunchTimeDetails values (901," & T(1, "09:20") & "),(901," & T(1, "13:00") & "),(901," & T(1, "14:00") & "),(901," & T(1, "18:00") & "),(902," & T(1, "09:00") & "),(902," & T(1, "18:00") & ")", Con).ExecuteNonQuery()
             End If
         End Using
+    End Sub
+
+    ' The new-format In/Out report reads the time-clock database through the linked server that the server setting names.
+    <Fact>
+    Public Sub AttendanceNewInOutReadsTheTimeClockThroughTheLinkedServer()
+        Dim D0 = Today.AddDays(-50 - Today.AddDays(-50).DayOfWeek)
+        TimeClock()
         Dim Was = conset.server, Grid = ""
         conset.server = "TIMECLOCK"
         Try
@@ -747,5 +753,54 @@ Public Class AttendanceTests
         Assert.Matches("\|" & Day(1) & ",901,ATTN ANAND,09:20 am,01:00 pm,02:00 pm,06:00 pm,-20,.*\|,ABSENT LIST,.*\|" & Day(2) & ",ATTN DEPT,ATTN ANAND,ABSENT,.*\|,PRESENT OF WEEK OFF,.*\|Present,ATTN ANAND,ATTN ANAND,WeekOff,Present,", All)
         Assert.StartsWith("ALL:Date,Department,MCode,EmpNo,StaffName", Sheet(Xls))
         Assert.Equal("ALL", Printed.Single())
+    End Sub
+
+    ' Companies outside the new-format list get the old late list: it asks for the in time and reads the time clock's punches.
+    <Fact>
+    Public Sub AttendanceLateListOfOtherCompaniesReadsTheTimeClock()
+        TimeClock()
+        Dim Was = conset.server, Grid = "", D0 As Date
+        conset.server = "TIMECLOCK"
+        Try
+            AsCompany("SRR06", Sub()
+                                   D0 = PunchedWeek()
+                                   Dim F = Forms.FrmAttendance
+                                   Ui.Dialogs.Enqueue(Sub(D)
+                                                          D.Controls.OfType(Of TextBox).First().Text = "9.10"
+                                                          D.Controls.OfType(Of Button).First(Function(B) B.Text = "OK").PerformClick()
+                                                      End Sub)
+                                   Run(F, F.RadioLate)
+                                   Grid = Shown(F.MsfAttnd)
+                                   F.Close()
+                               End Sub)
+        Finally
+            conset.server = Was
+        End Try
+        Assert.Equal("Date,Branch,MCode,StaffName,Desigination,InTime,LateTime,OutTime,InTime,LunchTime,OutTime|" & Format(D0.AddDays(1), "dd/MM/yyyy") & ",CLOCK CO,901,CLOCK ANAND,FITTER,09:20,-10,13:00,14:00,1.0,18:00", Grid)
+    End Sub
+
+    ' SRR50's punches come from the att_punches table of its own time database; only staff with an attendance code are taken.
+    <Fact>
+    Public Sub AttendanceEntryImportsSrr50PunchesFromItsTimeDatabase()
+        Staff()
+        Dim D1 = Today.AddDays(-12), T = Function(H As String) "'" & Format(D1, "yyyy-MM-dd") & " " & H & "'"
+        Using Con = Program.Connect("master")
+            If CInt(New SqlCommand("select count(*) from sysdatabases where name='SRR50Time'", Con).ExecuteScalar()) = 0 Then
+                Call New SqlCommand("create database SRR50Time", Con).ExecuteNonQuery()
+                Con.ChangeDatabase("SRR50Time")
+                Call New SqlCommand("create table att_punches (Employee_Id int, punch_time datetime) insert into att_punches values (901," & T("09:10") & "),(901," & T("18:05") & "),(902," & T("09:25") & "),(999," & T("09:00") & ")", Con).ExecuteNonQuery()
+            End If
+        End Using
+        AsCompany("SRR50", Sub()
+                               Click(Forms.MainForm.MnuAttendanceTransactions)
+                               Dim F = Forms.FrmAttendanceTran
+                               Login(F.TxtOper_Pass)
+                               F.DtpFrDate.Value = D1 : F.DtpToDate.Value = D1
+                               Ui.Messages.Clear()
+                               Click(F.CmdImport)
+                               Assert.Equal({"Attendance SAVED "}, Ui.Messages)
+                               F.Close()
+                           End Sub)
+        Assert.Equal("901 I 09:10|901 O 18:05|902 I 09:25", Rows("select convert(varchar, Oper_Code) + ' ' + InOut + ' ' + convert(varchar(5), ATime, 108) from StaffAttnd where AutoManual='A' and ADate='" & Format(D1, "dd/MMM/yyyy") & "' order by Oper_Code, ATime"))
     End Sub
 End Class
