@@ -46,6 +46,11 @@ Public Class ProgramFixture
                           "<MWFConfig><FileDialog><value name=""LastFolder"" type=""string"">" & Security.SecurityElement.Escape(Desktop) & "</value></FileDialog></MWFConfig>")
         Environment.SetEnvironmentVariable("SKID", "NODE0001")
         ChDir(Folder)
+        StartProgram()
+    End Sub
+
+    ' In the working folder: conset.consett connected, MainForm shown without its Load (the licence check), the operator.
+    Public Shared Sub StartProgram()
         Ui.Run(Sub()
                    conset.SKCurDir = CurDir()
                    conset.Node_Id = "0001"

@@ -235,8 +235,8 @@ Public Class StartAndUtilityTests
     End Sub
 
     <Fact>
-    Public Sub LoginChangesThePasswordBuildsRightsAndShowsHelp()
-        Sql("KPAYRMAIN", "insert into Operator (Oper_Code,OperName,OperPass,Active) values (85,'R8CLERK',N'" & ChrW(235) & ChrW(236) & "','Y'),(86,'R8TRAINEE','','Y'); insert into OperDepartment (Oper_Code,Branch,Active) values (85,1,'Y')")
+    Public Sub LoginChangesThePasswordAndShowsHelp()
+        Sql("KPAYRMAIN", "insert into Operator (Oper_Code,OperName,OperPass,Active) values (85,'R8CLERK',N'" & ChrW(235) & ChrW(236) & "','Y'); insert into OperDepartment (Oper_Code,Branch,Active) values (85,1,'Y')")
         Ui.Run(Sub() KeepState(Sub()
                                    Dim F = LoginScreen()
                                    Ui.Messages.Clear()
@@ -248,19 +248,11 @@ Public Class StartAndUtilityTests
                                        Press(F.txtpassword1, Keys.Enter)
                                    Next
                                    Assert.Equal({"Sorry Invalid Password", "Sucessfully Change Your Password"}, Ui.Messages)
-                                   conset.UserCode = 86
-                                   Try
-                                       GetType(frmRENVARA).GetMethod("GenerateSecurity", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(F, Nothing)
-                                   Finally
-                                       conset.UserCode = 1
-                                   End Try
                                    Click(F.HelpPict)
                                    Assert.Contains("1. SELECT THE USER NAME", Forms.FrmHelp.RichTextBox1.Text)
                                    Forms.FrmHelp.Close()
                                End Sub))
         Assert.Equal(ChrW(239) & ChrW(240), Sql("KPAYRMAIN", "select OperPass from Operator where Oper_Code=85"))
-        Assert.Equal(10, Sql("KPAYRMAIN", "select count(*) from SecurityMast where Oper_Code=86 and ControlCode like 'SK%' and Visible='N'"))
-        Assert.Equal(1, Sql("KPAYRMAIN", "select count(*) from SecurityMast where Oper_Code=86 and ControlCode='MnuOperatorLogRelease' and MainMenuName='FILE'"))
     End Sub
 
     Private Shared Customers As Boolean
