@@ -19,17 +19,16 @@ Public Class EndingJobs
         End Using
     End Function
 
-    ' Runs Job for the operator Name in a new process and returns its exit code (3 when the job did not end it).
-    Private Function RunEnding(ByVal Job As String, ByVal Name As String) As Integer
+    ' Runs Job for the operator Name in a new process, which must end with code 0 (3 when the job did not end it).
+    Private Sub RunEnding(ByVal Job As String, ByVal Name As String)
         Dim Exe = New Uri(GetType(EndingJobs).Assembly.CodeBase).LocalPath
         Using P = Process.Start(New ProcessStartInfo("mono", "'" & Exe & "' " & Job & " " & Name) With {.WorkingDirectory = Program.Folder, .UseShellExecute = False, .RedirectStandardError = True, .RedirectStandardOutput = True})
             Dim Output = P.StandardOutput.ReadToEndAsync(), Errors = P.StandardError.ReadToEndAsync()
             If Not P.WaitForExit(120000) Then P.Kill()
             P.WaitForExit()
             Assert.True(P.ExitCode = 0, "exit " & P.ExitCode & ": " & Output.Result & Errors.Result)
-            Return P.ExitCode
         End Using
-    End Function
+    End Sub
 
     ' An operator of this class's own, with the password typed 12.
     Private Sub AddOperator(ByVal Code As Integer, ByVal Name As String)
