@@ -41,7 +41,7 @@ Public Class EndingJobs
         AddOperator(88, "R8RETURNER")
         Dim Restarted = Path.Combine(Program.Folder, "restarted")
         ' LOGIN starts a new copy of the program from its folder; this one notes that it was started.
-        File.WriteAllText(Program.Folder & "\ALLABEX.EXE", "#!/bin/sh" & vbLf & "touch '" & Restarted & "'" & vbLf)
+        File.WriteAllText(Path.Combine(Program.Folder, "ALLABEX.EXE"), "#!/bin/sh" & vbLf & "touch '" & Restarted & "'" & vbLf)
         Process.Start("chmod", "+x '" & Path.Combine(Program.Folder, "ALLABEX.EXE") & "'").WaitForExit()
         RunEnding("Exit", "R8LEAVER")
         Assert.Equal("", File.ReadAllText(Path.Combine(Program.Folder, "operator.txt")))
