@@ -70,14 +70,10 @@ Public Class EndingJobs
     Public Shared Function Main(ByVal Args() As String) As Integer
         ProgramFixture.StartProgram()
         Ui.Run(Sub()
-                   Dim F = Forms.frmRENVARA
-                   GetType(Form).GetEvent("Load").RemoveEventHandler(F, [Delegate].CreateDelegate(GetType(EventHandler), F, "frmRENVARA_Load"))
-                   F.Show()
+                   Dim F = StartAndUtilityTests.LoginScreen()
                    TypeInto(F.cbouser, Args(1))
                    Press(F.cbouser, Keys.Enter)
-                   For Each D In "12"
-                       Press(F.txtpassword, CType(Keys.D0 + Val(D), Keys))
-                   Next
+                   StartAndUtilityTests.TypeKeys(F.txtpassword, "12")
                    If Args(0) = "F1" Then Press(F.cmdlogin, Keys.F1)
                    If Args(0) = "F2" Then Press(F.cmdexit, Keys.F2)
                    Press(F.txtpassword, Keys.Enter)

@@ -161,7 +161,7 @@ Public Class StartAndUtilityTests
 
     ''' <summary>frmRENVARA as MainForm's Load leaves it shown, but without its own Load: that runs the licence check,
     ''' which refuses this machine and ends the program.</summary>
-    Private Shared Function LoginScreen() As frmRENVARA
+    Friend Shared Function LoginScreen() As frmRENVARA
         Dim F = Forms.frmRENVARA
         If Not F.Visible Then
             GetType(Form).GetEvent("Load").RemoveEventHandler(F, [Delegate].CreateDelegate(GetType(EventHandler), F, "frmRENVARA_Load"))
@@ -201,7 +201,7 @@ Public Class StartAndUtilityTests
     End Sub
 
     ''' <summary>Types Digits on the top-row keys of a password box, which keeps what it reads, not the box's text.</summary>
-    Private Shared Sub TypeKeys(ByVal Box As Control, ByVal Digits As String)
+    Friend Shared Sub TypeKeys(ByVal Box As Control, ByVal Digits As String)
         For Each D In Digits
             Press(Box, CType(Keys.D0 + Val(D), Keys))
         Next
