@@ -240,8 +240,8 @@ Public Class FrmCancelReport
 
             PStrInsert = PStrInsert & " union all "
             PStrInsert = PStrInsert & " select convert(varchar,DeDated,103) DeDated,LTrim(Right(CONVERT(VARCHAR(20), DeTime, 100),7)) DeTime," & _
-                    "RDate,isnull(Edi,'') Edi,'" & Trim(PrintName) & "' PrintDates,RecIssNo,Branch,Null Det,Null Pieces,convert(varchar,RDate,103) Dates,Null Atn_Time,sum(Amount)/2 Amount, " & _
-                    " Null CGST, Null SGST, Null IGST,cast(sum(Amount)/2 as decimal(15,2)) Total, Null Discount, COUNT(distinct billno) BillCount,Null MetalOrder,Entrypoint MetalName ,(Select top 1 CusName from " & MAINDB & ".Dbo.Customer where CusCode=D.CusCode) Names, (Select top 1 OperName from " & MAINDB & ".Dbo.Operator where Oper_Code=D.DeStaff) EmpName,isnull(DelReason,'') DelReason,Entrypoint"
+                    "RDate,isnull(Edi,'') Edi,'" & Trim(PrintName) & "' PrintDates,RecIssNo,Branch,Null Det,Null Pieces,convert(varchar,RDate,103) Dates,Null Atn_Time,sum(Amount) Amount, " & _
+                    " Null CGST, Null SGST, Null IGST,cast(sum(Amount) as decimal(15,2)) Total, Null Discount, COUNT(distinct billno) BillCount,Null MetalOrder,Entrypoint MetalName ,(Select top 1 CusName from " & MAINDB & ".Dbo.Customer where CusCode=D.CusCode) Names, (Select top 1 OperName from " & MAINDB & ".Dbo.Operator where Oper_Code=D.DeStaff) EmpName,isnull(DelReason,'') DelReason,Entrypoint"
 
             PStrInsert = PStrInsert & " from " & StrTable(Val_Var) & "FineTrans D where ISNULL(de,'')='Y' "
             If ChkDeletedDate.Checked = True Then
@@ -259,8 +259,8 @@ Public Class FrmCancelReport
 
             PStrInsert = PStrInsert & " union all "
             PStrInsert = PStrInsert & " select convert(varchar,DeDated,103) DeDated,LTrim(Right(CONVERT(VARCHAR(20), DeTime, 100),7)) DeTime," & _
-            "RDate,isnull(Edi,'') Edi,'" & Trim(PrintName) & "' PrintDates,RecIssNo,Branch,Null Det,Null Pieces,convert(varchar,RDate,103) Dates,Null Atn_Time,sum(Amount)/2 Amount, " & _
-            " Null CGST, Null SGST, Null IGST,cast(sum(Amount)/2 as decimal(15,2)) Total, Null Discount, COUNT(distinct billno) BillCount,Null MetalOrder,Entrypoint MetalName ,(Select top 1 CusName from " & MAINDB & ".Dbo.Customer where CusCode=D.CusCode) Names, (Select top 1 OperName from " & MAINDB & ".Dbo.Operator where Oper_Code=D.DeStaff) EmpName,isnull(DelReason,'') DelReason,Entrypoint"
+            "RDate,isnull(Edi,'') Edi,'" & Trim(PrintName) & "' PrintDates,RecIssNo,Branch,Null Det,Null Pieces,convert(varchar,RDate,103) Dates,Null Atn_Time,sum(Amount) Amount, " & _
+            " Null CGST, Null SGST, Null IGST,cast(sum(Amount) as decimal(15,2)) Total, Null Discount, COUNT(distinct billno) BillCount,Null MetalOrder,Entrypoint MetalName ,(Select top 1 CusName from " & MAINDB & ".Dbo.Customer where CusCode=D.CusCode) Names, (Select top 1 OperName from " & MAINDB & ".Dbo.Operator where Oper_Code=D.DeStaff) EmpName,isnull(DelReason,'') DelReason,Entrypoint"
 
             PStrInsert = PStrInsert & " from " & StrTable(Val_Var) & "StaffCommission D where ISNULL(de,'')='Y' "
             If ChkDeletedDate.Checked = True Then

@@ -543,7 +543,7 @@ Public Class PaymentTests
     Public Sub CancelReportListsDeletedRecordsByDeletionOrTransactionDate()
         Staff(1, "690:DEL UMA")
         Dim Old = "'" & Today.AddDays(-10).ToString("yyyy-MM-dd") & "'", Day = "'" & Today.ToString("yyyy-MM-dd") & "'"
-        Sql(conset.TRANDB, "insert into FineTrans(CusCode,RDate,BillNo,Amount,RecIssNo,Branch,EntryPoint,RecIss,De,DeDated,DeTime,DeStaff,DelReason) values (690," & Old & ",'F690',50,1,1,'FINE TRANS','I','Y'," & Day & ",'10:15:00',1,'FINE RAISED BY MISTAKE');" &
+        Sql(conset.TRANDB, "insert into FineTrans(CusCode,RDate,BillNo,Amount,RecIssNo,Branch,EntryPoint,RecIss,De,DeDated,DeTime,DeStaff,DelReason) values (690," & Old & ",'F690',55,1,1,'FINE TRANS','I','Y'," & Day & ",'10:15:00',1,'FINE RAISED BY MISTAKE');" &
             "insert into StaffCommission(CusCode,RDate,BillNo,Amount,RecIssNo,Branch,EntryPoint,RecIss,De,DeDated,DeTime,DeStaff,DelReason) values (690," & Day & ",'S690',80,2,1,'INCENTIVE TRANS','R','Y'," & Day & ",'11:30:00',1,'INCENTIVE TWICE')")
         Dim ByTran = "", ByDeletion = "", Out As String() = Nothing
         Ui.Messages.Clear()
@@ -557,8 +557,8 @@ Public Class PaymentTests
                    CancelExport(G)
                    F.Close()
                End Sub)
-        Assert.Equal("INCENTIVE TRANS,40,INCENTIVE TWICE", ByTran)
-        Assert.Equal("FINE TRANS,25,FINE RAISED BY MISTAKE;INCENTIVE TRANS,40,INCENTIVE TWICE", ByDeletion)
+        Assert.Equal("INCENTIVE TRANS,80,INCENTIVE TWICE", ByTran)
+        Assert.Equal("FINE TRANS,55,FINE RAISED BY MISTAKE;INCENTIVE TRANS,80,INCENTIVE TWICE", ByDeletion)
         Assert.Equal("CANCELREPORT", Out(0)) : Assert.NotEqual("", Out(1))
         Assert.Equal({"InValid File"}, Ui.Messages)
     End Sub
