@@ -602,7 +602,7 @@ Partial Public Class FrmSalaryS
             .Item(.Row, 51) = (Val(Adjv) + Val(OutsAdjv))
             .Item(.Row, 53) = Val(.Item(.Row, 52) & "") + Val(.Item(.Row, 51) & "") + Val(.Item(.Row, 56) & "")
           ElseIf Val(.Item(.Row, 14) & "") < 0 Then
-            .Item(.Row, 51) = (Val(Adjv) + Val(OutsAdjv) + TotalSalary)
+            .Item(.Row, 51) = (Val(Adjv) + Val(OutsAdjv) + Val(.Item(.Row, 56) & ""))
             .Item(.Row, 53) = Val(.Item(.Row, 52) & "") + Val(.Item(.Row, 51) & "")
           Else
             .Item(.Row, 51) = (Val(Adjv) + Val(OutsAdjv))

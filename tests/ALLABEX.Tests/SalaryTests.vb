@@ -442,6 +442,7 @@ Public Class SalaryTests
     <Fact>
     Public Sub SalarySGeneratesPostsAndGivesItsStatutoryReportsAndSlips()
         Staff(1901, "STATA STAFF", 15000) : Month(1901)
+        Sql("Main", "UPDATE StaffAttndDetailss SET Dayss=30, ExDw=0, ExNW=0 WHERE Oper_Code=1901")   ' 24 present + 4 off of 30 days: 2 days' leave
         Staff(1902, "STATB STAFF", 9000)
         Dim Ps = IO.Path.Combine(IO.Path.GetTempPath(), "slip1901.ps"), Xls = IO.Path.Combine(IO.Path.GetTempPath(), "protax1901.xls")
         IO.File.Delete(Xls)
@@ -463,6 +464,7 @@ Public Class SalaryTests
                               Press(F.Msf, Keys.Space)
                               Ui.Answers.Enqueue("Yes") : Ui.Dialogs.Enqueue(Answer("*1"))
                               Press(F.Msf, Keys.F3)
+                              Dim Pay = Val(F.Msf.Item(R, 37))                 ' PAYMENT: the basic less leave, PF and ESI
                               Dim Names = Function(Col As String) String.Join(",", Enumerable.Range(1, F.MsfReport.Rows.Count - 1).Select(Function(I) F.MsfReport.Item(I, Col) & "").Where(Function(N) N.StartsWith("STAT")))
                               For Each B In {F.CmdESIPF, F.CmdPerfomance, F.cmdSummary}
                                   Click(B) : Shown.Add(Names("Name"))
@@ -482,13 +484,15 @@ Public Class SalaryTests
                               Application.OpenForms.Cast(Of Form).First(Function(X) X.Text = "Excel").Close()
                               Click(F.CmdSalarySlip)
                               Shown.Add(Names("StaffName"))
+                              Dim S = Enumerable.Range(1, F.MsfReport.Rows.Count - 1).First(Function(I) F.MsfReport.Item(I, "StaffName") & "" = "STATA STAFF")
+                              Shown.Add(Val(F.MsfReport.Item(S, "AfterTotalDeductions")) - Pay & "=" & F.MsfReport.Item(S, "Balance"))
                               F.SKPrint.PrinterSettings.PrintToFile = True : F.SKPrint.PrinterSettings.PrintFileName = Ps
                               Ui.Dialogs.Enqueue(AddressOf Ok)
                               Press(F.MsfReport, Keys.P)
                               F.Close()
                               Return Shown
                           End Function)
-        Assert.Equal({"STATA STAFF=15000", "True", "STATA STAFF", "STATA STAFF", "STATA STAFF", "STATA STAFF", "True", "True", "True", "True", "True", "STATA STAFF"}, Seen)
+        Assert.Equal({"STATA STAFF=15000", "True", "STATA STAFF", "STATA STAFF", "STATA STAFF", "STATA STAFF", "True", "True", "True", "True", "True", "STATA STAFF", "-600=-600.00"}, Seen)   ' the slip: the pay less the fine 200 and jewel 400; the bank takes the pay
         Assert.Equal({"No Record Found Are You Find First", "Do You Want UpDate", "UpDate Records Count =1", "PERFOMANCE   [YES]     ESI PF  [NO]     SUMMARY [CANCEL]"}, Ui.Messages)
         Assert.StartsWith("%!PS", IO.File.ReadAllText(Ps))
         Assert.True(IO.File.Exists(Xls)) : IO.File.Delete(Xls)
