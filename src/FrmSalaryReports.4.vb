@@ -292,13 +292,12 @@ Partial Public Class FrmSalaryReports
                             StrColumn += "AdjtBank,"
                             StrInsert += Val(.Item(i, 23) & "") & ","
                             StrColumn += "Balance,"
-                            ' For the listed company codes, Balance is taken from column 22
-                            ' (cash). For all others it is taken from column 15, the same value
-                            ' posted as Paid in StaffESIPF.
+                            ' Balance is the cash part, column 22, for every company code: the slip
+                            ' (TOTAL = Balance + AdjtBank) and REPORT read it so.
                             If UCase(Trim(conset.compcode)) = "SRR76" Or UCase(Trim(conset.compcode)) = "SRR34" Or UCase(Trim(conset.compcode)) = "SRRM0" Or UCase(Trim(conset.compcode)) = "SRRD2" Or UCase(Trim(conset.compcode)) = "SRR50" Or UCase(Trim(conset.compcode)) = "SRRA2" Then
                                 StrInsert += Val(.Item(i, 22) & "") & ","
                             Else
-                                StrInsert += Val(.Item(i, 15) & "") & ","
+                                StrInsert += Val(.Item(i, 22) & "") & ","
                             End If
                             StrColumn += "DA,"
                             StrInsert += 0 & ","

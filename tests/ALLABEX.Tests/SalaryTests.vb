@@ -221,6 +221,7 @@ Public Class SalaryTests
     Public Sub SalaryReportsGeneratesTheMonthAndPostsTheMarkedRows()
         Staff(1301, "REPA STAFF", 15000) : Month(1301)
         Staff(1302, "REPB STAFF", 9000)
+        Sql("Main", "UPDATE SalaryMaster SET BankAmt=10000 WHERE Oper_Code=1301")
         Dim Xls = IO.Path.Combine(IO.Path.GetTempPath(), "month1301.xls")
         IO.File.Delete(Xls)
         Dim Cells = Ui.Run(Function()
@@ -255,6 +256,7 @@ Public Class SalaryTests
         Assert.Equal({"1 Records Selected", "Do You Want UpDate", "Invalid  Password", "1 Records Selected", "Do You Want UpDate", "UpDate Records Count =1", "Cash Adjt : 400" & vbCrLf & " Bank Adjt : 0"}, Ui.Messages)
         Assert.True(IO.File.Exists(Xls)) : IO.File.Delete(Xls)
         Assert.Equal(1, CInt(Sql("Main", "SELECT COUNT(*) FROM StaffSalary WHERE Oper_Code=1301 AND De IS NULL")))
+        Assert.Equal(2900D, CDec(Sql("Main", "SELECT Balance FROM StaffSalary WHERE Oper_Code=1301 AND De IS NULL")))   ' the cash part of 12900, 10000 by bank
         Assert.Equal(0, CInt(Sql("Main", "SELECT COUNT(*) FROM StaffSalary WHERE Oper_Code=1302")))
     End Sub
 
