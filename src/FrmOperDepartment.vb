@@ -152,7 +152,7 @@ ENDOFF:
     End Sub
 
     Private Sub CmdSave_Click(sender As System.Object, e As System.EventArgs) Handles CmdSave.Click
-
+        b = "" : TxtUser_Pass.Text = "" : TxtUser_Pass.Focus()
     End Sub
 
     Private Sub CmdView_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdView.Click

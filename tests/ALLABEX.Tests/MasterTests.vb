@@ -339,6 +339,8 @@ Public Class MasterTests
                        Press(F.DtpEndDate, Keys.Enter)
                        Password(F.TxtUser_Pass, "9")
                        Ui.Answers.Enqueue("Yes")
+                       Press(F.TxtUser_Pass, Keys.D9) : F.CboBranch.Focus()   ' a stray key, then elsewhere: SAVE asks the password afresh
+                       Click(F.lblSave) : Assert.Same(F.TxtUser_Pass, F.ActiveControl)
                        Password(F.TxtUser_Pass, "1234")
                    Next
                    F.Close()
