@@ -17,9 +17,10 @@ field() { sed -n "$1p" run/jewellers.txt | tr -d '\r' | cut -c13- | sed 's/ *$//
 company=$(field 1); server=$(field 12); port=${server##*,}; password=$(field 13)
 first=$(date +%Y); [ "$(date +%-m)" -gt 3 ] || first=$((first - 1))
 years=${first: -2}$(printf %02d $(( (first + 1) % 100 )))
-mono stubs/SqlServer/bin/Debug/net48/SqlServer.exe "$port" run/data "$password" \
-    "${company}MAIN=src/Schema/Main.sql" "${company}${years}=src/Schema/Tran.sql" \
-    "${company}BK${years}=src/Schema/Back.sql" "${company}Rep${years}=src/Schema/Rep.sql" > run/sqlserver.log 2>&1 &
+# The stand-in runs in run/ beside the program, so the relative paths it is sent (BACKUPPATH "Backup") land there.
+(cd run && exec mono ../stubs/SqlServer/bin/Debug/net48/SqlServer.exe "$port" data "$password" \
+    "${company}MAIN=../src/Schema/Main.sql" "${company}${years}=../src/Schema/Tran.sql" \
+    "${company}BK${years}=../src/Schema/Back.sql" "${company}Rep${years}=../src/Schema/Rep.sql") > run/sqlserver.log 2>&1 &
 server_pid=$!
 trap 'kill $server_pid 2>/dev/null' EXIT
 until grep -q "^Ready" run/sqlserver.log; do kill -0 $server_pid || { cat run/sqlserver.log; exit 1; }; sleep 0.2; done

@@ -14,8 +14,8 @@ Public Class ProgramFixture
     Implements IDisposable
 
     Public Shared ReadOnly Root As String = FindRoot()
-    Friend ReadOnly Server As New SqlStandIn()
-    Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "allabex-" & Guid.NewGuid().ToString("N"))
+    Public ReadOnly Folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "allabex-" & Guid.NewGuid().ToString("N"))).FullName
+    Friend ReadOnly Server As New SqlStandIn(Folder)
 
     Public Sub New()
         Directory.CreateDirectory(Folder)

@@ -11,13 +11,16 @@ Friend Class SqlStandIn
     ' The sa password that the shipped settings (src/Settings/jewellers.txt) give.
     Public Const Password As String = "ALLABEX"
 
-    Sub New()
+    ' Folder: the working folder it runs in (where relative backup paths land), as start.sh runs it in the program's.
+    Sub New(Optional ByVal Folder As String = Nothing)
         Dim l As New TcpListener(IPAddress.Loopback, 0)
         l.Start() : Port = CType(l.LocalEndpoint, IPEndPoint).Port : l.Stop()
         DataDir = Path.Combine(Path.GetTempPath(), "sqlstandin-" & Guid.NewGuid().ToString("N"))
         Dim exe = Path.Combine(Path.GetDirectoryName(New Uri(GetType(SqlStandIn).Assembly.CodeBase).LocalPath), "SqlServer.exe")
         Dim args = """" & exe & """ " & Port & " """ & DataDir & """ " & Password
-        Proc = Process.Start(If(Type.GetType("Mono.Runtime") Is Nothing, New ProcessStartInfo(exe, args.Substring(exe.Length + 3)), New ProcessStartInfo("mono", args)))
+        Dim Info = If(Type.GetType("Mono.Runtime") Is Nothing, New ProcessStartInfo(exe, args.Substring(exe.Length + 3)), New ProcessStartInfo("mono", args))
+        Info.WorkingDirectory = Folder
+        Proc = Process.Start(Info)
         Dim until = Now.AddSeconds(30)
         Do
             Try

@@ -553,7 +553,7 @@ Public Class StartAndUtilityTests
                    Assert.Equal({"KPAYRMAIN", BackDb}.OrderBy(Function(N) N), Names())
                    TypeInto(F.TxtFile, "")
                    Click(F.cmdBackUp)
-                   TypeInto(F.TxtFile, Bak & "\") : TypeInto(F.TxtFile1, Bak2)
+                   TypeInto(F.TxtFile, "Backup\") : TypeInto(F.TxtFile1, Bak2)   ' the shipped BACKUPPATH, in the program's folder
                    Click(F.cmdBackUp)
                    F.ChkOld.Checked = True : F.RadioDay.Checked = True
                    Click(F.cmdBackUp)
