@@ -294,11 +294,7 @@ Partial Public Class FrmSalaryReports
                             StrColumn += "Balance,"
                             ' Balance is the cash part, column 22, for every company code: the slip
                             ' (TOTAL = Balance + AdjtBank) and REPORT read it so.
-                            If UCase(Trim(conset.compcode)) = "SRR76" Or UCase(Trim(conset.compcode)) = "SRR34" Or UCase(Trim(conset.compcode)) = "SRRM0" Or UCase(Trim(conset.compcode)) = "SRRD2" Or UCase(Trim(conset.compcode)) = "SRR50" Or UCase(Trim(conset.compcode)) = "SRRA2" Then
-                                StrInsert += Val(.Item(i, 22) & "") & ","
-                            Else
-                                StrInsert += Val(.Item(i, 22) & "") & ","
-                            End If
+                            StrInsert += Val(.Item(i, 22) & "") & ","
                             StrColumn += "DA,"
                             StrInsert += 0 & ","
                             StrColumn += "OpeAdvance,"
