@@ -127,7 +127,8 @@ Partial Friend Class reportform
                             Else
                                 mail.Subject = "MESSAGE"
                             End If
-                            mail.Body = TxtSMSmsg.Text
+                            ' Wedding rows (W in column 14) carry the wedding text, as in cmdSMS.
+                            mail.Body = IIf(UCase(Trim(lst.Items(j).SubItems(14).Text)) = "W", TxtWedMsg.Text, TxtSMSmsg.Text)
                             If MainForm.rep = 13 Then
                                 ' The picture is attached only when the file exists in SKCurDir.
                                 If Dir$(SKCurDir & "\BIRTHDAY.GIF") <> "" Then mail.Attachments.Add(New System.Net.Mail.Attachment(SKCurDir & "\BIRTHDAY.GIF"))

@@ -291,15 +291,21 @@ Public Class StartAndUtilityTests
                End Sub)
     End Sub
 
-    ''' <summary>Opens the report of Menu, ticks the cities and lists the family dates between From and To.</summary>
-    Private Shared Function DateReport(ByVal Menu As MenuItem, ByVal From As Date, ByVal [To] As Date, ParamArray Cities() As String) As reportform
+    ''' <summary>Opens the report of Menu, ticks the values Ticks and presses Enter on them.</summary>
+    Private Shared Function Report(ByVal Menu As MenuItem, ParamArray Ticks() As String) As reportform
         Click(Menu)
         Dim R = Forms.reportform
         For Each I As ListViewItem In R.LstName.Items
-            I.Checked = Cities.Contains(I.Text)
+            I.Checked = Ticks.Contains(I.Text)
         Next
-        R.DtpFrDate.Value = From : R.DtpToDate.Value = [To]
         Press(R.LstName, Keys.Enter)
+        Return R
+    End Function
+
+    ''' <summary>Opens the report of Menu, ticks the cities and lists the family dates between From and To.</summary>
+    Private Shared Function DateReport(ByVal Menu As MenuItem, ByVal From As Date, ByVal [To] As Date, ParamArray Cities() As String) As reportform
+        Dim R = Report(Menu, Cities)
+        R.DtpFrDate.Value = From : R.DtpToDate.Value = [To]
         Press(R.DtpFrDate, Keys.Enter)
         Press(R.DtpToDate, Keys.Enter)
         Return R
@@ -318,7 +324,10 @@ Public Class StartAndUtilityTests
                    Ui.Messages.Clear()
                    Dim R = DateReport(M.MnuBirthDateWise, New Date(Y, 4, 1), New Date(Y, 5, 31))
                    Assert.Equal({"Please Select Any Option"}, Ui.Messages)
+                   Enter(R.DtpFrDate) : Enter(R.DtpToDate)
+                   Assert.Equal({Drawing.Color.Aqua, Drawing.Color.Aqua}, {R.DtpFrDate.BackColor, R.DtpToDate.BackColor})
                    R = DateReport(M.MnuBirthDateWise, New Date(Y, 4, 1), New Date(Y, 5, 31), "R8CITY")
+                   Assert.Equal({Drawing.Color.White, Drawing.Color.White}, {R.DtpFrDate.BackColor, R.DtpToDate.BackColor})
                    Assert.Equal("R8 SON,10/Apr/1990,B", Listed(R))
                    Assert.Equal("R8 SON", R.Msf(1, 1))
                    R = DateReport(M.MnuWeddingDateWise, New Date(Y, 5, 20), New Date(Y, 5, 20), "R8CITY", "R8TOWN")
@@ -350,6 +359,34 @@ Public Class StartAndUtilityTests
         Assert.Equal(1, Sql("KPAYRMAIN", "select count(*) from SMSTable where Mobile='9876500802' and Message='HAPPY BIRTHDAY R8' and Send='N' and Node_Id='0001' and CusCode=802"))
         Assert.Equal(2, Sql("KPAYRMAIN", "select count(*) from SMSTable where Mobile='9876500801' and Message='HAPPY WEDDING DAY R8' and Send='N'"))
         Assert.Equal(3, Sql("KPAYRMAIN", "select count(*) from SMSTable where Message='R8 season offer' and Send='N'"))
+    End Sub
+
+    <Fact>
+    Public Sub AddressReportsListTheCustomersOfTheTickedValuesAndExportThem()
+        AddCustomers()
+        Dim Xls = Path.Combine(Program.Folder, "r8names.xls")
+        Ui.Run(Sub()
+                   Dim R = Report(Forms.MainForm.MnuNameWise, "R8 ALPHA", "R8 BETA")
+                   Assert.Equal("R8 ALPHA,,B|R8 BETA,,B", Listed(R))
+                   Assert.Equal("R8D1 R8 ADD1 R8 ADD2 R8 ADD3", R.LstAll.Items(0).SubItems(4).Text)
+                   Ui.Dialogs.Enqueue(Sub(D)
+                                          D.Controls.OfType(Of ComboBox).First(Function(C) C.Text = "").Text = Xls
+                                          D.Controls.OfType(Of Button).First(Function(B) B.Text = "Save").PerformClick()
+                                      End Sub)
+                   Press(R.LstAll, Keys.F4)
+                   Application.OpenForms.Cast(Of Form).Single(Function(W) W.Text = "Excel").Close()
+                   Ui.Messages.Clear()
+                   Report(Forms.MainForm.MnuCityWise)
+                   Assert.Equal({"Please Select Any Option"}, Ui.Messages)
+                   R = Report(Forms.MainForm.MnuAreaWise, "ALL")
+                   Assert.Contains("R8 ALPHA,,B", Listed(R)) : Assert.Contains("R8 BETA,,B", Listed(R)) : Assert.DoesNotContain("R8 GONE", Listed(R))
+                   Click(R.cmdExit)
+               End Sub)
+        Using S As New FileStream(Xls, FileMode.Open)
+            Dim Sheet = New NPOI.HSSF.UserModel.HSSFWorkbook(S).GetSheet("ADDRESSREPORT")
+            Assert.Equal(1, Sheet.LastRowNum)
+            Assert.Equal({"R8 ALPHA", "R8 BETA"}, {Sheet.GetRow(0).GetCell(1).ToString(), Sheet.GetRow(1).GetCell(1).ToString()})
+        End Using
     End Sub
 
     Private Shared Sub PressOk()
@@ -403,7 +440,7 @@ Public Class StartAndUtilityTests
     End Sub
 
     <Fact>
-    Public Sub GreetingsMailGoesOutOverTls()
+    Public Sub GreetingsMailsGoOutOverTlsWithTheirOwnText()
         AddCustomers()
         Dim Trust = Net.ServicePointManager.ServerCertificateValidationCallback
         Using Mail As New SmtpServer
@@ -416,18 +453,25 @@ Public Class StartAndUtilityTests
                            TypeInto(R.TxtSMSmsg, "R8 MANY HAPPY RETURNS")
                            Ui.Messages.Clear()
                            Click(R.cmdemail)
+                           R = DateReport(Forms.MainForm.MnuWeddingDateWise, New Date(Today.Year, 5, 20), New Date(Today.Year, 5, 20), "R8CITY")
+                           Press(R.LstAll, Keys.A)
+                           TypeInto(R.TxtWedMsg, "R8 HAPPY WEDDING DAY")
+                           Click(R.cmdemail)
                            Click(R.cmdExit)
                        End Sub)
             Finally
                 Net.ServicePointManager.ServerCertificateValidationCallback = Trust
                 Sql("KPAYRMAIN", "update ParamControl set ParamText='2525' where ParamCode='EMAILSERVERPORTNO'")
             End Try
-            Assert.Equal({"Finished EMAIL Send"}, Ui.Messages)
-            Dim M = Assert.Single(Mail.Mails)
+            Assert.Equal({"Finished EMAIL Send", "Finished EMAIL Send"}, Ui.Messages)
+            Assert.Equal(2, Mail.Mails.Count)
+            Dim M = Mail.Mails(0)
             Assert.Equal("allabex@localhost", M.From)
             Assert.Equal({"alpha@r8.test"}, M.To)
             Assert.Contains("Subject: BIRTH DAY GREETINGS", M.Data)
             Assert.Contains("R8 MANY HAPPY RETURNS", M.Data)
+            Assert.Contains("Subject: WEDDING DAY GREETINGS", Mail.Mails(1).Data)
+            Assert.Contains("R8 HAPPY WEDDING DAY", Mail.Mails(1).Data)
         End Using
     End Sub
 
