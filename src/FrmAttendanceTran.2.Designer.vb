@@ -27,9 +27,9 @@ Partial Class FrmAttendanceTran
     Friend WithEvents lblUserCode As System.Windows.Forms.Label
     Friend WithEvents LstAdd As System.Windows.Forms.ListView
     Friend WithEvents dtpprintdate As System.Windows.Forms.DateTimePicker
-    Friend WithEvents PhotoPicture As System.Windows.Forms.PictureBox
+    Friend WithEvents PhotoPicture As SKPictureBox
     Public WithEvents cmdCloseCamara As System.Windows.Forms.Button
-    Friend WithEvents PhotoPictureEmp As System.Windows.Forms.PictureBox
+    Friend WithEvents PhotoPictureEmp As SKPictureBox
     Friend WithEvents DtpToDate As System.Windows.Forms.DateTimePicker
     Public WithEvents CmdDelete As System.Windows.Forms.Button
     Public WithEvents CmdAdd As System.Windows.Forms.Button

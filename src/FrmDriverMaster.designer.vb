@@ -96,9 +96,9 @@ Partial Class FrmDriverMaster
         Me.CmdView = New System.Windows.Forms.Button
         Me.CmdEdit = New System.Windows.Forms.Button
         Me.CmdExit = New System.Windows.Forms.Button
-        Me.PhotoPicture = New System.Windows.Forms.PictureBox
+        Me.PhotoPicture = New SKPictureBox
         Me.PhotoPicture1 = New System.Windows.Forms.PictureBox
-        Me.PhotoPictureJewels = New System.Windows.Forms.PictureBox
+        Me.PhotoPictureJewels = New SKPictureBox
         Me.cmdCamara = New System.Windows.Forms.Button
         Me.cmdSnap = New System.Windows.Forms.Button
         Me.cmdCloseCamara = New System.Windows.Forms.Button

@@ -10,11 +10,11 @@ Partial Public Class FrmDriverMaster
     Public WithEvents CmdExit As System.Windows.Forms.Button
     Public WithEvents cmdMain As System.Windows.Forms.Button
     Public WithEvents cmdJewelClear As System.Windows.Forms.Button
-    Friend WithEvents PhotoPictureJewels As System.Windows.Forms.PictureBox
+    Friend WithEvents PhotoPictureJewels As SKPictureBox
     Friend WithEvents TxtPictPath As System.Windows.Forms.TextBox
     Public WithEvents CmdJewelCamara As System.Windows.Forms.Button
     Public WithEvents Button6 As System.Windows.Forms.Button
-    Friend WithEvents PhotoPicture As System.Windows.Forms.PictureBox
+    Friend WithEvents PhotoPicture As SKPictureBox
     Public WithEvents CmdJewelSnap As System.Windows.Forms.Button
     Friend WithEvents PhotoPicture1 As System.Windows.Forms.PictureBox
     Friend WithEvents Label12 As System.Windows.Forms.Label

@@ -66,8 +66,8 @@ Partial Class FrmHolidays
         Me.lblUserCode = New System.Windows.Forms.Label
         Me.LstAdd = New System.Windows.Forms.ListView
         Me.dtpprintdate = New System.Windows.Forms.DateTimePicker
-        Me.PhotoPicture = New System.Windows.Forms.PictureBox
-        Me.PhotoPictureEmp = New System.Windows.Forms.PictureBox
+        Me.PhotoPicture = New SKPictureBox
+        Me.PhotoPictureEmp = New SKPictureBox
         Me.cmdfocus = New System.Windows.Forms.Button
         Me.cboStaff = New System.Windows.Forms.ComboBox
         Me.Label2 = New System.Windows.Forms.Label

@@ -30,8 +30,8 @@ Partial Public Class FrmHolidays
     Friend WithEvents lblUserCode As System.Windows.Forms.Label
     Friend WithEvents LstAdd As System.Windows.Forms.ListView
     Friend WithEvents dtpprintdate As System.Windows.Forms.DateTimePicker
-    Friend WithEvents PhotoPicture As System.Windows.Forms.PictureBox
-    Friend WithEvents PhotoPictureEmp As System.Windows.Forms.PictureBox
+    Friend WithEvents PhotoPicture As SKPictureBox
+    Friend WithEvents PhotoPictureEmp As SKPictureBox
     Friend WithEvents cboStaff As System.Windows.Forms.ComboBox
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents cboPost As System.Windows.Forms.ComboBox

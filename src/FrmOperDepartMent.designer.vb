@@ -44,7 +44,7 @@ Partial Class FrmOperDepartMent
         Me.DtpJoinDate = New System.Windows.Forms.DateTimePicker
         Me.Panel1 = New System.Windows.Forms.Panel
         Me.TxtPictPath = New System.Windows.Forms.TextBox
-        Me.PhotoPicture = New System.Windows.Forms.PictureBox
+        Me.PhotoPicture = New SKPictureBox
         Me.DataGridTran = New System.Windows.Forms.DataGridView
         Me.Label7 = New System.Windows.Forms.Label
         Me.DtpBirthDate = New System.Windows.Forms.DateTimePicker

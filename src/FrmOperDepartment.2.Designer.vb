@@ -47,7 +47,7 @@ Partial Class FrmOperDepartMent
     Public WithEvents TxtAddress1 As System.Windows.Forms.TextBox
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
     Friend WithEvents PanMain As System.Windows.Forms.Panel
-    Friend WithEvents PhotoPicture As System.Windows.Forms.PictureBox
+    Friend WithEvents PhotoPicture As SKPictureBox
     Friend WithEvents Label1, Label2, Label3, Label5, Label14 As System.Windows.Forms.Label
     Public WithEvents LblAddress, LblArea, LblCellNo, LblCity, LblCo, LblDoorNo, LblPincode, LblSo As System.Windows.Forms.Label
     Public WithEvents TxtCo, TxtDoorNo, TxtPincode, TxtSo As System.Windows.Forms.TextBox

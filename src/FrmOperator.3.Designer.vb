@@ -39,7 +39,7 @@ Partial Class frmOperator
     Public WithEvents cmdphotoclear As System.Windows.Forms.Button
     Public WithEvents cmdCamara As System.Windows.Forms.Button
     Public WithEvents cmdCloseCamara As System.Windows.Forms.Button
-    Friend WithEvents PhotoPicture As System.Windows.Forms.PictureBox
+    Friend WithEvents PhotoPicture As SKPictureBox
     Friend WithEvents TxtPictPath As System.Windows.Forms.TextBox
     Friend WithEvents SKOpenFileDialog As System.Windows.Forms.OpenFileDialog
     Friend WithEvents SKSaveFileDialog As System.Windows.Forms.SaveFileDialog

@@ -80,7 +80,7 @@ Partial Class FrmSalaryReports
         Me.Label16 = New System.Windows.Forms.Label()
         Me.TxtTop = New System.Windows.Forms.TextBox()
         Me.cmdReport = New System.Windows.Forms.Button()
-        Me.PhotoPictureJewels = New System.Windows.Forms.PictureBox()
+        Me.PhotoPictureJewels = New SKPictureBox()
         CType(Me.MsfReport1, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.MsfReport, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.GroupBox4.SuspendLayout()

@@ -21,7 +21,7 @@ Partial Public Class FrmSalaryReports
     Friend WithEvents Label14 As System.Windows.Forms.Label
     Friend WithEvents cmdPrintSettings As System.Windows.Forms.Button
     Friend WithEvents ChkBlackPrint As System.Windows.Forms.CheckBox
-    Friend WithEvents PhotoPictureJewels As System.Windows.Forms.PictureBox
+    Friend WithEvents PhotoPictureJewels As SKPictureBox
 
     Dim TotLeaveDays As Double
     Dim TotDays As Double

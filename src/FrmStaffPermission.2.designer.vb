@@ -35,7 +35,7 @@ Partial Class FrmStaffPermission
     Friend WithEvents dtpprintdate As System.Windows.Forms.DateTimePicker
     Friend WithEvents DtpOut As System.Windows.Forms.DateTimePicker
     Friend WithEvents DtpOutTime As System.Windows.Forms.DateTimePicker
-    Friend WithEvents PhotoPicture As System.Windows.Forms.PictureBox
+    Friend WithEvents PhotoPicture As SKPictureBox
     Friend WithEvents DtpDate1 As System.Windows.Forms.DateTimePicker
     Friend WithEvents DtpChkDate As System.Windows.Forms.DateTimePicker
     Friend WithEvents DtpIn As System.Windows.Forms.DateTimePicker

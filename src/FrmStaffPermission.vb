@@ -16,7 +16,7 @@ Partial Public Class FrmStaffPermission
     Friend WithEvents DtpCapFile As System.Windows.Forms.DateTimePicker
     Friend WithEvents DtpToDate As System.Windows.Forms.DateTimePicker
     Friend WithEvents DataGrid As C1.Win.C1FlexGrid.C1FlexGrid
-    Friend WithEvents PhotoPictureEmp As System.Windows.Forms.PictureBox
+    Friend WithEvents PhotoPictureEmp As SKPictureBox
     Friend WithEvents Label7 As System.Windows.Forms.Label
     Friend WithEvents DtpRecDate As System.Windows.Forms.DateTimePicker
     Friend WithEvents LblHelp As System.Windows.Forms.Label

@@ -32,7 +32,7 @@ Partial Class FrmStaffShifts
         Me.TxtStartHrs = New System.Windows.Forms.TextBox
         Me.TxtEndHrs = New System.Windows.Forms.TextBox
         Me.Label19 = New System.Windows.Forms.Label
-        Me.PhotoPictureEmp = New System.Windows.Forms.PictureBox
+        Me.PhotoPictureEmp = New SKPictureBox
         Me.Label17 = New System.Windows.Forms.Label
         Me.cmdPwdClear = New System.Windows.Forms.Button
         Me.Label26 = New System.Windows.Forms.Label
@@ -62,7 +62,7 @@ Partial Class FrmStaffShifts
         Me.SKOpenFileDialog = New System.Windows.Forms.OpenFileDialog
         Me.SKPrint = New System.Drawing.Printing.PrintDocument
         Me.SKPrintDialog = New System.Windows.Forms.PrintDialog
-        Me.PhotoPicture = New System.Windows.Forms.PictureBox
+        Me.PhotoPicture = New SKPictureBox
         Me.dtpprintdate = New System.Windows.Forms.DateTimePicker
         Me.TxtOper_Pass = New System.Windows.Forms.TextBox
         Me.cmdfocus = New System.Windows.Forms.Button

@@ -31,7 +31,7 @@ Partial Public Class FrmStaffShifts
     Friend WithEvents CmdBack As System.Windows.Forms.Button
     Friend WithEvents Label5 As System.Windows.Forms.Label
     Friend WithEvents DtpDate As System.Windows.Forms.DateTimePicker
-    Friend WithEvents PhotoPictureEmp As System.Windows.Forms.PictureBox
+    Friend WithEvents PhotoPictureEmp As SKPictureBox
     Friend WithEvents Label26 As System.Windows.Forms.Label
     Friend WithEvents cboStaff As System.Windows.Forms.ComboBox
     Friend WithEvents Label2 As System.Windows.Forms.Label
@@ -60,7 +60,7 @@ Partial Public Class FrmStaffShifts
     Friend WithEvents SKOpenFileDialog As System.Windows.Forms.OpenFileDialog
     Friend WithEvents SKPrint As System.Drawing.Printing.PrintDocument
     Friend WithEvents SKPrintDialog As System.Windows.Forms.PrintDialog
-    Friend WithEvents PhotoPicture As System.Windows.Forms.PictureBox
+    Friend WithEvents PhotoPicture As SKPictureBox
     Friend WithEvents dtpprintdate As System.Windows.Forms.DateTimePicker
     Friend WithEvents TxtOper_Pass As System.Windows.Forms.TextBox
     Friend WithEvents PanelSavMast As System.Windows.Forms.Panel

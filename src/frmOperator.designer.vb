@@ -104,7 +104,7 @@ Partial Class frmOperator
         Me.cmdphotoclear = New System.Windows.Forms.Button()
         Me.cmdCamara = New System.Windows.Forms.Button()
         Me.cmdCloseCamara = New System.Windows.Forms.Button()
-        Me.PhotoPicture = New System.Windows.Forms.PictureBox()
+        Me.PhotoPicture = New SKPictureBox()
         Me.TxtPictPath = New System.Windows.Forms.TextBox()
         Me.SKOpenFileDialog = New System.Windows.Forms.OpenFileDialog()
         Me.SKSaveFileDialog = New System.Windows.Forms.SaveFileDialog()

@@ -63,7 +63,7 @@ Partial Class frmSalary
         Me.TxtEmployerPF = New System.Windows.Forms.TextBox
         Me.CmdExit = New System.Windows.Forms.Button
         Me.Label1 = New System.Windows.Forms.Label
-        Me.PhotoPictureEmp = New System.Windows.Forms.PictureBox
+        Me.PhotoPictureEmp = New SKPictureBox
         Me.CmdSave = New System.Windows.Forms.Button
         Me.DtpSalaryFrDate = New System.Windows.Forms.DateTimePicker
         Me.Label25 = New System.Windows.Forms.Label
@@ -103,7 +103,7 @@ Partial Class frmSalary
         Me.Label2 = New System.Windows.Forms.Label
         Me.Label35 = New System.Windows.Forms.Label
         Me.cmdCloseCamara = New System.Windows.Forms.Button
-        Me.PhotoPicture = New System.Windows.Forms.PictureBox
+        Me.PhotoPicture = New SKPictureBox
         Me.TxtReasonDeduct = New System.Windows.Forms.TextBox
         Me.dtpprintdate = New System.Windows.Forms.DateTimePicker
         Me.Label26 = New System.Windows.Forms.Label

@@ -70,7 +70,7 @@ Partial Class frmSalary
     Friend WithEvents Label7 As System.Windows.Forms.Label
     Friend WithEvents TxtEmployerPF As System.Windows.Forms.TextBox
     Friend WithEvents Label1 As System.Windows.Forms.Label
-    Friend WithEvents PhotoPictureEmp As System.Windows.Forms.PictureBox
+    Friend WithEvents PhotoPictureEmp As SKPictureBox
     Friend WithEvents DtpSalaryFrDate As System.Windows.Forms.DateTimePicker
     Friend WithEvents Label25 As System.Windows.Forms.Label
     Friend WithEvents Label24 As System.Windows.Forms.Label
@@ -98,7 +98,7 @@ Partial Class frmSalary
     Friend WithEvents CmbParty As System.Windows.Forms.ComboBox
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents Label35 As System.Windows.Forms.Label
-    Friend WithEvents PhotoPicture As System.Windows.Forms.PictureBox
+    Friend WithEvents PhotoPicture As SKPictureBox
     Friend WithEvents TxtReasonDeduct As System.Windows.Forms.TextBox
     Friend WithEvents dtpprintdate As System.Windows.Forms.DateTimePicker
     Friend WithEvents Label26 As System.Windows.Forms.Label

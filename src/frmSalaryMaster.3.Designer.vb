@@ -2,7 +2,7 @@ Partial Class frmSalaryMaster
     Inherits System.Windows.Forms.Form
 
     Friend WithEvents TxtEmployerPF As System.Windows.Forms.TextBox
-    Friend WithEvents PhotoPictureEmp As System.Windows.Forms.PictureBox
+    Friend WithEvents PhotoPictureEmp As SKPictureBox
     Friend WithEvents DtpSalaryFrDate As System.Windows.Forms.DateTimePicker
     Friend WithEvents Label24 As System.Windows.Forms.Label
     Friend WithEvents Label23 As System.Windows.Forms.Label

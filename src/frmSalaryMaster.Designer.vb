@@ -48,7 +48,7 @@ Partial Class frmSalaryMaster
         Me.DtpSalaryToDate = New System.Windows.Forms.DateTimePicker()
         Me.TxtEmployerESI = New System.Windows.Forms.TextBox()
         Me.TxtEmployerPF = New System.Windows.Forms.TextBox()
-        Me.PhotoPictureEmp = New System.Windows.Forms.PictureBox()
+        Me.PhotoPictureEmp = New SKPictureBox()
         Me.DtpSalaryFrDate = New System.Windows.Forms.DateTimePicker()
         Me.Label24 = New System.Windows.Forms.Label()
         Me.Label23 = New System.Windows.Forms.Label()
