@@ -10,8 +10,6 @@ mkdir -p run/data
 mkdir -p run/Attendance run/Backup run/Pictures/Staff
 for f in src/Settings/*; do
     [ -e "run/$(basename "$f")" ] || cp "$f" run/
-    # The native picture loader takes the code's "folder\picture" path as one name.
-    case "$f" in *.txt|*.Txt) ;; *) [ -e "run\\$(basename "$f")" ] || cp "$f" "run\\$(basename "$f")" ;; esac
 done
 field() { sed -n "$1p" run/jewellers.txt | tr -d '\r' | cut -c13- | sed 's/ *$//'; }
 company=$(field 1); server=$(field 12); port=${server##*,}; password=$(field 13)

@@ -528,9 +528,6 @@ Public Class AttendanceTests
         Using B As New Bitmap(40, 30)
             B.Save(Jpg, Drawing.Imaging.ImageFormat.Jpeg)
         End Using
-        ' The native picture loader reads the code's "folder\0001.jpg" as one name: it is made a link to the photo.
-        Dim Link = Program.Folder & "\0001.jpg"
-        Process.Start("ln", "-sf '" & IO.Path.Combine(Program.Folder, "0001.jpg") & "' '" & Link & "'").WaitForExit()
         Ui.Run(Sub()
                    Click(Forms.MainForm.MnuAttendanceTransactions)
                    Dim F = Forms.FrmAttendanceTran
@@ -545,12 +542,9 @@ Public Class AttendanceTests
                    Assert.True(F.PhotoPicture1.Visible)
                    Click(F.cmdSnap)
                    Assert.True(F.PhotoPicture.Visible And Not F.PhotoPicture1.Visible)
+                   Assert.Equal(New Size(320, 240), F.PhotoPicture.Image.Size)
                    F.Close()
                End Sub)
-        Process.Start("rm", "-f '" & Link & "'").WaitForExit()
-        Using Frame = Image.FromFile(IO.Path.Combine(Program.Folder, "0001.JPG"))
-            Assert.Equal(New Size(320, 240), Frame.Size)
-        End Using
     End Sub
     ' A grid's shown rows, cells joined by "," and rows by "|".
     Private Shared Function Shown(ByVal G As C1.Win.C1FlexGrid.C1FlexGrid, Optional ByVal From As Integer = 0) As String

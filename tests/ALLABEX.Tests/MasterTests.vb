@@ -192,15 +192,12 @@ Public Class MasterTests
         Press(Box, Keys.Enter)
     End Sub
 
-    ''' <summary>Runs cp or rm on two paths or one: the names Mono's native picture loader reads for the code's "folder\picture" paths are written outside Mono's path mapping.</summary>
-    Private Shared Sub Shell(ByVal Command As String, ByVal ParamArray Paths() As String)
-        Process.Start(Command, String.Join(" ", Paths.Select(Function(P) "'" & P & "'"))).WaitForExit()
-    End Sub
-
-    ''' <summary>Answers the open-file dialog with a picture alone in a folder, under a name that is no picture's: Mono's dialog hangs stopping the thumbnails it makes of pictures.</summary>
+    ''' <summary>Answers the open-file dialog with a 40x30 picture alone in a folder, under a name that is no picture's: Mono's dialog hangs stopping the thumbnails it makes of pictures.</summary>
     Private Sub OpenPicture(ByVal Dialog As OpenFileDialog)
         Dim Pick = IO.Directory.CreateDirectory(IO.Path.Combine(Program.Folder, "Pick")).FullName
-        IO.File.Copy(IO.Path.Combine(Program.Folder, "sksun.jpg"), IO.Path.Combine(Pick, "photo.pic"), True)
+        Using B As New Drawing.Bitmap(40, 30)
+            B.Save(IO.Path.Combine(Pick, "photo.pic"), Drawing.Imaging.ImageFormat.Jpeg)
+        End Using
         Dialog.InitialDirectory = Pick
         Ui.Dialogs.Enqueue(Sub(D)
                                D.Controls.OfType(Of ComboBox).First(Function(C) C.DropDownStyle = ComboBoxStyle.DropDown).Text = IO.Path.Combine(Pick, "photo.pic")
@@ -211,54 +208,50 @@ Public Class MasterTests
     <Fact>
     Public Sub OperatorAddsWithPhotosEditsSearchesAndKeepsMasterTimes()
         Ui.Messages.Clear()
-        Dim Literals As New List(Of String) From {Program.Folder & "\0001OpDr.jpg", Program.Folder & "/Pictures\Staff\", Program.Folder & "/Pictures\Staff", "-rf"}
-        Try
-            Ui.Run(Sub()
-                       Click(Forms.MainForm.MnuOperator)
-                       Dim F = Forms.frmOperator
-                       Shell("cp", Program.Folder & "/sksun.jpg", Literals(0))
+        Ui.Run(Sub()
+                   Click(Forms.MainForm.MnuOperator)
+                   Dim F = Forms.frmOperator
+                   Click(F.CmdAdd)
+                   TypeInto(F.TxtLunchHrs, "45")
+                   Ui.Answers.Enqueue("Yes")
+                   Click(F.CmdMaster)
+                   For Each Staff In {"STAFF SAGE`56", "STAFF SORREL`78"}
                        Click(F.CmdAdd)
-                       TypeInto(F.TxtLunchHrs, "45")
-                       Ui.Answers.Enqueue("Yes")
-                       Click(F.CmdMaster)
-                       For Each Staff In {"STAFF SAGE`56", "STAFF SORREL`78"}
-                           Click(F.CmdAdd)
-                           Assert.Equal("45.00", F.TxtLunchHrs.Text)
-                           TypeInto(F.TxtOper_Name, Staff.Split("`"c)(0))
-                           TypeInto(F.CboCity, "ERODE")
-                           For Each Box In {F.CboBranch, F.CboDepartment, F.CboDesignation}
-                               Box.SelectedIndex = 0
-                           Next
-                           Password(F.TxtOper_Pass, "1234")
-                           Password(F.TxtOper_Pass, Staff.Split("`"c)(1))
-                           If Staff.StartsWith("STAFF SAGE") Then
-                               Click(F.cmdCamara)
-                               Click(F.cmdSnap)
-                           Else
-                               OpenPicture(F.SKOpenFileDialog)
-                               Click(F.cmdFile)
-                           End If
-                           Click(F.CmdSave)
-                           Password(F.TxtUser_Pass, "9")
-                           Ui.Answers.Enqueue("Yes")
-                           Password(F.TxtUser_Pass, "1234")
+                       Assert.Equal("45.00", F.TxtLunchHrs.Text)
+                       TypeInto(F.TxtOper_Name, Staff.Split("`"c)(0))
+                       TypeInto(F.CboCity, "ERODE")
+                       TypeInto(F.TxtAadharNo, "4321" & Staff.Split("`"c)(1))
+                       TypeInto(F.TxtBankAcNo, "SB" & Staff.Split("`"c)(1))
+                       For Each Box In {F.CboBranch, F.CboDepartment, F.CboDesignation}
+                           Box.SelectedIndex = 0
                        Next
-                       Click(F.CmdView)
-                       Literals(1) &= CStr(Scalar("KPAYRMAIN", "select Pictpath from Operator where OperName='STAFF SORREL'"))
-                       Shell("cp", Program.Folder & "/sksun.jpg", Literals(1))
-                       TypeInto(F.TxtOper_Name, "STAFF S")
-                       Assert.Equal(2, F.cusflx.Items.Count)
-                       F.cusflx.Items(1).Selected = True
-                       Press(F.cusflx, Keys.Enter)
-                       TypeInto(F.CboCity, "SALEM")
+                       Password(F.TxtOper_Pass, "1234")
+                       Password(F.TxtOper_Pass, Staff.Split("`"c)(1))
+                       If Staff.StartsWith("STAFF SAGE") Then
+                           Click(F.cmdCamara)
+                           Click(F.cmdSnap)
+                       Else
+                           OpenPicture(F.SKOpenFileDialog)
+                           Click(F.cmdFile)
+                       End If
                        Click(F.CmdSave)
+                       Password(F.TxtUser_Pass, "9")
                        Ui.Answers.Enqueue("Yes")
                        Password(F.TxtUser_Pass, "1234")
-                       F.Close()
-                   End Sub)
-        Finally
-            Shell("rm", Literals.ToArray())
-        End Try
+                   Next
+                   Click(F.CmdView)
+                   TypeInto(F.TxtOper_Name, "STAFF S")
+                   Assert.Equal(2, F.cusflx.Items.Count)
+                   F.cusflx.Items(1).Selected = True
+                   Press(F.cusflx, Keys.Enter)
+                   Assert.Equal({"STAFF SORREL", "432178", "SB78"}, {F.TxtOper_Name.Text, F.TxtAadharNo.Text, F.TxtBankAcNo.Text})
+                   Assert.Equal(New Drawing.Size(40, 30), F.PhotoPicture.Image.Size)
+                   TypeInto(F.CboCity, "SALEM")
+                   Click(F.CmdSave)
+                   Ui.Answers.Enqueue("Yes")
+                   Password(F.TxtUser_Pass, "1234")
+                   F.Close()
+               End Sub)
         Assert.Equal({"Saved", "Password is Too Weak", "Sorry Invalid Password/User ", "Saved", "Password is Too Weak", "Sorry Invalid Password/User ", "Saved", "Already Picture Set Are You Replace", "Edit Sucess"}, Shown())
         Assert.Equal("SALEM|45|STAFF SORREL|Y", Scalar("KPAYRMAIN", "select o.City+'|'+cast(cast(o.LunchHrs as int) as varchar)+'|'+c.CusName+'|'+d.De from Operator o join Customer c on c.CusCode=o.CusCode join OperDepartment d on d.Oper_Code=o.Oper_Code where o.OperName='STAFF SORREL' order by d.De desc"))
         For Each Staff In {"STAFF SAGE", "STAFF SORREL"}
@@ -353,57 +346,47 @@ Public Class MasterTests
     <Fact>
     Public Sub DriverMasterSavesDriversWithLicencePicturesListsAndEdits()
         Ui.Messages.Clear()
-        Dim Literals As New List(Of String) From {Program.Folder & "\0001.jpg", Program.Folder & "\Jewel0001.jpg", Program.Folder & "/Pictures\Staff", "-rf"}
-        Try
-            Ui.Run(Sub()
-                       Click(Forms.MainForm.MnuDriverMaster)
-                       Dim F = Forms.FrmDriverMaster
-                       Shell("cp", Program.Folder & "/sksun.jpg", Literals(0))
-                       Shell("cp", Program.Folder & "/sksun.jpg", Literals(1))
-                       For Each Driver In {"DRIVER DEVAN", "DRIVER DHANA"}
-                           Click(F.CmdAdd)
-                           TypeInto(F.TxtOper_Name, Driver)
-                           TypeInto(F.TxtAttnCode, "D77")
-                           TypeInto(F.TxtLMV, "LMV " & Driver)
-                           F.DtpLMV.Value = New Date(2030, 5, 31)
-                           For Each Box In {F.CboBranch, F.CboDepartment, F.CboDesignation}
-                               Box.SelectedIndex = 0
+        Ui.Run(Sub()
+                   Click(Forms.MainForm.MnuDriverMaster)
+                   Dim F = Forms.FrmDriverMaster
+                   For Each Driver In {"DRIVER DEVAN", "DRIVER DHANA"}
+                       Click(F.CmdAdd)
+                       TypeInto(F.TxtOper_Name, Driver)
+                       TypeInto(F.TxtAttnCode, "D77")
+                       TypeInto(F.TxtLMV, "LMV " & Driver)
+                       F.DtpLMV.Value = New Date(2030, 5, 31)
+                       For Each Box In {F.CboBranch, F.CboDepartment, F.CboDesignation}
+                           Box.SelectedIndex = 0
+                       Next
+                       If Driver = "DRIVER DEVAN" Then
+                           Click(F.cmdCamara) : Click(F.cmdSnap)
+                           Click(F.CmdJewelCamara) : Click(F.CmdJewelSnap)
+                       Else
+                           For Each Button In {F.cmdFile, F.CmdJewelFile}
+                               OpenPicture(F.SKOpenFileDialog)
+                               Click(Button)
                            Next
-                           If Driver = "DRIVER DEVAN" Then
-                               Click(F.cmdCamara) : Click(F.cmdSnap)
-                               Click(F.CmdJewelCamara) : Click(F.CmdJewelSnap)
-                           Else
-                               For Each Button In {F.cmdFile, F.CmdJewelFile}
-                                   OpenPicture(F.SKOpenFileDialog)
-                                   Click(Button)
-                               Next
-                           End If
-                           Password(F.TxtUser_Pass, "9")
-                           Ui.Answers.Enqueue("Yes")
-                           Password(F.TxtUser_Pass, "1234")
-                           TypeInto(F.TxtAttnCode, "D78")
-                       Next
+                       End If
+                       Password(F.TxtUser_Pass, "9")
                        Ui.Answers.Enqueue("Yes")
                        Password(F.TxtUser_Pass, "1234")
-                       Click(F.CmdView)
-                       TypeInto(F.TxtOper_Name, "DRIVER D")
-                       Assert.Equal(2, F.cusflx.Items.Count)
-                       For Each Name In {"OpDr.jpg", "License.jpg"}
-                           Literals.Add(Program.Folder & "/Pictures\Staff\" & F.cusflx.Items(0).SubItems(5).Text & Name)
-                           Shell("cp", Program.Folder & "/sksun.jpg", Literals.Last())
-                       Next
-                       F.cusflx.Items(0).Selected = True
-                       Press(F.cusflx, Keys.Enter)
-                       Assert.Equal("LMV DRIVER DEVAN", F.TxtLMV.Text)
-                       TypeInto(F.TxtLMV, "LMV RENEWED")
-                       Ui.Answers.Enqueue("Yes")
-                       Password(F.TxtUser_Pass, "1234")
-                       F.Close()
-                       conset.VFrmDriverMaster = False
-                   End Sub)
-        Finally
-            Shell("rm", Literals.ToArray())
-        End Try
+                       TypeInto(F.TxtAttnCode, "D78")
+                   Next
+                   Ui.Answers.Enqueue("Yes")
+                   Password(F.TxtUser_Pass, "1234")
+                   Click(F.CmdView)
+                   TypeInto(F.TxtOper_Name, "DRIVER D")
+                   Assert.Equal(2, F.cusflx.Items.Count)
+                   F.cusflx.Items(0).Selected = True
+                   Press(F.cusflx, Keys.Enter)
+                   Assert.Equal("LMV DRIVER DEVAN", F.TxtLMV.Text)
+                   Assert.Equal({New Drawing.Size(320, 240), New Drawing.Size(320, 240)}, {F.PhotoPicture.Image.Size, F.PhotoPictureJewels.Image.Size})
+                   TypeInto(F.TxtLMV, "LMV RENEWED")
+                   Ui.Answers.Enqueue("Yes")
+                   Password(F.TxtUser_Pass, "1234")
+                   F.Close()
+                   conset.VFrmDriverMaster = False
+               End Sub)
         Assert.Equal({"Sorry Invalid Password/User ", "Saved", "Sorry Invalid Password/User ", "This AttnCode Already Exist", "Saved", "Already Picture Set Are You Replace", "Already License Picture Set Are You Replace", "Edit Sucess"}, Shown())
         Assert.Equal("LMV RENEWED|31/05/2030|DRIVER|DRIVER DEVAN", Scalar("KPAYRMAIN", "select o.LMV+'|'+convert(varchar,o.LMVDate,103)+'|'+o.OperType+'|'+c.CusName from Operator o join Customer c on c.CusCode=o.CusCode where o.OperName='DRIVER DEVAN'"))
         For Each Name In {"DRIVER DEVAN", "DRIVER DHANA"}

@@ -21,9 +21,6 @@ Public Class ProgramFixture
         Directory.CreateDirectory(Folder)
         For Each Setting In Directory.GetFiles(Path.Combine(Root, "src", "Settings"))
             File.Copy(Setting, Path.Combine(Folder, Path.GetFileName(Setting)))
-            ' The native picture loader takes the code's "folder\picture" path as one name, which only a
-            ' program outside Mono's path mapping can write.
-            If Not Setting.EndsWith(".txt", StringComparison.OrdinalIgnoreCase) Then Process.Start("cp", "'" & Setting & "' '" & Folder & "\" & Path.GetFileName(Setting) & "'").WaitForExit()
         Next
         For Each Name In {"jewellers.txt", "Jeweller.Txt"}
             File.WriteAllText(Path.Combine(Folder, Name), File.ReadAllText(Path.Combine(Folder, Name)).Replace("127.0.0.1,14330", "127.0.0.1," & Server.Port))
@@ -94,9 +91,8 @@ Public Class ProgramFixture
     Public Sub Dispose() Implements IDisposable.Dispose
         Server.Dispose()
         ChDir(Path.GetTempPath())
-        Directory.Delete(Folder, True)
-        For Each Setting In Directory.GetFiles(Path.Combine(Root, "src", "Settings"))
-            Process.Start("rm", "-f '" & Folder & "\" & Path.GetFileName(Setting) & "'").WaitForExit()
-        Next
+        ' rm, outside Mono's path mapping: the masters' saves leave a folder named "Pictures\Staff" (CreateDirectory of
+        ' their picture path), which Directory.Delete takes for Pictures/Staff.
+        Process.Start("rm", "-rf '" & Folder & "'").WaitForExit()
     End Sub
 End Class
