@@ -27,7 +27,7 @@ Partial Class FrmAttendance
         Me.SKPrintDialog = New System.Windows.Forms.PrintDialog()
         Me.Label9 = New System.Windows.Forms.Label()
         Me.TxtAmount = New System.Windows.Forms.TextBox()
-        Me.SKPrint = New System.Drawing.Printing.PrintDocument()
+        Me.SKPrint = New System.Drawing.Printing.PrintDocument() : PrintInPlace(Me.SKPrint)
         Me.RadioLate = New System.Windows.Forms.RadioButton()
         Me.RadioAbsent = New System.Windows.Forms.RadioButton()
         Me.RadioWork = New System.Windows.Forms.RadioButton()

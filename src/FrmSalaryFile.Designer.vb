@@ -47,7 +47,7 @@ Partial Class FrmSalaryFile
         Me.Label3 = New System.Windows.Forms.Label()
         Me.SkTimer = New System.Windows.Forms.Timer(Me.components)
         Me.SKPrintDialog = New System.Windows.Forms.PrintDialog()
-        Me.SKPrint = New System.Drawing.Printing.PrintDocument()
+        Me.SKPrint = New System.Drawing.Printing.PrintDocument() : PrintInPlace(Me.SKPrint)
         Me.imgFish = New System.Windows.Forms.PictureBox()
         Me.TxtAmount = New System.Windows.Forms.TextBox()
         Me.TxtAmount1 = New System.Windows.Forms.TextBox()

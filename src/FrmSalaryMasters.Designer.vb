@@ -12,7 +12,7 @@ Partial Class FrmSalaryMasters
         Me.SKSaveFileDialog = New System.Windows.Forms.SaveFileDialog()
         Me.OpenFileDialog1 = New System.Windows.Forms.OpenFileDialog()
         Me.PrintDialog1 = New System.Windows.Forms.PrintDialog()
-        Me.SKPrint = New System.Drawing.Printing.PrintDocument()
+        Me.SKPrint = New System.Drawing.Printing.PrintDocument() : PrintInPlace(Me.SKPrint)
         Me.SKOpenFileDialog = New System.Windows.Forms.OpenFileDialog()
         Me.SKTimer = New System.Windows.Forms.Timer(Me.components)
         Me.GroupBox4 = New System.Windows.Forms.GroupBox()

@@ -50,7 +50,7 @@ Partial Class FrmSalaryReports
         Me.SKTimer = New System.Windows.Forms.Timer(Me.components)
         Me.SKOpenFileDialog = New System.Windows.Forms.OpenFileDialog()
         Me.SKSaveFileDialog = New System.Windows.Forms.SaveFileDialog()
-        Me.SKPrint = New System.Drawing.Printing.PrintDocument()
+        Me.SKPrint = New System.Drawing.Printing.PrintDocument() : PrintInPlace(Me.SKPrint)
         Me.OpenFileDialog1 = New System.Windows.Forms.OpenFileDialog()
         Me.PrintDialog1 = New System.Windows.Forms.PrintDialog()
         Me.DtpFrDate = New System.Windows.Forms.DateTimePicker()

@@ -19,7 +19,7 @@ Partial Class FrmSalaryReportsQ
         Me.SKOpenFileDialog = New System.Windows.Forms.OpenFileDialog
         Me.SKSaveFileDialog = New System.Windows.Forms.SaveFileDialog
         Me.Label12 = New System.Windows.Forms.Label
-        Me.SKPrint = New System.Drawing.Printing.PrintDocument
+        Me.SKPrint = New System.Drawing.Printing.PrintDocument : PrintInPlace(Me.SKPrint)
         Me.PrintDialog1 = New System.Windows.Forms.PrintDialog
         Me.Label13 = New System.Windows.Forms.Label
         Me.OpenFileDialog1 = New System.Windows.Forms.OpenFileDialog

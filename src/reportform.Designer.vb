@@ -27,7 +27,7 @@ Partial Class reportform
         Me.LstAll = New System.Windows.Forms.ListView
         Me.BindingSource1 = New System.Windows.Forms.BindingSource(Me.components)
         Me.SKPrintDialog = New System.Windows.Forms.PrintDialog
-        Me.SKPrint = New System.Drawing.Printing.PrintDocument
+        Me.SKPrint = New System.Drawing.Printing.PrintDocument : PrintInPlace(Me.SKPrint)
         Me.SkTimer = New System.Windows.Forms.Timer(Me.components)
         Me.TextBox1 = New System.Windows.Forms.TextBox
         Me.cmdExit = New System.Windows.Forms.Button
@@ -85,7 +85,7 @@ Partial Class reportform
         Me.Label10 = New System.Windows.Forms.Label
         Me.Msf = New C1.Win.C1FlexGrid.C1FlexGrid
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
-        Me.SKPrint1 = New System.Drawing.Printing.PrintDocument
+        Me.SKPrint1 = New System.Drawing.Printing.PrintDocument : PrintInPlace(Me.SKPrint1)
         Me.FrameDate.SuspendLayout()
         CType(Me.imgfish, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.PanelPrgBar.SuspendLayout()
