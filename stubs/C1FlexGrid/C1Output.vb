@@ -10,8 +10,9 @@ Namespace Global.C1.Win.C1FlexGrid
     End Class
 
     Partial Public Class C1FlexGrid
-        ''' <summary>Prints the shown rows and columns, the fixed rows on every page; header and footer are
-        ''' "left[TAB]center[TAB]right" with {0} the page and {1} the page count.</summary>
+        ''' <summary>Prints the shown rows and columns, the fixed rows and columns on every page (columns past the page
+        ''' width on the pages after, down then across); header and footer are "left[TAB]center[TAB]right" with {0} the
+        ''' page and {1} the page count.</summary>
         Public Sub PrintGrid(docName As String, Optional flags As PrintGridFlags = 0, Optional header As String = "", Optional footer As String = "")
             Dim doc As PrintDocument = PrintParameters.PrintDocument
             doc.DocumentName = docName
@@ -25,7 +26,7 @@ Namespace Global.C1.Win.C1FlexGrid
                     If d.ShowDialog() <> DialogResult.OK Then Return
                 End Using
             End If
-            Dim cols As New List(Of Integer), fixedRows As New List(Of Integer), starts As New List(Of Integer), body As New List(Of Integer)
+            Dim cols As New List(Of Integer), fixedRows As New List(Of Integer), starts As New List(Of Integer), body As New List(Of Integer), bands As New List(Of List(Of Integer))
             For c As Integer = 0 To ColumnCount - 1
                 If Columns(c).Visible Then cols.Add(c)
             Next
@@ -37,7 +38,7 @@ Namespace Global.C1.Win.C1FlexGrid
             Dim print As PrintPageEventHandler =
                 Sub(s, e)
                     Dim m As Rectangle = e.MarginBounds, g As Graphics = e.Graphics
-                    hh = Font.GetHeight(g) * 1.5F
+                    hh = Font.GetHeight(100) * 1.5F          ' in 1/100 inch, the units the page is drawn in
                     If page = 0 Then
                         Dim w As Single = cols.Sum(Function(c) Columns(c).Width), fh As Single = fixedRows.Sum(Function(r) GridRows(r).Height)
                         scale = If((flags And (PrintGridFlags.FitToPageWidth Or PrintGridFlags.FitToPage)) <> 0 AndAlso w > 0, Math.Min(1.0F, m.Width / w), 1.0F)
@@ -49,25 +50,38 @@ Namespace Global.C1.Win.C1FlexGrid
                             If (y + GridRows(body(i)).Height) * scale > m.Height - 2 * hh AndAlso i > starts.Last Then starts.Add(i) : y = fh
                             y += GridRows(body(i)).Height
                         Next
+                        Dim fixedCols As List(Of Integer) = cols.Where(Function(c) c < Me.Cols.Fixed).ToList()
+                        bands.Clear() : bands.Add(New List(Of Integer)(fixedCols))
+                        For Each c As Integer In cols.Except(fixedCols)
+                            If (bands.Last.Sum(Function(k) Columns(k).Width) + Columns(c).Width) * scale > m.Width AndAlso bands.Last.Count > fixedCols.Count Then bands.Add(New List(Of Integer)(fixedCols))
+                            bands.Last.Add(c)
+                        Next
                     End If
                     page += 1
-                    Banner(g, header, New RectangleF(m.Left, m.Top, m.Width, hh), page, starts.Count)
-                    Banner(g, footer, New RectangleF(m.Left, m.Bottom - hh, m.Width, hh), page, starts.Count)
+                    Dim pages As Integer = starts.Count * bands.Count, at As Integer = (page - 1) Mod starts.Count, band As List(Of Integer) = bands((page - 1) \ starts.Count)
+                    Banner(g, header, New RectangleF(m.Left, m.Top, m.Width, hh), page, pages)
+                    Banner(g, footer, New RectangleF(m.Left, m.Bottom - hh, m.Width, hh), page, pages)
                     Dim state As Drawing2D.GraphicsState = g.Save()
                     g.TranslateTransform(m.Left, m.Top + hh) : g.ScaleTransform(scale, scale)
-                    Dim top As Single = 0, last As Integer = If(page < starts.Count, starts(page), body.Count)
-                    For Each r As Integer In fixedRows.Concat(body.Skip(starts(page - 1)).Take(last - starts(page - 1)))
-                        DrawRow(g, r, cols, top, extra) : top += GridRows(r).Height
+                    Dim top As Single = 0, last As Integer = If(at + 1 < starts.Count, starts(at + 1), body.Count)
+                    For Each r As Integer In fixedRows.Concat(body.Skip(starts(at)).Take(last - starts(at)))
+                        DrawRow(g, r, band, top, extra) : top += GridRows(r).Height
                     Next
-                    g.DrawRectangle(Pens.Gray, 0, 0, cols.Sum(Function(c) Columns(c).Width) + extra - 1, top - 1)
+                    g.DrawRectangle(Pens.Gray, 0, 0, band.Sum(Function(c) Columns(c).Width) + extra - 1, top - 1)
                     g.Restore(state)
-                    e.HasMorePages = page < starts.Count
+                    e.HasMorePages = page < pages
                 End Sub
             AddHandler doc.BeginPrint, begin
             AddHandler doc.PrintPage, print
             Try
+                ' This also drops the controller that Mono's print dialog sets, through which its preview would print.
+                ALLABEX.PrintInPlace(doc)
                 If (flags And PrintGridFlags.ShowPreviewDialog) <> 0 Then
                     Using p As New PrintPreviewDialog With {.Document = doc, .Width = 900, .Height = 700}
+                        ' Mono's preview leaves its print button (tag 0) undone: it prints here.
+                        For Each bar As ToolBar In p.Controls.OfType(Of ToolBar)()
+                            AddHandler bar.ButtonClick, Sub(s, e) If Equals(e.Button.Tag, 0) Then ALLABEX.PrintInPlace(doc) : doc.Print()
+                        Next
                         p.ShowDialog()
                     End Using
                 Else
