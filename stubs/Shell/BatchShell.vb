@@ -36,9 +36,10 @@ Namespace Global.ALLABEX
             Return Pid
         End Function
 
-        ' Sends the file's bytes unchanged to the printer (the default one when no name) through CUPS.
+        ' Sends the file's bytes unchanged to the printer (the default one when no name) through CUPS, as plain text
+        ' as a line printer takes it (CUPS would not take a file that begins with printer control bytes for text).
         Private Function Print(ByVal File As String, ByVal Printer As String) As Integer
-            Dim Info As New ProcessStartInfo("lp", If(Printer = "", "-s", "-s -d """ & Printer & """")) With {.UseShellExecute = False, .RedirectStandardInput = True}
+            Dim Info As New ProcessStartInfo("lp", "-s -o document-format=text/plain" & If(Printer = "", "", " -d """ & Printer & """")) With {.UseShellExecute = False, .RedirectStandardInput = True}
             Using P As Process = Process.Start(Info)
                 Dim Data() As Byte = IO.File.ReadAllBytes(File)
                 P.StandardInput.BaseStream.Write(Data, 0, Data.Length)
