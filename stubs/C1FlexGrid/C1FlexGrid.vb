@@ -240,7 +240,7 @@ Namespace Global.C1.Win.C1FlexGrid
             End Try
         End Sub
         Protected Overrides Sub OnPaint(e As PaintEventArgs)
-            If _dirty Then SyncCell()
+            If _dirty AndAlso _quiet = 0 Then SyncCell()   ' Mono paints amid a change of rows (Quiet): the cursor waits for its end
             MyBase.OnPaint(e)
         End Sub
         Protected Overrides Sub OnKeyDown(e As KeyEventArgs)
