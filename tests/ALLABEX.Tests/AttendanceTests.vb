@@ -48,10 +48,15 @@ Public Class AttendanceTests
         End Using
     End Sub
 
-    ' Answers a print: the print dialog's OK when it opens one, and the preview, whose document name is kept.
-    Private Shared Sub PrintInto(ByVal Names As List(Of String), Optional ByVal Dialog As Boolean = True)
+    ' Answers a print: the print dialog's OK when it opens one, and the preview, whose document name is kept (with
+    ' Print, its print button is pressed first).
+    Private Shared Sub PrintInto(ByVal Names As List(Of String), Optional ByVal Dialog As Boolean = True, Optional ByVal Print As Boolean = False)
         If Dialog Then Ui.Dialogs.Enqueue(Sub(D) D.Controls.OfType(Of Button).First(Function(B) B.Text = "OK").PerformClick())
         Ui.Dialogs.Enqueue(Sub(D)
+                               If Print Then
+                                   Dim Bar = D.Controls.OfType(Of ToolBar).First()
+                                   GetType(ToolBar).GetMethod("OnButtonClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Bar, {New ToolBarButtonClickEventArgs(Bar.Buttons(0))})
+                               End If
                                Names.Add(CType(D, PrintPreviewDialog).Document.DocumentName) : D.Close()
                            End Sub)
     End Sub
@@ -131,7 +136,7 @@ Public Class AttendanceTests
 
     <Fact>
     Public Sub HolidaysSaveViewPrintExcelAndSoftDelete()
-        Dim Printed As New List(Of String), Xls As String = Nothing
+        Dim Printed As New List(Of String), Xls As String = Nothing, Since = Now
         Ui.Run(Sub()
                    Click(Forms.MainForm.MnuHolidays)
                    Dim F = Forms.FrmHolidays
@@ -154,7 +159,7 @@ Public Class AttendanceTests
                    TypeInto(F.CboType, "")
                    Click(F.CmdView)
                    Assert.Equal(3, F.DataGrid.Rows.Count)
-                   Ui.Answers.Enqueue("Yes") : PrintInto(Printed)
+                   Ui.Answers.Enqueue("Yes") : PrintInto(Printed, Print:=True)
                    Press(F.DataGrid, Keys.P)
                    Xls = SaveAs()
                    Press(F.DataGrid, Keys.F4)
@@ -164,6 +169,7 @@ Public Class AttendanceTests
                    F.Close()
                End Sub)
         Assert.StartsWith("-" & Today.ToString("dd/MM/yyyy"), Printed.Single())
+        Pdf.Printed(Since, "PONGAL +1\.00 FESTIVAL PONGAL\n.*DIWALI +1\.00 FESTIVAL DIWALI")
         Assert.Matches("FESTIVAL PONGAL.*\|.*FESTIVAL DIWALI", Sheet(Xls))
         Assert.Equal(1, CInt(Scalar("select count(*) from HoliDays where De='Y' and Types in ('PONGAL','DIWALI')")))
         Assert.Equal(2, CInt(Scalar("select count(*) from HoliDays where Types in ('PONGAL','DIWALI') and Remarks like 'FESTIVAL%'")))

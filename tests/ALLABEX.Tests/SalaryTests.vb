@@ -262,7 +262,7 @@ Public Class SalaryTests
     Public Sub SalarySlipsTakeAMobileNumberSendThePaySmsAndPrint()
         Staff(1401, "SLIPA STAFF", 12000) : Posted(1401, 12000)
         Staff(1402, "SLIPB STAFF", 8000) : Posted(1402, 8000)
-        Dim Ps = IO.Path.Combine(IO.Path.GetTempPath(), "slip1401.ps")
+        Dim Since As Date
         Using Gateway As New SmsGateway
             Dim Proxy = Net.WebRequest.DefaultWebProxy
             Net.WebRequest.DefaultWebProxy = New Net.WebProxy(Gateway.ProxyUrl)
@@ -279,7 +279,7 @@ Public Class SalaryTests
                        Ui.Dialogs.Enqueue(Answer("9876501401"))
                        Press(F.MsfReport, Keys.M)
                        Press(F.MsfReport, Keys.S)
-                       F.SKPrint.PrinterSettings.PrintToFile = True : F.SKPrint.PrinterSettings.PrintFileName = Ps
+                       Since = Now
                        Ui.Answers.Enqueue("Yes") : Ui.Answers.Enqueue("OK") : Ui.Answers.Enqueue("No") : Ui.Dialogs.Enqueue(AddressOf Ok)
                        Press(F.MsfReport, Keys.P)
                        F.Close()
@@ -292,8 +292,7 @@ Public Class SalaryTests
             Assert.Contains("NET.PAY: 12000", Uri.UnescapeDataString(Gateway.Requests(0)))
         End Using
         Assert.Equal({"Ascending By Department Wise", "Cell No UpDate Success", "Salary Slip Print", "[1] Records Selected", "Cover Print"}, Ui.Messages)
-        Assert.StartsWith("%!PS", IO.File.ReadAllText(Ps))              ' one slip page for the marked row
-        IO.File.Delete(Ps)
+        Printed(Since, "(?s)Salary Slip for .*Employee +SLIPA STAFF.*Net Pay\W+12000\.00.*Rupees Twelve Thousand Only.*BETTA\W+100\.00 OPENING.*BALANCE")
     End Sub
 
     ' FrmSalaryReports (KPAYR) and its copy FrmSalaryReportsQ (SRR74), each on its own two staff.

@@ -360,7 +360,7 @@ Public Class StartAndUtilityTests
     Public Sub ReportGridExportsPrintsAndWritesAddressesAndStickers()
         AddCustomers()
         Dim Xls = Path.Combine(Program.Folder, "r8report.xls"), AddressFile = Path.Combine(Program.Folder, "Address.Txt")
-        Dim Pages As New Dictionary(Of String, Integer) From {{"grid", 0}, {"cards", 0}, {"dates", 0}}
+        Dim Pages As New Dictionary(Of String, Integer) From {{"grid", 0}, {"cards", 0}, {"dates", 0}}, Since = Now
         Ui.Run(Sub()
                    Dim R = DateReport(Forms.MainForm.MnuBirthDateWise, New Date(Today.Year, 4, 1), New Date(Today.Year, 5, 31), "R8CITY", "R8TOWN")
                    AddHandler R.Msf.PrintParameters.PrintDocument.PrintPage, Sub(S, E) Pages("grid") += 1
@@ -375,6 +375,7 @@ Public Class StartAndUtilityTests
                    Application.OpenForms.Cast(Of Form).Single(Function(W) W.Text = "Excel").Close()
                    Ui.Answers.Enqueue("Yes")
                    Press(R.LstAll, Keys.Control Or Keys.P)
+                   Ui.Answers.Enqueue("No") : Ui.Answers.Enqueue("Yes")
                    Press(R.LstAll, Keys.Control Or Keys.P)
                    Assert.Contains("S/o.R8 SOF", File.ReadAllLines(AddressFile))
                    Assert.Contains("9876500801   R8PH1", File.ReadAllLines(AddressFile))
@@ -397,7 +398,9 @@ Public Class StartAndUtilityTests
             Assert.Equal(2, Rows.Count)
             Assert.Contains("R8 BETA,", Rows(0)) : Assert.Contains("R8 SON,", Rows(1))
         End Using
-        Assert.Equal(1, Pages("grid"))
+        Assert.Equal(3, Pages("grid"))               ' the columns past the page width on the pages after
+        Printed(Since, "\fADDRESS REPORT\nBirth Date +Person +Mobile +Email.*\n.*\n10/Apr/1990 +SON +9876500801 +alpha@r8")
+        Printed(Since, "Address Print\n +802\nR8 BETA\nR8 MAIN ST\nR8TOWN\n9876500802\n\n +801\nR8 ALPHA\nS/o\.R8 SOF")
         Assert.Equal(3, Pages("cards"))
         Assert.Equal(2, Pages("dates"))
     End Sub
