@@ -369,12 +369,7 @@ Public Class StartAndUtilityTests
                    Dim R = Report(Forms.MainForm.MnuNameWise, "R8 ALPHA", "R8 BETA")
                    Assert.Equal("R8 ALPHA,,B|R8 BETA,,B", Listed(R))
                    Assert.Equal("R8D1 R8 ADD1 R8 ADD2 R8 ADD3", R.LstAll.Items(0).SubItems(4).Text)
-                   Ui.Dialogs.Enqueue(Sub(D)
-                                          D.Controls.OfType(Of ComboBox).First(Function(C) C.Text = "").Text = Xls
-                                          D.Controls.OfType(Of Button).First(Function(B) B.Text = "Save").PerformClick()
-                                      End Sub)
-                   Press(R.LstAll, Keys.F4)
-                   Application.OpenForms.Cast(Of Form).Single(Function(W) W.Text = "Excel").Close()
+                   ExportF4(R, Xls)
                    Ui.Messages.Clear()
                    Report(Forms.MainForm.MnuCityWise)
                    Assert.Equal({"Please Select Any Option"}, Ui.Messages)
@@ -387,6 +382,16 @@ Public Class StartAndUtilityTests
             Assert.Equal(1, Sheet.LastRowNum)
             Assert.Equal({"R8 ALPHA", "R8 BETA"}, {Sheet.GetRow(0).GetCell(1).ToString(), Sheet.GetRow(1).GetCell(1).ToString()})
         End Using
+    End Sub
+
+    ''' <summary>F4 on the report's list, saving the sheet as Xls, then closes the Excel window it opens.</summary>
+    Private Shared Sub ExportF4(ByVal R As reportform, ByVal Xls As String)
+        Ui.Dialogs.Enqueue(Sub(D)
+                               D.Controls.OfType(Of ComboBox).First(Function(C) C.Text = "").Text = Xls
+                               D.Controls.OfType(Of Button).First(Function(B) B.Text = "Save").PerformClick()
+                           End Sub)
+        Press(R.LstAll, Keys.F4)
+        Application.OpenForms.Cast(Of Form).Single(Function(W) W.Text = "Excel").Close()
     End Sub
 
     Private Shared Sub PressOk()
@@ -404,12 +409,7 @@ Public Class StartAndUtilityTests
                    AddHandler R.SKPrint.PrintPage, Sub(S, E) Pages("cards") += 1
                    AddHandler R.SKPrint1.PrintPage, Sub(S, E) Pages("dates") += 1
                    Press(R.LstAll, Keys.A)
-                   Ui.Dialogs.Enqueue(Sub(D)
-                                          D.Controls.OfType(Of ComboBox).First(Function(C) C.Text = "").Text = Xls
-                                          D.Controls.OfType(Of Button).First(Function(B) B.Text = "Save").PerformClick()
-                                      End Sub)
-                   Press(R.LstAll, Keys.F4)
-                   Application.OpenForms.Cast(Of Form).Single(Function(W) W.Text = "Excel").Close()
+                   ExportF4(R, Xls)
                    Ui.Answers.Enqueue("Yes")
                    Press(R.LstAll, Keys.Control Or Keys.P)
                    Ui.Answers.Enqueue("No") : Ui.Answers.Enqueue("Yes")
