@@ -23,6 +23,7 @@ server_pid=$!
 trap 'kill $server_pid 2>/dev/null' EXIT
 until grep -q "^Ready" run/sqlserver.log; do kill -0 $server_pid || { cat run/sqlserver.log; exit 1; }; sleep 0.2; done
 bash stubs/printer.sh
+export FONTCONFIG_FILE=$PWD/stubs/Fonts/fonts.conf
 cd run
 export SKID=${SKID:-NODE0001} MONO_IOMAP=all LANG=en_GB.UTF-8
 if [ -n "$DISPLAY" ]; then mono ../src/bin/Debug/net48/ALLABEX.exe; else xvfb-run -a -s "-screen 0 1280x1024x24" mono ../src/bin/Debug/net48/ALLABEX.exe; fi

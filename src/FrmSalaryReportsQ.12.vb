@@ -33,10 +33,9 @@ Partial Public Class FrmSalaryReportsQ
             j = 16
             Sno = 0
             Header = "MONTH : " & Format(DtpToDate.Value, "MMM/yyyy")
-            ' Each PrintPage call resumes one row after currow and stops before the grid's last
-            ' row, so that last row is never printed. When a print job starts, currow must hold
-            ' the row just before the first data row.
-            For pos = currow + 1 To .Rows.Count - 2
+            ' Each PrintPage call resumes one row after currow and runs to the grid's last row.
+            ' When a print job starts, currow must hold the row just before the first data row.
+            For pos = currow + 1 To .Rows.Count - 1
 
                 If .Item(pos, "Sele") = "Y" Then
 

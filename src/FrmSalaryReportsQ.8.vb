@@ -22,18 +22,12 @@ Partial Public Class FrmSalaryReportsQ
                 Dim NMASTER As C1.Win.C1FlexGrid.CellStyle = Nothing
                 NMASTER = .Styles.Add("White")
                 NMASTER.BackColor = Color.Cyan
-                ' Row 0 and the last row are left out of marking. Only rows 1 to Rows.Count - 2
-                ' can carry "Y".
-                For S = 1 To .Rows.Count - 2
+                ' Row 0 is the heading; every staff row from 1 to Rows.Count - 1 is marked "Y".
+                For S = 1 To .Rows.Count - 1
                     .Item(S, "Sele") = "Y"
                     For c = 0 To .Cols.Count - 1
                         .SetCellStyle(S, c, style2)
                     Next
-                Next
-                ' The loop above leaves S at Rows.Count - 1, so this styles the last row, which is
-                ' never marked. With 12 rows, S runs from 1 to 10 and ends at 11.
-                For c = 0 To .Cols.Count - 1
-                    .SetCellStyle(S, c, NMASTER)
                 Next
             End With
             Exit Sub
@@ -47,15 +41,11 @@ Partial Public Class FrmSalaryReportsQ
                 NMASTER = .Styles.Add("White")
                 NMASTER.BackColor = Color.White
 
-                For J = 1 To .Rows.Count - 2
+                For J = 1 To .Rows.Count - 1
                     .Item(J, "Sele") = "N"
                     For c = 0 To .Cols.Count - 1
                         .SetCellStyle(J, c, NMASTER)
                     Next
-                Next
-                ' J ends at Rows.Count - 1, so the unmarked last row gets the Cyan style here.
-                For c = 0 To .Cols.Count - 1
-                    .SetCellStyle(J, c, style2)
                 Next
 
             End With
@@ -249,7 +239,7 @@ Partial Public Class FrmSalaryReportsQ
                     TotalRecord = 0
                     With MsfReport
                         ' Count the marked rows. With none marked, printing stops with a hint.
-                        For AI = 1 To .Rows.Count - 2
+                        For AI = 1 To .Rows.Count - 1
                             If .Item(AI, "Sele") = "Y" Then TotalRecord = TotalRecord + 1
                         Next
                     End With

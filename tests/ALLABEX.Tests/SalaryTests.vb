@@ -361,10 +361,10 @@ Public Class SalaryTests
     End Sub
 
     <Fact>
-    Public Sub SalaryReportsQGeneratesPostsAndPrintsTheSlipOfTheMarkedRow()
-        Staff(1601, "QREPA STAFF", 15000) : Month(1601)
-        Staff(1602, "QREPB STAFF", 9000)
-        Dim Ps = IO.Path.Combine(IO.Path.GetTempPath(), "slip1601.ps")
+    Public Sub SalaryReportsQGeneratesPostsAndPrintsTheSlipsOfTheMarkedRows()
+        Staff(1601, "Q74A STAFF", 15000) : Month(1601)
+        Staff(1602, "Q74B STAFF", 9000)
+        Dim Since As Date, Names() As String = Nothing
         Dim Cells = AsCompany("SRR74", Function()
                                Click(Forms.MainForm.MnuSalaryReport)
                                Dim F = Forms.FrmSalaryReportsQ
@@ -380,19 +380,26 @@ Public Class SalaryTests
                                Ui.Answers.Enqueue("OK") : Ui.Answers.Enqueue("Yes") : Ui.Dialogs.Enqueue(Answer("*1"))
                                Press(F.Msf, Keys.F3)
                                Click(F.CmdSalarySlip)
-                               F.MsfReport.Row = Enumerable.Range(1, F.MsfReport.Rows.Count - 2).First(Function(I) Val(F.MsfReport.Item(I, "Oper_Code")) = 1601)
-                               Press(F.MsfReport, Keys.Space)
-                               F.SKPrint.PrinterSettings.PrintToFile = True : F.SKPrint.PrinterSettings.PrintFileName = Ps
+                               Dim Listed = Enumerable.Range(1, F.MsfReport.Rows.Count - 1).ToList()
+                               Press(F.MsfReport, Keys.A)
+                               Assert.All(Listed, Sub(I) Assert.Equal("Y", F.MsfReport.Item(I, "Sele") & ""))
+                               Press(F.MsfReport, Keys.R)
+                               Assert.All(Listed, Sub(I) Assert.Equal("N", F.MsfReport.Item(I, "Sele") & ""))
+                               ' The first and the last staff listed, ticked with Space, are counted and printed.
+                               Names = {F.MsfReport.Item(1, "StaffName") & "", F.MsfReport.Item(Listed.Last, "StaffName") & ""}
+                               For Each R In {1, Listed.Last}
+                                   F.MsfReport.Row = R : Press(F.MsfReport, Keys.Space)
+                               Next
+                               Since = Now
                                Ui.Answers.Enqueue("Yes") : Ui.Answers.Enqueue("OK") : Ui.Answers.Enqueue("No") : Ui.Dialogs.Enqueue(AddressOf Ok)
                                Press(F.MsfReport, Keys.P)
                                F.Close()
                                Return Row
                            End Function)
         Assert.Equal("28,15000,-100,14000,-1000,200,300,400,12100", Cells)   ' gross = 28 days x 500
-        Assert.Equal({"2 Records Selected", "Do You Want UpDate", "UpDate Records Count =2", "Salary Slip Print", "[1] Records Selected", "Cover Print"}, Ui.Messages)
+        Assert.Equal({"2 Records Selected", "Do You Want UpDate", "UpDate Records Count =2", "Salary Slip Print", "[2] Records Selected", "Cover Print"}, Ui.Messages)
         Assert.Equal("1601", Sql("Main", "SELECT AttnCode FROM StaffSalary WHERE Oper_Code=1601 AND De IS NULL"))
-        Assert.StartsWith("%!PS", IO.File.ReadAllText(Ps))
-        IO.File.Delete(Ps)
+        Printed(Since, "(?s)(?=.*STAFF NAME +: " & System.Text.RegularExpressions.Regex.Escape(Names(0)) & ")(?=.*STAFF NAME +: " & System.Text.RegularExpressions.Regex.Escape(Names(1)) & ")")
     End Sub
 
     <Fact>

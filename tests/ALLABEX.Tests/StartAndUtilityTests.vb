@@ -438,6 +438,10 @@ Public Class StartAndUtilityTests
         Assert.Equal(3, Pages("grid"))               ' the columns past the page width on the pages after
         Printed(Since, "\fADDRESS REPORT\nBirth Date +Person +Mobile +Email.*\n.*\n10/Apr/1990 +SON +9876500801 +alpha@r8")
         Printed(Since, "Address Print\n +802\nR8 BETA\nR8 MAIN ST\nR8TOWN\n9876500802\n\n +801\nR8 ALPHA\nS/o\.R8 SOF")
+        ' The laser stickers' right label starts at one x on every line, as the code pads its columns for Lucida Console.
+        Dim Sticker = Words(Printed(Since, "Mr/Mrs\.R8 BETA +Mr/Mrs\.R8 ALPHA"))
+        Dim Right = Sticker(Sticker.FindIndex(Function(W) W.Key = "ALPHA") - 1).Value
+        Assert.InRange(Sticker.Find(Function(W) W.Key = "R8D1,").Value, Right - 0.5, Right + 0.5)
         Assert.Equal(3, Pages("cards"))
         Assert.Equal(2, Pages("dates"))
     End Sub
