@@ -18,10 +18,6 @@ Partial Public Class FrmSalaryReportsQ
                 Dim style2 As C1.Win.C1FlexGrid.CellStyle = Nothing
                 style2 = .Styles.Add("Yellow")
                 style2.BackColor = Color.Yellow
-
-                Dim NMASTER As C1.Win.C1FlexGrid.CellStyle = Nothing
-                NMASTER = .Styles.Add("White")
-                NMASTER.BackColor = Color.Cyan
                 ' Row 0 is the heading; every staff row from 1 to Rows.Count - 1 is marked "Y".
                 For S = 1 To .Rows.Count - 1
                     .Item(S, "Sele") = "Y"
@@ -33,10 +29,6 @@ Partial Public Class FrmSalaryReportsQ
             Exit Sub
         ElseIf e.KeyCode = Keys.R And StrType = "SALARYSLIP" Then
             With MsfReport
-                Dim style2 As C1.Win.C1FlexGrid.CellStyle = Nothing
-                style2 = .Styles.Add("Yellow")
-                style2.BackColor = Color.Cyan
-
                 Dim NMASTER As C1.Win.C1FlexGrid.CellStyle = Nothing
                 NMASTER = .Styles.Add("White")
                 NMASTER.BackColor = Color.White
