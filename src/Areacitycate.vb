@@ -38,6 +38,7 @@ Module areacitycate
                 End If
             End If
         End With
+        MainForm.RSS.Close()
         g = area1
     End Function
     ''' <summary>
@@ -69,6 +70,7 @@ Module areacitycate
                 End If
             End If
         End With
+        MainForm.RSS.Close()
         g = city1
     End Function
     Public Function cate(ByRef g As Double) As Double
@@ -94,6 +96,7 @@ Module areacitycate
                 End If
             End If
         End With
+        MainForm.RSS.Close()
         g = cate
     End Function
     Public Function occupation(ByRef g As Double) As Double
@@ -121,6 +124,7 @@ Module areacitycate
                 End If
             End If
         End With
+        MainForm.RSS.Close()
         g = occupation
     End Function
     Public Function religion(ByRef g As Double) As Double
@@ -146,6 +150,7 @@ Module areacitycate
                 End If
             End If
         End With
+        MainForm.RSS.Close()
         g = religion
     End Function
     Public Function bloodgroup(ByRef g As Double) As Double
@@ -171,6 +176,7 @@ Module areacitycate
                 End If
             End If
         End With
+        MainForm.RSS.Close()
         g = bloodgroup
     End Function
 
@@ -197,6 +203,7 @@ Module areacitycate
                 End If
             End If
         End With
+        MainForm.RSS.Close()
         g = Member
     End Function
 End Module
