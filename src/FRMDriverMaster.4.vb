@@ -56,6 +56,7 @@ Partial Public Class FrmDriverMaster
                     .Items(R).SubItems.Add(4).Text = IIf(MainForm.RSS("CusCode") & "" = "", "", MainForm.RSS("CusCode"))
                     R = R + 1
                 End While
+                MainForm.RSS.Close()
             End With
         End If
     End Sub
