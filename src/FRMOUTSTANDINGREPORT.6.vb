@@ -96,6 +96,7 @@ Partial Public Class FrmOutStandingReport
                     ' to-date.
                     .Item(.Row, 6) = DateDiff(DateInterval.Day, BilDate, DtpTranDate.Value)
                 End While
+                DR.Close()
             Else
                 While DR.Read = True
                     ' Consecutive rows with the same bill number, compared trimmed and
@@ -125,6 +126,7 @@ Partial Public Class FrmOutStandingReport
                     .Item(.Row, 5) = Format((Val(.Item(.Row, 4)) - Val(.Item(.Row, 3))), "0.00")
                     .Item(.Row, 6) = DateDiff(DateInterval.Day, BilDate, DtpTranDate.Value)
                 End While
+                DR.Close()
                 SKCLEAR("OutStand" & Trim(Node_Id), TranCon)
                 ' The scratch table name includes Node_Id, so each Node_Id gets its own table. It
                 ' is cleared and created again on every selection.
@@ -223,6 +225,7 @@ Partial Public Class FrmOutStandingReport
                         If Val(.Item(.Row, 3)) = 0 Then .Item(.Row, 3) = ""
                         .Item(.Row, 6) = Val(DR("Days") & "")
                     End While
+                    DR.Close()
                 End With
                 ' Balance here is total receipts minus total payments.
                 TxtTotBal.Text = Format(Val(TxtTotCr.Text) - Val(TxtTotDr.Text), "0.00")
