@@ -51,6 +51,7 @@ Partial Public Class frmSalary
             End If
         ElseIf e.KeyCode = Windows.Forms.Keys.Escape Then
             StrPass = False
+            b = Nothing
             TxtOper_Pass.Text = ""
             lblUserCode.Text = ""
             lblUserName.Text = ""
@@ -65,7 +66,7 @@ Partial Public Class frmSalary
             Else
                 M = e.KeyCode + 138
             End If
-            b = b + Chr(M)
+            If Val(M) > 255 Then b = b + ChrW(M) Else b = b + Chr(M)
         End If
     End Sub
     ''' <summary>
@@ -100,7 +101,7 @@ Partial Public Class frmSalary
         TxtTotBal.Text = ""
         ' The branch comes from the active cash counter on this node, so it depends on that cash
         ' counter row existing.
-        CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter where node_id='" & Trim(Node_Id) & "' and isnull(active,'')<>'N')", MainCon, "")
+        CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode in(select branchcode from cashcounter where node_id='" & Trim(Node_Id) & "' and isnull(active,'')<>'N')", MainCon, "")
         ' A cash counter already chosen is kept, and the list is loaded only on the first Add.
         If CboCashCounter.Text = "" Then
             CboCashCounter = FillComboBox(CboCashCounter, "select CashCounter Name,CashcounterCode Code from CashCounter where isnull(Active,'')<>'N' and node_id='" & Trim(Node_Id) & "'", MainCon, "")
@@ -164,9 +165,9 @@ Partial Public Class frmSalary
         TxtTotCr.Text = ""
         TxtTotDr.Text = ""
         TxtCredit.Text = ""
-        ' The panel is enabled whenever the password box holds text, and the password is not
-        ' checked again here.
-        If Trim(TxtOper_Pass.Text) = "" Then
+        ' The panel is enabled only when the password box holds text and an operator has been
+        ' found for it.
+        If Trim(TxtOper_Pass.Text) = "" Or Trim(lblUserCode.Text) = "" Then
             TxtOper_Pass.Focus()
             Exit Sub
         End If
@@ -328,6 +329,7 @@ Partial Public Class frmSalary
         SKDataSet = New DataSet
         ' The table name carries Node_Id and must match the name used when binding below.
         SKDataAdapter.Fill(SKDataSet, "SKSalaryView" & Node_Id)
+        MainCon.Dispose()
 
         With DataView.ColumnHeadersDefaultCellStyle
             .Alignment = DataGridViewContentAlignment.TopLeft
@@ -424,8 +426,8 @@ Partial Public Class frmSalary
     Private Sub CmdEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdEdit.Click
         Call SKimage(CmdAdd, 0)
         Call SKimage(CmdSave, 0)
-        Call SKimage(CmdExit, 1)
-        Call SKimage(CmdEdit, 0)
+        Call SKimage(CmdExit, 0)
+        Call SKimage(CmdEdit, 1)
         Call SKimage(CmdDelete, 0)
         Call SKimage(CmdView, 0)
         Call SKimage(cmdPwdClear, 0)
