@@ -16,7 +16,8 @@ Partial Public Class FrmSalaryMasters
         ' With StrPType set to SUMMARY here, only the final Else branch builds the query; the
         ' PERFOMANCE and ESIPF branches are never taken from this handler.
         StrPType = "SUMMARY"
-        Dim Scn As New SqlConnection : Scn.ConnectionString = MainStr : Scn.Open()
+        Using Scn As New SqlConnection
+        Scn.ConnectionString = MainStr : Scn.Open()
         Dim StrSqlSales As String
         If StrPType = "PERFOMANCE" Then
             StrSqlSales = "Select Rno,Branch,(Select top 1 Branch from Branch where branchcode=D.Branch) BranchName,(select top 1 OperName from Operator where Oper_Code=D.Oper_Code) Name," & _
@@ -131,6 +132,7 @@ Partial Public Class FrmSalaryMasters
             Next
             .Focus()
         End With
+        End Using
     End Sub
 
     Private Sub Msf_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Msf.KeyPress
