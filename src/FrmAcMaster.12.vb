@@ -85,6 +85,7 @@ Partial Public Class FrmAcMaster
                 .Item(.Row, 4) = ""
             Loop
         End With
+        oRS.Close()
     End Sub
 
 
