@@ -114,6 +114,8 @@ Partial Public Class FrmAcMaster
                 MsgBox("Delete Sucess", MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "S.Solsatro")
                 CmdAdd.Focus()
             End If
+            If MainCom IsNot Nothing Then MainCom.Dispose()
+            If TranCom IsNot Nothing Then TranCom.Dispose()
         End If
     End Sub
     Private Sub CmdExit_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles CmdExit.Click
