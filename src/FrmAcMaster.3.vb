@@ -25,7 +25,9 @@ Partial Public Class FrmAcMaster
                     MainForm.StrSql.ExecuteNonQuery()
                     MainForm.RSS = MainForm.StrSql.ExecuteReader
                     ' The prompt appears only when a match exists and ad is 1.
-                    If MainForm.RSS.Read = True And ad = 1 Then
+                    Dim dupFound As Boolean = MainForm.RSS.Read
+                    MainForm.RSS.Close()
+                    If dupFound = True And ad = 1 Then
                         If MsgBox("Party_Name Already Exists Are You Accept", MsgBoxStyle.YesNo) = MsgBoxResult.No Then
                             CusFrame.Visible = False : TxtName.Focus()
                         Else
@@ -59,7 +61,9 @@ Partial Public Class FrmAcMaster
                         MainForm.StrSql.Connection.Open()
                         MainForm.StrSql.ExecuteNonQuery()
                         MainForm.RSS = MainForm.StrSql.ExecuteReader
-                        If MainForm.RSS.Read = True Then
+                        Dim dupFound As Boolean = MainForm.RSS.Read
+                        MainForm.RSS.Close()
+                        If dupFound = True Then
                             MsgBox("Party_Name Already Exists")
                             CusFrame.Visible = False
                             TxtName.Focus()
@@ -85,7 +89,9 @@ Partial Public Class FrmAcMaster
                         MainForm.StrSql.Connection.Open()
                         MainForm.StrSql.ExecuteNonQuery()
                         MainForm.RSS = MainForm.StrSql.ExecuteReader
-                        If MainForm.RSS.Read = True Then
+                        Dim dupFound As Boolean = MainForm.RSS.Read
+                        MainForm.RSS.Close()
+                        If dupFound = True Then
                             MsgBox("Party_Name Already Exists")
                             CusFrame.Visible = False
                             TxtName.Focus()
@@ -104,10 +110,9 @@ Partial Public Class FrmAcMaster
                 End If
             End If
         ElseIf e.KeyCode = Keys.Down Then
-            ' Items(0) requires cusflx to hold at least one row.
-            cusflx.Items(0).Selected = True : cusflx.Focus()
+            If cusflx.Items.Count > 0 Then cusflx.Items(0).Selected = True : cusflx.Focus()
         ElseIf e.KeyCode = Keys.F1 Then
-            cusflx.Items(0).Selected = True : cusflx.Focus()
+            If cusflx.Items.Count > 0 Then cusflx.Items(0).Selected = True : cusflx.Focus()
         End If
     End Sub
 
