@@ -87,7 +87,9 @@ Partial Public Class FrmAcMaster
                 If DR.Read Then
                     ' & "" turns a DBNull pincode into an empty string before Trim.
                     TxtPincode.Text = Trim(DR("PinCode") & "")
+                    DR.Close()
                 Else
+                    DR.Close()
                     MsgBox("Please Create Area in Area Master")
                     ' An unknown area leaves focus on CboArea and keeps the old pincode.
                     Exit Sub
