@@ -204,14 +204,14 @@ Partial Public Class FrmAcMaster
                 ' Cuscode is the last column, and its value is appended only once the final code
                 ' is known.
                 StrColumn = StrColumn & "Cuscode"
-                On Error GoTo 0
+                On Error GoTo LAdd
 
                 ' Reads the running counter from Code. A blank counter gives 1, and otherwise the
                 ' next code is the stored value plus 1.
                 SkDtR = conset.SKDATA("Select * from code", conset.MainCon)
                 cuscode = 1
                 If SkDtR.Read Then
-                    cuscode = IIf((SkDtR!cuscode & "") = "", 1, SkDtR!cuscode + 1)
+                    cuscode = IIf((SkDtR!cuscode & "") = "", 1, Val(SkDtR!cuscode & "") + 1)
                 End If
                 If SkDtR.IsClosed = False Then SkDtR.Close()
 
@@ -237,6 +237,7 @@ Partial Public Class FrmAcMaster
                 Do
                     SkDtR = conset.SKDATA("Select * from Customer with (nolock) where CusCode=" & cuscode, conset.MainCon)
                     If SkDtR.Read Then
+                        SkDtR.Close()
                         cuscode = cuscode + 1
                     Else
                         Exit Do
@@ -519,13 +520,14 @@ Partial Public Class FrmAcMaster
                     SkCmd2.CommandText = "insert into OpeningBal(" & StrColumn & ") values (" & StrInsert & ")"
                     SkCmd2.ExecuteNonQuery()
                 End If
+LAdd:
 0:
                 ' A non-empty Err.Description means a statement failed. Both transactions are then
                 ' rolled back and no code is reported.
                 If Trim(Err.Description) <> "" Then
                     MsgBox(Err.Description)
-                    SkTran2.Rollback()
-                    SkTran1.Rollback()
+                    If Not SkTran2 Is Nothing Then SkTran2.Rollback()
+                    If Not SkTran1 Is Nothing Then SkTran1.Rollback()
 
                 Else
                     ' SkTran2 is committed before SkTran1.
@@ -536,6 +538,8 @@ Partial Public Class FrmAcMaster
                     conset.ReturnText = cuscode
                     MsgBox("Saved Customer Code " & cuscode, MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "T.Prakash")
                 End If
+                If Not SkCon1 Is Nothing Then SkCon1.Close()
+                If Not SkCon2 Is Nothing Then SkCon2.Close()
 
                 CmdAdd.Focus()
                 ' ReturnSet names the calling screen. It is cleared here, so the return to that
@@ -574,6 +578,7 @@ Partial Public Class FrmAcMaster
                 SkAdp1 = New SqlClient.SqlDataAdapter("Select * from branch Order by BranchCode", SkUpCon)
                 SkUpCmd = New SqlClient.SqlCommandBuilder(SkAdp1)
                 SkAdp1.Fill(Sktbl2)
+                SkUpCon.Close()
                 R = 0
                 ' Builds a clear for each branch column. For example, branch codes 1 and 3 give
                 ' "BR1='',BR3=''," while a branch code of 0 is skipped. The same text is added to
@@ -734,6 +739,7 @@ Partial Public Class FrmAcMaster
                     StrColumn = StrColumn & CmbColS
 
                     StrColumn = StrColumn & "de='N'"
+                    SkCon2.Close()
                     SkCon2 = New SqlClient.SqlConnection(conset.TranStr)
                     SkCon2.Open()
                     SkCmd2 = New SqlClient.SqlCommand("select * from sysobjects", SkCon2)
@@ -832,6 +838,7 @@ Partial Public Class FrmAcMaster
                     StrColumn = StrColumn & "Cuscode"
                     StrInsert = StrInsert & Ecuscode
 
+                    SkCon2.Close()
                     SkCon2 = New SqlClient.SqlConnection(conset.TranStr)
                     SkCon2.Open()
                     SkCmd2 = New SqlClient.SqlCommand("select * from sysobjects", SkCon2)
@@ -1011,15 +1018,18 @@ Partial Public Class FrmAcMaster
 ' committed, SkTran2 first.
 L0:
 1:
+                If Not SkDtR2 Is Nothing AndAlso SkDtR2.IsClosed = False Then SkDtR2.Close()
                 If Trim(Err.Description) <> "" Then
                     MsgBox(Err.Description)
-                    SkTran2.Rollback()
-                    SkTran1.Rollback()
+                    If Not SkTran2 Is Nothing Then SkTran2.Rollback()
+                    If Not SkTran1 Is Nothing Then SkTran1.Rollback()
                 Else
                     SkTran2.Commit()
                     SkTran1.Commit()
                     MsgBox("Edit Sucess", MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "T.Prakash")
                 End If
+                If Not SkCon1 Is Nothing Then SkCon1.Close()
+                If Not SkCon2 Is Nothing Then SkCon2.Close()
                 CmdAdd.Focus()
             End If
         End If
