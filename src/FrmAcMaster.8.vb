@@ -16,7 +16,7 @@ Partial Public Class FrmAcMaster
             With cusflx
                 ' Column 1 must be non-blank and column 6 must hold a positive code. Column 6 is
                 ' the only key sent to the query.
-                If (Trim(.SelectedItems(0).SubItems(1).Text) <> "") And Val(.SelectedItems(0).SubItems(6).Text) > 0 Then
+                If .SelectedItems.Count > 0 AndAlso ((Trim(.SelectedItems(0).SubItems(1).Text) <> "") And Val(.SelectedItems(0).SubItems(6).Text) > 0) Then
                     ' The opening balance leaves out rows flagged de = 'Y'. The left join can
                     ' return no AcHeadMaster row, so baddebts defaults to 'N' and ITC fields
                     ' default to '' and 0.
