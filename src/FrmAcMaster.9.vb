@@ -39,6 +39,8 @@ Partial Public Class FrmAcMaster
                     ' SKDate fills conset.chkdate when it returns True, so chkdate is read only
                     ' inside that branch.
                     .Items(.Items.Count - 1).SubItems.Add(1).Text = conset.chkdate.ToString("dd/MMM/yyyy")
+                Else
+                    .Items(.Items.Count - 1).SubItems.Add(1).Text = ""
                 End If
             Else
                 .Items(.Items.Count - 1).SubItems.Add(1).Text = ""
@@ -49,6 +51,8 @@ Partial Public Class FrmAcMaster
             If Trim(DtpWeddingDate.Text) <> "-  -" Then
                 If conset.SKDate(DtpWeddingDate.Text) = True Then
                     .Items(.Items.Count - 1).SubItems.Add(5).Text = conset.chkdate.ToString("dd/MMM/yyyy")
+                Else
+                    .Items(.Items.Count - 1).SubItems.Add(5).Text = ""
                 End If
             Else
                 .Items(.Items.Count - 1).SubItems.Add(5).Text = ""
