@@ -35,7 +35,8 @@ Partial Public Class FrmAdd
             ' delete. Quotes in text keys are doubled so they stay inside the literal.
             SqlT = "select * from Collection C where refno=" & Val(DataView.Item("RefNo", DataView.CurrentRow.Index).Value) & " and RecIssNo=" & Val(DataView.Item("RecIssNo", DataView.CurrentRow.Index).Value) & " and Branch=" & Val(DataView.Item("Branch", DataView.CurrentRow.Index).Value) & " and reciss='R' and YearControl='" & Replace(Trim(DataView.Item("YearControl", DataView.CurrentRow.Index).Value), "'", "''") & "' and RDate='" & Format(DataView.Item("RDate", DataView.CurrentRow.Index).Value(), "dd/MMM/yyyy") & "' and cashcountercode='" & Replace(Trim(DataView.Item("CashCounterCode", DataView.CurrentRow.Index).Value), "'", "''") & "' and node_id='" & Replace(Trim(DataView.Item("Node_Id", DataView.CurrentRow.Index).Value), "'", "''") & "' and isnull(bckup,'')='Y'"
             RACHK = SKDATA(SqlT, TranCon)
-            If RACHK.Read = True Then : MsgBox("Not Allow Delete") : Exit Sub : End If
+            If RACHK.Read = True Then : RACHK.Close() : MsgBox("Not Allow Delete") : Exit Sub : End If
+            RACHK.Close()
 
             If MsgBox("Confirm Delete", MsgBoxStyle.YesNo, "S.Solsatro") = MsgBoxResult.Yes Then
                 Dim W As Boolean = False : Dim DelReason As String = InputBox("Delete Reason", "S.Solsatro")
