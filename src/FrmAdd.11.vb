@@ -38,13 +38,18 @@ Partial Public Class FrmAdd
             Dim sfdlg As New SaveFileDialog, SFName As String = ""
             Dim ExcelObj As Object
             sfdlg.Filter = "(*.xls)|*.xls"
-            If sfdlg.ShowDialog = Windows.Forms.DialogResult.OK Then SFName = sfdlg.FileName : sfdlg.Dispose()
+            If sfdlg.ShowDialog = Windows.Forms.DialogResult.OK Then SFName = sfdlg.FileName
+            sfdlg.Dispose()
             If Trim(SFName) = "" Then MsgBox("InValid File") : Exit Sub
 
             ' The grid is written to disk before Excel is started, so the file remains even when
             ' Excel cannot be opened.
             MsfReport.SaveExcel(SFName, "FineTransREPORT", FileFlags.IncludeFixedCells)
-            ExcelObj = CreateObject("Excel.Application")
+            Try
+                ExcelObj = CreateObject("Excel.Application")
+            Catch ex As Exception
+                ExcelObj = Nothing
+            End Try
             If ExcelObj Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", vbCritical)
                 Exit Sub
@@ -61,9 +66,11 @@ Partial Public Class FrmAdd
 
             DrNew = SKDATA(SqlQuery, TranCon)
             If DrNew.Read = True Then
+                DrNew.Close()
                 MsgBox("Not Allow Edit Because This Data Transfered")
                 Exit Sub
             End If
+            DrNew.Close()
 
             ' Only these company codes get the branch picker. For any other code nothing happens
             ' after the transfer check.
@@ -89,9 +96,11 @@ Partial Public Class FrmAdd
                 Dim DrNew As SqlDataReader
                 DrNew = SKDATA(SqlQuery, TranCon)
                 If DrNew.Read = True Then
+                    DrNew.Close()
                     MsgBox("Not Allow Edit Because This Data Transfered")
                     Exit Sub
                 End If
+                DrNew.Close()
                 If MsgBox("Confirm UpDate", vbYesNo, "K.Example") = vbYes Then
                     Dim Found As Boolean = False, ReasonType As String
                     Dim BtnCode As String
