@@ -67,7 +67,7 @@ Partial Public Class FrmAdd
         End If
 
         If YesOrNo = vbYes Then
-            ' Any runtime error from here jumps to L1. The normal path also reaches L1, and an
+            ' Any runtime error before the commit jumps to L1. The normal path also reaches L1, and an
             ' empty Err.Description tells the two apart.
             On Error GoTo L1
             NewCommand = New SqlCommand("Select * from " & conset.TRANDB & ".Dbo.BControl", conset.MainCon)
@@ -124,9 +124,9 @@ L0:
             conset.ADOMainCon.BeginTrans()
             ' Marks both transactions as open so that L1 knows to roll them back.
             TempCount = 1
-            If NewCommand.Connection.State <> ConnectionState.Closed Then NewCommand.Connection.Close()
-            NewCommand = New SqlCommand("Select * from " & conset.TRANDB & ".Dbo.BControl", conset.MainCon)
-            NewCommand.Connection.Open()
+            If conset.MainCon.State <> ConnectionState.Closed Then conset.MainCon.Close()
+            NewCommand = New SqlCommand("Select * from " & conset.TRANDB & ".Dbo.BControl with (updlock, holdlock)", conset.TranCon, TRANS)
+            conset.MainCon.Open()
             NewCommand.ExecuteNonQuery()
             MainForm.RSS = NewCommand.ExecuteReader()
             NewRecIssNo = 1
@@ -265,16 +265,19 @@ L1:
                         conset.ADOMainCon.RollbackTrans()
                     End If
                     Err.Description = ""
-                    GoTo L0
+                    Resume L0
                 Else
                     Err.Description = ""
-                    TRANS.Rollback()
-                    conset.ADOMainCon.RollbackTrans()
+                    If TempCount = 1 Then
+                        TRANS.Rollback()
+                        conset.ADOMainCon.RollbackTrans()
+                    End If
                 End If
             Else
                 ' Both connections are committed before the payment number is shown or printed.
                 TRANS.Commit()
                 conset.ADOMainCon.CommitTrans()
+                On Error GoTo L2
                 MsgBox("PaymentNo : " & NewRecIssNo, MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "S.Solsatro")
                 ' The print file is overwritten on every successful save before RecPrint is
                 ' called.
@@ -286,6 +289,13 @@ L1:
                 PrintLine(1, "BillDate" & Space(4) & ":" & Format(DtpTranDate.Value, "dd/MMM/yyyy"))
                 FileClose(1)
                 Call RecPrint()
+L2:
+                If Trim(Err.Description) <> "" Then
+                    FileClose(1)
+                    MsgBox(Err.Description)
+                    Err.Clear()
+                End If
+                On Error GoTo 0
             End If
             ' Runs after both a commit and a rollback, so the form is reset for the next entry
             ' either way.
