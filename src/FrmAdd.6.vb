@@ -134,6 +134,7 @@ Partial Public Class FrmAdd
                 combo.Items.Add(LSet(IIf((MainForm.RSS.Item("CusName") & "") = "", "", Trim(MainForm.RSS.Item("CusName"))), 100) & "`" & IIf((MainForm.RSS.Item("CusCode") & "") = "", "", MainForm.RSS.Item("CusCode")))
                 R = R + 1
             Loop
+            MainForm.RSS.Close()
             If R > 0 Then
                 combo.Text = combo.Items(0)
                 combo.Focus()
