@@ -238,6 +238,7 @@ Format(DtpViewTo.Value, "dd/MMM/yyyy") & "' and RecPay='M' and RecIss='R' and En
         myds = New DataSet
         ' The table name carries Node_Id and must match the name used when binding below.
         myadapter.Fill(myds, "SKSuperOutView" & Node_Id)
+        myconsection.Close()
 
         With DataView.ColumnHeadersDefaultCellStyle
             .Alignment = DataGridViewContentAlignment.TopLeft
@@ -329,6 +330,7 @@ Format(DtpViewTo.Value, "dd/MMM/yyyy") & "' and RecPay='M' and RecIss='R' and En
             ' Output mode replaces earlier content, so the file holds only this receipt. Each
             ' label is padded to 12 characters before the colon.
             FileOpen(1, SKCurDir & "\SupSalPrint.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
+            Try
             PrintLine(1, "RefNo" & Space(7) & ":" & Val(DataGrid.Item("RefNo", DataGrid.CurrentRow.Index).Value))
             PrintLine(1, "RecIssNo" & Space(4) & ":" & Val(DataGrid.Item("RecIssNo", DataGrid.CurrentRow.Index).Value))
             PrintLine(1, "BillType" & Space(4) & ":J")
@@ -336,7 +338,9 @@ Format(DtpViewTo.Value, "dd/MMM/yyyy") & "' and RecPay='M' and RecIss='R' and En
             ' The date is parsed with the current culture and then rewritten as dd/MMM/yyyy.
             DtpTranDate.Value = CDate(Trim(DataGrid.Item("REDate", DataGrid.CurrentRow.Index).Value))
             PrintLine(1, "BillDate" & Space(4) & ":" & Format(DtpTranDate.Value, "dd/MMM/yyyy"))
-            FileClose(1)
+            Finally
+                FileClose(1)
+            End Try
             RecPrint()
         End If
     End Sub
