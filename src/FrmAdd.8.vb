@@ -62,6 +62,7 @@ Partial Public Class FrmAdd
                     ' picker.
                     .Item(.Row, 2) = DateDiff(DateInterval.Day, CurDate, DtpTranDate.Value)
                 End While
+                drd.Close()
                 ' For example, total credit 1200 and debit 450 give 750.00.
                 TxtTotBal.Text = Format(Val(TxtTotCr.Text) - Val(TxtTotDr.Text), "0.00")
             End With
@@ -123,6 +124,7 @@ Partial Public Class FrmAdd
                 St = "select top 1 Basic from SalaryMaster where Oper_Code=(select top 1 Oper_Code from Operator where CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ") and isnull(De,'')<>'Y' order by Rno desc "
                 drd = SKDATA(St, MainCon)
                 If drd.Read = True Then TxtAmount.Text = Val(drd("Basic") & "")
+                drd.Close()
                 ' Basic over 30, rounded to a whole number. For example, 15000 becomes 500.
                 If Val(TxtAmount.Text) <> 0 Then TxtAmount.Text = Format(Val(TxtAmount.Text) / 30, "0")
                 ' The amount handler runs directly here instead of waiting for the user.
