@@ -69,6 +69,7 @@ Partial Public Class FrmAdd
                 .Item(.Row, 2) = DateDiff(DateInterval.Day, Dateval, DtpTranDate.Value)
             End While
         End With
+        Rs.Close()
         Dim LstName As ListView
 
         LstName = Me.LstName
