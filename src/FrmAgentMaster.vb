@@ -88,6 +88,7 @@ Public Class FrmAgentMaster
             myDA = New SqlDataAdapter("Select * from branch Order by BranchCode", CmdCon)
             CmdSql = New SqlCommandBuilder(myDA)
             myDA.Fill(myDT)
+            CmdCon.Close()
             R = 0
             While R < myDT.Rows.Count
                 If Val(myDT.Rows(R)("BranchCode") & "") <> 0 Then
@@ -538,6 +539,7 @@ ERR1:
                 myDA = New SqlDataAdapter("Select * from branch Order by BranchCode", CmdCon)
                 CmdSql = New SqlCommandBuilder(myDA)
                 myDA.Fill(myDT)
+                CmdCon.Close()
                 R = 0
                 ' Builds one "BRn=''," entry for each branch with a non-zero code, so branch codes
                 ' 0, 1 and 3 give "BR1='',BR3='',". AgentMaster needs a BRn column for every such
@@ -603,7 +605,8 @@ ERR1:
                     ' with StrInsert in the same position.
                     StrColumn = StrColumn & "Agentcode"
                     'Trans Block
-                    On Error GoTo 0
+                    On Error GoTo ERR0
+                    TRANS = Nothing
                     MainForm.StrSql = New SqlCommand("Select * from code", HeadMainCon)
                     MainForm.RSS = SKDATA("select * from code", HeadMainCon)
                     ' The new code is the stored Code.Agentcode plus 1, so a stored 57 gives 58. A
@@ -629,10 +632,10 @@ ERR1:
                     MainForm.StrSql.CommandText = "insert into AgentMaster(" & StrColumn & ") values (" & StrInsert & ")"
                     AddAgentParameters(MainForm.StrSql)
                     MainForm.StrSql.ExecuteNonQuery()
-0:
+ERR0:
                     If Trim(Err.Description) <> "" Then
                         MsgBox(Err.Description)
-                        TRANS.Rollback()
+                        If Not TRANS Is Nothing Then TRANS.Rollback()
                     Else
                         TRANS.Commit()
                         MsgBox("Saved AgentMaster code " & Agentcode, MsgBoxStyle.MsgBoxSetForeground + MsgBoxStyle.Information, "J.Doe")
@@ -681,6 +684,7 @@ ERR1:
                     StrColumn = StrColumn & "de='N'"
                     'Trans Block
                     On Error GoTo ERR1
+                    TRANS = Nothing
                     MainForm.StrSql = New SqlCommand("Select * from code", HeadMainCon)
                     MainForm.RSS = SKDATA("select * from code", HeadMainCon)
                     If MainForm.RSS.IsClosed = False Then
@@ -697,7 +701,7 @@ ERR1:
 ERR1:
                     If Trim(Err.Description) <> "" Then
                         MsgBox(Err.Description)
-                        TRANS.Rollback()
+                        If Not TRANS Is Nothing Then TRANS.Rollback()
                     Else
                         TRANS.Commit()
                         MsgBox("Edit Sucess", MsgBoxStyle.MsgBoxSetForeground + MsgBoxStyle.Information, "J.Doe")
@@ -717,7 +721,7 @@ ERR1:
 
                 ' SubItems(1) holds the name and SubItems(5) holds Agentcode, matching the column
                 ' order built in TxtName_TextChanged. Rows without a positive code are ignored.
-                If Not Trim(.SelectedItems(0).SubItems(1).Text) = "" And Val(.SelectedItems(0).SubItems(5).Text) > 0 Then
+                If .SelectedItems.Count > 0 AndAlso (Not Trim(.SelectedItems(0).SubItems(1).Text) = "" And Val(.SelectedItems(0).SubItems(5).Text) > 0) Then
                     If MainForm.RSS.IsClosed = False Then
                         MainForm.RSS.Close()
                     End If
