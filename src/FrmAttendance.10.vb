@@ -13,8 +13,8 @@ Partial Public Class FrmAttendance
             dig.Filter = "(*.xlsx)|*.xlsx|(*.xls)|*.xls"
             If dig.ShowDialog = Windows.Forms.DialogResult.OK Then
                 SheetPath = dig.FileName
-                dig.Dispose()
             End If
+            dig.Dispose()
 
             ' A cancelled dialog leaves SheetPath empty, so nothing is written.
             If Trim(SheetPath) = "" Then MsgBox("InValid File") : Exit Sub
@@ -22,7 +22,11 @@ Partial Public Class FrmAttendance
             ' grid as shown.
             C1FlexGrid1.SaveExcel(SheetPath, "Attandence", FileFlags.IncludeFixedCells)
             Dim ObjExcel As Object
-            ObjExcel = CreateObject("Excel.Application", )
+            Try
+                ObjExcel = CreateObject("Excel.Application", )
+            Catch ex As Exception
+                ObjExcel = Nothing
+            End Try
             If ObjExcel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical) : Exit Sub
             End If
