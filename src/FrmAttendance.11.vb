@@ -146,6 +146,7 @@ Partial Public Class FrmAttendance
                         .Item(.Row, 19) = "LateDays 0.5" : LateDays += 0.5
                     End If
                 End While
+                tReader.Close()
                 ' The total is flipped to a negative pay cut, so 20 + 40 shows as "LateLess -60".
                 DFlexLate *= -1
             End If
