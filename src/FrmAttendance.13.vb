@@ -160,7 +160,7 @@ Partial Public Class FrmAttendance
                         If AllStaff = False Then
                             StrStr = StrStr & " where MCode=" & Val(strmcode) & ""
                         End If
-                        StrStr = StrStr & " group by M.AttnCode,M.Departmentcode,M.Oper_Code,M.DesignationCode,M.OperName,mcode Order by Branch,Department,OperName,mcode,Adate,rno "
+                        StrStr = StrStr & " group by M.AttnCode,M.Departmentcode,M.Oper_Code,M.DesignationCode,M.OperName,mcode Order by Branch,Department,OperName,mcode,rno,Adate "
                     End If
                 End If
             End If
