@@ -219,7 +219,7 @@ Partial Public Class FrmAttendance
                     MsfAttnd.Item(MsfAttnd.Row, 8) = Format(RsLate("LIn"), "HH:mm")
                 End If
                 If Not Val(RsLate("LunchTime") & "") = 0 Then
-                    MsfAttnd.Item(MsfAttnd.Row, 9) = CStr(Val(RsLate("LunchTime")) \ 60) & "." & CStr(Val(RsLate("LunchTime")) Mod 60)
+                    MsfAttnd.Item(MsfAttnd.Row, 9) = CStr(Val(RsLate("LunchTime")) \ 60) & "." & Format(Val(RsLate("LunchTime")) Mod 60, "00")
                 End If
                 If Not RsLate("OutTime") Is DBNull.Value Then
                     MsfAttnd.Item(MsfAttnd.Row, 10) = Format(RsLate("OutTime"), "HH:mm")
