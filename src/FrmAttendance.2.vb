@@ -67,7 +67,7 @@ Partial Public Class FrmAttendance
         ' list of active branches sorted by name.
         CboBranch = FillComboBox(CboBranch, IIf(Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) = 0, "select Branch Name,BranchCode Code from Branch where isnull(active,'')<>'N' " & _
          "order by Branch", "select Branch Name,BranchCode Code,1 Rno from Branch where isnull(active,'')<>'N' and branchcode in(" & Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) & ") union " & _
-         "select Branch Name,BranchCode Code,1 Rno from Branch where isnull(active,'')<>'N' and branchcode not in(" & Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) & ") order by rno"), MainCon, "ALL")
+         "select Branch Name,BranchCode Code,2 Rno from Branch where isnull(active,'')<>'N' and branchcode not in(" & Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) & ") order by rno"), MainCon, "ALL")
         ' With no branches the form exits here, and SkTimer is never started.
         If CboBranch.Items.Count > 0 Then CboBranch.Text = CboBranch.Items(0) Else MsgBox("Branch Name Empty") : CboBranch.Focus() : Exit Sub
         SkTimer.Enabled = True
@@ -128,7 +128,7 @@ Partial Public Class FrmAttendance
                     ' The check comes after the optional separator. A page closes once it passes
                     ' 50 lines, which puts the closing underline at about y = 1020.
                     If LineCount > 50 Then
-                        Currow = i
+                        Currow = i + 1
                         e.Graphics.DrawString(strUnderLineStr, TxtAmount.Font, Brushes.Black, 0, LineCount * 20)
                         e.HasMorePages = True
                         Exit Sub
