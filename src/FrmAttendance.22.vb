@@ -41,8 +41,8 @@ Partial Public Class FrmAttendance
 
             If SaveFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 FileName = SaveFileDialog1.FileName
-                SaveFileDialog1.Dispose()
             End If
+            SaveFileDialog1.Dispose()
 
             ' Cancelling the dialog leaves FileName empty, so this stops before anything is saved.
             If Trim(FileName) = "" Then MsgBox("InValid File") : Exit Sub
@@ -53,7 +53,11 @@ Partial Public Class FrmAttendance
 
             Dim excelFile As Object
 
-            excelFile = CreateObject("Excel.Application")
+            Try
+                excelFile = CreateObject("Excel.Application")
+            Catch ex As Exception
+                excelFile = Nothing
+            End Try
 
             If excelFile Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. " & _
