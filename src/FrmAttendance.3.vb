@@ -139,7 +139,8 @@ Partial Public Class FrmAttendance
             StrStr = "select (case when E.Gender='Female' " &
                                                     IIf(ChkFemaleTime.Checked, " and convert(datetime,LTrim(Right(CONVERT(VARCHAR(20), max(OutTime), 100),7)))>'1900-01-01 21:55:00.000' ", "") &
                                                     " then 1 when E.Gender='Male' and convert(datetime,LTrim(Right(CONVERT(VARCHAR(20), max(OutTime), 100),7)))>'1900-01-01 22:27:00.000' then 1 else 0 end) Extra,ADate,E.Employeename MName,E.Designation,(select CompanySName from " & TimeSoftServer & ".etimetracklite1.dbo.companies where companyid=e.companyid)Branch,MCode" _
-                    & ",MAX(InTime) InTime,MAX(LOut) LOut,MAX(LIn) LIn,MAX(OutTime) OutTime into SKAttndNew" & Node_Id _
+                    & ",MAX(InTime) InTime,MAX(LOut) LOut,MAX(LIn) LIn,MAX(OutTime) OutTime" _
+                    & ",cast(null as datetime) FInTimes,cast(null as datetime) FOutTimes,cast(null as datetime) SInTimes,cast(null as datetime) SOutTimes into SKAttndNew" & Node_Id _
                     & " from SKAttnd" & Node_Id & " S inner join " & TimeSoftServer & ".etimetracklite1.dbo.Employees E "
             StrStr = StrStr & " on E.Employeecode=mcode where ISNULL(designation,'')<>'' "
             StrStr = StrStr & " group by E.Gender,Mcode,ADate,E.Employeename,E.Designation,e.companyid "
@@ -254,8 +255,8 @@ Partial Public Class FrmAttendance
 
             If Trim(UCase(compcode)) = "ANNAI" Or Trim(UCase(compcode)) = "ANNA0" Or Trim(UCase(compcode)) = "KOVIL" Or Trim(UCase(compcode)) = "HOANN" Then
                StrStr = "update attndchk" & Trim(Node_Id) & " set coun=1 " _
-                        & "where Fitime between '1900-01-01 09:00:00.000' " _
-                        & "and '1900-01-01 10:01:00.000' and fotime >='1900-01-01 18:00:00.000' and isnull(coun,0)=0"
+                        & "where Fitime <= '1900-01-01 10:01:00.000' " _
+                        & "and fotime >='1900-01-01 18:00:00.000' and isnull(coun,0)=0"
             Else
                StrStr = "update attndchk" & Trim(Node_Id) & " set coun=1" _
                         & " from attndchk" & Trim(Node_Id) & " A,Operator B" _
@@ -272,8 +273,8 @@ Partial Public Class FrmAttendance
 
             If Trim(UCase(compcode)) = "ANNAI" Or Trim(UCase(compcode)) = "ANNA0" Or Trim(UCase(compcode)) = "KOVIL" Or Trim(UCase(compcode)) = "HOANN" Then
                StrStr = "update attndchk" & Trim(Node_Id) & " set coun=1 " _
-                         & "where Fitime between '1900-01-01 09:00:00.000' " _
-                         & "and '1900-01-01 10:01:00.000' and Sotime >='1900-01-01 18:00:00.000' and isnull(coun,0)=0"
+                         & "where Fitime <= '1900-01-01 10:01:00.000' " _
+                         & "and Sotime >='1900-01-01 18:00:00.000' and isnull(coun,0)=0"
             Else
                StrStr = "update attndchk" & Trim(Node_Id) & " set coun=1" _
                         & " from attndchk" & Trim(Node_Id) & " A,Operator B" _
@@ -290,8 +291,8 @@ Partial Public Class FrmAttendance
 
             If Trim(UCase(compcode)) = "ANNAI" Or Trim(UCase(compcode)) = "ANNA0" Or Trim(UCase(compcode)) = "KOVIL" Or Trim(UCase(compcode)) = "HOANN" Then
                StrStr = "update attndchk" & Trim(Node_Id) & " set coun=1 " _
-                         & "where Sitime between '1900-01-01 09:00:00.000' " _
-                         & "and '1900-01-01 10:01:00.000' and fotime >='1900-01-01 18:00:00.000' and isnull(coun,0)=0"
+                         & "where Sitime <= '1900-01-01 10:01:00.000' " _
+                         & "and fotime >='1900-01-01 18:00:00.000' and isnull(coun,0)=0"
             Else
                StrStr = "update attndchk" & Trim(Node_Id) & " set coun=1" _
                         & " from attndchk" & Trim(Node_Id) & " A,Operator B" _
@@ -308,8 +309,8 @@ Partial Public Class FrmAttendance
 
             If Trim(UCase(compcode)) = "ANNAI" Or Trim(UCase(compcode)) = "ANNA0" Or Trim(UCase(compcode)) = "KOVIL" Or Trim(UCase(compcode)) = "HOANN" Then
                StrStr = "update attndchk" & Trim(Node_Id) & " set coun=1 " _
-                        & "where Sitime between '1900-01-01 09:00:00.000' " _
-                        & "and '1900-01-01 10:01:00.000' and Sotime >='1900-01-01 18:00:00.000' and isnull(coun,0)=0"
+                        & "where Sitime <= '1900-01-01 10:01:00.000' " _
+                        & "and Sotime >='1900-01-01 18:00:00.000' and isnull(coun,0)=0"
             Else
                StrStr = "update attndchk" & Trim(Node_Id) & " set coun=1" _
                         & " from attndchk" & Trim(Node_Id) & " A,Operator B" _
@@ -326,8 +327,8 @@ Partial Public Class FrmAttendance
 
             If Trim(UCase(compcode)) = "ANNAI" Or Trim(UCase(compcode)) = "ANNA0" Or Trim(UCase(compcode)) = "KOVIL" Or Trim(UCase(compcode)) = "HOANN" Then
                StrStr = "update attndchk" & Trim(Node_Id) & " set coun=.5 " _
-                         & "where Fitime between '1900-01-01 09:00:00.000' " _
-                         & "and '1900-01-01 10:01:00.000' and fotime<'1900-01-01 18:00:00.000' and isnull(coun,0)=0"
+                         & "where Fitime <= '1900-01-01 10:01:00.000' " _
+                         & "and fotime<'1900-01-01 18:00:00.000' and isnull(coun,0)=0"
             Else
                StrStr = "update attndchk" & Trim(Node_Id) & " set coun=.5" _
                         & " from attndchk" & Trim(Node_Id) & " A,Operator B" _
@@ -344,8 +345,8 @@ Partial Public Class FrmAttendance
 
             If Trim(UCase(compcode)) = "ANNAI" Or Trim(UCase(compcode)) = "ANNA0" Or Trim(UCase(compcode)) = "KOVIL" Or Trim(UCase(compcode)) = "HOANN" Then
                StrStr = "update attndchk" & Trim(Node_Id) & " set coun=.5 " _
-                         & "where Fitime between '1900-01-01 09:00:00.000' " _
-                         & "and '1900-01-01 10:01:00.000' and sotime<'1900-01-01 18:00:00.000' and isnull(coun,0)=0"
+                         & "where Fitime <= '1900-01-01 10:01:00.000' " _
+                         & "and sotime<'1900-01-01 18:00:00.000' and isnull(coun,0)=0"
             Else
                StrStr = "update attndchk" & Trim(Node_Id) & " set coun=.5" _
                         & " from attndchk" & Trim(Node_Id) & " A,Operator B" _
@@ -363,8 +364,8 @@ Partial Public Class FrmAttendance
             If Trim(UCase(compcode)) = "ANNAI" Or Trim(UCase(compcode)) = "ANNA0" Or Trim(UCase(compcode)) = "KOVIL" Or Trim(UCase(compcode)) = "HOANN" Then
 
                StrStr = "update attndchk" & Trim(Node_Id) & " set coun=.5 " _
-                         & "where Sitime between '1900-01-01 09:00:00.000' " _
-                         & "and '1900-01-01 10:01:00.000' and fotime<'1900-01-01 18:00:00.000' and isnull(coun,0)=0"
+                         & "where Sitime <= '1900-01-01 10:01:00.000' " _
+                         & "and fotime<'1900-01-01 18:00:00.000' and isnull(coun,0)=0"
             Else
                StrStr = "update attndchk" & Trim(Node_Id) & " set coun=.5" _
                         & " from attndchk" & Trim(Node_Id) & " A,Operator B" _
@@ -381,8 +382,8 @@ Partial Public Class FrmAttendance
 
             If Trim(UCase(compcode)) = "ANNAI" Or Trim(UCase(compcode)) = "ANNA0" Or Trim(UCase(compcode)) = "KOVIL" Or Trim(UCase(compcode)) = "HOANN" Then
                StrStr = "update attndchk" & Trim(Node_Id) & " set coun=.5 " _
-                         & "where Sitime between '1900-01-01 09:00:00.000' " _
-                         & "and '1900-01-01 10:01:00.000' and sotime<'1900-01-01 18:00:00.000' and isnull(coun,0)=0"
+                         & "where Sitime <= '1900-01-01 10:01:00.000' " _
+                         & "and sotime<'1900-01-01 18:00:00.000' and isnull(coun,0)=0"
             Else
                StrStr = "update attndchk" & Trim(Node_Id) & " set coun=.5" _
                         & " from attndchk" & Trim(Node_Id) & " A,Operator B" _
@@ -500,7 +501,7 @@ Partial Public Class FrmAttendance
             If Trim(UCase(compcode)) = "ANNAI" Or Trim(UCase(compcode)) = "ANNA0" Or Trim(UCase(compcode)) = "KOVIL" Or Trim(UCase(compcode)) = "HOANN" Then
 
             StrStr = "Select Null Department,ADate,M.Designation,(select CompanySName from " & TimeSoftServer & ".etimetracklite1.dbo.companies where companyid=M.companyid)Branch" _
-            & ",(Select count(*) from Skattnd1" & Node_Id & " where datepart(weekday,TmpAdate)=m.categoryid and isnull(TmpADate,'')<>'') WeekOff" _
+            & ",(Select count(*) from Skattnd1" & Node_Id & " where datepart(weekday,TmpAdate)=m.categoryid and isnull(TmpADate,'')<>'' and TmpAdate=ADate) WeekOff" _
             & ",datediff(""D"",'" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "','" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "')+1 as NoDays, M.Employeecode MCode,M.EmployeeName MName," _
                   & "sum(coun) as [Nos],sum(Extra) as [Extra],sum(counts) as [Counts] " _
                  & " into SKAttndAbsendLists" & Trim(Node_Id) & " from " & TimeSoftServer & ".etimetracklite1.dbo.employees as M " _
@@ -607,6 +608,7 @@ Partial Public Class FrmAttendance
                LblResult.Text = "No Of Records " & R
                LblResult.Refresh()
             Loop
+            RecSetAttnd.Close()
             If Con.State <> 0 Then
                Con.Close()
             End If
