@@ -26,7 +26,7 @@ Partial Public Class FrmAttendance : Inherits System.Windows.Forms.Form
             R = 0
             SKCLEAR("SKAttndAbs" + Node_Id, MainCon)
             SKCREATE("Select cast ('" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' as smalldatetime) TmpDate," + _
-            "Adate,(case when Adate='" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' then 'Present' when datepart(weekday,'" & Format(DtpFrDate.Value, "") & "')=m.mweek_off then 'WeekOff' " + _
+            "Adate,(case when Adate='" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' then 'Present' when datepart(weekday,'" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "')=m.mweek_off then 'WeekOff' " + _
             "else 'Absent' end) Status, [M].[Mcode],[M].[MName],[M].[MDept],[M].[MDesg] " + _
             "into SKAttndAbs" + Node_Id + " from [MATTD] as M  " + _
             "left join (select Adate,MCode from [Attnd] where Adate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and ainout='I' " & IIf(Trim(strmcode) = "", "", " and mcode in(" + strmcode + ")") & " group by MCode,Adate" + _
@@ -37,7 +37,7 @@ Partial Public Class FrmAttendance : Inherits System.Windows.Forms.Form
             Do While DtpTmpDate.Value <= DtpToDate.Value
                 SKCREATE("insert into  SKAttndAbs" + Node_Id + _
                 " Select '" & Format(DtpTmpDate.Value, "dd/MMM/yyyy") & "' TmpDate," + _
-            "Adate,(case when Adate='" & Format(DtpTmpDate.Value, "dd/MMM/yyyy") & "' then 'Present' when datepart(weekday,'" & Format(DtpTmpDate.Value, "") & "')=m.mweek_off then 'WeekOff' " + _
+            "Adate,(case when Adate='" & Format(DtpTmpDate.Value, "dd/MMM/yyyy") & "' then 'Present' when datepart(weekday,'" & Format(DtpTmpDate.Value, "dd/MMM/yyyy") & "')=m.mweek_off then 'WeekOff' " + _
             "else 'Absent' end) Status, [M].[Mcode],[M].[MName],[M].[MDept],[M].[MDesg] " + _
             "from [MATTD] as M  " + _
              "left join (select Adate,MCode from [Attnd] where Adate between '" & Format(DtpTmpDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpTmpDate.Value, "dd/MMM/yyyy") & "' and ainout='I' " & IIf(Trim(strmcode) = "", "", " and mcode in(" + strmcode + ")") & " group by MCode,Adate" + _
