@@ -40,8 +40,8 @@ Partial Public Class FrmAttendance
             R = 0
             SKCLEAR("SKAttndWeek" & Node_Id, MainCon)
             SKCREATE("Select cast ('" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' as smalldatetime) TmpDate,Adate," _
-                         & "(case when Adate='" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and datepart(weekday,'" & Format(DtpFrDate.Value) & "')=m.mweek_off then 'Present' " _
-                         & "when datepart(weekday,'" & Format(DtpFrDate.Value) & "')=m.mweek_off then 'WeekOff' else 'Absent' end) Status," _
+                         & "(case when Adate='" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and datepart(weekday,'" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "')=m.mweek_off then 'Present' " _
+                         & "when datepart(weekday,'" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "')=m.mweek_off then 'WeekOff' else 'Absent' end) Status," _
                          & " [M].[Mcode],[M].[MName],[M].[MDept],[M].[MDesg] into SKAttndWeek" & Node_Id & " from [MATTD] as M " _
                          & " left join (select Adate,MCode from [Attnd] where Adate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "'" _
                          & " and '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and ainout='I' " & IIf(Trim(strmcode) = "", "", " and mcode in(" & strmcode & ")") & " group by MCode,Adate)" _
@@ -50,8 +50,8 @@ Partial Public Class FrmAttendance
             Do While (DtpTmpDate.Value <= DtpToDate.Value)
 
                 SKCREATE("insert into  SKAttndWeek" & Node_Id & " Select '" & Format(DtpTmpDate.Value, "dd/MMM/yyyy") & "' TmpDate,Adate," _
-                            & "(case when Adate='" & Format(DtpTmpDate.Value, "dd/MMM/yyyy") & "' and datepart(weekday,'" & Format(DtpTmpDate.Value) & "')=m.mweek_off then 'Present' " _
-                            & "when datepart(weekday,'" & Format(DtpTmpDate.Value) & "')=m.mweek_off then 'WeekOff' else 'Absent' end) Status," _
+                            & "(case when Adate='" & Format(DtpTmpDate.Value, "dd/MMM/yyyy") & "' and datepart(weekday,'" & Format(DtpTmpDate.Value, "dd/MMM/yyyy") & "')=m.mweek_off then 'Present' " _
+                            & "when datepart(weekday,'" & Format(DtpTmpDate.Value, "dd/MMM/yyyy") & "')=m.mweek_off then 'WeekOff' else 'Absent' end) Status," _
                             & " [M].[Mcode],[M].[MName],[M].[MDept],[M].[MDesg] from [MATTD] as M " _
                             & " left join (select Adate,MCode from [Attnd] where Adate between '" & Format(DtpTmpDate.Value, "dd/MMM/yyyy") & "'" _
                             & " and '" & Format(DtpTmpDate.Value, "dd/MMM/yyyy") & "' and ainout='I' " & IIf(Trim(strmcode) = "", "", " and mcode in(" & strmcode & ")") & " group by MCode,Adate)" _
@@ -151,7 +151,7 @@ Partial Public Class FrmAttendance
                             & "when datepart(weekday,'" & Format(DtpTmpDate.Value, "dd/MMM/yyyy") & "')=m.weekoff then 'WeekOff' else 'Absent' end) Status," _
                             & " [M].[Oper_code] Mcode,[M].[OperName] MName,(select top 1 Department from Department where Departmentcode=M.Departmentcode) [MDept],(select top 1 Department from Department where Designationcode=M.Designationcode) [MDesg] from [Operator] as M " _
                             & " left join (select Adate,Oper_Code from [StaffAttnd] where isnull(de,'')<>'Y' AND Adate between '" & Format(DtpTmpDate.Value, "dd/MMM/yyyy") & "'" _
-                            & " and '" & Format(DtpTmpDate.Value, "dd/MMM/yyyy") & "' and ainout='I' " & IIf(Trim(strmcode) = "", "", " and Oper_code in(" & strmcode & ")") & " group by Oper_Code,Adate)" _
+                            & " and '" & Format(DtpTmpDate.Value, "dd/MMM/yyyy") & "' " & IIf(Trim(strmcode) = "", "", " and Oper_code in(" & strmcode & ")") & " group by Oper_Code,Adate)" _
                             & " As A on A.Oper_code=M.Oper_code " & IIf(Trim(strmcode) = "", "", " where m.Oper_code in(" & strmcode & ")") & " group by WeekOff,M.Oper_code,OperName,Adate,departmentcode,designationcode,AttnCode order by Mname", MainCon)
                 DtpTmpDate.Value = DateAdd(DateInterval.Day, 1, DtpTmpDate.Value)
             Loop
@@ -202,9 +202,9 @@ Partial Public Class FrmAttendance
                 If dR("Design") IsNot DBNull.Value Then .Item(.Row, 2) = Trim(dR("Design"))
                 .Item(.Row, 3) = "WeekOff"
                 If dR("Status") IsNot DBNull.Value Then .Item(.Row, 4) = Trim(dR("Status"))
+                R = R + 1
                 LblResult.Text = "No Of Records " & R
                 LblResult.Refresh()
-                R = R + 1
             Loop
 
             If Con.State Then Con.Close()
