@@ -70,28 +70,28 @@ Partial Public Class FrmAttendance
             StrStr = "update attndchk" & Trim(Node_Id) & " set coun=0"
             If SKCREATE(StrStr, MainCon) = False Then MsgBox("Generate Error") : Exit Sub
 
-            StrStr = "update attndchk" & Trim(Node_Id) & " set coun=1 where Fitime between '1900-01-01 09:00:00.000' and '1900-01-01 10:01:00.000' and fotime >='1900-01-01 18:00:00.000' and isnull(coun,0)=0"
+            StrStr = "update attndchk" & Trim(Node_Id) & " set coun=1 where Fitime <= '1900-01-01 10:01:00.000' and fotime >='1900-01-01 18:00:00.000' and isnull(coun,0)=0"
             If SKCREATE(StrStr, MainCon) = False Then MsgBox("Generate Error") : Exit Sub
 
-            StrStr = "update attndchk" & Trim(Node_Id) & " set coun=1 where Fitime between '1900-01-01 09:00:00.000' and '1900-01-01 10:01:00.000' and Sotime >='1900-01-01 18:00:00.000' and isnull(coun,0)=0"
+            StrStr = "update attndchk" & Trim(Node_Id) & " set coun=1 where Fitime <= '1900-01-01 10:01:00.000' and Sotime >='1900-01-01 18:00:00.000' and isnull(coun,0)=0"
             If SKCREATE(StrStr, MainCon) = False Then MsgBox("Generate Error") : Exit Sub
 
-            StrStr = "update attndchk" & Trim(Node_Id) & " set coun=1 where Sitime between '1900-01-01 09:00:00.000' and '1900-01-01 10:01:00.000' and fotime >='1900-01-01 18:00:00.000' and isnull(coun,0)=0"
+            StrStr = "update attndchk" & Trim(Node_Id) & " set coun=1 where Sitime <= '1900-01-01 10:01:00.000' and fotime >='1900-01-01 18:00:00.000' and isnull(coun,0)=0"
             If SKCREATE(StrStr, MainCon) = False Then MsgBox("Generate Error") : Exit Sub
 
-            StrStr = "update attndchk" & Trim(Node_Id) & " set coun=1 where Sitime between '1900-01-01 09:00:00.000' and '1900-01-01 10:01:00.000' and Sotime >='1900-01-01 18:00:00.000' and isnull(coun,0)=0"
+            StrStr = "update attndchk" & Trim(Node_Id) & " set coun=1 where Sitime <= '1900-01-01 10:01:00.000' and Sotime >='1900-01-01 18:00:00.000' and isnull(coun,0)=0"
             If SKCREATE(StrStr, MainCon) = False Then MsgBox("Generate Error") : Exit Sub
 
-            StrStr = "update attndchk" & Trim(Node_Id) & " set coun=.5 where Fitime between '1900-01-01 09:00:00.000' and '1900-01-01 10:01:00.000' and fotime<'1900-01-01 18:00:00.000' and isnull(coun,0)=0"
+            StrStr = "update attndchk" & Trim(Node_Id) & " set coun=.5 where Fitime <= '1900-01-01 10:01:00.000' and fotime<'1900-01-01 18:00:00.000' and isnull(coun,0)=0"
             If SKCREATE(StrStr, MainCon) = False Then MsgBox("Generate Error") : Exit Sub
 
-            StrStr = "update attndchk" & Trim(Node_Id) & " set coun=.5 where Fitime between '1900-01-01 09:00:00.000' and '1900-01-01 10:01:00.000' and sotime<'1900-01-01 18:00:00.000' and isnull(coun,0)=0"
+            StrStr = "update attndchk" & Trim(Node_Id) & " set coun=.5 where Fitime <= '1900-01-01 10:01:00.000' and sotime<'1900-01-01 18:00:00.000' and isnull(coun,0)=0"
             If SKCREATE(StrStr, MainCon) = False Then MsgBox("Generate Error") : Exit Sub
 
-            StrStr = "update attndchk" & Trim(Node_Id) & " set coun=.5 where Sitime between '1900-01-01 09:00:00.000' and '1900-01-01 10:01:00.000' and fotime<'1900-01-01 18:00:00.000' and isnull(coun,0)=0"
+            StrStr = "update attndchk" & Trim(Node_Id) & " set coun=.5 where Sitime <= '1900-01-01 10:01:00.000' and fotime<'1900-01-01 18:00:00.000' and isnull(coun,0)=0"
             If SKCREATE(StrStr, MainCon) = False Then MsgBox("Generate Error") : Exit Sub
 
-            StrStr = "update attndchk" & Trim(Node_Id) & " set coun=.5 where Sitime between '1900-01-01 09:00:00.000' and '1900-01-01 10:01:00.000' and sotime<'1900-01-01 18:00:00.000' and isnull(coun,0)=0"
+            StrStr = "update attndchk" & Trim(Node_Id) & " set coun=.5 where Sitime <= '1900-01-01 10:01:00.000' and sotime<'1900-01-01 18:00:00.000' and isnull(coun,0)=0"
             If SKCREATE(StrStr, MainCon) = False Then MsgBox("Generate Error") : Exit Sub
 
             StrStr = "update attndchk" & Trim(Node_Id) & " set coun=.5 where Fitime > '1900-01-01 10:01:00.000' and fotime<'1900-01-01 18:00:00.000' and isnull(coun,0)=0"
