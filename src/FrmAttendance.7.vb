@@ -36,7 +36,7 @@ Partial Public Class FrmAttendance
             StrStr = "Select (Select count(*) from Skattnd" & Node_Id & " where datepart(weekday,TmpAdate)=m.mweek_off and isnull(TmpADate,'')<>'') WeekOff," & _
                     "datediff(" & Chr(34) & "D" & Chr(34) & ",'" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "','" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "')+1 as NoDays, [M].[Mcode],[M].[MName],Count([ADate]) as [Nos] from [MATTD] as M " & _
                     " left join (select Adate,MCode from [Attnd] where Adate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and ainout='I' " & IIf(Trim(strmcode) = "", "", " and mcode in(" & strmcode & ")") & " group by MCode,Adate) As A on A.Mcode=M.Mcode where " & _
-                     " M.Mcode not in(" & Trim(mdbpath) & ") " & IIf(Trim(strmcode) = "", "", " and m.mcode in(" & strmcode & ")") & " group by MWeek_Off,M.Mcode,MName "
+                     IIf(Trim(mdbpath) = "", " 1=1 ", " M.Mcode not in(" & Trim(mdbpath) & ") ") & IIf(Trim(strmcode) = "", "", " and m.mcode in(" & strmcode & ")") & " group by MWeek_Off,M.Mcode,MName "
 
             If RadioCode.Checked = True Then
                 ' Casting gives numeric order, 2 before 10, and needs every Mcode to be numeric.
@@ -64,6 +64,7 @@ Partial Public Class FrmAttendance
                 .Item(.Row, 5) = Val(.Item(.Row, 3)) - Val(Val(.Item(.Row, 2)) - Val(.Item(.Row, 4)))
                 R = R + 1
             Loop
+            IPDr.Close()
             If Con.State <> ConnectionState.Closed Then
                 Con.Close()
             End If
@@ -138,6 +139,7 @@ Partial Public Class FrmAttendance
                 If IPDr("OutTime") IsNot DBNull.Value Then .Item(.Row, 6) = Format(IPDr("OutTime"), "HH:mm")
                 R = R + 1
             Loop
+            IPDr.Close()
 
             If Con.State <> ConnectionState.Closed Then
                 Con.Close()
