@@ -32,6 +32,7 @@ Partial Public Class FrmAttendance
         End If
         Con.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & strmat & ";Jet OLEDB:Database Password=" & StrPass & ";"
         Con.Open()
+        Try
         Dt1 = New DataTable
         ' All source rows are loaded into memory here, before the target is emptied, so an
         ' unreadable file or table fails while Mattd is still intact.
@@ -249,9 +250,11 @@ Partial Public Class FrmAttendance
             SKCREATE("insert into Mattd(" & strf & ") values (" & strv & ")", MainCon)
             R = R + 1
         End While
-        ' The source connection is closed only after the last insert, because Con stays in use
-        ' until the loop ends.
+        Finally
+        ' The source connection is closed after the last insert, because Con stays in use
+        ' until the loop ends, or as soon as any step before that throws.
         If Con.State Then Con.Close()
+        End Try
         ' This line is reached only when every insert has run, so the count always equals the
         ' number of source rows.
         MsgBox(R & " Records Transfered")
