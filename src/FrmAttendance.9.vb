@@ -32,6 +32,7 @@ Partial Public Class FrmAttendance
 
         Con.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + DbName + ";Jet OLEDB:Database Password=" + Dbpassword + ";"
         Con.Open()
+        Try
 
         Dt1 = New DataTable
         Ada1 = New OleDb.OleDbDataAdapter("Select * from [Desg] ", Con)
@@ -130,9 +131,9 @@ Partial Public Class FrmAttendance
             FlValue = "'" + Replace(Trim(StrStr), "'", "''") + "'"
 
             StrStr = ""
-            ' Trim converts the date to text using the current culture, and that text is inserted
-            ' as a quoted literal.
-            If Dt1.Rows(R).Item("Adate") IsNot System.DBNull.Value Then StrStr = Trim(Dt1.Rows(R).Item("Adate"))
+            ' The date is converted to ISO 8601 text with the invariant culture, and that text is
+            ' inserted as a quoted literal.
+            If Dt1.Rows(R).Item("Adate") IsNot System.DBNull.Value Then StrStr = CDate(Dt1.Rows(R).Item("Adate")).ToString("yyyy-MM-dd\THH:mm:ss", System.Globalization.CultureInfo.InvariantCulture)
 
             FlName = FlName + ",Adate"
             FlValue = FlValue + ",'" + Replace(Trim(StrStr), "'", "''") + "'"
@@ -207,6 +208,9 @@ Partial Public Class FrmAttendance
         MsgBox(R & " Records Transfered")
         Exit Sub
 
+        Finally
+            If Con.State <> 0 Then Con.Close()
+        End Try
     End Sub
 
     Private Sub DtpFrDate_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles DtpFrDate.KeyDown
