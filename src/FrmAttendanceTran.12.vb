@@ -32,7 +32,7 @@ Partial Public Class FrmAttendanceTran
             CboDesignationOn = FillComboBox1(CboDesignationOn, "Select top 1 Designation Name,DesignationCode Code from Designation where isnull(Active,'')<>'N' and DesignationCode=(select top 1 DesignationCode from Operator where Oper_Code=" & Val(Mid(Trim(CboStaffOn.Text), InStr(Trim(CboStaffOn.Text), "`") + 1)) & ")", MainCon, "", 1)
             If CboDesignationOn.Items.Count > 0 Then CboDesignationOn.Text = CboDesignationOn.Items(0)
         End If
-        If CboDesignationOn.Items.Count < 0 Then
+        If CboDesignationOn.Items.Count = 0 Then
             CboDesignationOn = FillComboBox1(CboDesignationOn, "select DISTINCT Designation Name,DesignationCode Code from Designation where isnull(active,'')<>'N' and DesignationCode=(select Top 1 Designationcode from SalaryMaster where Cuscode=(select top 1 Cuscode From Operator where Oper_Code=" & Val(Trim(Mid(CboStaffOn.Text, InStr(Trim(CboStaffOn.Text), "`") + 1))) & ")and isnull(de,'')<>'Y' and isnull(Active,'')<>'N' order by UpDated Desc,UpTime desc) order by Designation", MainCon, "", 1)
             If CboDesignationOn.Items.Count > 0 Then
                 CboDesignationOn.Text = CboDesignationOn.Items(0)
