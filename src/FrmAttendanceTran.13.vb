@@ -61,7 +61,7 @@ Partial Public Class FrmAttendanceTran
             Ans = MsgBox("Do You Want Edit Record", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Lantalor Question?")
         End If
         If Ans = vbYes Then
-            On Error GoTo 0
+            On Error Resume Next
             CN = New SqlConnection(Conset.MainStr)
             CN.Open()
             CM = New SqlCommand("Select * from sysobjects", CN)
@@ -729,12 +729,14 @@ NEXT9:
 NEXT0:
             If Trim(Err.Description) = "" Then
                 TR.Commit()
+                CN.Close()
                 MsgBox("Attendance SAVED ", MsgBoxStyle.MsgBoxSetForeground + MsgBoxStyle.Information, "LantaLor Message")
                 CmdAdd_Click(CmdAdd, Conset.SKClick)
                 Exit Sub
             Else
                 MsgBox(Err.Description)
                 TR.Rollback()
+                CN.Close()
             End If
         End If
     End Sub
