@@ -192,7 +192,7 @@ Partial Public Class FrmAttendanceTran
                 Cno = e.KeyCode + 138
             End If
 
-            b = b + Chr(Cno)
+            If Val(Cno) > 255 Then b = b + ChrW(Cno) Else b = b + Chr(Cno)
         End If
     End Sub
 
