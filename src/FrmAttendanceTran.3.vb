@@ -44,6 +44,7 @@ Partial Public Class FrmAttendanceTran
 
             If SKCREATE(Str, MainCon) = False Then
                 MsgBox("Create Error. Kindly ReTry")
+                Scon.Dispose()
                 Exit Sub
             End If
         End If
@@ -57,8 +58,9 @@ Partial Public Class FrmAttendanceTran
             Dim EqualOp As String = Trim(CboEqual.Text)
             ' Only the characters <, > and = may reach the SQL text here; anything else is
             ' rejected.
-            If EqualOp Like "*[!<>=]*" Then
+            If EqualOp = "" OrElse EqualOp Like "*[!<>=]*" Then
                 MsgBox("Invalid Condition", MsgBoxStyle.OkOnly)
+                Scon.Dispose()
                 Exit Sub
             End If
             Str = Str & " inner join (Select Oper_Code,ADateSF,OperName,count(*) Cnt from " & RepTranDB & ".Dbo.SKAttndV" & Trim(Node_Id) & "" & _
@@ -82,6 +84,7 @@ Partial Public Class FrmAttendanceTran
         Sdr = New SqlClient.SqlDataAdapter(Str, Scon)
         Sds = New DataSet
         Sdr.Fill(Sds, "AttndTrans" & Node_Id)
+        Scon.Dispose()
         With DataGrid
             .DataSource = Nothing
             .DataSource = Sds.Tables("AttndTrans" & Node_Id)
@@ -129,8 +132,8 @@ Partial Public Class FrmAttendanceTran
             sd.Filter = "(*.xls)|*.xls"
             If sd.ShowDialog = Windows.Forms.DialogResult.OK Then
                 FileToOpen = sd.FileName
-                sd.Dispose()
             End If
+            sd.Dispose()
             If Trim(FileToOpen) = "" Then
                 MsgBox("InValid File", MsgBoxStyle.OkOnly)
                 Exit Sub
@@ -138,7 +141,11 @@ Partial Public Class FrmAttendanceTran
             ' The sheet is written before Excel is started, so the file stays on disk even if
             ' Excel cannot be opened.
             DataGrid.SaveExcel(FileToOpen, "ATTENDANCE", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-            obj = CreateObject("Excel.Application")
+            Try
+                obj = CreateObject("Excel.Application")
+            Catch ex As Exception
+                obj = Nothing
+            End Try
             If obj Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
@@ -208,7 +215,7 @@ Partial Public Class FrmAttendanceTran
         PhotoPicture1.Refresh()
         ' &H50000000 is WS_CHILD or WS_VISIBLE, which places the preview inside PhotoPicture1.
         ' hCap stays 0 if creation fails, and then no driver messages are sent.
-        hCap = capCreateCaptureWindow("Take a Camera Shot", &H50000000, 0, 0, CInt(PixelsToTwipsX(PhotoPicture1.Width)), CInt(PixelsToTwipsY(PhotoPicture1.Height)), PhotoPicture1.Handle.ToInt32, 0)
+        hCap = capCreateCaptureWindow("Take a Camera Shot", &H50000000, 0, 0, PhotoPicture1.Width, PhotoPicture1.Height, PhotoPicture1.Handle.ToInt32, 0)
         If (hCap <> 0) Then
             'coonect capture window a driver 
             SendMessage(hCap, 1034, 0, 0)
@@ -225,6 +232,8 @@ Partial Public Class FrmAttendanceTran
 
         'Disconnect capture driver 
         bOK = SendMessage(hCap, 1035, 0, 0)
+        'Destroy the capture window 
+        SendMessage(hCap, &H10, 0, 0)
         PhotoPicture.Visible = True
         PhotoPicture1.Visible = False
         PhotoPicture.Refresh()
@@ -295,7 +304,7 @@ Partial Public Class FrmAttendanceTran
     End Sub
 
     Private Sub CmdAdd_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdAdd.LostFocus
-        SKimage(CmdAdd, 1)
+        SKimage(CmdAdd, 0)
         SKimage(CmdSave, 0)
         SKimage(CmdExit, 0)
         SKimage(CmdEdit, 0)
@@ -325,8 +334,8 @@ Partial Public Class FrmAttendanceTran
     Private Sub CmdEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdEdit.Click
         SKimage(CmdAdd, 0)
         SKimage(CmdSave, 0)
-        SKimage(CmdExit, 1)
-        SKimage(CmdEdit, 0)
+        SKimage(CmdExit, 0)
+        SKimage(CmdEdit, 1)
         SKimage(CmdDelete, 0)
         SKimage(CmdView, 0)
         SKimage(cmdPwdClear, 0)
