@@ -169,10 +169,12 @@ ErrDetect:
             If Trim(Err.Description) <> "" Then
                 MsgBox(Err.Description, MsgBoxStyle.OkOnly)
                 If TRANS IsNot Nothing AndAlso TRANS.Connection IsNot Nothing Then TRANS.Rollback()
+                If AcMainCon IsNot Nothing Then AcMainCon.Close()
                 Exit Sub
             End If
 SKIP:
             TRANS.Commit()
+            AcMainCon.Close()
             MsgBox("Attendance SAVED ", MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "LantaLor Message")
             CmdAdd_Click(CmdAdd, SKClick)
         Else
