@@ -88,6 +88,7 @@ Partial Public Class FrmAttendanceTran
                     If Rs.Read Then
                         DtpDate.Value = Format(Rs("Dates"), "dd/MMM/yyyy hh:mm tt")
                     End If
+                    Rs.Close()
                 End If
                 DtpDate.Focus()
             Else
@@ -146,10 +147,12 @@ Partial Public Class FrmAttendanceTran
                 ' If the code matches no Operator row, the handler exits here, so focus stays on
                 ' the staff box and the address list is left unchanged.
                 If MainForm.RSS.Read = False Then
+                    MainForm.RSS.Close()
                     MsgBox("Operator Name Invalid")
                     CboStaff1.Focus()
                     Exit Sub
                 End If
+                MainForm.RSS.Close()
 
                 ' A staff member counts as fixed-salary only if their linked SalaryMaster row is
                 ' not deleted, not inactive and has Fixed set to 'Y'.
@@ -269,6 +272,7 @@ Partial Public Class FrmAttendanceTran
 
                         R = R + 1
                     End While
+                    MainForm.RSS.Close()
                     ' R counts the matched Customer rows. Zero means the operator's Cuscode has no
                     ' customer record.
                     If R = 0 Then
