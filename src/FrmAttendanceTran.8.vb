@@ -164,7 +164,7 @@ Partial Public Class FrmAttendanceTran
                 .Item(.Row, 5) = Val(Trim(rs1!Code & ""))
                 .Item(.Row, 6) = Val(Trim(rs1!DesignationCode & ""))
             Loop
-            .Row = 2
+            If .Rows.Count > 1 Then .Row = 1
             .Focus()
         End With
     End Sub
