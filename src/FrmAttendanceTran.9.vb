@@ -41,7 +41,7 @@ Partial Public Class FrmAttendanceTran
                 ' With any other EntMode ans stays empty and nothing is saved.
                 If EntMode = 1 Then ans = MsgBox("Do You Want Add Record", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Lantalor Question?")
                 If EntMode = 2 Then ans = MsgBox("Do You Want Edit Record", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Lantalor Question?")
-                If ans = vbYes Then
+                If Val(ans) = vbYes Then
                     ' Any runtime error from here on jumps to label 1, where the transaction is
                     ' rolled back, so either every row of the grid is saved or none is.
                     On Error GoTo 1
@@ -169,9 +169,13 @@ Partial Public Class FrmAttendanceTran
                     ' Err.Description is only non-empty when an error jumped here; on a clean pass
                     ' the loop falls through and the commit runs.
                     If Trim(Err.Description) <> "" Then
-                        MsgBox(Err.Description) : trnx.Rollback() : Exit Sub
+                        MsgBox(Err.Description)
+                        If trnx IsNot Nothing Then trnx.Rollback()
+                        If con IsNot Nothing Then con.Close()
+                        Exit Sub
                     End If
                     trnx.Commit()
+                    con.Close()
                     MsgBox("Attendance SAVED ", MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "LantaLor Message")
                     CmdAdd_Click(CmdAdd, SKClick)
                     MsfBulk.Visible = False
@@ -202,7 +206,7 @@ Partial Public Class FrmAttendanceTran
                         ' A filled out time ends the row; the cursor moves to the next row's
                         ' in-time column.
                         .Item(.Row, 4) = DtpOutTime.Text
-                        .Row = .Row + 1
+                        If .Row < .Rows.Count - 1 Then .Row = .Row + 1
                         .Col = 3
                         MsfBulk.Focus()
                         DtpInTime.Focus()
