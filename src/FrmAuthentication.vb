@@ -29,6 +29,7 @@ Public Class FrmAuthentication
         DbAdp = New SqlDataAdapter(SqlQ, ConB)
         DbDs = New DataSet
         DbAdp.Fill(DbDs, "SKAuth" & Node_Id)
+        ConB.Dispose()
         With DataProduct
             With .ColumnHeadersDefaultCellStyle
                 .Alignment = DataGridViewContentAlignment.TopLeft
@@ -61,6 +62,7 @@ Public Class FrmAuthentication
 
     Private Sub DataProduct_KeyDown(sender As Object, e As KeyEventArgs) Handles DataProduct.KeyDown
         With DataProduct
+            If .CurrentRow Is Nothing Then Exit Sub
             If e.KeyCode = Keys.Y Then
                 Dim Rowindex, colindex As Integer
                 Rowindex = .CurrentRow.Index
