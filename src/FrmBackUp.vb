@@ -135,6 +135,7 @@ Partial Public Class FrmBackUp
             Next
             .Focus()
         End With
+        SqlCon.Close()
 
         If r = 0 Then
             MsgBox("There is No Such Database in the Name of " & Trim(compcode), MsgBoxStyle.Critical, "SKSUN")
@@ -230,6 +231,7 @@ Partial Public Class FrmBackUp
             Next
             .Focus()
         End With
+        SqlCon.Close()
 
         If r = 0 Then
             MsgBox("There is No Such Database in the Name of " & Trim(compcode), MsgBoxStyle.Critical, "SKSUN")
@@ -430,6 +432,7 @@ Partial Public Class FrmBackUp
                     ' The recovery change runs from a master connection. SIMPLE lets the inactive
                     ' log be released, so the shrink below can reduce the file.
                     CQuery = SKDATA("ALTER DATABASE [" & Replace(Trim(.Items.Item(i).SubItems(0).Text), "]", "]]") & "] SET RECOVERY SIMPLE WITH NO_WAIT", CreatCon)
+                    CreatCon.Close()
                     ' SKConnection opens a connection in the target database itself, which the
                     ' sysfiles queries and DBCC SHRINKFILE need.
                     CreatCon = SKConnection(Trim(.Items.Item(i).SubItems(0).Text))
@@ -465,6 +468,7 @@ Partial Public Class FrmBackUp
                     End If
                     CreatCon.ConnectionString = MastStr
                     CreatCon.Open()
+                    CreatCon.Close()
                 End If
             Next
         End With
@@ -515,6 +519,7 @@ Partial Public Class FrmBackUp
                     CreatCon.Open()
                     ' Same SIMPLE, shrink log, FULL sequence as in cmdLogFileClear.
                     CQuery = SKDATA("ALTER DATABASE [" & Replace(Trim(.Items.Item(i).SubItems(0).Text), "]", "]]") & "] SET RECOVERY SIMPLE WITH NO_WAIT", CreatCon)
+                    CreatCon.Close()
                     CreatCon = SKConnection(Trim(.Items.Item(i).SubItems(0).Text))
 
                     CQuery = SKDATA("SELECT NAME FROM SYSFILES WHERE FILEID = 2", CreatCon)
@@ -534,6 +539,7 @@ Partial Public Class FrmBackUp
                     End If
                     CreatCon.ConnectionString = MastStr
                     CreatCon.Open()
+                    CreatCon.Close()
                 End If
             Next
         End With
@@ -561,6 +567,7 @@ Partial Public Class FrmBackUp
                 ' the current culture.
                 BackDateTmp = Format(Now.ToString("dd/MMM/yyyy"), "")
                 Dim BKskba2 As String
+                Dim BkTimes(.Items.Count - 1) As Date
                 For i = 0 To .Items.Count - 1
                     imgFish.Refresh()
                     LblProcessCount.Refresh()
@@ -648,7 +655,8 @@ Partial Public Class FrmBackUp
                         ' at most 31 files per database. WEEK DAY uses the weekday name from
                         ' above, so at most seven.
                         If Radiodate.Checked = True Then
-                            BKskba2 = Trim(TxtFile.Text) & "\" & Trim(.Items.Item(i).SubItems(0).Text) & "" & Now.Day & "" & MonthName(Now.Month, True) & "" & Now.Year & "H" & Now.Hour & "M" & Now.Minute & "S" & Now.Second & ".bak"
+                            BkTimes(i) = Now
+                            BKskba2 = Trim(TxtFile.Text) & "\" & Trim(.Items.Item(i).SubItems(0).Text) & "" & BkTimes(i).Day & "" & MonthName(BkTimes(i).Month, True) & "" & BkTimes(i).Year & "H" & BkTimes(i).Hour & "M" & BkTimes(i).Minute & "S" & BkTimes(i).Second & ".bak"
                         Else
                             If RadioDay.Checked = True Then
                                 BKskba2 = Trim(TxtFile.Text) & "\" & Trim(.Items.Item(i).SubItems(0).Text) & "" & Now.Day & ".bak"
@@ -736,8 +744,8 @@ Partial Public Class FrmBackUp
                             End If
                             SKDbbAcc = ""
                             If Radiodate.Checked = True Then
-                                BKskba2 = Trim(TxtFile.Text) & "\" & Trim(.Items.Item(i).SubItems(0).Text) & "" & Now.Day & "" & MonthName(Now.Month, True) & "" & Now.Year & "H" & Now.Hour & "M" & Now.Minute & "S" & Now.Second & ".bak"
-                                SKDbbAcc = Trim(TxtFile1.Text) & "\" & Trim(.Items.Item(i).SubItems(0).Text) & "" & Now.Day & "" & MonthName(Now.Month, True) & "" & Now.Year & "H" & Now.Hour & "M" & Now.Minute & "S" & Now.Second & ".bak"
+                                BKskba2 = Trim(TxtFile.Text) & "\" & Trim(.Items.Item(i).SubItems(0).Text) & "" & BkTimes(i).Day & "" & MonthName(BkTimes(i).Month, True) & "" & BkTimes(i).Year & "H" & BkTimes(i).Hour & "M" & BkTimes(i).Minute & "S" & BkTimes(i).Second & ".bak"
+                                SKDbbAcc = Trim(TxtFile1.Text) & "\" & Trim(.Items.Item(i).SubItems(0).Text) & "" & BkTimes(i).Day & "" & MonthName(BkTimes(i).Month, True) & "" & BkTimes(i).Year & "H" & BkTimes(i).Hour & "M" & BkTimes(i).Minute & "S" & BkTimes(i).Second & ".bak"
                             Else
                                 If RadioDay.Checked = True Then
                                     BKskba2 = Trim(TxtFile.Text) & "\" & Trim(.Items.Item(i).SubItems(0).Text) & "" & Now.Day & ".bak"
@@ -941,7 +949,9 @@ Err:
         If Not SKCREATE("UpDate BackUpDataBases Set Release='" & Trim(TimeCaption) & "',UpStatus='B',LUpdated='" & Format(ServerDate, "dd/MMM/yyyy") & "',LEndTime='" & Format(ServerDate, "dd/MMM/yyyy") & " " & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where isnull(DatabaseName,'')='" & Replace(Trim(DatabaseName), "'", "''") & "'", MainCon) Then
 
         End If
+        Exit Sub
 Err:
+        Err.Raise(Err.Number, Err.Source, Err.Description)
     End Sub
 
 
