@@ -415,10 +415,14 @@ Public Class FrmCancelReport
 
         SCon = New SqlConnection
         SCon.ConnectionString = TranStr
-        SCon.Open()
-        Sadp = New SqlClient.SqlDataAdapter(PStrInsert, SCon)
-        DtSet = New DataSet
-        Sadp.Fill(DtSet, "SKCancelRep" & Node_Id)
+        Try
+            SCon.Open()
+            Sadp = New SqlClient.SqlDataAdapter(PStrInsert, SCon)
+            DtSet = New DataSet
+            Sadp.Fill(DtSet, "SKCancelRep" & Node_Id)
+        Finally
+            SCon.Dispose()
+        End Try
 
         Dim StyleAlter As CellStyle = Nothing
         With MsfReport
@@ -484,8 +488,8 @@ Public Class FrmCancelReport
             sdialog.Filter = "(*.xls)|*.xls"
             If sdialog.ShowDialog() = DialogResult.OK Then
                 filename = sdialog.FileName
-                sdialog.Dispose()
             End If
+            sdialog.Dispose()
             ' A cancelled dialog leaves filename empty, so nothing is saved.
             If Trim(filename) = "" Then
                 MsgBox("InValid File")
@@ -497,7 +501,11 @@ Public Class FrmCancelReport
             Dim oExcel As Object
 
             'Start Excel and get Application object.
-            oExcel = CreateObject("Excel.Application")
+            Try
+                oExcel = CreateObject("Excel.Application")
+            Catch ex As Exception
+                oExcel = Nothing
+            End Try
             If oExcel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
@@ -552,6 +560,8 @@ Public Class FrmCancelReport
             End If
             Dim br As New System.Drawing.Drawing2D.LinearGradientBrush(.DisplayRectangle, fcolor, bcolor, System.Drawing.Drawing2D.LinearGradientMode.Vertical)
             g.FillRectangle(br, .DisplayRectangle)
+            br.Dispose()
+            g.Dispose()
             .BackgroundImage = bmp
             .Image = Nothing
         End With
