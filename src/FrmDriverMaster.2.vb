@@ -200,7 +200,7 @@ GenCustomerCode:
                 ' inside the transaction then leaves 42 in Code, so both agree.
                 CusCode = 1
                 If MainForm.RSS.Read = True Then
-                    CusCode = IIf(MainForm.RSS("cuscode") & "" = "", 1, MainForm.RSS("cuscode") + 1)
+                    CusCode = If(MainForm.RSS("cuscode") & "" = "", 1, MainForm.RSS("cuscode") + 1)
                 End If
                 StrColumn = StrColumn + "CusCode,"
                 StrInsert = StrInsert & CusCode & ","
@@ -399,7 +399,7 @@ GenCustomerCode:
 Generrors:
                 If Trim(Err.Description) <> "" Then
                     MsgBox(Err.Description)
-                    MAINS.Rollback()
+                    If MAINS IsNot Nothing AndAlso MAINS.Connection IsNot Nothing Then MAINS.Rollback()
                 Else
                     MAINS.Commit()
                     MsgBox("Saved", MsgBoxStyle.MsgBoxSetForeground + MsgBoxStyle.Information, "S.Solsatro")
@@ -431,6 +431,7 @@ Generrors:
                     End If
                     R += 1
                 End While
+                DeConn.Close()
                 ' A CusCode of 0 means this driver has no Customer row yet. One is inserted with
                 ' the next counter value, and the counter is bumped in the same transaction.
                 If Val(CusCode) = 0 Then
@@ -439,7 +440,7 @@ Generrors:
                     MainForm.RSS = MainForm.StrSql.ExecuteReader
                     CusCode = 1
                     If MainForm.RSS.Read = True Then
-                        CusCode = IIf(MainForm.RSS("cuscode") & "" = "", 1, MainForm.RSS("cuscode") + 1)
+                        CusCode = If(MainForm.RSS("cuscode") & "" = "", 1, MainForm.RSS("cuscode") + 1)
                     End If
                     If MainForm.RSS.IsClosed = False Then MainForm.RSS.Close()
                     MainForm.StrSqlT = New SqlClient.SqlCommand("Select * from Operator", HeadMainCon)
@@ -448,6 +449,7 @@ Generrors:
                     ' The transaction starts before the Customer write, so it also covers the
                     ' Operator update and the history changes that follow.
                     MAINS = HeadMainCon.BeginTransaction
+                    On Error GoTo Generrord
                     MainForm.StrSqlT.Transaction = MAINS
                     StrColumn = "cusname,"
                     StrInsert = "'" & QuoteSqlText(UCase(Trim(TxtOper_Name.Text))) & "',"
@@ -527,6 +529,7 @@ Generrors:
                     MainForm.RSS = MainForm.StrSql.ExecuteReader
                     If MainForm.RSS.IsClosed = False Then MainForm.RSS.Close()
                     MAINS = HeadMainCon.BeginTransaction
+                    On Error GoTo Generrord
                     MainForm.StrSqlT.Transaction = MAINS
                     MainForm.StrSqlT.CommandText = "update Customer set " & StrColumn & " where cuscode=" & CusCode
                     MainForm.StrSqlT.ExecuteNonQuery()
@@ -818,6 +821,8 @@ Generrord:
                     ' committed or not.
                     CmdView_Click(CmdView, SKClick)
                 Else
+                    If SDRET.IsClosed = False Then SDRET.Close()
+                    MAINS.Rollback()
                     ' This branch is taken when the Operator row for the code cannot be read back
                     ' after the update.
                     MsgBox("No Record Found")
