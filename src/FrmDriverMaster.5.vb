@@ -40,7 +40,8 @@ Partial Public Class FrmDriverMaster
         PhotoPicture1.Refresh()
         ' The handle is kept in hCap for the snap and close handlers. It stays 0 if no capture
         ' window could be made, and then no setup messages are sent.
-        hCap = capCreateCaptureWindow("Take a Camera Shot", &H50000000, 0, 0, PixelsToTwipsX(PhotoPicture1.Width), PixelsToTwipsY(PhotoPicture1.Height), PhotoPicture1.Handle.ToInt32, 0)
+        If hCap <> 0 Then SendMessage(hCap, 1035, 0, 0) : SendMessage(hCap, &H10, 0, 0)
+        hCap = capCreateCaptureWindow("Take a Camera Shot", &H50000000, 0, 0, PhotoPicture1.Width, PhotoPicture1.Height, PhotoPicture1.Handle.ToInt32, 0)
         If hCap <> 0 Then
             SendMessage(hCap, 1034, 0, 0)
             SendMessage(hCap, 1076, 66, 0)
@@ -75,7 +76,8 @@ Partial Public Class FrmDriverMaster
         PhotoPicture1.Left = 0
         PhotoPicture.Refresh()
         PhotoPicture1.Refresh()
-        hCap = capCreateCaptureWindow("Take a Camera Shot", &H50000000, 0, 0, PixelsToTwipsX(PhotoPicture1.Width), PixelsToTwipsY(PhotoPicture1.Height), PhotoPicture1.Handle.ToInt32, 0)
+        If hCap <> 0 Then SendMessage(hCap, 1035, 0, 0) : SendMessage(hCap, &H10, 0, 0)
+        hCap = capCreateCaptureWindow("Take a Camera Shot", &H50000000, 0, 0, PhotoPicture1.Width, PhotoPicture1.Height, PhotoPicture1.Handle.ToInt32, 0)
         If hCap <> 0 Then
             SendMessage(hCap, 1034, 0, 0)
             SendMessage(hCap, 1076, 66, 0)
@@ -86,6 +88,7 @@ Partial Public Class FrmDriverMaster
     Private Sub cmdCloseCamara_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCloseCamara.Click
         Dim lRet As Integer
         lRet = SendMessage(hCap, 1035, 0, 0)
+        If hCap <> 0 Then SendMessage(hCap, &H10, 0, 0) : hCap = 0
         PhotoPicture.Visible = True
         PhotoPicture1.Visible = False
         PhotoPicture.Refresh()
