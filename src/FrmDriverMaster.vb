@@ -69,6 +69,7 @@ Partial Public Class FrmDriverMaster
         If Trim(TxtPictPath.Text) = "" Then
             MsgBox("Operator Picture Path Set in Controls")
             Me.Close()
+            Exit Sub
         End If
 
 
@@ -88,7 +89,7 @@ Partial Public Class FrmDriverMaster
         MainForm.StrSql.ExecuteNonQuery()
         MainForm.RSS = MainForm.StrSql.ExecuteReader
         If MainForm.RSS.Read = True Then
-            TxtOper_Code.Text = IIf(MainForm.RSS!Operator & "" = "", 1, MainForm.RSS!Operator + 1)
+            TxtOper_Code.Text = If(MainForm.RSS!Operator & "" = "", 1, MainForm.RSS!Operator + 1)
         End If
         CboBranch = FillComboBox(CboBranch, IIf(Val(Trim$(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) = 0, "select Branch Name,BranchCode Code from Branch where isnull(active,'')<>'N' order by Branch", "select Branch Name,BranchCode Code,1 Rno from Branch where isnull(active,'')<>'N' and branchcode in(" & Val(Trim$(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) & ") union select Branch Name,BranchCode Code,2 Rno from Branch where isnull(active,'')<>'N' and branchcode not in(" & Val(Trim$(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) & ") order by rno"), HeadMainCon, "")
         CboDepartment = FillComboBox(CboDepartment, "select Department Name,DepartmentCode Code from Department where isnull(active,'')<>'N' order by Department", HeadMainCon, "")
@@ -179,7 +180,7 @@ Partial Public Class FrmDriverMaster
             strv = strv & Chr(CInt(pas))
         Else
             pas = e.KeyCode + 138
-            strv = strv & Chr(CInt(pas))
+            If Val(pas) > 255 Then strv = strv & ChrW(CInt(pas)) Else strv = strv & Chr(CInt(pas))
         End If
     End Sub
 
