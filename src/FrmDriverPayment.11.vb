@@ -14,19 +14,20 @@ Partial Public Class FrmDriverPayment
         ViewState = False
         ' The party code is the number after the backtick in the combo text, e.g. "Name`12" gives
         ' 12; a zero code loads nothing.
-        If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then Exit Sub
+        If Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then Exit Sub
         Dim Str_Val As String
         TxtTotCr.Text = ""
         TxtTotDr.Text = ""
         TxtTotBal.Text = ""
         ' The last ten issues, newest first, with the date as dd/mm/yyyy text (style 103).
-        Str_Val = "Select top 10 convert(varchar, Rdate, 103) R_Date,Amount from Outstanding Where isnull(de,'')<>'Y' and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " and RecIss='I' Order by RDate desc"
+        Str_Val = "Select top 10 convert(varchar, Rdate, 103) R_Date,Amount from Outstanding Where isnull(de,'')<>'Y' and CusCode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & " and RecIss='I' Order by RDate desc"
         Dim Conn As New SqlClient.SqlConnection
         Conn.ConnectionString = TranStr
         Conn.Open()
         Dim Sda As SqlDataAdapter = New SqlDataAdapter(Str_Val, Conn)
         Dim Sdf As New DataSet
         Sda.Fill(Sdf, "SKOutStandVi" & Node_Id)
+        Conn.Dispose()
         With Msf1
             .Visible = True
             .DataSource = Nothing
@@ -36,8 +37,8 @@ Partial Public Class FrmDriverPayment
 
         ' Open bills only: bills with a DRI entry for this party whose receipts minus issues are
         ' not zero. Ordering by bill, against code and date lets the loop below group them.
-        Str_Val = "Select * from Outstanding Where isnull(de,'')<>'Y' and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & _
-            " and Billno in(Select distinct Billno from outstanding where isnull(de,'')<>'Y'   and Billno in(select distinct BillNo from OutStanding where isnull(de,'')<>'Y'  and isnull(flag,'')='DRI' and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ") and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & "" & _
+        Str_Val = "Select * from Outstanding Where isnull(de,'')<>'Y' and CusCode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & _
+            " and Billno in(Select distinct Billno from outstanding where isnull(de,'')<>'Y'   and Billno in(select distinct BillNo from OutStanding where isnull(de,'')<>'Y'  and isnull(flag,'')='DRI' and CusCode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ") and CusCode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & "" & _
             " group by billno having sum(case when reciss='R' then amount else -amount end)<>0) and isnull(Billno,'')<>'' Order by BillNo,Againstcuscode,RDate"
         Dim DT As SqlDataReader
         DT = SKDATA(Str_Val, TranCon)
@@ -224,7 +225,7 @@ Partial Public Class FrmDriverPayment
         lv.Items.Clear()
         lv.Clear()
         ' Customer details are read through MainCon, not TranCon.
-        DT = SKDATA("select * from Customer where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
+        DT = SKDATA("select * from Customer where cuscode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
         R = 0
         Dim strData As String
         Do While DT.Read
