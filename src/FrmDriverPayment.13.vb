@@ -193,6 +193,7 @@ Partial Public Class FrmDriverPayment
                 .Item(.Rows.Count - 1, 4) = Pamt(3)
                 .Item(.Rows.Count - 1, 5) = Pamt(4)
             End While
+            rdr.Close()
             Ii = Ii + 1
             Pamt(0) = "Tot.Items: "
             Pamt(1) = TotPC
