@@ -33,6 +33,8 @@ Partial Public Class FrmDriverPayment
                     FileClose(1)
                     Dr.Close()
                     ViewShowTravels()
+                Else
+                    Dr.Close()
                 End If
             Else
                 Dr = SKDATA("Select * from DPurchase where BillNo='" & Replace(Trim(.Item(.Row, 7)), "'", "''") & "' and Rdate='" & Replace(Trim(.Item(.Row, 0)), "'", "''") & "'", TranCon)
@@ -64,6 +66,7 @@ Partial Public Class FrmDriverPayment
                         Dr.Close()
                         ViewShowS()
                     Else
+                        Dr.Close()
                         Dr = SKDATA("Select * from SalesReturn where BillNo='" & Replace(Trim(.Item(.Row, 7)), "'", "''") & "' and Rdate='" & Replace(Trim(.Item(.Row, 0)), "'", "''") & "'", TranCon)
                         If Dr.Read Then
 
@@ -76,6 +79,8 @@ Partial Public Class FrmDriverPayment
                             FileClose(1)
                             Dr.Close()
                             ViewShowSR()
+                        Else
+                            Dr.Close()
                         End If
 
 
@@ -97,7 +102,7 @@ Partial Public Class FrmDriverPayment
         End With
         ' The party code is the number after the first backtick in the combo text, and 0 if there
         ' is none. Rows with de = 'Y' are left out, while a null de still counts.
-        Dr = SKDATA("Select * from OutStanding where isnull(de,'')<>'Y' and  BillNo='" & Replace(Trim(Msf.Item(Msf.Row, 7)), "'", "''") & "' and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " Order by Rdate", TranCon)
+        Dr = SKDATA("Select * from OutStanding where isnull(de,'')<>'Y' and  BillNo='" & Replace(Trim(Msf.Item(Msf.Row, 7)), "'", "''") & "' and CusCode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & " Order by Rdate", TranCon)
         While Dr.Read
             LstDetails.Items.Add(UCase(Trim(Msf.Item(Msf.Row, 1))))
             ' The value passed to SubItems.Add is replaced at once by the Text assignment.
