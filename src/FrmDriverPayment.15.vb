@@ -325,6 +325,7 @@ Partial Public Class FrmDriverPayment
                 .Item(.Rows.Count - 1, 1) = Strsql
                 Strsql = ""
             End If
+            oStk.Close()
             .Rows.Count += 1
 
             ' The customer record is read through MainCon, with SalesReturn qualified by TRANDB.
