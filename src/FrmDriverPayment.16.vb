@@ -55,7 +55,7 @@ Partial Public Class FrmDriverPayment
         Else
             MsgBox("Project Name Empty")
         End If
-        Dim tip As ToolTip = New ToolTip
+        Static tip As ToolTip = New ToolTip
         tip.SetToolTip(CboCashCounter, "Cash Counter Name")
         ' Quotes in the node id are doubled so it stays inside the SQL literal. The subquery must
         ' find at most one active cash counter for this node, or the comparison fails.
