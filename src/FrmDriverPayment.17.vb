@@ -19,6 +19,7 @@ Partial Public Class FrmDriverPayment
         FileOpen(1, SKCurDir & "\SupSalPrint.txt", OpenMode.Input, OpenAccess.Read, , Len(1))
         Printctr = 0
         Dim YearControl As String = ""
+        Try
         Do Until EOF(1)
             Printctr = Printctr + 1
             ap = LineInput(1)
@@ -46,7 +47,9 @@ Partial Public Class FrmDriverPayment
             End Select
         Loop
 
+        Finally
         FileClose(1)
+        End Try
         With C1FlexGrid2
             .Clear()
             ' Setting both counts to zero before using six columns removes every row left from an
@@ -279,7 +282,7 @@ Partial Public Class FrmDriverPayment
                 If Val(tch) <> 0 Then
                     If Val(tch) < 0 Then tch = Format(Val(tch) * -1, "0.00") Else tch = Format(Val(tch), "0.00")
                     tch = RSet(tch, 14)
-                    If Val(HdLine(0)) <> 0 Then
+                    If HdLine(0) <> "" Then
                         .Rows.Count = .Rows.Count + 1
                         .Item(.Rows.Count - 1, 1) = HdLine(0)
                     End If
@@ -299,7 +302,7 @@ Partial Public Class FrmDriverPayment
                 If Da.Item("DIFF") Is DBNull.Value = False Then tch = Format(Val(Da.Item("DIFF")), "0.00")
                 If Val(tch) <> 0 Then
                     tch = RSet(tch, 14)
-                    If Val(HdLine(0)) <> 0 Then
+                    If HdLine(0) <> "" Then
                         .Rows.Count = .Rows.Count + 1
                         .Item(.Rows.Count - 1, 1) = HdLine(0)
                     End If
