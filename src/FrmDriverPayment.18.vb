@@ -125,18 +125,16 @@ Partial Public Class FrmDriverPayment
                 ' code, date and time, and Transfered is cleared. detime is built from unpadded
                 ' parts, so 09:05:07 is stored as "9:5:7".
                 strsql = "Update OutStanding set Transfered='',DelReason='" & Replace(Trim(DeReason), "'", "''") & "',de='Y',destaff=" & Val(Trim(frmRENVARA.lblusercode.Text)) & ",dedated='" & Now.ToString("dd/MMM/yyyy") & "',detime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "'" & " where refno=" & Val(DataView.Item("RefNo", DataView.CurrentRow.Index).Value) & " and RecIssNo=" & Val(DataView.Item("RecIssNo", DataView.CurrentRow.Index).Value) & " and Branch=" & Val(DataView.Item("Branch", DataView.CurrentRow.Index).Value) & " and YearControl='" & SqlQuoted(DataView.Item("YearControl", DataView.CurrentRow.Index).Value) & "' and RDate='" & Replace(Format(DataView.Item("RDate", DataView.CurrentRow.Index).Value, "dd/MMM/yyyy"), "'", "''") & "' and cashcountercode='" & SqlQuoted(DataView.Item("CashCounterCode", DataView.CurrentRow.Index).Value) & "' and node_id='" & SqlQuoted(DataView.Item("Node_Id", DataView.CurrentRow.Index).Value) & "' "
-                ' Each later table is updated only when the previous update reports success. A
-                ' becomes True only after all three succeed; otherwise "Fail" is shown and the
-                ' view is not reloaded.
-                If SKCREATE(strsql, TranCon) Then
-                    ' CollTran is matched on the same seven key columns as OutStanding, so a
-                    ' change to one WHERE clause must be made in all three updates.
-                    strsql = "Update CollTran  set Transfered='',DelReason='" & Replace(Trim(DeReason), "'", "''") & "',de='Y',destaff=" & Val(Trim(frmRENVARA.lblusercode.Text)) & ",dedated='" & Now.ToString("dd/MMM/yyyy") & "',detime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "'" & " where refno=" & Val(DataView.Item("RefNo", DataView.CurrentRow.Index).Value) & " and RecIssNo=" & Val(DataView.Item("RecIssNo", DataView.CurrentRow.Index).Value) & " and Branch=" & Val(DataView.Item("Branch", DataView.CurrentRow.Index).Value) & " and YearControl='" & SqlQuoted(DataView.Item("YearControl", DataView.CurrentRow.Index).Value) & "' and RDate='" & Replace(Format(DataView.Item("RDate", DataView.CurrentRow.Index).Value, "dd/MMM/yyyy"), "'", "''") & "' and cashcountercode='" & SqlQuoted(DataView.Item("CashCounterCode", DataView.CurrentRow.Index).Value) & "' and node_id='" & SqlQuoted(DataView.Item("Node_Id", DataView.CurrentRow.Index).Value) & "' "
-                    If SKCREATE(strsql, TranCon) Then
-                        strsql = "Update Collection  set Transfered='',DelReason='" & Replace(Trim(DeReason), "'", "''") & "',de='Y',destaff=" & Val(Trim(frmRENVARA.lblusercode.Text)) & ",dedated='" & Now.ToString("dd/MMM/yyyy") & "',detime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "'" & " where refno=" & Val(DataView.Item("RefNo", DataView.CurrentRow.Index).Value) & " and RecIssNo=" & Val(DataView.Item("RecIssNo", DataView.CurrentRow.Index).Value) & " and Branch=" & Val(DataView.Item("Branch", DataView.CurrentRow.Index).Value) & " and YearControl='" & SqlQuoted(DataView.Item("YearControl", DataView.CurrentRow.Index).Value) & "' and RDate='" & Replace(Format(DataView.Item("RDate", DataView.CurrentRow.Index).Value, "dd/MMM/yyyy"), "'", "''") & "' and cashcountercode='" & SqlQuoted(DataView.Item("CashCounterCode", DataView.CurrentRow.Index).Value) & "' and node_id='" & SqlQuoted(DataView.Item("Node_Id", DataView.CurrentRow.Index).Value) & "' "
-                        If SKCREATE(strsql, TranCon) Then A = True
-                    End If
-                End If
+                ' The three updates go to the server as one batch in one transaction. With XACT_ABORT
+                ' an error in any of them rolls all three back, so A becomes True only after all three
+                ' are saved; otherwise "Fail" is shown and the view is not reloaded.
+                Dim Batch As String = "SET XACT_ABORT ON BEGIN TRAN " & strsql
+                ' CollTran is matched on the same seven key columns as OutStanding, so a
+                ' change to one WHERE clause must be made in all three updates.
+                strsql = "Update CollTran  set Transfered='',DelReason='" & Replace(Trim(DeReason), "'", "''") & "',de='Y',destaff=" & Val(Trim(frmRENVARA.lblusercode.Text)) & ",dedated='" & Now.ToString("dd/MMM/yyyy") & "',detime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "'" & " where refno=" & Val(DataView.Item("RefNo", DataView.CurrentRow.Index).Value) & " and RecIssNo=" & Val(DataView.Item("RecIssNo", DataView.CurrentRow.Index).Value) & " and Branch=" & Val(DataView.Item("Branch", DataView.CurrentRow.Index).Value) & " and YearControl='" & SqlQuoted(DataView.Item("YearControl", DataView.CurrentRow.Index).Value) & "' and RDate='" & Replace(Format(DataView.Item("RDate", DataView.CurrentRow.Index).Value, "dd/MMM/yyyy"), "'", "''") & "' and cashcountercode='" & SqlQuoted(DataView.Item("CashCounterCode", DataView.CurrentRow.Index).Value) & "' and node_id='" & SqlQuoted(DataView.Item("Node_Id", DataView.CurrentRow.Index).Value) & "' "
+                Batch = Batch & " " & strsql
+                strsql = "Update Collection  set Transfered='',DelReason='" & Replace(Trim(DeReason), "'", "''") & "',de='Y',destaff=" & Val(Trim(frmRENVARA.lblusercode.Text)) & ",dedated='" & Now.ToString("dd/MMM/yyyy") & "',detime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "'" & " where refno=" & Val(DataView.Item("RefNo", DataView.CurrentRow.Index).Value) & " and RecIssNo=" & Val(DataView.Item("RecIssNo", DataView.CurrentRow.Index).Value) & " and Branch=" & Val(DataView.Item("Branch", DataView.CurrentRow.Index).Value) & " and YearControl='" & SqlQuoted(DataView.Item("YearControl", DataView.CurrentRow.Index).Value) & "' and RDate='" & Replace(Format(DataView.Item("RDate", DataView.CurrentRow.Index).Value, "dd/MMM/yyyy"), "'", "''") & "' and cashcountercode='" & SqlQuoted(DataView.Item("CashCounterCode", DataView.CurrentRow.Index).Value) & "' and node_id='" & SqlQuoted(DataView.Item("Node_Id", DataView.CurrentRow.Index).Value) & "' "
+                If SKCREATE(Batch & " " & strsql & " COMMIT TRAN", TranCon) Then A = True
                 If A = True Then
                     ' The view is reloaded only after all three updates have succeeded.
                     CmdView_Click(CmdView, SKClick)
@@ -211,6 +209,8 @@ Partial Public Class FrmDriverPayment
             Dim SDA As New SqlDataAdapter("Select OperName Name,CusCode Code from Operator where cuscode in(Select distinct CusCode from " & TRANDB & ".Dbo.outstanding where isnull(de,'')<>'Y' and isnull(flag,'')='DRI' group by BillNo,CusCode having  sum(case when reciss='R' then Amount else -Amount End)>0) " & SearchString & " Order by Name", Scn)
             Dim SDs As New DataSet
             SDA.Fill(SDs, "SKSuperOutParty" & Node_Id)
+            Scn.Close()
+            Scn.Dispose()
 
             With DataSearch.ColumnHeadersDefaultCellStyle
                 .Alignment = DataGridViewContentAlignment.TopLeft
