@@ -343,13 +343,16 @@ Partial Public Class FrmDriverPayment
                 ' column 3.
                 .Rows.Count = .Rows.Count + 1 : .Row = .Rows.Count - 1 : .Item(.Row, 0) = FmtFld(0) : .Item(.Row, 1) = FmtFld(1) : .Item(.Row, 3) = Str
             End If
+            dr.Close() : Sqlcom.Connection.Close()
 
         End With
         Exit Sub
-' Any error, including a missing file, shows its message and closes file number 1. The grid keeps
-' whatever rows were added before the error.
+' Any error, including a missing file, shows its message, closes file number 1 and releases any
+' open reader and connection. The grid keeps whatever rows were added before the error.
 ERR1:   MsgBox(Err.Description)
         Err.Description = "" : SKFileClose(1)
+        If dr IsNot Nothing AndAlso Not dr.IsClosed Then dr.Close()
+        If Sqlcom IsNot Nothing Then Sqlcom.Connection.Close()
     End Sub
 
 End Class
