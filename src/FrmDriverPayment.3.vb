@@ -101,9 +101,9 @@ EntB:
 
             TRANS = TranCon.BeginTransaction
             TransFlag = 1
-            If SqlCmd.Connection.State <> ConnectionState.Closed Then SqlCmd.Connection.Close()
-            SqlCmd = New SqlCommand("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
-            SqlCmd.Connection.Open()
+            If MainCon.State <> ConnectionState.Closed Then MainCon.Close()
+            SqlCmd = New SqlCommand("Select * from " & TRANDB & ".Dbo.BControl with (updlock, holdlock)", TranCon, TRANS)
+            If SqlCmd.Connection.State = ConnectionState.Closed Then SqlCmd.Connection.Open()
             SqlCmd.ExecuteNonQuery()
             MainForm.RSS = SqlCmd.ExecuteReader
             BillNo = 1
@@ -116,7 +116,7 @@ EntB:
             If Not MainForm.RSS.IsClosed Then MainForm.RSS.Close()
 
 
-            If SqlCmd.Connection.State <> ConnectionState.Closed Then SqlCmd.Connection.Close()
+            If MainCon.State <> ConnectionState.Closed Then MainCon.Close()
             SqlCmd = New SqlCommand("Select * from CashCounter  where cashcountercode='" & Replace(Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)), "'", "''") & "'", MainCon)
             SqlCmd.Connection.Open()
             SqlCmd.ExecuteNonQuery()
@@ -171,7 +171,7 @@ EntB:
                 StrColumn = StrColumn & "flag,"
                 StrInsert = StrInsert & "'" & Replace(Trim(LstAddedit.Items.Item(i).SubItems(3).Text), "'", "''") & "',"
                 StrColumn = StrColumn & "TCusCode,"
-                StrInsert = StrInsert & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                StrInsert = StrInsert & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
                 StrColumn = StrColumn & "RefNo,"
                 StrInsert = StrInsert & RefNo & ","
                 StrColumn = StrColumn & "RecIssNo,"
@@ -245,7 +245,7 @@ EntB:
                 StrColumn = StrColumn & "flag,"
                 StrInsert = StrInsert & "'CR',"
                 StrColumn = StrColumn & "TCusCode,"
-                StrInsert = StrInsert & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                StrInsert = StrInsert & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
                 StrColumn = StrColumn & "RefNo,"
                 StrInsert = StrInsert & RefNo & ","
                 StrColumn = StrColumn & "RecIssNo,"
@@ -323,7 +323,7 @@ EntB:
                 StrColumn = StrColumn & "flag,"
                 StrInsert = StrInsert & "'LS',"
                 StrColumn = StrColumn & "TCusCode,"
-                StrInsert = StrInsert & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                StrInsert = StrInsert & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
                 StrColumn = StrColumn & "RefNo,"
                 StrInsert = StrInsert & RefNo & ","
                 StrColumn = StrColumn & "RecIssNo,"
@@ -378,7 +378,7 @@ EntB:
             For i = 1 To Msf.Rows.Count - 1
                 If Val(Msf.Item(i, 6)) <> 0 Then
                     StrColumn = "CusCode,"
-                    StrInsert = Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                    StrInsert = Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
                     StrColumn = StrColumn & "AgainstCusCode,"
                     StrInsert = StrInsert & Val(Msf.Item(i, 8)) & ","
                     StrColumn = StrColumn & "RDate,"
@@ -484,7 +484,7 @@ EntB:
                     StrColumn = StrColumn & "flag,"
                     StrInsert = StrInsert & "'CR',"
                     StrColumn = StrColumn & "TCusCode,"
-                    StrInsert = StrInsert & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                    StrInsert = StrInsert & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
                     StrColumn = StrColumn & "RefNo,"
                     StrInsert = StrInsert & RefNo & ","
                     StrColumn = StrColumn & "RecIssNo,"
@@ -542,13 +542,14 @@ ErrPart:
                     Err.Description = ""
                     If TransFlag = 1 Then TRANS.Rollback()
                     Err.Description = ""
-                    GoTo Entry1
+                    Resume Entry1
                 Else
                     Err.Description = ""
-                    TRANS.Rollback()
+                    If TransFlag = 1 Then TRANS.Rollback()
                 End If
             Else
                 TRANS.Commit()
+                On Error Resume Next
                 MsgBox("PaymentNo : " & BillNo, MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "J.Doe")
                 FileOpen(1, SKCurDir & "\" & "Print.txt", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
                 PrintLine(1, "RefNo" & Space(7) & ":" & Val(RefNo))
@@ -557,7 +558,7 @@ ErrPart:
                 PrintLine(1, "YearControl" & Space(1) & ":" & Trim(OYearControl))
                 PrintLine(1, "BillDate" & Space(4) & ":" & Format(DtpTranDate.Value, "dd/MMM/yyyy"))
                 FileClose(1)
-                RecPrint()
+                If Err.Number = 0 Then RecPrint() Else MsgBox(Err.Description)
 
 
             End If
