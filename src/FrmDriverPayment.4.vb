@@ -37,7 +37,7 @@ Partial Public Class FrmDriverPayment
         Dim cusrs As SqlDataReader
         ' The customer code is the text after the first backtick in the combo text. If it is not
         ' numeric, Val gives 0.
-        cusrs = SKDATA("Select * from customer where CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
+        cusrs = SKDATA("Select * from customer where CusCode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
         ' With no matching customer, the address block is skipped but the reader is still closed.
         If cusrs.Read Then
             Dist = "------------------------------------------------------------------"
@@ -218,11 +218,11 @@ Partial Public Class FrmDriverPayment
             FileOpen(1, SKCurDir & "\OutStandPrint.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
             ' The type command sends the raw bytes to the Prn device, so the control codes reach
             ' the printer.
-            PrintLine(1, "type " & SKCurDir & "\OutStandPrint.txt>Prn")
+            PrintLine(1, "type """ & SKCurDir & "\OutStandPrint.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If
         ' Shell returns without waiting for the batch file to finish printing.
-        Shell(SKCurDir & "\OutStandPrint.Bat", AppWinStyle.MinimizedFocus, False)
+        Shell("""" & SKCurDir & "\OutStandPrint.Bat""", AppWinStyle.MinimizedFocus, False)
     End Sub
 End Class
