@@ -52,6 +52,7 @@ Partial Public Class FrmDriverPayment
                     .Items.Add(LSet(IIf(MainForm.RSS("CusName") & "" = "", "", Trim(MainForm.RSS("CusName"))), 100) & "`" & IIf(MainForm.RSS("CusCode") & "" = "", "", MainForm.RSS("CusCode")))
                     R = R + 1
                 End While
+                MainForm.RSS.Close()
                 ' On success the first entry is selected and focus stays here. On failure only a
                 ' message is shown.
                 If R > 0 Then
@@ -198,6 +199,7 @@ Partial Public Class FrmDriverPayment
                     .Items.Add(IIf(Trim(MainForm.RSS("Name") & "") = "", "", Trim(MainForm.RSS("Name") & "") & "`" & IIf(MainForm.RSS("CusCode") & "" = "", "", MainForm.RSS("CusCode") & "")))
                     R = R + 1
                 End While
+                MainForm.RSS.Close()
                 If R > 0 Then
                     .Text = .Items(0)
                     .Focus()
