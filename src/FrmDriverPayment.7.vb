@@ -112,7 +112,11 @@ Partial Public Class FrmDriverPayment
         End If
         ds = New DataSet
         ' The table name carries Node_Id and must match the name read back when binding the grid.
-        cmd.Fill(ds, "SKSuperOutView" & Node_Id)
+        Try
+            cmd.Fill(ds, "SKSuperOutView" & Node_Id)
+        Finally
+            con.Dispose()
+        End Try
 
 
         Dim dgh As DataGridViewCellStyle
