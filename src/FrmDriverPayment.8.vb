@@ -68,7 +68,7 @@ Partial Public Class FrmDriverPayment
                         If Not IsDBNull(ADORs("Amount")) Then TmpStr = ADORs("Amount")
                         ' When RecIss is "R", the amount goes to Credit and Debit is 0. Any other
                         ' value puts the amount in Debit instead.
-                        If UCase(Trim(ADORs("RecIss"))) = "R" Then
+                        If UCase(Trim(ADORs("RecIss").ToString)) = "R" Then
                             .Items(.Items.Count - 1).SubItems.Add(2).Text = Format(Val(TmpStr), "0.00")
                             .Items(.Items.Count - 1).SubItems.Add(3).Text = 0
                         Else
@@ -123,6 +123,7 @@ Partial Public Class FrmDriverPayment
 
                     Loop
                 End With
+                ADORs.Close()
                 TxtAmount.Text = ""
                 DataGrid.Visible = False
                 calc()
@@ -137,6 +138,7 @@ Partial Public Class FrmDriverPayment
         ElseIf e.KeyCode = Keys.P Then
             ' OpenMode.Output overwrites Print.txt on every P press.
             FileOpen(1, SKCurDir & "\Print.txt", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
+            Try
             With DataGrid
                 ' Each label is padded to 12 characters so the colons line up, for example "RefNo"
                 ' (5) plus 7 spaces, or "YearControl" (11) plus 1.
@@ -149,7 +151,9 @@ Partial Public Class FrmDriverPayment
                 PrintLine(1, "BillDate" & Space(4) & ":" & Format(DtpTranDate.Value, "dd/MMM/yyyy"))
             End With
             ' File 1 is closed, which flushes it, before RecPrint runs.
-            FileClose(1)
+            Finally
+                FileClose(1)
+            End Try
             RecPrint()
         End If
     End Sub
