@@ -6,7 +6,7 @@ Partial Public Class FrmDriverPayment
         If e.KeyCode = Keys.Enter Then
             ' The party code is the number after the first backtick in the combo text. Val gives 0
             ' when nothing numeric follows, and 0 is taken to mean no party was chosen.
-            If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+            If Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
                 MsgBox("Party Name Invalid")
                 CmbParty.Focus()
             Else
@@ -20,7 +20,7 @@ Partial Public Class FrmDriverPayment
                 TxtTotBal.Text = ""
                 ' The ten most recent issue entries (RecIss='I') for the party, skipping rows
                 ' marked de='Y'. Style 103 formats the date as dd/mm/yyyy.
-                cmdtext = "Select top 10 convert(varchar, Rdate, 103) R_Date,Amount from Outstanding Where isnull(de,'')<>'Y' and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " and RecIss='I' Order by RDate desc"
+                cmdtext = "Select top 10 convert(varchar, Rdate, 103) R_Date,Amount from Outstanding Where isnull(de,'')<>'Y' and CusCode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & " and RecIss='I' Order by RDate desc"
                 Dim TCon As New SqlConnection
                 TCon.ConnectionString = TranStr
                 TCon.Open()
@@ -28,6 +28,7 @@ Partial Public Class FrmDriverPayment
                 DsA = New DataSet
                 ' The table name carries Node_Id and must match the name bound to MSf1 below.
                 DaA.Fill(DsA, "SKOutStandVi" & Node_Id)
+                TCon.Dispose()
 
                 With MSf1
                     .Visible = True
@@ -39,7 +40,7 @@ Partial Public Class FrmDriverPayment
                 ' Takes every live row of the party's bills that have at least one DRI row and a
                 ' nonzero net. The order by BillNo, AgainstCusCode, RDate keeps each group's rows
                 ' together for the grouping loop.
-                cmdtext = "Select * from Outstanding Where isnull(de,'')<>'Y' and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " and Billno in(Select distinct Billno from outstanding where isnull(de,'')<>'Y' and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " and Billno in(select distinct BillNo from OutStanding where isnull(de,'')<>'Y'  and isnull(flag,'')='DRI' and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ") group by billno having sum(case when reciss='R' then amount else -amount end)<>0) and isnull(Billno,'')<>'' Order by  BillNo,Againstcuscode,Rdate"
+                cmdtext = "Select * from Outstanding Where isnull(de,'')<>'Y' and CusCode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & " and Billno in(Select distinct Billno from outstanding where isnull(de,'')<>'Y' and CusCode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & " and Billno in(select distinct BillNo from OutStanding where isnull(de,'')<>'Y'  and isnull(flag,'')='DRI' and CusCode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ") group by billno having sum(case when reciss='R' then amount else -amount end)<>0) and isnull(Billno,'')<>'' Order by  BillNo,Againstcuscode,Rdate"
                 Dim DrOutStanding As SqlDataReader = SKDATA(cmdtext, TranCon)
 
                 With Msf
@@ -235,7 +236,7 @@ Partial Public Class FrmDriverPayment
                 With LstName
                     .Items.Clear()
                     .Clear()
-                    Dim SqlCusList As String = "select * from Customer where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))
+                    Dim SqlCusList As String = "select * from Customer where cuscode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1)))
                     Dim DrCusList As SqlDataReader
                     DrCusList = conset.SKDATA(SqlCusList, conset.MainCon)
                     Dim StrIcn As String
@@ -295,7 +296,7 @@ Partial Public Class FrmDriverPayment
         ElseIf e.KeyCode = Keys.F1 Then
             ' F1 lists operators who have at least one DRI bill in the transaction database where
             ' receipts exceed issues.
-            CmbParty = FillComboBox1(CmbParty, "select OperName Name,cuscode Code from Operator where cuscode in(Select distinct CusCode from " & TRANDB & ".Dbo.outstanding where isnull(flag,'')='DRI' and isnull(dfe,'')<>'Y'  group by BillNo,CusCode having  sum(case when reciss='R' then Amount else -Amount End)>0) Order by Name", MainCon, "", 1)
+            CmbParty = FillComboBox1(CmbParty, "select OperName Name,cuscode Code from Operator where cuscode in(Select distinct CusCode from " & TRANDB & ".Dbo.outstanding where isnull(flag,'')='DRI' and isnull(de,'')<>'Y'  group by BillNo,CusCode having  sum(case when reciss='R' then Amount else -Amount End)>0) Order by Name", MainCon, "", 1)
         End If
     End Sub
 End Class
