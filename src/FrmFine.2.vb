@@ -142,15 +142,15 @@ L2:
 
             StartFlag = 1
 
-            ' MainCon is closed and reopened so BControl can be read through the TRANDB-qualified
-            ' name.
+            ' MainCon is closed and reopened. BControl is then read through the TRANDB-qualified
+            ' name inside the transaction, which holds its row until the commit.
             If StrSql.Connection.State <> ConnectionState.Closed Then StrSql.Connection.Close()
 
             StrSql = New SqlCommand("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
             StrSql.Connection.Open()
             StrSql.ExecuteNonQuery()
 
-            MainForm.RSS = StrSql.ExecuteReader
+            MainForm.RSS = New SqlCommand("Select * from " & TRANDB & ".Dbo.BControl with (updlock, holdlock)", TranCon, TRANS).ExecuteReader
 
             ' These defaults apply when BControl or CashCounter hold no value. CurRefNo becomes
             ' the stored RefNo plus one, so a stored 41 gives 42.
@@ -328,6 +328,12 @@ L2:
 ' the save worked.
 L1:
 
+            If StartFlag = 2 And Trim(Err.Description) <> "" Then
+                FileClose(1)
+                MsgBox(Err.Description)
+                Exit Sub
+            End If
+
             If Trim(Err.Description) <> "" Then
                 If MsgBox(Err.Description & "Are You Continue", MsgBoxStyle.YesNo) = vbYes Then
                     Err.Description = ""
@@ -338,15 +344,18 @@ L1:
                         ADOMainCon.RollbackTrans()
                     End If
                     Err.Description = ""
-                    GoTo L2
+                    Resume L2
                 Else
                     Err.Description = ""
-                    TRANS.Rollback()
-                    ADOMainCon.RollbackTrans()
+                    If StartFlag = 1 Then
+                        TRANS.Rollback()
+                        ADOMainCon.RollbackTrans()
+                    End If
                 End If
             Else
                 TRANS.Commit()
                 ADOMainCon.CommitTrans()
+                StartFlag = 2
 
                 If BulkUpdate = False Then
                     MsgBox("PaymentNo : " & CurReceiptNo, MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "R.Anand")
