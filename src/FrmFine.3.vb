@@ -218,12 +218,12 @@ Partial Public Class FrmFine
         ' The batch file is written only when it is missing. An existing one is used as it stands.
         If Not Dir(SKCurDir & "\OutStandPrint.Bat", FileAttribute.Normal) <> "" Then
             FileOpen(1, SKCurDir & "\OutStandPrint.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-            PrintLine(1, "type " & SKCurDir & "\OutStandPrint." & "txt" & ">Prn")
+            PrintLine(1, "type """ & SKCurDir & "\OutStandPrint." & "txt" & """>Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If
         ' Shell does not wait for the batch file to finish.
-        Shell(SKCurDir & "\OutStandPrint.Bat")
+        Shell("""" & SKCurDir & "\OutStandPrint.Bat""")
     End Sub
 
 End Class
