@@ -5,6 +5,7 @@ Partial Public Class FrmFine
 
     Public WithEvents CmdView As System.Windows.Forms.Button
     Friend WithEvents LstName As System.Windows.Forms.ListView
+    Private ProjectEmptyShown As Boolean
 
     Private Sub RecPrint()
         ' Any PrintFormat that is not 2 or 3, including blank or non-numeric text (Val gives 0),
@@ -148,6 +149,7 @@ Partial Public Class FrmFine
 
 
     Private Sub cboProject_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboProject.Enter
+        ProjectEmptyShown = False
         BackColorSk(sender, 1)
         LblHelp.Text = "[F1]  REFRESH   [F4]  EXPAN/SHRINK"
     End Sub
@@ -156,7 +158,12 @@ Partial Public Class FrmFine
 
         ' Entering the combo preselects its first entry. The F4 keystroke then drops the list
         ' open.
-        If cboProject.Items.Count > 0 Then cboProject.Text = cboProject.Items(0) Else MsgBox("Project Name Empty")
+        If cboProject.Items.Count > 0 Then
+            cboProject.Text = cboProject.Items(0)
+        ElseIf Not ProjectEmptyShown Then
+            ProjectEmptyShown = True
+            MsgBox("Project Name Empty")
+        End If
 
         SendKeys.Send("{f4}")
     End Sub
