@@ -282,6 +282,7 @@ Partial Public Class FrmFine
         End If
         ds3 = New DataSet
         adp5.Fill(ds3, "SKSuperOutView" & Node_Id)
+        Con4.Close()
         With DataView.ColumnHeadersDefaultCellStyle
             .Alignment = DataGridViewContentAlignment.TopLeft
             .Font = New Font(.Font.FontFamily, 10, .Font.Style Or FontStyle.Bold, GraphicsUnit.Point)
