@@ -72,6 +72,7 @@ Partial Public Class FrmFine
                 ' days older than the picked date shows 30.
                 Msf.Item(Msf.Row, 2) = DateDiff(DateInterval.Day, BilStamp, DtpTranDate.Value)
             End While
+            MyRdr.Close()
             ' The overall balance is total receipts minus total payments over the open bills
             ' listed.
             TxtTotBal.Text = Format(Val(TxtTotCr.Text) - Val(TxtTotDr.Text), "0.00")
