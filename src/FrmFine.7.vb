@@ -72,6 +72,7 @@ Skip:           Opt = UCase(Trim(rs("RecIss") & ""))
                 .Item(.Row, 2) = DateDiff(DateInterval.Day, TmpRsBalDat, Me.DtpTranDate.Value)
             End While
         End With
+        rs.Close()
 
         LstName.Items.Clear()
         ' Clear also removes the columns; the customer name is added back as the only column
