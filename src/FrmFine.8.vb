@@ -43,8 +43,9 @@ Partial Public Class FrmFine
             sql = "select * from Collection C where refno=" & Val(DataView.Item("RefNo", DataView.CurrentRow.Index).Value) & " and RecIssNo=" & Val(DataView.Item("RecIssNo", DataView.CurrentRow.Index).Value) & " and Branch=" & Val(DataView.Item("Branch", DataView.CurrentRow.Index).Value) & " and reciss='R' and YearControl='" & Replace(Trim(DataView.Item("YearControl", DataView.CurrentRow.Index).Value), "'", "''") & "' and RDate='" & Format(DataView.Item("RDate", DataView.CurrentRow.Index).Value, "dd/MMM/yyyy") & "' and cashcountercode='" & Replace(Trim(DataView.Item("CashCounterCode", DataView.CurrentRow.Index).Value), "'", "''") & "' and node_id='" & Replace(Trim(DataView.Item("Node_Id", DataView.CurrentRow.Index).Value), "'", "''") & "' and isnull(bckup,'')='Y'"
             rdr = SKDATA(sql, TranCon)
             If rdr.Read Then
-                MsgBox("Not Allow Delete", MsgBoxStyle.ApplicationModal) : Exit Sub
+                rdr.Close() : MsgBox("Not Allow Delete", MsgBoxStyle.ApplicationModal) : Exit Sub
             End If
+            rdr.Close()
 
             If MsgBox("Confirm Delete", MsgBoxStyle.YesNo, "M.Devaraj") = MsgBoxResult.Yes Then
                 Dim ok As Boolean = False
