@@ -39,8 +39,8 @@ Partial Public Class FrmFine
             SaveFileDlg.Filter = "(*.xls)|*.xls"
             If SaveFileDlg.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 sfilename = SaveFileDlg.FileName
-                SaveFileDlg.Dispose()
             End If
+            SaveFileDlg.Dispose()
             ' Cancelling the dialog leaves the name empty, which ends here before anything is
             ' saved.
             If Trim(sfilename) = "" Then
@@ -50,7 +50,11 @@ Partial Public Class FrmFine
             ' Fixed cells are included so the column headings reach the spreadsheet.
             MsfReport.SaveExcel(sfilename, "FineTransREPORT", FileFlags.IncludeFixedCells)
             Dim excel As Object
-            excel = CreateObject("Excel.Application")
+            Try
+                excel = CreateObject("Excel.Application")
+            Catch ex As Exception
+                excel = Nothing
+            End Try
             If excel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", _
                       MsgBoxStyle.Critical)
@@ -79,9 +83,11 @@ Partial Public Class FrmFine
             ' Any matching row already marked bckup = 'Y' counts as transferred and blocks the
             ' edit.
             If dtCodeCheck.Read Then
+                dtCodeCheck.Close()
                 MsgBox("Not Allow Edit Because This Data Transfered")
                 Exit Sub
             End If
+            dtCodeCheck.Close()
             ' Only these four company codes get the branch picker. For any other company the key
             ' does nothing after the transfer check.
             If UCase(Trim(compcode)) = "ANNAI" Or UCase(Trim(compcode)) = "ANNA0" Or UCase(Trim(compcode)) = "KOVIL" Or UCase(Trim(compcode)) = "HOANN" Then
@@ -122,9 +128,11 @@ Partial Public Class FrmFine
                 Dim dtCodeCheck As SqlClient.SqlDataReader
                 dtCodeCheck = SKDATA(strSql, TranCon)
                 If dtCodeCheck.Read Then
+                    dtCodeCheck.Close()
                     MsgBox("Not Allow Edit Because This Data Transfered")
                     Exit Sub
                 End If
+                dtCodeCheck.Close()
                 If MsgBox("Confirm UpDate", MsgBoxStyle.YesNo, "Fine Entry") = MsgBoxResult.Yes Then
                     Dim ReturnValue As Boolean = False
                     Dim Reason As String
