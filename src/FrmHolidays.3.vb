@@ -95,6 +95,7 @@ Partial Public Class FrmHolidays
         ' The table name carries Node_Id, and the lookup below must build the same name or it gets
         ' Nothing.
         da.Fill(ds, "AttndTrans" & conset.Node_Id)
+        MainCon.Dispose()
         With DataGrid
             .DataSource = Nothing
             .DataSource = ds.Tables("AttndTrans" & conset.Node_Id)
@@ -133,8 +134,8 @@ Partial Public Class FrmHolidays
             oSave.Filter = "(*.xls)|*.xls"
             If oSave.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 oStr = oSave.FileName
-                oSave.Dispose()
             End If
+            oSave.Dispose()
             ' A cancelled dialog leaves oStr empty, and nothing is exported.
             If Trim(oStr) = "" Then
                 MsgBox("InValid File")
@@ -144,7 +145,11 @@ Partial Public Class FrmHolidays
             ' Workbooks.Open runs. The sheet takes the type text as its name.
             DataGrid.SaveExcel(oStr, Trim(CboType.Text), CType(1, C1.Win.C1FlexGrid.FileFlags))
             Dim App As Object
-            App = CreateObject("Excel.Application")
+            Try
+                App = CreateObject("Excel.Application")
+            Catch ex As Exception
+                App = Nothing
+            End Try
             If App Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this " & _
             "machine. This operation requires MS Excel to be " & _
@@ -177,9 +182,9 @@ Partial Public Class FrmHolidays
         PhotoPicture1.Left = 0
         PhotoPicture.Refresh()
         PhotoPicture1.Refresh()
-        ' The capture window is a child of PhotoPicture1, sized from its pixel size converted to
-        ' twips. A zero handle means it was not created, so no messages are sent.
-        hCap = conset.capCreateCaptureWindow("Take a Camera Shot", 1342177280, 0, 0, CInt(Microsoft.VisualBasic.Compatibility.VB6.Support.PixelsToTwipsX(PhotoPicture1.Width)), CInt(Microsoft.VisualBasic.Compatibility.VB6.Support.PixelsToTwipsY(PhotoPicture1.Height)), PhotoPicture1.Handle.ToInt32, 0)
+        ' The capture window is a child of PhotoPicture1, sized to its pixel size. A zero
+        ' handle means it was not created, so no messages are sent.
+        hCap = conset.capCreateCaptureWindow("Take a Camera Shot", 1342177280, 0, 0, PhotoPicture1.Width, PhotoPicture1.Height, PhotoPicture1.Handle.ToInt32, 0)
         If hCap Then
             Call conset.SendMessage(hCap, 1034, 0, 0)
             Call conset.SendMessage(hCap, 1076, 66, 0)
@@ -190,6 +195,8 @@ Partial Public Class FrmHolidays
     Private Sub cmdCloseCamara_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCloseCamara.Click
         Dim X As Integer
         X = conset.SendMessage(hCap, 1035, 0, 0)
+        'Destroy the capture window 
+        Call conset.SendMessage(hCap, &H10, 0, 0)
         PhotoPicture.Visible = True
         PhotoPicture1.Visible = False
         PhotoPicture.Refresh()
@@ -257,7 +264,7 @@ Partial Public Class FrmHolidays
     End Sub
 
     Private Sub CmdAdd_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdAdd.LostFocus
-        Call SKimage(CmdAdd, 1)
+        Call SKimage(CmdAdd, 0)
         Call SKimage(CmdSave, 0)
         Call SKimage(CmdExit, 0)
         Call SKimage(CmdEdit, 0)
