@@ -45,7 +45,7 @@ Partial Public Class FrmHolidays
         If cboPost.Items.Count > 0 Then
             cboPost.Text = cboPost.Items(0)
         End If
-        If cboPost.Items.Count < 0 Then
+        If cboPost.Items.Count = 0 Then
             cboPost = FillComboBox1(cboPost, "select DISTINCT Designation Name,DesignationCode Code from Designation where isnull(active,'')<>'N' and DesignationCode=(select Top 1 Designationcode from SalaryMaster where Cuscode=(select top 1 Cuscode From Operator where Oper_Code=" & Val(Trim(Mid(cboStaff.Text, InStr(Trim(cboStaff.Text), "`") + 1))) & ")and isnull(de,'')<>'Y' and isnull(Active,'')<>'N' order by UpDated Desc,UpTime desc) order by Designation", MainCon, "", 1)
             If cboPost.Items.Count > 0 Then
                 cboPost.Text = cboPost.Items(0)
@@ -248,7 +248,7 @@ Partial Public Class FrmHolidays
         If EntMode = 2 Then
             CuRs = MsgBox("Do You Want Edit Record", 4 + 32, "Lantalor Question?")
         End If
-        If CuRs = vbYes Then
+        If Val(CuRs) = vbYes Then
             ' Oper_Code is written as 0 for every holiday row.
             StrColumn = "Oper_Code,"
             StrInsert = "0,"
@@ -278,7 +278,7 @@ Partial Public Class FrmHolidays
             ' order and count.
             StrColumn = StrColumn & "de"
             StrInsert = StrInsert & "'N'"
-            On Error GoTo 0
+            On Error GoTo SaveErr
             mydata = New SqlConnection(MainStr)
             mydata.Open()
             OleCmd = New SqlClient.SqlCommand("Select * from sysobjects", mydata)
@@ -291,7 +291,7 @@ Partial Public Class FrmHolidays
             OleCmd.Transaction = SqlTran
             OleCmd.CommandText = ("insert into HoliDays(" & StrColumn & ") values (" & StrInsert & ")")
             OleCmd.ExecuteNonQuery()
-0:
+SaveErr:
 
             If Trim(Err.Description) <> "" Then
                 MsgBox(Err.Description)
@@ -302,6 +302,7 @@ Partial Public Class FrmHolidays
                 CmdAdd_Click(CmdAdd, SKClick)
 
             End If
+            If Not mydata Is Nothing Then mydata.Close()
         Else
             MsgBox("No Record Save")
 
