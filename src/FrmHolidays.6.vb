@@ -234,6 +234,7 @@ Partial Public Class FrmHolidays
                     If CN.Read Then
                         DtpDate.Value = Format(CN.Item("Dates"), "dd/MMM/yyyy hh:mm tt")
                     End If
+                    CN.Close()
                 End If
                 DtpDate.Focus()
             Else
