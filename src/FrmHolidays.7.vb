@@ -34,7 +34,7 @@ Partial Public Class FrmHolidays
             MainForm.StrSql.ExecuteNonQuery()
             MainForm.RSS = MainForm.StrSql.ExecuteReader
             If MainForm.RSS.Read = False Then
-                MsgBox("Operator Name Invalid") : CboStaff1.Focus()
+                MsgBox("Operator Name Invalid") : CboStaff1.Focus() : Exit Sub
             Else
                 Dim RS As SqlDataReader
                 ' A row here marks the employee's employer as fixed salary: active, not deleted,
