@@ -161,10 +161,12 @@ Partial Public Class FrmHolidays
 Bye:
                     If Trim(Err.Description) <> "" Then
                         MsgBox(Err.Description, MsgBoxStyle.OkOnly)
-                        MyTrans.Rollback()
+                        If MyTrans IsNot Nothing Then MyTrans.Rollback()
+                        If ObjCon IsNot Nothing Then ObjCon.Close()
                         Exit Sub
                     Else
                         MyTrans.Commit()
+                        ObjCon.Close()
                         MsgBox("Attendance SAVED ", MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "LantaLor Message")
                         ' After a commit the form is reset through CmdAdd_Click and the grid is
                         ' hidden. A rollback leaves both as they are for another try.
@@ -198,7 +200,7 @@ Bye:
                 End If
                 ' Copies the picker text into col 4, then moves to the next row's in-time.
                 MsfBulk.Item(MsfBulk.Row, 4) = DtpOutTime.Text
-                MsfBulk.Row = MsfBulk.Row + 1
+                If MsfBulk.Row < MsfBulk.Rows.Count - 1 Then MsfBulk.Row = MsfBulk.Row + 1
                 MsfBulk.Col = 3
                 MsfBulk.Focus()
                 DtpInTime.Focus()
