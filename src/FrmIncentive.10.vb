@@ -73,6 +73,7 @@ Partial Public Class FrmIncentive
         With LstName
             .Items.Clear()
             .Clear()
+            Rs.Close()
             Rs = SKDATA("select * from Customer where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
             R = 0
             Do While Rs.Read
