@@ -52,7 +52,9 @@ Partial Public Class FrmIncentive
             ' and numeric keys pass through Val, so text in a numeric key becomes 0.
             s = "select * from Collection C where refno=" & Val(DataView.Item("RefNo", DataView.CurrentRow.Index).Value) & " and RecIssNo=" & Val(DataView.Item("RecIssNo", DataView.CurrentRow.Index).Value) & " and Branch=" & Val(DataView.Item("Branch", DataView.CurrentRow.Index).Value) & " and reciss='R' and YearControl='" & Replace(Trim(DataView.Item("YearControl", DataView.CurrentRow.Index).Value), "'", "''") & "' and RDate='" & Format(DataView.Item("RDate", DataView.CurrentRow.Index).Value, "dd/MMM/yyyy") & "' and cashcountercode='" & Replace(Trim(DataView.Item("CashCounterCode", DataView.CurrentRow.Index).Value), "'", "''") & "' and node_id='" & Replace(Trim(DataView.Item("Node_Id", DataView.CurrentRow.Index).Value), "'", "''") & "' and isnull(bckup,'')='Y'"
             Dim DR As SqlDataReader = SKDATA(s, TranCon)
-            If DR.Read() Then
+            Dim Locked As Boolean = DR.Read()
+            DR.Close()
+            If Locked Then
                 MsgBox("Not Allow Edit") : Exit Sub
             End If
             If MsgBox("Confirm Amount Change", vbYesNo, "S.Solsatro") = vbYes Then
@@ -86,7 +88,9 @@ Partial Public Class FrmIncentive
             Dim s As String
             s = "select * from Collection C where refno=" & Val(DataView.Item("RefNo", DataView.CurrentRow.Index).Value) & " and RecIssNo=" & Val(DataView.Item("RecIssNo", DataView.CurrentRow.Index).Value) & " and Branch=" & Val(DataView.Item("Branch", DataView.CurrentRow.Index).Value) & " and reciss='R' and YearControl='" & Replace(Trim(DataView.Item("YearControl", DataView.CurrentRow.Index).Value), "'", "''") & "' and RDate='" & Format(DataView.Item("RDate", DataView.CurrentRow.Index).Value, "dd/MMM/yyyy") & "' and cashcountercode='" & Replace(Trim(DataView.Item("CashCounterCode", DataView.CurrentRow.Index).Value), "'", "''") & "' and node_id='" & Replace(Trim(DataView.Item("Node_Id", DataView.CurrentRow.Index).Value), "'", "''") & "' and isnull(bckup,'')='Y'"
             Dim DR As SqlDataReader = SKDATA(s, TranCon)
-            If DR.Read() Then
+            Dim Locked As Boolean = DR.Read()
+            DR.Close()
+            If Locked Then
                 MsgBox("Not Allow Delete") : Exit Sub
             End If
             If MsgBox("Confirm Delete", vbYesNo, "S.Solsatro") = vbYes Then
