@@ -35,8 +35,8 @@ Partial Public Class FrmIncentive
             VFImpFile.Filter = "(*.xls)|*.xls"
             If VFImpFile.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                 Filename = VFImpFile.FileName
-                VFImpFile.Dispose()
             End If
+            VFImpFile.Dispose()
             ' A cancelled dialog leaves Filename empty, so nothing is saved or opened.
             If Trim(Filename) = "" Then MsgBox("InValid File") : Exit Sub
             ' IncludeFixedCells writes the header rows too, so the sheet keeps the column titles.
@@ -46,7 +46,11 @@ Partial Public Class FrmIncentive
             Dim appXL As Object
 
 
-            appXL = CreateObject("Excel.Application")
+            Try
+                appXL = CreateObject("Excel.Application")
+            Catch ex As Exception
+                appXL = Nothing
+            End Try
             If appXL Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
@@ -69,7 +73,8 @@ Partial Public Class FrmIncentive
             Dim DrDel As SqlDataReader = SKDATA(Str, TranCon)
             ' Any matching row means the record was already transferred, so the branch panel is
             ' never opened for it.
-            If DrDel.Read Then MsgBox("Not Allow Edit Because This Data Transfered") : Exit Sub
+            If DrDel.Read Then DrDel.Close() : MsgBox("Not Allow Edit Because This Data Transfered") : Exit Sub
+            DrDel.Close()
             ' Only these four company codes get the branch panel. Other companies still run the
             ' transferred check above but nothing follows.
             If UCase(Trim(compcode)) = "ANNAI" Or UCase(Trim(compcode)) = "ANNA0" Or UCase(Trim(compcode)) = "KOVIL" Or UCase(Trim(compcode)) = "HOANN" Then
@@ -96,7 +101,8 @@ Partial Public Class FrmIncentive
                 Dim Str As String = ""
                 Str = "select * from StaffCommission C where refno=" & Val(MsfReport.Item(MsfReport.Row, "RefNo")) & " and RecIssNo=" & Val(MsfReport.Item(MsfReport.Row, "RecIssNo")) & " and Branch=" & Val(MsfReport.Item(MsfReport.Row, "Branch")) & " and YearControl='" & Replace(Trim(MsfReport.Item(MsfReport.Row, "YearControl")), "'", "''") & "' and RDate='" & Format(MsfReport.Item(MsfReport.Row, "RDate"), "dd/MMM/yyyy") & "' and cashcountercode='" & Replace(Trim(MsfReport.Item(MsfReport.Row, "CashCounterCode")), "'", "''") & "' and node_id='" & Replace(Trim(MsfReport.Item(MsfReport.Row, "Node_Id")), "'", "''") & "' and isnull(bckup,'')='Y'"
                 Dim DrDel As SqlDataReader = SKDATA(Str, TranCon)
-                If DrDel.Read Then MsgBox("Not Allow Edit Because This Data Transfered") : Exit Sub
+                If DrDel.Read Then DrDel.Close() : MsgBox("Not Allow Edit Because This Data Transfered") : Exit Sub
+                DrDel.Close()
                 If MsgBox("Confirm UpDate", MsgBoxStyle.YesNo, "R.Sample") = MsgBoxResult.Yes Then
                     Dim Changed As Boolean = False
                     Dim ChangeRemark As String, Flag As String
