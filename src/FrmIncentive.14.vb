@@ -123,10 +123,14 @@ Partial Public Class FrmIncentive
         SqlStr = SqlStr & " group by salman,salesman,MetalName order by salman,salesman,Details "
         CS = New SqlClient.SqlConnection
         CS.ConnectionString = RepTranStr
-        CS.Open()
-        DA = New SqlClient.SqlDataAdapter(SqlStr, CS)
-        DS = New DataSet
-        DA.Fill(DS, "SKIncenGenV" & Node_Id)
+        Try
+            CS.Open()
+            DA = New SqlClient.SqlDataAdapter(SqlStr, CS)
+            DS = New DataSet
+            DA.Fill(DS, "SKIncenGenV" & Node_Id)
+        Finally
+            CS.Dispose()
+        End Try
         Fgrid = MsfIncentive
         With Fgrid
             .Height = 500
@@ -180,10 +184,14 @@ Partial Public Class FrmIncentive
         CS = New SqlClient.SqlConnection
         ' This view reads StaffCommission through TranStr, while generation uses RepTranStr.
         CS.ConnectionString = TranStr
-        CS.Open()
-        DA = New SqlClient.SqlDataAdapter(SQLstr, CS)
-        DS = New DataSet
-        DA.Fill(DS, "SKIncenGenVI" & Node_Id)
+        Try
+            CS.Open()
+            DA = New SqlClient.SqlDataAdapter(SQLstr, CS)
+            DS = New DataSet
+            DA.Fill(DS, "SKIncenGenVI" & Node_Id)
+        Finally
+            CS.Dispose()
+        End Try
         Fgrid = MsfIncentive
         With Fgrid
             .Height = 500
