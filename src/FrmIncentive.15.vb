@@ -114,11 +114,12 @@ TransactionHere:
                         ' I1 set to 1 marks that both transactions are open. An error raised
                         ' before this point reaches Lineerr with nothing to roll back.
                         I1 = 1
-                        ' The command's connection is closed if already open so that Open below
-                        ' does not fail.
-                        If CmdBCont.Connection.State Then CmdBCont.Connection.Close()
-                        CmdBCont = New SqlClient.SqlCommand("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
-                        CmdBCont.Connection.Open()
+                        ' MainCon is closed if already open so that Open below does not fail.
+                        ' BControl is read inside the transaction, which holds its row until the
+                        ' commit.
+                        If MainCon.State Then MainCon.Close()
+                        CmdBCont = New SqlClient.SqlCommand("Select * from " & TRANDB & ".Dbo.BControl with (updlock, holdlock)", TranCon, TRANS)
+                        MainCon.Open()
                         CmdBCont.ExecuteNonQuery()
                         MainForm.RSS = CmdBCont.ExecuteReader
                         Dim Cts As Long = 1
@@ -270,7 +271,7 @@ Lineerr:
                                 Err.Description = ""
                                 If I1 = 1 Then TRANS.Rollback() : ADOMainCon.RollbackTrans()
                                 Err.Description = ""
-                                GoTo TransactionHere
+                                Resume TransactionHere
                             Else
                                 Err.Description = ""
                                 If I1 = 1 Then TRANS.Rollback() : ADOMainCon.RollbackTrans()
@@ -305,8 +306,8 @@ Lineerr:
             SaveExcel.Filter = "(*.xls)|*.xls"
             If SaveExcel.ShowDialog() = DialogResult.OK Then
                 FileName = SaveExcel.FileName
-                SaveExcel.Dispose()
             End If
+            SaveExcel.Dispose()
             If Trim(FileName) = "" Then
                 MsgBox("InValid File")
                 Exit Sub
@@ -316,7 +317,10 @@ Lineerr:
             Dim exapp As Object
             ' Excel is late-bound through CreateObject, so no Excel reference is needed to build
             ' the form.
+            exapp = Nothing
+            On Error Resume Next
             exapp = CreateObject("Excel.Application")
+            On Error GoTo 0
             If exapp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", _
                        MsgBoxStyle.Critical)
