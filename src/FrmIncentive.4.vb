@@ -151,11 +151,11 @@ NextTry:
             TRANS = TranCon.BeginTransaction
             ADOMainCon.BeginTrans()
             CNT = 1
-            If StrBSql.Connection.State Then StrBSql.Connection.Close()
+            If MainCon.State Then MainCon.Close()
             ' The next RefNo is the stored value plus one, for example 4520 becomes 4521. A null
             ' RefNo leaves it at 0.
-            StrBSql = New SqlClient.SqlCommand("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
-            StrBSql.Connection.Open()
+            StrBSql = New SqlClient.SqlCommand("Select * from " & TRANDB & ".Dbo.BControl with (updlock, holdlock)", TranCon, TRANS)
+            MainCon.Open()
             StrBSql.ExecuteNonQuery()
             MainForm.RSS = StrBSql.ExecuteReader
             Dim RecIssNo As Long
@@ -303,20 +303,26 @@ NextTry:
 ' Both a runtime error and the normal flow reach here. An empty Err.Description means success and
 ' leads to the commit.
 L1:
+            If CNT = 2 And Trim(Err.Description) <> "" Then
+                FileClose(1)
+                MsgBox(Err.Description)
+                Exit Sub
+            End If
             If Trim(Err.Description) <> "" Then
                 If MsgBox(Err.Description & "Are You Continue", MsgBoxStyle.YesNo) = vbYes Then
                     ' The rollbacks run only when CNT=1, because before that neither transaction
                     ' has been started. The whole save then restarts from L0.
                     Err.Description = "" : If CNT = 1 Then TRANS.Rollback() : ADOMainCon.RollbackTrans()
                     Err.Description = ""
-                    GoTo L0
+                    Resume L0
                 Else
                     Err.Description = ""
-                    TRANS.Rollback() : ADOMainCon.RollbackTrans()
+                    If CNT = 1 Then TRANS.Rollback() : ADOMainCon.RollbackTrans()
                 End If
             Else
                 TRANS.Commit()
                 ADOMainCon.CommitTrans()
+                CNT = 2
                 If BulkUpdate = False Then
                     MsgBox("PaymentNo : " & RecIssNo, MsgBoxStyle.MsgBoxSetForeground + MsgBoxStyle.Information, "S.Solsatro")
                     ' The slip file is overwritten on each save and is written before RecPrint is
