@@ -134,6 +134,7 @@ Partial Public Class FrmIncentive
                     .Items.Add(LSet(IIf(MainForm.RSS!CusName & "" = "", "", Trim(MainForm.RSS!CusName)), 100) & "`" & IIf(MainForm.RSS!CusCode & "" = "", "", MainForm.RSS!CusCode))
                     R = R + 1
                 End While
+                MainForm.RSS.Close()
                 If R > 0 Then
                     .Text = .Items(0)
                     .Focus()
