@@ -68,6 +68,7 @@ Partial Public Class FrmIncentive
         Ds = New DataSet
         ' The table name carries Node_Id and must match the name used for DataSource below.
         Da.Fill(Ds, "SKSuperOutView" & Node_Id)
+        Cn.Dispose()
 
         With Me.DataView.ColumnHeadersDefaultCellStyle
             .Alignment = DataGridViewContentAlignment.TopLeft
