@@ -70,6 +70,7 @@ Partial Public Class FrmIncentive
                     .Item(.Row, 2) = DateDiff(DateInterval.Day, RIP, DtpTranDate.Value)
                 End While
                 TxtTotBal.Text = Format(Val(TxtTotCr.Text) - Val(TxtTotDr.Text), "0.00")
+                DR.Close()
             End With
 
             With LstName
