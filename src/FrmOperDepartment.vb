@@ -46,6 +46,7 @@ Partial Public Class FrmOperDepartMent
         adapter = New SqlDataAdapter("Select * from branch Order by BranchCode", cn)
         cmdBuilder = New SqlCommandBuilder(adapter)
         adapter.Fill(dt)
+        cn.Close()
         R = 0
         ' Each nonzero branch code adds an item such as "BR3=''," to a list. Codes 1 and 3 give
         ' "BR1='',BR3=''," and this is spliced before Edi in both UPDATEs, so the trailing comma
@@ -135,7 +136,7 @@ Hell:
 ENDOFF:
                 If Trim(Err.Description) <> "" Then
                     MsgBox(Err.Description, MsgBoxStyle.OkOnly)
-                    MAINS.Rollback()
+                    If MAINS IsNot Nothing AndAlso MAINS.Connection IsNot Nothing Then MAINS.Rollback()
                     Err.Clear()
                 Else
                     MAINS.Commit()
@@ -308,7 +309,7 @@ ENDOFF:
         ElseIf e.KeyCode > 47 And e.KeyCode < 58 Then
             b = b + Chr(e.KeyCode + 138 + 48)
         Else
-            b = b + Chr(e.KeyCode + 138)
+            If e.KeyCode + 138 > 255 Then b = b + ChrW(e.KeyCode + 138) Else b = b + Chr(e.KeyCode + 138)
         End If
     End Sub
 
