@@ -116,6 +116,7 @@ Public Class FrmOperLogRelease
             End If
         ElseIf e.KeyCode = Keys.Escape Then
             StrPass = False
+            b = ""
             TxtOper_Pass.Text = ""
             lblUserCode.Text = ""
             lblUserName.Text = ""
@@ -125,7 +126,7 @@ Public Class FrmOperLogRelease
             Else
                 Sk = e.KeyCode + 138
             End If
-            b = b & Chr(Sk)
+            If Val(Sk) > 255 Then b = b & ChrW(Sk) Else b = b & Chr(Sk)
         End If
     End Sub
 
