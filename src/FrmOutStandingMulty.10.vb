@@ -17,7 +17,7 @@ Partial Public Class FrmOutStandingMulty
         If Not (Trim(CboTranNo.Text) = "" Or Trim(CboTranNo.Text) = "NONE") Then
             ' The party code is the numeric text after the backtick in CmbParty. A missing or
             ' non-numeric code gives Val = 0 and is rejected before any query runs.
-            If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+            If Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
                 MsgBox("Party Name Invalid")
                 CmbParty.Focus()
                 Exit Sub
@@ -28,7 +28,7 @@ Partial Public Class FrmOutStandingMulty
             ' Only bills whose signed sum is nonzero are listed, with receipts ('R') counted
             ' positive and everything else negative. Single quotes in the bill number are doubled
             ' so it stays one SQL string literal.
-            TEMPSTR = "Select * from Outstanding Where isnull(de,'')<>'Y' and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " and Billno in(Select distinct Billno from outstanding where isnull(de,'')<>'Y'  and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & "  and isnull(Billno,'')='" & Replace(Trim(CboTranNo.Text), "'", "''") & "' group by billno having sum(case when reciss='R' then amount else -amount end)<>0) and isnull(Billno,'')='" & Replace(Trim(CboTranNo.Text), "'", "''") & "'  Order by  BillNo,RDate"
+            TEMPSTR = "Select * from Outstanding Where isnull(de,'')<>'Y' and CusCode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & " and Billno in(Select distinct Billno from outstanding where isnull(de,'')<>'Y'  and CusCode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & "  and isnull(Billno,'')='" & Replace(Trim(CboTranNo.Text), "'", "''") & "' group by billno having sum(case when reciss='R' then amount else -amount end)<>0) and isnull(Billno,'')='" & Replace(Trim(CboTranNo.Text), "'", "''") & "'  Order by  BillNo,RDate"
             Rsbtn = SKDATA(TEMPSTR, tRANCon)
             With Msf
                 .Clear()
@@ -86,11 +86,12 @@ Partial Public Class FrmOutStandingMulty
                     .Item(.Row, 2) = DateDiff(DateInterval.Day, RDate, DtpTranDate.Value)
                 End With
             Loop
+            Rsbtn.Close()
             ' The total balance follows the same sign rule as each row: total receipts minus total
             ' payments.
             TxtTotBal.Text = Format(Val(TxtTotCr.Text) - Val(TxtTotDr.Text), "0.00")
         Else
-            If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+            If Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
                 MsgBox("Party Name Invalid")
                 CmbParty.Focus()
                 Exit Sub
@@ -100,7 +101,7 @@ Partial Public Class FrmOutStandingMulty
             TxtTotBal.Text = ""
             ' With no bill number, or "NONE", every non-blank bill number for the party is listed
             ' instead of one bill.
-            TEMPSTR = "Select * from Outstanding Where isnull(de,'')<>'Y' and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " and Billno in(Select distinct Billno from outstanding where isnull(de,'')<>'Y'  and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & "  and isnull(Billno,'')<>'' group by billno having sum(case when reciss='R' then amount else -amount end)<>0) and isnull(Billno,'')<>''  Order by  BillNo,RDate"
+            TEMPSTR = "Select * from Outstanding Where isnull(de,'')<>'Y' and CusCode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & " and Billno in(Select distinct Billno from outstanding where isnull(de,'')<>'Y'  and CusCode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & "  and isnull(Billno,'')<>'' group by billno having sum(case when reciss='R' then amount else -amount end)<>0) and isnull(Billno,'')<>''  Order by  BillNo,RDate"
             Rsbtn = SKDATA(TEMPSTR, tRANCon)
             With Msf
                 .Clear()
@@ -148,6 +149,7 @@ Partial Public Class FrmOutStandingMulty
                     .Item(.Row, 2) = DateDiff(DateInterval.Day, RDate, DtpTranDate.Value)
                 End With
             Loop
+            Rsbtn.Close()
             TxtTotBal.Text = Format(Val(TxtTotCr.Text) - Val(TxtTotDr.Text), "0.00")
 
         End If
