@@ -8,7 +8,7 @@ Partial Public Class FrmOutStandingMulty
             ' The party code is the number after the backtick, e.g. "RAMAN`42" gives 42. With no
             ' backtick, InStr gives 0 and the whole text is read, so a name starting with a letter
             ' gives 0 and is rejected.
-            If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+            If Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
                 MsgBox("Party Name Invalid")
                 CmbParty.Focus()
                 Exit Sub
@@ -16,7 +16,7 @@ Partial Public Class FrmOutStandingMulty
 
             ' The HAVING clause keeps only bills whose receipts and issues do not cancel to zero,
             ' so settled bills never appear.
-            CboTranNo = FillComboBoxNormal(CboTranNo, "Select distinct Billno from outstanding where isnull(de,'')<>'Y'  and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " and isnull(Flag,'') not in('DRIV') and isnull(billno,'')<>'' group by billno having sum(case when reciss='R' then amount else -amount end)<>0 Order by  BillNo", TranCon, "NONE")
+            CboTranNo = FillComboBoxNormal(CboTranNo, "Select distinct Billno from outstanding where isnull(de,'')<>'Y'  and CusCode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & " and isnull(Flag,'') not in('DRIV') and isnull(billno,'')<>'' group by billno having sum(case when reciss='R' then amount else -amount end)<>0 Order by  BillNo", TranCon, "NONE")
             If CboTranNo.Items.Count > 0 Then CboTranNo.Text = CboTranNo.Items.Item(0)
 
             ' The totals add onto their own text through Val, so they must be emptied first;
@@ -27,7 +27,7 @@ Partial Public Class FrmOutStandingMulty
 
             Dim clbal As Double = 0
 
-            Dim SSQL = "Select * from Outstanding Where isnull(de,'')<>'Y' and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " and Billno in(Select distinct Billno from outstanding where isnull(de,'')<>'Y'  and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " group by billno having sum(case when reciss='R' then amount else -amount end)<>0) and isnull(Billno,'')<>'' Order by  BillDate,BillNo,RDate"
+            Dim SSQL = "Select * from Outstanding Where isnull(de,'')<>'Y' and CusCode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & " and Billno in(Select distinct Billno from outstanding where isnull(de,'')<>'Y'  and CusCode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & " group by billno having sum(case when reciss='R' then amount else -amount end)<>0) and isnull(Billno,'')<>'' Order by  BillDate,BillNo,RDate"
             Dim RsBills As SqlDataReader = SKDATA(SSQL, TranCon)
 
             With Msf
@@ -83,13 +83,14 @@ Partial Public Class FrmOutStandingMulty
                     .Item(.Row, 2) = DateDiff(DateInterval.Day, billdate, DtpTranDate.Value)
                     .Item(.Row, 6) = Format(Val(clbal), "0.00")
                 End While
+                RsBills.Close()
                 TxtTotBal.Text = Format(Val(TxtTotCr.Text) - Val(TxtTotDr.Text), "0.00")
             End With
 
             Dim LsName As ListView = LstName
             LsName.Items.Clear() : LsName.Clear()
             Dim LsName1 As SqlDataReader
-            LsName1 = SKDATA("select * from Customer where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
+            LsName1 = SKDATA("select * from Customer where cuscode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
             R = 0
             While LsName1.Read = True
                 ' The view is cleared on every customer row, so only the last matching row stays
