@@ -7,7 +7,7 @@ Partial Public Class FrmOutStandingMulty
     Private Sub CmbParty_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmbParty.SelectedIndexChanged
         ' The party code is the text after the backtick in CmbParty. If that part reads as 0
         ' through Val, the party is rejected before any query runs.
-        If (Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0) Then MsgBox("Party Name Invalid") : CmbParty.Focus() : Exit Sub
+        If (Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) = 0) Then MsgBox("Party Name Invalid") : CmbParty.Focus() : Exit Sub
 
         Dim Rdate As Date
 
@@ -29,7 +29,7 @@ Partial Public Class FrmOutStandingMulty
         ' Only bills whose receipts (R) and other entries do not net to zero are loaded, with rows
         ' marked de='Y' or without a bill number left out. Ordering by BillNo keeps each bill's
         ' entries together, which the loop below needs so that it opens a grid row per bill.
-        Str = "Select * from Outstanding Where isnull(de,'')<>'Y' and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " and Billno in(Select distinct Billno from outstanding where isnull(de,'')<>'Y'  and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " group by billno having sum(case when reciss='R' then amount else -amount end)<>0) and isnull(Billno,'')<>'' Order by  BillDate,BillNo,RDate"
+        Str = "Select * from Outstanding Where isnull(de,'')<>'Y' and CusCode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & " and Billno in(Select distinct Billno from outstanding where isnull(de,'')<>'Y'  and CusCode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & " group by billno having sum(case when reciss='R' then amount else -amount end)<>0) and isnull(Billno,'')<>'' Order by  BillDate,BillNo,RDate"
 
         cmd = SKDATA(Str, TranCon)
 
@@ -89,13 +89,14 @@ Partial Public Class FrmOutStandingMulty
             ' 1000.00, then 700.00.
             flx(flx.Row, 6) = Format(Val(vTotal), "0.00")
         Loop
+        cmd.Close()
         flx = Nothing
 
         lst = LstName
         lst.Items.Clear()
         lst.Clear()
 
-        Str = "select * from Customer where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))
+        Str = "select * from Customer where cuscode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1)))
 
         cmd = SKDATA(Str, MainCon)
         R = 0
@@ -180,19 +181,19 @@ Partial Public Class FrmOutStandingMulty
             Else
                 ' The row is still zero here, so RecTotal covers only the other rows.
                 calc1()
-                ' The fill is the negated Receipt, capped at what remains of TxtTotal. With total
-                ' 1000, 700 already allocated and Receipt -500, the row gets 300.00.
-                If Val(Val(RecTotal) + (Val(Msf(Msf.Row, 4)) * -1)) > Val(TxtTotal.Text) Then
+                ' The fill is the negated Balance, capped at what remains of TxtTotal. With total
+                ' 1000, 700 already allocated and Balance -500, the row gets 300.00.
+                If Val(Val(RecTotal) + (Val(Msf(Msf.Row, 5)) * -1)) > Val(TxtTotal.Text) Then
                     Msf(Msf.Row, 6) = Format(Val(TxtTotal.Text) - Val(RecTotal), "0.00")
                 Else
-                    Msf(Msf.Row, 6) = Format(Val(Msf(Msf.Row, 4)) * -1, "0.00")
+                    Msf(Msf.Row, 6) = Format(Val(Msf(Msf.Row, 5)) * -1, "0.00")
                 End If
             End If
 
         ElseIf e.KeyCode = Keys.Multiply Then
             calc1()
-            ' Saving requires the column 6 amounts to add up exactly to TxtTotal.
-            If Val(TxtTotal.Text) <> Val(RecTotal) Then MsgBox("Amount Not Tally") : Exit Sub
+            ' Saving requires the column 6 amounts to add up to TxtTotal, to the cent.
+            If Math.Round(Val(TxtTotal.Text), 2) <> Math.Round(Val(RecTotal), 2) Then MsgBox("Amount Not Tally") : Exit Sub
             Call SAVE()
         ElseIf e.KeyCode = Keys.P Then
             Call OutPrint()
