@@ -155,6 +155,7 @@ Partial Public Class FrmOutStandingMulty
     Private Sub DataView_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DataView.KeyDown
         If e.KeyCode = Keys.D Then
             With DataView
+                If .CurrentRow Is Nothing Then Exit Sub
                 ' The reprint key file is overwritten on every D press, even when printing is then
                 ' declined.
                 FileOpen(1, SKCurDir & "\SupSalPrint.txt", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
@@ -198,9 +199,11 @@ Partial Public Class FrmOutStandingMulty
             Str = "select * from Collection C where refno=" & Val(DataView.Item("RefNo", DataView.CurrentRow.Index).Value) & " and RecIssNo=" & Val(DataView.Item("RecIssNo", DataView.CurrentRow.Index).Value) & " and Branch=" & Val(DataView.Item("Branch", DataView.CurrentRow.Index).Value) & " and reciss='R' and YearControl='" & Replace(Trim(DataView.Item("YearControl", DataView.CurrentRow.Index).Value), "'", "''") & "' and RDate='" & Format(DataView.Item("RDate", DataView.CurrentRow.Index).Value, "dd/MMM/yyyy") & "' and cashcountercode='" & Replace(Trim(DataView.Item("CashCounterCode", DataView.CurrentRow.Index).Value), "'", "''") & "' and node_id='" & Replace(Trim(DataView.Item("Node_Id", DataView.CurrentRow.Index).Value), "'", "''") & "' and isnull(bckup,'')='Y'"
             W1 = SKDATA(Str, TranCon)
             If W1.Read = True Then
+                W1.Close()
                 MsgBox("Not Allow Delete")
                 Exit Sub
             End If
+            W1.Close()
             If MsgBox("Confirm Delete", vbYesNo, "R.Anand") = vbYes Then
                 Dim Updtn As Boolean = False
                 Dim ReasonSt As String = InputBox("Delete Reason", "R.Anand")
