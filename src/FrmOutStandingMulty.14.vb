@@ -116,7 +116,7 @@ Partial Public Class FrmOutStandingMulty
                 End If
 
                 .Items.Add(.Items.Count + 1)
-                If InStr(Trim(CboBank.Text), "`") > 0 Then TpCode = Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1)))
+                If InStr(Trim(CboBank.Text), "`") > 0 AndAlso Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1))) <> 0 Then TpCode = Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1)))
                 .Items(.Items.Count - 1).SubItems.Add(0).Text = Val(TpCode)
                 .Items(.Items.Count - 1).SubItems.Add(1).Text = Val(TxtAmount.Text)
                 .Items(.Items.Count - 1).SubItems.Add(2).Text = "Q"
