@@ -43,8 +43,8 @@ Partial Public Class FrmOutStandingMulty
             XlsfileD.Filter = "(*.xls)|*.xls"
             If XlsfileD.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 xlsfile = XlsfileD.FileName
-                XlsfileD.Dispose()
             End If
+            XlsfileD.Dispose()
             ' Cancelling the dialog leaves the path empty, so a cancel also shows this message.
             If Trim(xlsfile) = "" Then
                 MsgBox("InValid File")
@@ -53,7 +53,11 @@ Partial Public Class FrmOutStandingMulty
             ' The file is written before Excel is started, so the export is kept even when Excel
             ' cannot be launched.
             MsfReport.SaveExcel(xlsfile, "OUTSTANDINGREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-            ExcelAppD1 = CreateObject("Excel.Application")
+            Try
+                ExcelAppD1 = CreateObject("Excel.Application")
+            Catch ex As Exception
+                ExcelAppD1 = Nothing
+            End Try
             If ExcelAppD1 Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
@@ -77,9 +81,11 @@ Partial Public Class FrmOutStandingMulty
             SqlQ = "select * from Collection C where refno=" & Val(MsfReport.Item(MsfReport.Row, "RefNo")) & " and RecIssNo=" & Val(MsfReport.Item(MsfReport.Row, "RecIssNo")) & " and Branch=" & Val(MsfReport.Item(MsfReport.Row, "Branch")) & " and YearControl='" & Replace(Trim(MsfReport.Item(MsfReport.Row, "YearControl")), "'", "''") & "' and RDate='" & Format(MsfReport.Item(MsfReport.Row, "RDate"), "dd/MMM/yyyy") & "' and cashcountercode='" & Replace(Trim(MsfReport.Item(MsfReport.Row, "CashCounterCode")), "'", "''") & "' and node_id='" & Replace(Trim(MsfReport.Item(MsfReport.Row, "Node_Id")), "'", "''") & "' and isnull(bckup,'')='Y'"
             BckD1 = SKDATA(SqlQ, TranCon)
             If BckD1.Read = True Then
+                BckD1.Close()
                 MsgBox("Not Allow Edit Because This Data Transfered")
                 Exit Sub
             End If
+            BckD1.Close()
             Dim lext As Panel
             ' For companies outside this list, the B key does nothing after the transfer check.
             If UCase(Trim(compcode)) = "ANNAI" Or UCase(Trim(compcode)) = "ANNA0" Or UCase(Trim(compcode)) = "KOVIL" Or UCase(Trim(compcode)) = "HOANN" Then
@@ -117,9 +123,11 @@ Partial Public Class FrmOutStandingMulty
                 SqlQ = "select * from OutStanding C where refno=" & Val(MsfReport.Item(MsfReport.Row, "RefNo")) & " and RecIssNo=" & Val(MsfReport.Item(MsfReport.Row, "RecIssNo")) & " and Branch=" & Val(MsfReport.Item(MsfReport.Row, "Branch")) & " and YearControl='" & Replace(Trim(MsfReport.Item(MsfReport.Row, "YearControl")), "'", "''") & "' and RDate='" & Format(MsfReport.Item(MsfReport.Row, "RDate"), "dd/MMM/yyyy") & "' and cashcountercode='" & Replace(Trim(MsfReport.Item(MsfReport.Row, "CashCounterCode")), "'", "''") & "' and node_id='" & Replace(Trim(MsfReport.Item(MsfReport.Row, "Node_Id")), "'", "''") & "' and isnull(bckup,'')='Y'"
                 BckD1 = SKDATA(SqlQ, TranCon)
                 If BckD1.Read = True Then
+                    BckD1.Close()
                     MsgBox("Not Allow Edit Because This Data Transfered")
                     Exit Sub
                 End If
+                BckD1.Close()
                 If MsgBox("Confirm UpDate", MsgBoxStyle.YesNo, "S.Solsatro") = vbYes Then
                     Dim FlagDbTf As Boolean
                     FlagDbTf = False
