@@ -78,7 +78,7 @@ Partial Public Class FrmOutStandingMulty
         DataProduct.Refresh()
         DataAll.DataSource = Nothing
         DataAll.Refresh()
-        Dim CounterTip As New ToolTip()
+        Static CounterTip As New ToolTip()
         CounterTip.SetToolTip(CboCashCounter, "Cash Counter Name")
         ' Counters are loaded only while the combo is empty, so a chosen counter survives another
         ' Add. They are filtered to this Node_Id. If none are found, the rest of the setup is
