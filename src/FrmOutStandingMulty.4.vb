@@ -22,7 +22,7 @@ Partial Public Class FrmOutStandingMulty
         Dim cresponse As String
         Dim response As String
         Dim cmdBConview As SqlCommand
-        If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+        If Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
             MsgBox("Invalid Party Name", MsgBoxStyle.OkOnly)
             Exit Sub
         End If
@@ -65,6 +65,7 @@ lp:
                     DISAcCode = drbacc!ParamLong
                 End If
             End If
+            drbacc.Close()
             If Val(DISAcCode) = 0 Then
                 MsgBox("Please Fill ParamControl Set CREDIT Account Code", MsgBoxStyle.OkOnly)
                 TxtBal.Focus()
@@ -78,6 +79,7 @@ lp:
                     vat = drbacc!ParamLong
                 End If
             End If
+            drbacc.Close()
             If Val(vat) = 0 Then
                 MsgBox("Please Fill ParamControl Set DISCOUNTCODE Account Code", MsgBoxStyle.OkOnly)
                 TxtBal.Focus()
@@ -105,6 +107,7 @@ lp:
                     Else
                         cresponse = MsgBox("Another Processing Going Do You Want Retry", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Lantalor Question?")
                         If cresponse = vbYes Then
+                            REFMES = 0
                             Continue While
                         Else
                             MsgBox("Sorry this Record Not Save")
@@ -118,12 +121,12 @@ lp:
 
             ADOMainCon.BeginTrans()
             view = 1
-            If cmdBConview.Connection.State <> ConnectionState.Closed Then
-                cmdBConview.Connection.Close()
+            If MainCon.State <> ConnectionState.Closed Then
+                MainCon.Close()
             End If
 
-            cmdBConview = New SqlCommand("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
-            cmdBConview.Connection.Open()
+            cmdBConview = New SqlCommand("Select * from " & TRANDB & ".Dbo.BControl with (updlock, holdlock)", TranCon, TRANS)
+            MainCon.Open()
             cmdBConview.ExecuteNonQuery()
             MainForm.RSS = cmdBConview.ExecuteReader
             RecIssNo = 1
@@ -251,7 +254,7 @@ lp:
                     StrColumn = StrColumn + "flag,"
                     StrInsert = StrInsert & "'" & Replace(Trim(Lstaddview.Items(k).SubItems(3).Text), "'", "''") & "',"
                     StrColumn = StrColumn + "TCusCode,"
-                    StrInsert = StrInsert & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                    StrInsert = StrInsert & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
 
                     StrColumn = StrColumn + "RefNo,"
                     StrInsert = StrInsert & RefNo & ","
@@ -310,7 +313,7 @@ lp:
                 If CHKCUSTOMER.Checked = True Then
                     StrInsert = DISAcCode
                 Else
-                    StrInsert = Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))
+                    StrInsert = Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1)))
                 End If
                 StrColumn = StrColumn + "RDate,"
                 StrInsert = StrInsert & ",'" & Format(Me.DtpTranDate.Value, "dd/MMM/yyyy") & "',"
@@ -369,7 +372,7 @@ lp:
                     StrInsert = StrInsert + "'CR',"
                 End If
                 StrColumn = StrColumn + "TCusCode,"
-                StrInsert = StrInsert & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                StrInsert = StrInsert & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
                 StrColumn = StrColumn + "RefNo,"
                 StrInsert = StrInsert & RefNo & ","
                 StrColumn = StrColumn + "RecIssNo,"
@@ -424,7 +427,7 @@ lp:
                     If CHKCUSTOMER.Checked = True Then
                         StrInsert = DISAcCode
                     Else
-                        StrInsert = Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))
+                        StrInsert = Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1)))
                     End If
 
                     StrColumn = StrColumn + "RDate,"
@@ -483,7 +486,7 @@ lp:
                         StrInsert = StrInsert + "'CR',"
                     End If
                     StrColumn = StrColumn + "TCusCode,"
-                    StrInsert = StrInsert & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                    StrInsert = StrInsert & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
                     StrColumn = StrColumn + "RefNo,"
                     StrInsert = StrInsert & RefNo & ","
                     StrColumn = StrColumn + "RecIssNo,"
@@ -601,7 +604,7 @@ lp:
                     StrColumn = StrColumn + "flag,"
                     StrInsert = StrInsert + "'LS',"
                     StrColumn = StrColumn + "TCusCode,"
-                    StrInsert = StrInsert & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                    StrInsert = StrInsert & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
                     StrColumn = StrColumn + "RefNo,"
                     StrInsert = StrInsert & RefNo & ","
                     StrColumn = StrColumn + "RecIssNo,"
@@ -656,12 +659,12 @@ lp:
             Lstaddview = Nothing
 
             StrColumn = "CusCode,"
-            StrInsert = Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+            StrInsert = Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
             StrColumn = StrColumn + "AgainstCusCode,"
             If CHKCUSTOMER.Checked = True Then
                 StrInsert = StrInsert & DISAcCode & ","
             Else
-                StrInsert = StrInsert & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                StrInsert = StrInsert & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
             End If
             StrColumn = StrColumn + "RDate,"
             StrInsert = StrInsert & "'" & Format(Me.DtpTranDate.Value, "dd/MMM/yyyy") & "',"
@@ -769,15 +772,18 @@ L1:
                         ADOMainCon.RollbackTrans()
                     End If
                     Err.Description = ""
-                    GoTo lp
+                    Resume lp
                 Else
                     Err.Description = ""
-                    TRANS.Rollback()
-                    ADOMainCon.RollbackTrans()
+                    If view = 1 Then
+                        TRANS.Rollback()
+                        ADOMainCon.RollbackTrans()
+                    End If
                 End If
             Else
                 TRANS.Commit()
                 ADOMainCon.CommitTrans()
+                On Error GoTo L2
                 If cboPayRec.Text = "PAYMENT" Then
                     MsgBox("PaymentNo : " & RecIssNo, MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "S.Solsatro")
                 Else
@@ -791,6 +797,11 @@ L1:
                 PrintLine(1, "BillDate" & Space(4) & ":" & Format(Me.DtpTranDate.Value, "dd/MMM/yyyy"))
                 FileClose(1)
                 Call RecPrint()
+L2:
+                If Trim(Err.Description) <> "" Then
+                    MsgBox(Err.Description, MsgBoxStyle.OkOnly)
+                    Err.Clear()
+                End If
             End If
             Call cls()
             CmdAdd_Click(CmdAdd, SKClick)
