@@ -16,8 +16,8 @@ Partial Public Class FrmOutStandingMulty
         FileOpen(1, SKCurDir + "\OutStandPrint.txt", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
         Dim lStr As String
         lStr = COM
-        ' Centres the name on 24 columns between ESC ! mode codes. For example, a 10-character
-        ' name gets (24-10)/2 = 7 leading spaces.
+        ' Centres the name between ESC ! mode codes on 48 columns, as the other slips do. For
+        ' example, a 10-character name gets 24-10/2 = 19 leading spaces.
         PrintLine(1, Space(Format(24 - Len(Trim(lStr)) / 2, "0")) + Chr(27) + "!" + " " + Trim(lStr) + Chr(27) + "!" + Chr(2))
         lStr = IIf(Trim(add1) = "", "", add1 + ", ") & IIf(Trim(add2) = "", "", add2 + ",")
         ' The two fields are 40 and 25 wide, plus one space, which gives 66 columns.
@@ -35,7 +35,7 @@ Partial Public Class FrmOutStandingMulty
         Dim rsp As SqlClient.SqlDataReader
         ' The customer code is the text after the backquote in the combo text. If no number is
         ' found, Val gives 0, no row is read and the address block is left out.
-        rsp = SKDATA("Select * from customer where CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
+        rsp = SKDATA("Select * from customer where CusCode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
         If rsp.Read = True Then
             PrintLine(1, "------------------------------------------------------------------")
             lStr = rsp.Item("cuscode") & ""
@@ -197,12 +197,12 @@ Partial Public Class FrmOutStandingMulty
         ' SKCurDir changes.
         If Dir(SKCurDir + "\OutStandPrint.Bat") = "" Then
             FileOpen(1, SKCurDir + "\OutStandPrint.Bat", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
-            PrintLine(1, "type " + SKCurDir + "\OutStandPrint.txt>Prn")
+            PrintLine(1, "type """ + SKCurDir + "\OutStandPrint.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If
         ' Wait is False, so this call returns before printing ends.
-        Shell(SKCurDir + "\OutStandPrint.Bat", AppWinStyle.MinimizedFocus, False, -1)
+        Shell("""" + SKCurDir + "\OutStandPrint.Bat""", AppWinStyle.MinimizedFocus, False, -1)
         '--------------------------------------------------
     End Sub
 End Class
