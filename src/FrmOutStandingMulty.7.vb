@@ -16,7 +16,7 @@ Partial Public Class FrmOutStandingMulty
                 ' "RAMU ` 125" gives 125. Val yields 0 for text that does not start with a number,
                 ' which leaves the query matching cuscode=0. Because Val turns the text into a
                 ' number, only a number is joined into the SQL.
-                RsName = SKDATA("select * from Customer where cuscode=" & Val(Trim(Mid(CmbParty1.Text, InStr(Trim(CmbParty1.Text), "`") + 1))) & "", MainCon)
+                RsName = SKDATA("select * from Customer where cuscode=" & Val(Trim(Mid(Trim(CmbParty1.Text), InStr(Trim(CmbParty1.Text), "`") + 1))) & "", MainCon)
                 R = 0
                 Do While RsName.Read
                     ' Clearing inside the loop wipes the columns and items left by any earlier
@@ -210,7 +210,7 @@ Partial Public Class FrmOutStandingMulty
         With LstName
             .Items.Clear()
             .Clear()
-            RsName = SKDATA("select * from Customer where cuscode=" & Val(Trim(Mid(CmbParty1.Text, InStr(Trim(CmbParty1.Text), "`") + 1))) & "", MainCon)
+            RsName = SKDATA("select * from Customer where cuscode=" & Val(Trim(Mid(Trim(CmbParty1.Text), InStr(Trim(CmbParty1.Text), "`") + 1))) & "", MainCon)
             R = 0
             Do While RsName.Read
                 .Clear()
