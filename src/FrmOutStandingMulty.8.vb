@@ -66,6 +66,7 @@ Partial Public Class FrmOutStandingMulty
         Prhades.SelectCommand.Parameters.AddWithValue("@NodeId", Trim(CboNode.Text))
         Prhads = New DataSet
         Prhades.Fill(Prhads, "SKSuperOutView" & Node_Id)
+        Prhas.Dispose()
         With DataView.ColumnHeadersDefaultCellStyle
             .Alignment = DataGridViewContentAlignment.TopLeft
             .Font = New Font(DataView.ColumnHeadersDefaultCellStyle.Font.FontFamily, _
