@@ -12,7 +12,7 @@ Partial Public Class FrmOutStandingMulty
             If Trim(CboTranNo.Text) <> "" And Trim(CboTranNo.Text) <> "NONE" Then
                 ' The party code is the number after the backtick in the party text. Val gives 0
                 ' when no number follows, so the load stops there.
-                If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then MsgBox("Party Name Invalid") : CmbParty.Focus() : Exit Sub
+                If Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then MsgBox("Party Name Invalid") : CmbParty.Focus() : Exit Sub
                 Dim SqlStr As String
                 Dim MySqlDatRead As SqlClient.SqlDataReader
                 Dim BillNo As String
@@ -27,7 +27,7 @@ Partial Public Class FrmOutStandingMulty
                 ' bill. A bill is returned only while its receipts minus its issues are not zero.
                 ' Ordering by BillNo and then RDate keeps each bill's rows together, with the
                 ' earliest row first.
-                SqlStr = "Select * from Outstanding Where isnull(de,'')<>'Y' and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " and Billno in(Select distinct Billno from outstanding where isnull(de,'')<>'Y'  and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & "  and isnull(Billno,'')='" & Replace(Trim(CboTranNo.Text), "'", "''") & "' group by billno having sum(case when reciss='R' then amount else -amount end)<>0) and isnull(Billno,'')='" & Replace(Trim(CboTranNo.Text), "'", "''") & "'  Order by  BillNo,RDate"
+                SqlStr = "Select * from Outstanding Where isnull(de,'')<>'Y' and CusCode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & " and Billno in(Select distinct Billno from outstanding where isnull(de,'')<>'Y'  and CusCode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & "  and isnull(Billno,'')='" & Replace(Trim(CboTranNo.Text), "'", "''") & "' group by billno having sum(case when reciss='R' then amount else -amount end)<>0) and isnull(Billno,'')='" & Replace(Trim(CboTranNo.Text), "'", "''") & "'  Order by  BillNo,RDate"
                 MySqlDatRead = SKDATA(SqlStr, TranCon)
                 With Msf
                     .Clear()
@@ -76,6 +76,7 @@ Partial Public Class FrmOutStandingMulty
                         .Item(.Row, 2) = DateDiff(DateInterval.Day, RD, DtpTranDate.Value, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1)
 
                     End While
+                    MySqlDatRead.Close()
                     ' The overall balance is total receipts minus total payments. Blank totals
                     ' count as 0.
                     TxtTotBal.Text = Format(Val(TxtTotCr.Text) - Val(TxtTotDr.Text), "0.00")
@@ -87,7 +88,7 @@ Partial Public Class FrmOutStandingMulty
             Else
                 ' A blank or "NONE" entry lists every open bill of the party that has a bill
                 ' number.
-                If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then MsgBox("Party Name Invalid") : CmbParty.Focus() : Exit Sub
+                If Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then MsgBox("Party Name Invalid") : CmbParty.Focus() : Exit Sub
                 Dim SqlStr As String
                 Dim MySqlDatRead As SqlClient.SqlDataReader
                 Dim BillNo As String
@@ -96,7 +97,7 @@ Partial Public Class FrmOutStandingMulty
                 TxtTotCr.Text = ""
                 TxtTotDr.Text = ""
                 TxtTotBal.Text = ""
-                SqlStr = "Select * from Outstanding Where isnull(de,'')<>'Y' and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " and Billno in(Select distinct Billno from outstanding where isnull(de,'')<>'Y'  and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & "  and isnull(Billno,'')<>'' group by billno having sum(case when reciss='R' then amount else -amount end)<>0) and isnull(Billno,'')<>''  Order by  BillNo,RDate"
+                SqlStr = "Select * from Outstanding Where isnull(de,'')<>'Y' and CusCode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & " and Billno in(Select distinct Billno from outstanding where isnull(de,'')<>'Y'  and CusCode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & "  and isnull(Billno,'')<>'' group by billno having sum(case when reciss='R' then amount else -amount end)<>0) and isnull(Billno,'')<>''  Order by  BillNo,RDate"
                 MySqlDatRead = SKDATA(SqlStr, TranCon)
                 With Msf
                     .Clear()
@@ -133,6 +134,7 @@ Partial Public Class FrmOutStandingMulty
                         .Item(.Row, 2) = DateDiff(DateInterval.Day, RD, DtpTranDate.Value, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1)
 
                     End While
+                    MySqlDatRead.Close()
                     TxtTotBal.Text = Format(Val(TxtTotCr.Text) - Val(TxtTotDr.Text), "0.00")
 
                 End With
@@ -142,7 +144,7 @@ Partial Public Class FrmOutStandingMulty
             CboColl.Focus()
         ElseIf e.KeyCode = Keys.F1 Then
             ' Only open bills are listed here, and rows flagged 'DRIV' are left out.
-            CboTranNo = FillComboBoxNormal(CboTranNo, "Select distinct Billno from outstanding where isnull(de,'')<>'Y'  and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " and isnull(Flag,'') not in('DRIV') and isnull(billno,'')<>'' group by billno having sum(case when reciss='R' then amount else -amount end)<>0 Order by  BillNo", TranCon, "NONE")
+            CboTranNo = FillComboBoxNormal(CboTranNo, "Select distinct Billno from outstanding where isnull(de,'')<>'Y'  and CusCode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & " and isnull(Flag,'') not in('DRIV') and isnull(billno,'')<>'' group by billno having sum(case when reciss='R' then amount else -amount end)<>0 Order by  BillNo", TranCon, "NONE")
             If CboTranNo.Items.Count > 0 Then CboTranNo.Text = CboTranNo.Items.Item(0)
         End If
     End Sub
