@@ -182,6 +182,7 @@ Partial Public Class FrmOutStandingReport
                 .Item(.Rows.Count - 1, 4) = arr(3)
                 .Item(.Rows.Count - 1, 5) = arr(4)
             Loop
+            rs.Close()
             BRowNo = BRowNo + 1
             arr(0) = "Tot.Items: "
             arr(1) = tPcs
