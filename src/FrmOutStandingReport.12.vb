@@ -238,6 +238,8 @@ Partial Public Class FrmOutStandingReport
                 ViewShowS()
                 C1FlexGrid2.Focus()
                 Exit Sub
+            Else
+                RH.Close()
             End If
         End If
     End Sub
