@@ -22,9 +22,9 @@ Partial Public Class FrmOutStandingReport
                 ' Lists only customers who have at least one bill whose receipts and issues do not
                 ' net to zero. Single quotes in the category are doubled before being placed in
                 ' the SQL.
-                CmbParty = FillComboBox1(CmbParty, "select CusName Name,CusCode Code from Customer where Cuscode in(Select distinct CusCode from " & TRANDB & ".Dbo.outstanding group by BillNo,CusCode having  sum(case when reciss='R' then Amount else -Amount End)<>0) Order by CusName", MainCon, "", 1)
+                CmbParty = FillComboBox1(CmbParty, "select CusName Name,CusCode Code from Customer where Cuscode in(Select distinct CusCode from " & TRANDB & ".Dbo.outstanding where isnull(de,'')<>'Y' group by BillNo,CusCode having  sum(case when reciss='R' then Amount else -Amount End)<>0) Order by CusName", MainCon, "", 1)
             Else
-                CmbParty = FillComboBox1(CmbParty, "select CusName Name,CusCode Code from Customer where Cuscode in(Select distinct CusCode from " & TRANDB & ".Dbo.outstanding group by BillNo,CusCode having  sum(case when reciss='R' then Amount else -Amount End)<>0) and cuscode in(Select cuscode from customer where isnull(category,'')='" & Replace(Trim(CboCategory.Text), "'", "''") & "') Order by CusName", MainCon, "", 1)
+                CmbParty = FillComboBox1(CmbParty, "select CusName Name,CusCode Code from Customer where Cuscode in(Select distinct CusCode from " & TRANDB & ".Dbo.outstanding where isnull(de,'')<>'Y' group by BillNo,CusCode having  sum(case when reciss='R' then Amount else -Amount End)<>0) and cuscode in(Select cuscode from customer where isnull(category,'')='" & Replace(Trim(CboCategory.Text), "'", "''") & "') Order by CusName", MainCon, "", 1)
             End If
         ElseIf e.KeyCode = Keys.F3 Then
             With Msf
@@ -223,19 +223,19 @@ Partial Public Class FrmOutStandingReport
                             ' Keeps only bills whose first record falls in the date range and
                             ' whose net is non-zero. The sign convention here is the reverse of
                             ' the other filters, which makes no difference to a non-zero test.
-                            Qry = "Select *,C.CusName,C.DoorNo,C.Add1,C.Add2,C.Add3,C.Area,C.City,C.Pincode,C.Phone,C.Cell from Outstanding o left join " & MAINDB & ".Dbo.Customer C on C.Cuscode=O.Cuscode Where isnull(o.de,'')<>'Y' and isnull(c.de,'')<>'Y' and Billno in(select BillNo from outstanding D where isnull(de,'')<>'Y' " & _
+                            Qry = "Select *,C.CusName,C.DoorNo,C.Add1,C.Add2,C.Add3,C.Area,C.City,C.Pincode,C.Phone,C.Cell from Outstanding o left join " & MAINDB & ".Dbo.Customer C on C.Cuscode=O.Cuscode Where isnull(o.de,'')<>'Y' and isnull(c.de,'')<>'Y' and Billno in(select BillNo from outstanding D where isnull(de,'')<>'Y' and D.CusCode=o.CusCode " & _
                                 " group by billno,CusCode having sum(Case when RecIss='I' then Amount else -Amount end)<>0 and MIN(RDate) Between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "') and isnull(Billno,'')<>''  Order by  C.CusName,BillNo,RDate"
                         Else
                             ' Without the bill-date filter the date pickers are not used; every
                             ' bill with a non-zero net is listed.
-                            Qry = "Select *,C.CusName,C.DoorNo,C.Add1,C.Add2,C.Add3,C.Area,C.City,C.Pincode,C.Phone,C.Cell from Outstanding o left join " & MAINDB & ".Dbo.Customer C on C.Cuscode=O.Cuscode Where isnull(o.de,'')<>'Y' and isnull(c.de,'')<>'Y' and Billno in(Select distinct Billno from outstanding where isnull(de,'')<>'Y' group by billno,cuscode having sum(case when reciss='R' then amount else -amount end)<>0) and isnull(Billno,'')<>''  Order by  C.CusName,BillNo,RDate"
+                            Qry = "Select *,C.CusName,C.DoorNo,C.Add1,C.Add2,C.Add3,C.Area,C.City,C.Pincode,C.Phone,C.Cell from Outstanding o left join " & MAINDB & ".Dbo.Customer C on C.Cuscode=O.Cuscode Where isnull(o.de,'')<>'Y' and isnull(c.de,'')<>'Y' and Billno in(Select distinct Billno from outstanding D where isnull(de,'')<>'Y' and D.CusCode=o.CusCode group by billno,cuscode having sum(case when reciss='R' then amount else -amount end)<>0) and isnull(Billno,'')<>''  Order by  C.CusName,BillNo,RDate"
                         End If
                     Else
                         If CrWithOPB = True Then
-                            Qry = "Select *,C.CusName,C.DoorNo,C.Add1,C.Add2,C.Add3,C.Area,C.City,C.Pincode,C.Phone,C.Cell from Outstanding o left join " & MAINDB & ".Dbo.Customer C on C.Cuscode=O.Cuscode Where isnull(o.de,'')<>'Y' and isnull(c.de,'')<>'Y' and Billno in(select BillNo from outstanding D where isnull(de,'')<>'Y' " & _
+                            Qry = "Select *,C.CusName,C.DoorNo,C.Add1,C.Add2,C.Add3,C.Area,C.City,C.Pincode,C.Phone,C.Cell from Outstanding o left join " & MAINDB & ".Dbo.Customer C on C.Cuscode=O.Cuscode Where isnull(o.de,'')<>'Y' and isnull(c.de,'')<>'Y' and Billno in(select BillNo from outstanding D where isnull(de,'')<>'Y' and D.CusCode=o.CusCode " & _
                                 " group by billno,CusCode having sum(Case when RecIss='I' then Amount else -Amount end)<>0 and MIN(RDate) Between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "') and isnull(Billno,'')<>''  and o.cuscode in(Select cuscode from " & MAINDB & ".Dbo.customer where isnull(category,'')='" & Replace(Trim(CboCategory.Text), "'", "''") & "') Order by  C.CusName,BillNo,RDate"
                         Else
-                            Qry = "Select *,C.CusName,C.DoorNo,C.Add1,C.Add2,C.Add3,C.Area,C.City,C.Pincode,C.Phone,C.Cell from Outstanding o left join " + conset.MAINDB + ".Dbo.Customer C on C.Cuscode=O.Cuscode Where isnull(o.de,'')<>'Y' and isnull(c.de,'')<>'Y' and Billno in(Select distinct Billno from outstanding where isnull(de,'')<>'Y' group by billno,cuscode having sum(case when reciss='R' then amount else -amount end)<>0) and isnull(Billno,'')<>'' and o.cuscode in(Select cuscode from " + conset.MAINDB + ".Dbo.customer where isnull(category,'')='" & Replace(Trim(CboCategory.Text), "'", "''") & "') Order by  C.CusName,BillNo,RDate"
+                            Qry = "Select *,C.CusName,C.DoorNo,C.Add1,C.Add2,C.Add3,C.Area,C.City,C.Pincode,C.Phone,C.Cell from Outstanding o left join " + conset.MAINDB + ".Dbo.Customer C on C.Cuscode=O.Cuscode Where isnull(o.de,'')<>'Y' and isnull(c.de,'')<>'Y' and Billno in(Select distinct Billno from outstanding D where isnull(de,'')<>'Y' and D.CusCode=o.CusCode group by billno,cuscode having sum(case when reciss='R' then amount else -amount end)<>0) and isnull(Billno,'')<>'' and o.cuscode in(Select cuscode from " + conset.MAINDB + ".Dbo.customer where isnull(category,'')='" & Replace(Trim(CboCategory.Text), "'", "''") & "') Order by  C.CusName,BillNo,RDate"
                         End If
                     End If
                 End If
