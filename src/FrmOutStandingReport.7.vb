@@ -7,6 +7,7 @@ Partial Public Class FrmOutStandingReport
         Dim Headline(5) As String
         Dim SEP As String
         FileOpen(1, SKCurDir & "\OutStandPrint.txt", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
+        Try
         Dim I As Integer
         Dim qur As SqlClient.SqlDataReader
         Dim Tot As Double
@@ -103,16 +104,18 @@ Partial Public Class FrmOutStandingReport
         PrintLine(1, ".")
         PrintLine(1, Chr(27) & "i")
         ' File number 1 must be closed here, because it is reused for the batch file.
-        FileClose(1)
+        Finally
+            FileClose(1)
+        End Try
         ' The batch file is written only when it does not exist, so changes to its text take
         ' effect only after the old file is deleted.
         If Dir(SKCurDir & "\OutStandPrint.Bat", FileAttribute.Normal) = "" Then
             FileOpen(1, SKCurDir & "\OutStandPrint.Bat", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
-            PrintLine(1, "type " & (SKCurDir & "\OutStandPrint.txt") & ">Prn")
+            PrintLine(1, "type """ & (SKCurDir & "\OutStandPrint.txt") & """>Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If
-        Shell(SKCurDir & "\OutStandPrint.Bat", vbMinimizedFocus)
+        Shell("""" & SKCurDir & "\OutStandPrint.Bat""", vbMinimizedFocus)
     End Sub
 #End Region
 End Class
