@@ -632,6 +632,8 @@ Partial Public Class FrmOutStandingReport
 
 
         End If
+        Rs.Close()
+        Cmd.Connection.Close()
         Exit Sub
 ' Any runtime error above lands here, and rows already added stay in the grid.
 ErrorHand:
