@@ -37,6 +37,7 @@ Public Class FrmPendingMessages
         Dim ds As New DataSet
         ' The binding below must use this same node-specific table name.
         sadap.Fill(ds, "SKAuthMess" & Node_Id)
+        Scn.Dispose()
         With DataProduct.ColumnHeadersDefaultCellStyle
             .Alignment = DataGridViewContentAlignment.TopLeft
             .BackColor = Color.Yellow
@@ -61,6 +62,7 @@ Public Class FrmPendingMessages
     Private Sub DataProduct_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DataProduct.KeyDown
         With DataProduct
             If e.KeyCode = Keys.A Then
+                If .CurrentRow Is Nothing Then Exit Sub
                 On Error Resume Next
                 Dim CRow As Integer = DataProduct.CurrentRow.Index
                 Dim CCol As Integer = DataProduct.SelectedCells.Item(0).ColumnIndex
@@ -70,6 +72,7 @@ Public Class FrmPendingMessages
                 If SKCREATE("update LANVALIOMessage set Adjt='Y', AdjtOper_Code=" & Val(frmRENVARA.lblusercode.Text) & ",AdjtDate='" & Now.ToString("dd/MMM/yyyy") & "',AdjtTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where Rno=" & Val(lblEControlCode) & " ", BackCon) Then
                     .Item("Adjt", CRow).Value = "Y"
                     ' The reload drops this row because the query skips handled messages.
+                    On Error GoTo 0
                     CmdGenerate_Click(Me.CmdGenerate, SKClick)
                 Else
                     MsgBox("It is not Set")
