@@ -51,10 +51,15 @@ Public Class FrmSMS
                 Dcon.ConnectionString = conset.MastStr
                 Dcon.Open()
                 sdrdb = conset.SKDATA("ALTER DATABASE [" & Trim(DisPageName) & "] SET RECOVERY SIMPLE WITH NO_WAIT", Dcon)
+                If Dcon.State <> ConnectionState.Closed Then Dcon.Close()
                 Dcon = conset.SKConnection(Trim(DisPageName))
                 sdrdb = conset.SKDATA("SELECT NAME FROM SYSFILES WHERE FILEID = 2", Dcon)
                 If sdrdb.Read = True Then
-                    sdrBackdb = conset.SKDATA(" dbcc shrinkfile(" & Trim(sdrdb.Item("Name")) & ",1)", Dcon)
+                    Dim LogFileName As String = Trim(sdrdb.Item("Name"))
+                    sdrdb.Close()
+                    On Error Resume Next
+                    sdrBackdb = conset.SKDATA(" dbcc shrinkfile(" & LogFileName & ",1)", Dcon)
+                    On Error GoTo Lekic
                 End If
                 If Dcon.State <> ConnectionState.Closed Then Dcon.Close()
                 Dcon.ConnectionString = conset.MastStr
@@ -403,35 +408,35 @@ Line:
                         If UCase(Trim(compcode)) = "ANNAI" Or UCase(Trim(compcode)) = "ANNA0" Or UCase(Trim(compcode)) = "KOVIL" Or UCase(Trim(compcode)) = "HOANN" Then
 
 
-                            APIcode = Apicall("http://www.smsjust.com/sms/user/urlsms.php?username=SMS_USER_A&pass=SMS_PASSWORD_A&senderid=YOUR_SENDER_ID_A&dest_mobileno=" & CellNo & "&message=" & TODO & "&response=Y")
+                            APIcode = Apicall("http://www.smsjust.com/sms/user/urlsms.php?username=SMS_USER_A&pass=SMS_PASSWORD_A&senderid=YOUR_SENDER_ID_A&dest_mobileno=" & CellNo & "&message=" & System.Uri.EscapeDataString(TODO) & "&response=Y")
 
                         ElseIf UCase(Trim(compcode)) = "SRILJ" Then
 
-                            APIcode = Apicall("http://msgbox.sendbyt.com/api/pushsms.php?usr=SMS_USER_B&pwd=SMS_PASSWORD_B&ph=" & CellNo & "&text=" & TODO & "&rpt=1")
+                            APIcode = Apicall("http://msgbox.sendbyt.com/api/pushsms.php?usr=SMS_USER_B&pwd=SMS_PASSWORD_B&ph=" & CellNo & "&text=" & System.Uri.EscapeDataString(TODO) & "&rpt=1")
 
                         ElseIf UCase(Trim(compcode)) = "SRR02" Then
-                            APIcode = Apicall("http://203.0.113.10:8080/sendsms/bulksms?username=SMS_USER_C&password=SMS_PASSWORD_C&type=0&dlr=1&destination=" & CellNo & "&source=YOUR_SENDER_ID_C&message=" & TODO)
+                            APIcode = Apicall("http://203.0.113.10:8080/sendsms/bulksms?username=SMS_USER_C&password=SMS_PASSWORD_C&type=0&dlr=1&destination=" & CellNo & "&source=YOUR_SENDER_ID_C&message=" & System.Uri.EscapeDataString(TODO))
                         ElseIf UCase(Trim(compcode)) = "SRR09" Or UCase(Trim(compcode)) = "SRR99" Or UCase(Trim(compcode)) = "SRR15" Or UCase(Trim(compcode)) = "SRR20" Then
 
                             ''API CALL  
-                            APIcode = Apicall("http://www.smsjust.com/sms/user/urlsms.php?username=SMS_USER_D&pass=SMS_PASSWORD_D&senderid=YOUR_SENDER_ID_D&dest_mobileno=" & CellNo & "&message=" & TODO & "&response=Y")
+                            APIcode = Apicall("http://www.smsjust.com/sms/user/urlsms.php?username=SMS_USER_D&pass=SMS_PASSWORD_D&senderid=YOUR_SENDER_ID_D&dest_mobileno=" & CellNo & "&message=" & System.Uri.EscapeDataString(TODO) & "&response=Y")
 
                         ElseIf UCase(Trim(compcode)) = "SRR11" Then
 
                             ''API CALL  
-                            APIcode = Apicall("http://www.smsjust.com/sms/user/urlsms.php?username=SMS_USER_E&pass=SMS_PASSWORD_E&senderid=YOUR_SENDER_ID_E&dest_mobileno=" & CellNo & "&message=" & TODO & "&response=Y")
+                            APIcode = Apicall("http://www.smsjust.com/sms/user/urlsms.php?username=SMS_USER_E&pass=SMS_PASSWORD_E&senderid=YOUR_SENDER_ID_E&dest_mobileno=" & CellNo & "&message=" & System.Uri.EscapeDataString(TODO) & "&response=Y")
 
                         ElseIf UCase(Trim(compcode)) = "GIRIS" Or UCase(Trim(compcode)) = "YERCD" Or UCase(Trim(compcode)) = "HEADS" Then
 
                             ''API CALL 
 
-                            APIcode = Apicall("http://www.smsjust.com/sms/user/urlsms.php?username=SMS_USER_F&pass=SMS_PASSWORD_F&senderid=YOUR_SENDER_ID_F&dest_mobileno=" & CellNo & "&message=" & TODO & "&response=Y")
+                            APIcode = Apicall("http://www.smsjust.com/sms/user/urlsms.php?username=SMS_USER_F&pass=SMS_PASSWORD_F&senderid=YOUR_SENDER_ID_F&dest_mobileno=" & CellNo & "&message=" & System.Uri.EscapeDataString(TODO) & "&response=Y")
                         ElseIf UCase(Trim(compcode)) = "SRR04" Or UCase(Trim(compcode)) = "SRR05" Then
                             APIcode = Apicall("http://sms-gateway.example/GatewayAPI/rest?method=sendMessage&send_to=" & CellNo & "&msg= Dear Customer, Thank u for shopping with us. Follow 'Our Store' on Facebook for the latest collections and offers.&userid=SMS_USER_G&password=SMS_PASSWORD_G&v=1.1&msg_type=TEXT&auth_scheme=PLAIN")
                         ElseIf UCase(Trim(compcode)) = "AEJ12" Then
 
                             ''API CALL 
-                            APIcode = Apicall("http://" & SmsApiHost & "/sms.aspx?a=submit&email=" & SmsApiMailID & "&pw=" & SmsApiPassword & "&sid=" & SmsSender & "&sno=9000000000&msg=" & TODO & "&to=" & CellNo)
+                            APIcode = Apicall("http://" & SmsApiHost & "/sms.aspx?a=submit&email=" & SmsApiMailID & "&pw=" & SmsApiPassword & "&sid=" & SmsSender & "&sno=9000000000&msg=" & System.Uri.EscapeDataString(TODO) & "&to=" & CellNo)
 
                         Else
                             MsgBox("Your Company Not Authorised")
@@ -451,10 +456,12 @@ SkipLine:
 
                             ElseIf InStr(APIcode, "You have Exceeded your SMS Limit.") > 0 Then
                                 MsgBox(Mid(Trim(APIcode), InStr(APIcode, "You have Exceeded your SMS Limit.")))
+                                MainCon.Close()
                                 Exit Sub
 
                             ElseIf InStr(APIcode, "Account is Expire") > 0 Then
                                 MsgBox(Mid(Trim(APIcode), InStr(APIcode, "Account is Expire")))
+                                MainCon.Close()
                                 Exit Sub
                             Else
                                 Dim ErrMsg As String
@@ -471,10 +478,12 @@ SkipLine:
 
                             ElseIf InStr(APIcode, "No More Credits") > 0 Then
                                 MsgBox(Mid(Trim(APIcode), InStr(APIcode, "No More Credits")))
+                                MainCon.Close()
                                 Exit Sub
 
                             ElseIf InStr(APIcode, "Account is Expire") > 0 Then
                                 MsgBox(Mid(Trim(APIcode), InStr(APIcode, "Account is Expire")))
+                                MainCon.Close()
                                 Exit Sub
                             Else
                                 Dim ErrMsg As String
@@ -489,6 +498,7 @@ SkipLine:
                             Else
                                 If InStr(APIcode, "No More Credits") > 0 Then
                                     MsgBox(Mid(Trim(APIcode), InStr(APIcode, "No More Credits")))
+                                    MainCon.Close()
                                     Exit Sub
                                 End If
                                 Dim ErrMsg As String
@@ -528,6 +538,7 @@ ActionHere:
                     Next
                 End If
             End With
+            MainCon.Close()
         End If
     End Sub
 
@@ -605,7 +616,7 @@ ActionHere:
             Net.NetworkCredential(EMAILID, EMAILPASSWORD)
         SmtpServer.Port = EmailServerPortNo
         SmtpServer.Host = EmailServerName
-        SmtpServer.EnableSsl = False
+        SmtpServer.EnableSsl = (Trim(EmailServerPortNo) = "587")
 
 
         mail = New MailMessage
@@ -641,6 +652,9 @@ ActionHere:
         Catch ex As Exception
             retbool = False
 
+        Finally
+            mail.Dispose()
+            SmtpServer.Dispose()
         End Try
         Return retbool
     End Function
@@ -669,6 +683,7 @@ ActionHere:
             SmsAdap = New SqlClient.SqlDataAdapter(SkQuery, MainCon)
             SkSms = New DataSet
             SmsAdap.Fill(SkSms, "SKSMSV" & conset.Node_Id)
+            MainCon.Close()
             .DataSource = Nothing
             .DataSource = SkSms.Tables("SKSMSV" & conset.Node_Id)
             .Cols(.Cols.Count - 1).Visible = False
@@ -702,6 +717,7 @@ ActionHere:
             SmsAdap = New SqlClient.SqlDataAdapter(SkQuery, MainCon)
             SkSms = New DataSet
             SmsAdap.Fill(SkSms, "SKSMSV" & conset.Node_Id)
+            MainCon.Close()
             .DataSource = Nothing
             .DataSource = SkSms.Tables("SKSMSV" & conset.Node_Id)
             .Cols(.Cols.Count - 1).Visible = False
@@ -743,13 +759,13 @@ ActionHere:
 
             ElseIf e.KeyCode = Keys.A Then
                 Dim I As Integer
-                For I = 0 To .Rows.Count - 1
+                For I = 1 To .Rows.Count - 1
                     .Row = I
                     .Item(.Row, "Mark") = "Y"
                 Next
             ElseIf e.KeyCode = Keys.R Then
                 Dim I As Integer
-                For I = 0 To .Rows.Count - 1
+                For I = 1 To .Rows.Count - 1
                     .Row = I
                     .Item(.Row, "Mark") = ""
                 Next
@@ -838,6 +854,7 @@ ActionHere:
             SmsAdap = New SqlClient.SqlDataAdapter(SkQuery, MainCon)
             SkSms = New DataSet
             SmsAdap.Fill(SkSms, "SKSMSV" & conset.Node_Id)
+            MainCon.Close()
             .DataSource = Nothing
             .DataSource = SkSms.Tables("SKSMSV" & conset.Node_Id)
             .Cols(.Cols.Count - 1).Visible = False
@@ -889,6 +906,7 @@ ext:
                 SkTrans.Commit()
                 MsgBox("Remove Succes")
             End If
+            If MainCon IsNot Nothing Then MainCon.Close()
         End If
     End Sub
 
