@@ -54,7 +54,7 @@ Partial Public Class frmSalary
                 ldpic = MainForm.RSS("pictpath")
                 ' Dir returns an empty string when the file is missing, so a stored picture name
                 ' with no file behind it falls back to the default image.
-                If Dir(Trim(TxtPictPath.Text) & "\" & ldpic) <> "" Then
+                If Trim(ldpic) <> "" AndAlso Dir(Trim(TxtPictPath.Text) & "\" & ldpic) <> "" Then
                     PhotoPictureEmp.Load(Trim(TxtPictPath.Text) & "\" & ldpic)
                 Else
                     PhotoPictureEmp.Load(SKCurDir & "\sksun.jpg")
