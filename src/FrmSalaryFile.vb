@@ -78,17 +78,18 @@ Public Class FrmSalaryFile
     ''' </summary>
     Private Sub cmdPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPrint.Click
         TotalRecord = 0
-        ' Starts at 1, as the print loop does, so grid row 0 is never counted or printed. Jet
+        ' Starts at 0, as the print loop does, so grid row 0 is counted and printed. Jet
         ' reads the first sheet row as headers, so row 0 is the first data row.
-        For RowCnt As Integer = 1 To DataGrid.RowCount - 1
+        For RowCnt As Integer = 0 To DataGrid.RowCount - 1
             If Val(Trim(DataGrid.Item(0, RowCnt).Value & "")) > 0 And Trim(DataGrid.Item(19, RowCnt).Value & "") = "Y" Then
                 TotalRecord = TotalRecord + 1
             End If
         Next
-        ' These indexes go straight into the printer's collections. They only line up while the
+        ' The paper size combo holds PaperSize objects, so the selected one is used directly. The
+        ' other indexes go straight into the printer's collections. They only line up while the
         ' combos hold those collections in the order cmdPrintSettings_Click added them.
         If (comboPaperSize.SelectedIndex <> -1) Then
-            SKPrint.DefaultPageSettings.PaperSize = SKPrint.PrinterSettings.PaperSizes(comboPaperSize.SelectedIndex)
+            SKPrint.DefaultPageSettings.PaperSize = CType(comboPaperSize.SelectedItem, Drawing.Printing.PaperSize)
         End If
         If (comboPaperSource.SelectedIndex <> -1) Then
             SKPrint.DefaultPageSettings.PaperSource = SKPrint.PrinterSettings.PaperSources(comboPaperSource.SelectedIndex)
@@ -96,7 +97,7 @@ Public Class FrmSalaryFile
         If (comboPrintResolution.SelectedIndex <> -1) Then
             SKPrint.DefaultPageSettings.PrinterResolution = SKPrint.PrinterSettings.PrinterResolutions(comboPrintResolution.SelectedIndex)
         End If
-        currow = 0
+        currow = -1
         pageno = 0
         ' The first answer is the number of blank 20-unit lines above each slip, the second the
         ' number below it. CLng throws if the answer is not a number.
@@ -432,6 +433,9 @@ Public Class FrmSalaryFile
         SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
         SKPrint.PrinterSettings.Copies = CType(1, Short)
         comboPaperSize.DisplayMember = "PaperName"
+        comboPaperSize.Items.Clear()
+        comboPaperSource.Items.Clear()
+        comboPrintResolution.Items.Clear()
         ' Get the paper sizes and add them to the combobox.
         For cnt = 0 To SKPrint.PrinterSettings.PaperSizes.Count - 1
             PapSize = SKPrint.PrinterSettings.PaperSizes.Item(cnt)
@@ -518,6 +522,9 @@ Public Class FrmSalaryFile
                 If rs.Read = True Then
                     OperCode = rs.Item("Oper_Code")
                     CusCode = rs.Item("CusCode")
+                Else
+                    rs.Close()
+                    Continue For
                 End If
                 desg = "select Designation Name,DesignationCode Code from Designation where isnull(active,'')<>'N' and DesignationCode=(select Top 1 Designationcode from Operator where Oper_Code=" & Val(OperCode) & ") "
                 rs = SKDATA(desg, MainCon)
