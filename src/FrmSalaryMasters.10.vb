@@ -103,7 +103,7 @@ Partial Public Class FrmSalaryMasters
             .Item(.Row, 44) = "DA"
             .Cols(44).Visible = False
             .Item(.Row, 45) = "ADVANCE"
-            .Cols(44).Visible = False
+            .Cols(45).Visible = False
 
             .Item(.Row, 50) = "BASIC"
             .Cols(50).Visible = False
