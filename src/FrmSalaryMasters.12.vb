@@ -105,10 +105,14 @@ Partial Public Class FrmSalaryMasters
         Dim DS As DataSet
         con.ConnectionString = MainStr
         con.Open()
-        Adapt = New SqlDataAdapter(StrSql, con)
-        DS = New DataSet()
-        ' The table name includes Node_Id and must match the name used when binding below.
-        Adapt.Fill(DS, "SKSALARYSLIP" & Node_Id)
+        Try
+            Adapt = New SqlDataAdapter(StrSql, con)
+            DS = New DataSet()
+            ' The table name includes Node_Id and must match the name used when binding below.
+            Adapt.Fill(DS, "SKSALARYSLIP" & Node_Id)
+        Finally
+            con.Dispose()
+        End Try
 
         With MsfReport
             .Visible = True
