@@ -325,13 +325,13 @@ Partial Public Class FrmSalaryMasters
                 i = i + 1
                 ' After the second slip the page is full. currow keeps this row so the next call
                 ' starts below it, and another page is requested only while TotalRecord is above
-                ' zero.
+                ' zero and a ticked row remains below it.
                 If childcount >= 2 Then
                     pageno = pageno + 1
                     i = 0
                     lastmonth = 16
                     currow = c
-                    If TotalRecord > 0 Then e.HasMorePages = True
+                    If TotalRecord > 0 AndAlso HasTickedRowAfter(c) Then e.HasMorePages = True
                     Exit For
                 End If
 
@@ -342,7 +342,16 @@ Partial Public Class FrmSalaryMasters
         ' A page that ends with a single slip reaches this point after the loop runs off the grid.
         ' The job stops only when TotalRecord is exactly zero.
         If TotalRecord = 0 Then e.HasMorePages = False
+        pn1.Dispose()
 
     End Sub
+
+    Private Function HasTickedRowAfter(ByVal row As Integer) As Boolean
+        Dim r As Integer
+        For r = row + 1 To MsfReport.Rows.Count - 1
+            If MsfReport(r, "Sele") = "Y" Then Return True
+        Next
+        Return False
+    End Function
 
 End Class
