@@ -28,13 +28,19 @@ Partial Public Class FrmSalaryMasters
             Dim Fname As New SaveFileDialog
             Dim Sfname As String : Sfname = ""
             Fname.Filter = "(*.xls)|*.xls"
-            ' Both statements after Then run only on OK. After Cancel, Sfname stays empty and the
-            ' next line exits.
-            If Fname.ShowDialog() = Windows.Forms.DialogResult.OK Then Sfname = Fname.FileName : Fname.Dispose()
+            ' The assignment after Then runs only on OK. After Cancel, Sfname stays empty and the
+            ' check below exits.
+            If Fname.ShowDialog() = Windows.Forms.DialogResult.OK Then Sfname = Fname.FileName
+            Fname.Dispose()
             If Trim(Sfname) = "" Then MsgBox("InValid File") : Exit Sub
             ' IncludeFixedCells also writes the header rows, so the sheet matches the grid.
             MsfReport1.SaveExcel(Sfname, "REPORT", FileFlags.IncludeFixedCells)
-            Dim excel As Object = CreateObject("Excel.Application")
+            Dim excel As Object
+            Try
+                excel = CreateObject("Excel.Application")
+            Catch
+                excel = Nothing
+            End Try
             If excel Is Nothing Then MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical) : Exit Sub
             ' Excel opens the file only after SaveExcel has written it.
             excel.Workbooks.Open(Sfname)
