@@ -22,7 +22,7 @@ Partial Public Class FrmSalaryMasters
         StrToolTip.SetToolTip(CmdView, "Entry View")
         StrToolTip.SetToolTip(CmdExit, "Exit The Window")
         ' Only the branch of this node's active cash counter is offered.
-        CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter where node_id='" & Trim(Node_Id) & "' and isnull(active,'')<>'N')", MainCon, "")
+        CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode in(select branchcode from cashcounter where node_id='" & Trim(Node_Id) & "' and isnull(active,'')<>'N')", MainCon, "")
         CboCashCounter = FillComboBox(CboCashCounter, "select CashCounter Name,CashcounterCode Code from CashCounter where isnull(Active,'')<>'N' and node_id='" & Trim(Node_Id) & "'", MainCon, "")
         cboProject = FillComboBox(cboProject, "select ProjectName Name,ProjectCode Code from Project where isnull(active,'')<>'N' Order By ProjectCode", MainCon, "")
         If cboProject.Items.Count > 0 Then
@@ -116,7 +116,11 @@ Partial Public Class FrmSalaryMasters
         ' GROUP BY applies only to the totals select. ORDER BY sorts the whole union.
         SqlStr = SqlStr & " group by Branch Order by Branch,Sno,Name"
         da = New SqlDataAdapter(SqlStr, Ccon)
-        ds = New DataSet() : da.Fill(ds, "SKSALARYSReport" & Node_Id)
+        Try
+            ds = New DataSet() : da.Fill(ds, "SKSALARYSReport" & Node_Id)
+        Finally
+            Ccon.Dispose()
+        End Try
         ' Grid column 0 sits in front of the query columns, so grid indices are one past query
         ' order. Cols(4) is Name and Cols(26) is Sno.
         With MsfReport
