@@ -14,13 +14,18 @@ Partial Public Class FrmSalaryMasters
             Dim ObjExcel As Object, FleBro As SaveFileDialog = New SaveFileDialog, ExlFile As String = ""
             FleBro.Filter = "(*.xls)|*.xls"
             If FleBro.ShowDialog = DialogResult.OK Then
-                ExlFile = FleBro.FileName : FleBro.Dispose()
+                ExlFile = FleBro.FileName
             End If
+            FleBro.Dispose()
             ' A cancelled dialog leaves the name empty, so nothing is written.
             If Trim(ExlFile) = "" Then MsgBox("InValid File") : Exit Sub
             ' IncludeFixedCells writes the header row as well. The sheet is named after StrType.
             Msf.SaveExcel(ExlFile, StrType & "REPORT", FileFlags.IncludeFixedCells)
-            ObjExcel = CreateObject("Excel.Application")
+            Try
+                ObjExcel = CreateObject("Excel.Application")
+            Catch
+                ObjExcel = Nothing
+            End Try
             If ObjExcel Is Nothing Then MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.OkOnly Or MsgBoxStyle.Critical) : Exit Sub
             ObjExcel.Workbooks.Open(ExlFile)
             ObjExcel.Visible = True
@@ -69,22 +74,21 @@ Partial Public Class FrmSalaryMasters
                             If SKCREATE("Update StaffPerfomance set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where frdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' and Oper_Code=" & Val(.Item(I, 19) & ""), MainCon) = True Then
                                 ' Second pass: catches rows whose ToDate falls inside the period,
                                 ' which covers records that overlap the period at either end.
-                                If SKCREATE("Update StaffPerfomance set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y'  and Oper_Code=" & Val(.Item(I, 19) & ""), MainCon) = False Then MsgBox("Create Error Kindly ReTry")
+                                If SKCREATE("Update StaffPerfomance set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y'  and Oper_Code=" & Val(.Item(I, 19) & ""), MainCon) = False Then MsgBox("Create Error Kindly ReTry") : Exit Sub
                             Else
-                                MsgBox("Create Error Kindly ReTry")
+                                MsgBox("Create Error Kindly ReTry") : Exit Sub
                             End If
                             If SKCREATE("Update StaffESIPF set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where frdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' and Oper_Code=" & Val(.Item(I, 19) & ""), MainCon) = True Then
-                                If SKCREATE("Update StaffESIPF set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y'  and Oper_Code=" & Val(.Item(I, 19) & ""), MainCon) = False Then MsgBox("Create Error Kindly ReTry")
+                                If SKCREATE("Update StaffESIPF set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y'  and Oper_Code=" & Val(.Item(I, 19) & ""), MainCon) = False Then MsgBox("Create Error Kindly ReTry") : Exit Sub
                             Else
-                                MsgBox("Create Error Kindly ReTry")
+                                MsgBox("Create Error Kindly ReTry") : Exit Sub
                             End If
                             If SKCREATE("Update StaffSalary set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where frdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' and Oper_Code=" & Val(.Item(I, 19) & ""), MainCon) = True Then
-                                If SKCREATE("Update StaffSalary set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y'  and Oper_Code=" & Val(.Item(I, 19) & ""), MainCon) = False Then MsgBox("Create Error Kindly ReTry")
+                                If SKCREATE("Update StaffSalary set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y'  and Oper_Code=" & Val(.Item(I, 19) & ""), MainCon) = False Then MsgBox("Create Error Kindly ReTry") : Exit Sub
                             Else
-                                MsgBox("Create Error Kindly ReTry")
+                                MsgBox("Create Error Kindly ReTry") : Exit Sub
                             End If
-                            ' Counts every marked row that reaches the insert stage, whatever the
-                            ' De updates returned.
+                            ' Counts every marked row that reaches the insert stage.
                             RecCount = RecCount + 1
                             ' Grid columns are read by fixed position. Col 19 is Oper_Code, col 4
                             ' Cuscode, col 1 Branch, col 5 Designation. Moving a grid column
@@ -337,6 +341,7 @@ Partial Public Class FrmSalaryMasters
 
                     ' Sums FineTrans receipts minus issues for the month and year of the To date,
                     ' for the customer code in col 4, into col 72.
+                    .Item(.Row, 72) = 0
                     Rs_Branch = SKDATA("Select sum(case when RecIss='R' then Amount else -Amount end) BalAmount,isnull(Flag,'') Flag,isnull(BType,'') Btype from FineTrans where isnull(de,'')<>'Y' and month(RDate)= " & Month(CDate(Format(DtpToDate.Value, "dd/MMM/yyyy"))) & " and year(RDate)=" & Year(CDate(Format(DtpToDate.Value, "dd/MMM/yyyy"))) & " and Cuscode=" & Val(.Item(.Row, 4) & "") & " group by isnull(Flag,''),isnull(BType,'') ", TranCon)
                     While Rs_Branch.Read
                         .Item(.Row, 72) = Val(.Item(.Row, 72) & "") + Val(Rs_Branch("BalAmount") & "")
@@ -540,6 +545,9 @@ SKJUMP:
                     AdvanceFlag = False
                     Dim Advctotal As Double, Advdtotal As Double
                     Advctotal = 0 : Advdtotal = 0
+                    ' SRR74 keeps its fixed OTHERDUDUCT from the generation in col 55.
+                    .Item(.Row, 54) = 0
+                    If UCase(Trim(compcode)) <> "SRR74" Then .Item(.Row, 55) = 0
                     ' This month's receipts marked 'SALARY ADJT'. BREC/BPAY types count as bank
                     ' adjustments, all others as cash. Flag 'PB' goes to col 54 and the rest to
                     ' col 55.
@@ -698,6 +706,7 @@ SKJUMP:
                         LeaveAmt = LeaveAmt + Val(Rs_Branch("BalAmount") & "")
                     End If
                 End While
+                Rs_Branch.Close()
                 MsgBox("Cash Adjt : " & LeaveAmt & vbCrLf & " Bank Adjt : " & BasicAmt)
             End With
         End If
