@@ -72,7 +72,11 @@ Partial Public Class FrmSalaryMasters
         cmd.SelectCommand.Parameters.AddWithValue("@ToDate", Format(DtpToDate.Value, "dd/MMM/yyyy"))
         Dim ds As DataSet = New DataSet
         ' The table name carries Node_Id, and the grid reads it back under the same name.
-        cmd.Fill(ds, "SKSALARYSReport" & Node_Id)
+        Try
+            cmd.Fill(ds, "SKSALARYSReport" & Node_Id)
+        Finally
+            CntCnt.Close()
+        End Try
 
         With MsfReport
             .Visible = True
