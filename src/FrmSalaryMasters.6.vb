@@ -13,7 +13,8 @@ Partial Public Class FrmSalaryMasters
                 LOPNITEEXTAMT = 0 : LOP = 0 : BASICSAL = 0 : STAFFPF = 0 : ESIAMTALLOW = 0 : PFEMPCONTRI = 0 : ESIEMPCONTRI = 0 : PFEMPLCONTRI = 0 : ESIEMPLCONTRI = 0
                 LOPAMT = 0 : TOTALSAL = 0 : TOTDED = 0 : OTHERALLOW = 0 : NITEEXTAMT = 0 : PTAX = 0 : GRATUITY = 0 : EARNINGS = 0
                 .Item(I, 39) = "" : .Item(I, 40) = "" : .Item(I, 41) = "" : .Item(I, 42) = ""
-                ' Clears columns 39-42 because the reader loop below adds into them. Example: 1000
+                .Item(I, 43) = "" : .Item(I, 44) = "" : .Item(I, 45) = "" : .Item(I, 46) = ""
+                ' Clears columns 39-46 because the reader loop below adds into them. Example: 1000
                 ' issued before the period and 200 received within it gives OpAmount 1000, RAmount
                 ' 200 and BalAmount 800.
                 RSS = conset.SKDATA("Select sum(case when RDate<'" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' then (case when RecIss='I' then Amount else -Amount end) end) OpAmount,sum(case when RDate<='" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' then (case when RecIss='I' then Amount else -Amount end) end) BalAmount,sum(case when RDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' then (case when RecIss='R' then Amount else 0 end) end) RAmount,sum(case when RDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' then (case when RecIss='I' then Amount else 0 end) end) IAmount,isnull(Flag,'') Flag from outstanding where isnull(de,'')<>'Y' and Cuscode=" & Val(.Item(I, 4) & "") & " group by isnull(Flag,'') ", conset.TranCon)
