@@ -112,7 +112,7 @@ Partial Public Class FrmSalaryMasters
                 ' TotalRecord counts data rows only, excluding the header, and currow restarts at
                 ' 0 for each print run.
                 TotalRecord = 0 : TotalRecord = MsfReport.Rows.Count - 1 : currow = 0
-                SKPrintDialog.ShowDialog()
+                If SKPrintDialog.ShowDialog() <> DialogResult.OK Then Exit Sub
                 SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
                 SKPrint.PrinterSettings.Copies = 1
                 SKPrint.DefaultPageSettings.Landscape = True
@@ -148,8 +148,8 @@ PrintReport:
             OpenFile.Filter = "(*.xls)|*.xls"
             If OpenFile.ShowDialog() = DialogResult.OK Then
                 FILEPATHNAME = OpenFile.FileName
-                OpenFile.Dispose()
             End If
+            OpenFile.Dispose()
             ' A cancelled save dialog leaves the path empty, so nothing is written.
             If Trim(FILEPATHNAME) = "" Then
                 MsgBox("InValid File")
@@ -159,7 +159,11 @@ PrintReport:
             MsfReport.SaveExcel(FILEPATHNAME, "REPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             Dim oExcel As Object
 
-            oExcel = CreateObject("Excel.Application")
+            Try
+                oExcel = CreateObject("Excel.Application")
+            Catch ex As Exception
+                oExcel = Nothing
+            End Try
 
             If oExcel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", 16)
