@@ -191,10 +191,11 @@ Partial Public Class FrmSalaryReports
                     Next
                 End If
 
-                ' This pass also visits header and total rows, where Oper_Code is empty and Val
-                ' gives 0. The subtotal pass that follows overwrites the "ST" rows, so it must
-                ' stay after this loop.
+                ' This pass skips header and total rows, where Oper_Code is empty. The subtotal
+                ' pass that follows fills the "ST" rows.
                 For VRow = 1 To .Rows.Count - 1
+
+                    If UCase(Trim(.Item(VRow, 21) & "")) = "SH" Or UCase(Trim(.Item(VRow, 21) & "")) = "ST" Then Continue For
 
                     TotLeaveDays = 0
                     ' N.Days is Present plus W_Off, and Extra becomes the leave-day count. A sum
