@@ -95,6 +95,7 @@ Partial Public Class FrmSalaryReports
         SqlStr = SqlStr & " group by branch Order by Branch,Sno,Name"
 
         Mrsreport = conset.SKDATA(SqlStr, conset.MainCon)
+        Try
 
         With MsfReport1
             .Clear()
@@ -188,5 +189,8 @@ Partial Public Class FrmSalaryReports
 
             .Focus()
         End With
+        Finally
+            If Not Mrsreport Is Nothing Then Mrsreport.Close()
+        End Try
     End Sub
 End Class
