@@ -126,6 +126,7 @@ Partial Public Class FrmSalaryReports
         StrPType = "SALARYSLIP"
         BackConn = New SqlConnection
         BackConn.ConnectionString = BackStr
+        Try
         BackConn.Open()
 
 
@@ -135,6 +136,9 @@ Partial Public Class FrmSalaryReports
         DaBack = New SqlDataAdapter(StrQ, BackConn)
         DsBack = New DataSet
         DaBack.Fill(DsBack, "SKSALARYSLIP" & Node_Id)
+        Finally
+            BackConn.Dispose()
+        End Try
         With MsfReport
             .Visible = True
             .DataSource = Nothing
