@@ -36,8 +36,8 @@ Partial Public Class FrmSalaryReports
             FD.Filter = "(*.xls)|*.xls"
             If FD.ShowDialog = Windows.Forms.DialogResult.OK Then
                 FilePath = FD.FileName
-                FD.Dispose()
             End If
+            FD.Dispose()
 
             If Trim(FilePath) = "" Then
                 MsgBox("InValid File")
@@ -46,7 +46,11 @@ Partial Public Class FrmSalaryReports
             ' Fixed cells are included so the header rows reach the sheet.
             MsfReport1.SaveExcel(FilePath, "REPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             Dim objXL As Object
-            objXL = CreateObject("Excel.Application")
+            Try
+                objXL = CreateObject("Excel.Application")
+            Catch
+                objXL = Nothing
+            End Try
             If objXL Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. " & "This operation requires MS Excel to be installed on this machine.", _
                  MsgBoxStyle.Critical)
