@@ -58,7 +58,11 @@ Partial Public Class FrmSalaryReports
             Dim objEx As Object
             ' Late-bound so the form needs no Excel reference at build time; the saved file is
             ' then opened in a visible Excel window.
-            objEx = CreateObject("Excel.Application")
+            Try
+                objEx = CreateObject("Excel.Application")
+            Catch
+                objEx = Nothing
+            End Try
             If objEx Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", vbCritical) : Exit Sub
             End If
@@ -104,7 +108,11 @@ Partial Public Class FrmSalaryReports
             End If
             MsfBetaAbstruct.SaveExcel(filename, "BETALIST", FileFlags.IncludeFixedCells)
             Dim objEx As Object
-            objEx = CreateObject("Excel.Application")
+            Try
+                objEx = CreateObject("Excel.Application")
+            Catch
+                objEx = Nothing
+            End Try
             If objEx Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", vbCritical) : Exit Sub
             End If
@@ -187,14 +195,17 @@ Partial Public Class FrmSalaryReports
         _HttpWebRequest = WebRequest.Create(url)
         Try
             Dim objStream As Stream
-            Dim objResponse As HttpWebResponse = _HttpWebRequest.GetResponse()
-            Dim objReader As StreamReader
-            Dim sretPaperdet As String
-            objStream = objResponse.GetResponseStream
-            objReader = New StreamReader(objStream)
-            sretPaperdet = objReader.ReadToEnd
-            objReader.Close()
-            Return sretPaperdet
+            Using objResponse As HttpWebResponse = _HttpWebRequest.GetResponse()
+                Dim objReader As StreamReader
+                Dim sretPaperdet As String
+                objStream = objResponse.GetResponseStream
+                Using objReader2 As New StreamReader(objStream)
+                    objReader = objReader2
+                    sretPaperdet = objReader.ReadToEnd
+                    objReader.Close()
+                End Using
+                Return sretPaperdet
+            End Using
         Catch
             Return "0"
         End Try
