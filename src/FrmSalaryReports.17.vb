@@ -332,6 +332,7 @@ Partial Public Class FrmSalaryReports
                 End If
             End With
         End While
+        RsRes.Close()
         ' The last department's subtotal is written only if at least one record was read.
         If n > 0 Then
             With Msf
@@ -521,6 +522,7 @@ Partial Public Class FrmSalaryReports
                         .Item(.Row, 22) = Val(RsRes("Balance") & "")
                     End With
                 End While
+                RsRes.Close()
                 If n > 0 Then
                     With Msf
                         .Rows.Count = .Rows.Count + 1
