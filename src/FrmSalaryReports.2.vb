@@ -52,7 +52,7 @@ Partial Public Class FrmSalaryReports
 
         ' Only the branch of this node's active cash counter is listed. Doubling single quotes
         ' keeps the node id inside the SQL string literal.
-        CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter where node_id='" & Replace(Trim(Node_Id), "'", "''") & "' and isnull(active,'')<>'N')", MainCon, "")
+        CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode in(select branchcode from cashcounter where node_id='" & Replace(Trim(Node_Id), "'", "''") & "' and isnull(active,'')<>'N')", MainCon, "")
         CboCashCounter = FillComboBox(CboCashCounter, "select CashCounter Name,CashcounterCode Code from CashCounter where isnull(Active,'')<>'N' and node_id='" & Replace(Trim(Node_Id), "'", "''") & "'", MainCon, "")
         cboProject = FillComboBox(cboProject, "select ProjectName Name,ProjectCode Code from Project where isnull(active,'')<>'N' Order By ProjectCode", MainCon, "")
 
@@ -142,7 +142,7 @@ Partial Public Class FrmSalaryReports
         Sql = Sql & "sum(EMPLOYER_ESI),sum(EMPLOYEE_PF),sum(EMPLOYERE_ESI),sum(SALARY),sum(DEDUCT),sum(PAYMENT),sum(PAID),Null Diff,sum(BANK),sum(CASH),Null CashBank,Null Oper_Code,Null DA,1 Sno from staffESIPF d "
         ' The staff and branch filters are repeated here so each total sums only the rows that
         ' pass the same filters.
-        Sql = Sql & "where ISNULL(de,'')<>'Y' and FrDate='" & VB.Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and ToDate='" & VB.Format(DtpToDate.Value, "dd/MMM/yyyy") & "' "
+        Sql = Sql & "where ISNULL(de,'')<>'Y' and FrDate='" & VB.Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and ToDate='" & VB.Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(Oper_Code,0) in(select oper_code from SalaryMaster where isnull(Da,0)>=" & Val(TxtDA.Text) & " and isnull(de,'')<>'Y') "
         If Val(Mid(Trim(cboStaff.Text), InStr(Trim(cboStaff.Text), "`") + 1)) > 0 Then
             Sql = Sql & " and isnull(Oper_Code,0)=" & Val(Mid(Trim(cboStaff.Text), InStr(Trim(cboStaff.Text), "`") + 1))
         End If
@@ -156,6 +156,7 @@ Partial Public Class FrmSalaryReports
         dsReport = New DataSet
         ' The table name includes Node_Id, and the grid binding below must use the same name.
         daReport.Fill(dsReport, "SKSALARYSReport" & Node_Id)
+        ConReport.Close()
 
         With MsfReport
             .Visible = True
