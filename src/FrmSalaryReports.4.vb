@@ -31,7 +31,11 @@ Partial Public Class FrmSalaryReports
             Dim XL As Object
             ' Late binding through CreateObject lets the form build and run without an Excel
             ' reference. Only the open-in-Excel step needs Excel to be installed.
-            XL = vb.CreateObject("Excel.Application")
+            Try
+                XL = vb.CreateObject("Excel.Application")
+            Catch
+                XL = Nothing
+            End Try
             If XL Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical) : Exit Sub
             End If
@@ -100,19 +104,19 @@ Partial Public Class FrmSalaryReports
                         If UCase(Trim(.Item(I, 21) & "")) = "Y" And Val(.Item(i, 16) & "") <> 0 Then
                             ' delete old record entry in payroll table
                             If conset.SKCREATE("Update StaffPerfomance set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where frdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' and Oper_Code=" & Val(.Item(i, 16) & ""), conset.MainCon) = False Then
-                                MsgBox("Create Error Kindly ReTry")
+                                MsgBox("Create Error Kindly ReTry") : Exit Sub
                             ElseIf conset.SKCREATE("Update StaffPerfomance set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y'  and Oper_Code=" & Val(.Item(i, 16) & ""), conset.MainCon) = False Then
-                                MsgBox("Create Error Kindly ReTry")
+                                MsgBox("Create Error Kindly ReTry") : Exit Sub
                             End If
                             If conset.SKCREATE("Update StaffESIPF set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where frdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' and Oper_Code=" & Val(.Item(i, 16) & ""), conset.MainCon) = False Then
-                                MsgBox("Create Error Kindly ReTry")
+                                MsgBox("Create Error Kindly ReTry") : Exit Sub
                             ElseIf conset.SKCREATE("Update StaffESIPF set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y'  and Oper_Code=" & Val(.Item(i, 16) & ""), conset.MainCon) = False Then
-                                MsgBox("Create Error Kindly ReTry")
+                                MsgBox("Create Error Kindly ReTry") : Exit Sub
                             End If
                             If conset.SKCREATE("Update StaffSalary set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where frdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' and Oper_Code=" & Val(.Item(i, 16) & ""), conset.MainCon) = False Then
-                                MsgBox("Create Error Kindly ReTry")
+                                MsgBox("Create Error Kindly ReTry") : Exit Sub
                             ElseIf conset.SKCREATE("Update StaffSalary set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y'  and Oper_Code=" & Val(.Item(i, 16) & ""), conset.MainCon) = False Then
-                                MsgBox("Create Error Kindly ReTry")
+                                MsgBox("Create Error Kindly ReTry") : Exit Sub
                             End If
                             ' ICnt counts a row once its deletes are issued, before any insert. If
                             ' an insert fails, Exit Sub skips the summary message, and rows posted
@@ -419,6 +423,7 @@ Partial Public Class FrmSalaryReports
                         OBal += Val(Rd.Item("BalAmount") & "")
                     End If
                 End While
+                Rd.Close()
                 ' Groups are split by Flag as well as BType, so several groups can add into the
                 ' same total.
                 MsgBox("Cash Adjt : " & OBal & vbCrLf & " Bank Adjt : " & Bal)
