@@ -29,6 +29,7 @@ Partial Public Class FrmSalaryReports
         cn = New SqlConnection
         cn.ConnectionString = MainStr
         cn.Open()
+        Try
         Dim qur As String
         If StrPType = "PERFOMANCE" Then
             qur = "Select Rno,Branch,(Select top 1 Branch from Branch where branchcode=D.Branch) BranchName,(select top 1 OperName from Operator where Oper_Code=D.Oper_Code) Name,"
@@ -168,6 +169,9 @@ Partial Public Class FrmSalaryReports
             Next
             .Focus()
         End With
+        Finally
+            cn.Dispose()
+        End Try
     End Sub
 
     Private Sub DtpToDate_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DtpToDate.KeyDown
