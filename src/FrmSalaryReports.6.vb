@@ -47,12 +47,16 @@ Partial Public Class FrmSalaryReports
                 PFCALC = 0
                 BasicAlw = 0
                 TOTALCOST = 0
-                ' Columns 39-42 are accumulated by the reader loop below, so they are blanked
+                ' Columns 39-46 are accumulated by the reader loop below, so they are blanked
                 ' first to keep repeated runs from adding onto old totals.
                 .Item(j, 39) = ""
                 .Item(j, 40) = ""
                 .Item(j, 41) = ""
                 .Item(j, 42) = ""
+                .Item(j, 43) = ""
+                .Item(j, 44) = ""
+                .Item(j, 45) = ""
+                .Item(j, 46) = ""
                 ' One result row per Flag. OpAmount is issues minus receipts before the from-date,
                 ' BalAmount the same up to the to-date, and RAmount and IAmount are receipts and
                 ' issues inside the range.
