@@ -32,7 +32,12 @@ Partial Public Class FrmSalaryReports
         ' 0).
         Str = Str + " group by Branch Order by Branch,Sno,Name"
         Adp = New SqlDataAdapter(Str, Cn)
-        Ds = New DataSet : Adp.Fill(Ds, "SKSALARYSReport" & Node_Id)
+        Ds = New DataSet
+        Try
+            Adp.Fill(Ds, "SKSALARYSReport" & Node_Id)
+        Finally
+            Cn.Dispose()
+        End Try
 
         With MsfReport
             .Visible = True : .DataSource = Nothing : .DataSource = Ds.Tables("SKSALARYSReport" & Node_Id)
@@ -91,7 +96,7 @@ Partial Public Class FrmSalaryReports
         ElseIf e.KeyCode = 112 Then
             ' F1 reloads the active branches. The query used depends on whether the
             ' DEFAULTBRANCHCODE parameter is nonzero.
-            CboBranch = FillComboBox(CboBranch, IIf(Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) = 0, "select Branch Name,BranchCode Code from Branch where isnull(active,'')<>'N' order by Branch", "select Branch Name,BranchCode Code,1 Rno from Branch where isnull(active,'')<>'N' and branchcode in(" & Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) & ") union select Branch Name,BranchCode Code,1 Rno from Branch where isnull(active,'')<>'N' and branchcode not in(" & Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) & ") order by rno"), MainCon, "ALL") : SendKeys.Send("{F4}")
+            CboBranch = FillComboBox(CboBranch, IIf(Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) = 0, "select Branch Name,BranchCode Code from Branch where isnull(active,'')<>'N' order by Branch", "select Branch Name,BranchCode Code,1 Rno from Branch where isnull(active,'')<>'N' and branchcode in(" & Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) & ") union select Branch Name,BranchCode Code,2 Rno from Branch where isnull(active,'')<>'N' and branchcode not in(" & Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) & ") order by rno"), MainCon, "ALL") : SendKeys.Send("{F4}")
         End If
     End Sub
     Private Sub CboBranch_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboBranch.Leave
