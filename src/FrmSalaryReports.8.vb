@@ -78,7 +78,11 @@ Partial Public Class FrmSalaryReports
         End If
         Dim DaNew As New SqlClient.SqlDataAdapter(Cmd, ConNew)
         Dim DtNew As New DataSet
-        DaNew.Fill(DtNew, "PELTETECReport" + Node_Id)
+        Try
+            DaNew.Fill(DtNew, "PELTETECReport" + Node_Id)
+        Finally
+            ConNew.Dispose()
+        End Try
         With MsfReport
             .Visible = True
             .DataSource = Nothing
