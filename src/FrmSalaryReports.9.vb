@@ -53,6 +53,9 @@ Partial Public Class FrmSalaryReports
             End If
             Dim Strcell, aa, dd As String
             Strcell = Trim(CType(InputBox("Enter the Cell Number", "T.Arjun", Trim(MsfReport.Item(MsfReport.Row, "Cell") & "")), String))
+            If Strcell = "" Then
+                Exit Sub
+            End If
             If SKCREATE("UpDate Operator Set Cell='" & Replace(Strcell, "'", "''") & "' where Oper_Code=" & Val(MsfReport.Item(MsfReport.Row, "Oper_Code") & ""), MainCon) = False Then
                 MsgBox("Error Kindly ReTry")
                 Exit Sub
@@ -105,7 +108,7 @@ Partial Public Class FrmSalaryReports
                         Strmyr = Strmyr & dd
                         dd = ": " & .Item(i, "OpeLeave") & ""
                         Strmyr = Strmyr & dd
-                        dd = Format(DtpToDate.Value, "MMM/yyyy")
+                        dd = " (" & Format(DtpToDate.Value, "MMM/yyyy") & ")"
                         Strmyr = Strmyr & dd
                         dd = " MONTHLY SALARY"
                         Strmyr = Strmyr & dd
@@ -154,7 +157,7 @@ Partial Public Class FrmSalaryReports
                         Strmyr = Strmyr & dd
 
                         If Trim(Strmyr) <> "" Then
-                            aa = Apicall("http://trsms.krispal.in/API/pushsms.aspx?username=payroll.user@mail.example&password=YOUR_SMS_PASSWORD&senderid=YOUR_SENDER_ID&mobile=" & Trim(.Item(i, "Cell") & "") & "&text=" & Strmyr & "")
+                            aa = Apicall("http://trsms.krispal.in/API/pushsms.aspx?username=payroll.user@mail.example&password=YOUR_SMS_PASSWORD&senderid=YOUR_SENDER_ID&mobile=" & Trim(.Item(i, "Cell") & "") & "&text=" & Uri.EscapeDataString(Strmyr) & "")
                             If aa = "0" Then
                                 MsgBox("This Staff " & Trim(.Item(i, "StaffName") & "") & " At Line " & i & " SMS Result = " & aa)
                             ElseIf InStr(Trim(aa), "The messages has been sent") > 0 Then
@@ -228,7 +231,9 @@ Partial Public Class FrmSalaryReports
                         Me.SKPrint.PrinterSettings.Copies = 1
                     Else
 
-                        Me.SKPrintDialog.ShowDialog()
+                        If Me.SKPrintDialog.ShowDialog() <> DialogResult.OK Then
+                            Exit Sub
+                        End If
                         Me.SKPrint.PrinterSettings.PrinterName = Me.SKPrintDialog.PrinterSettings.PrinterName
 
                         If UCase(Trim(compcode)) = "SRR34" Or UCase(Trim(compcode)) = "SRRM0" Or UCase(Trim(compcode)) = "SRRD2" Then
@@ -287,7 +292,11 @@ Partial Public Class FrmSalaryReports
             End If
             MsfReport.SaveExcel(FName, "REPORT", FileFlags.IncludeFixedCells)
 
-            oXL = CreateObject("Excel.Application")
+            Try
+                oXL = CreateObject("Excel.Application")
+            Catch ex As Exception
+                oXL = Nothing
+            End Try
             If oXL Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", vbCritical)
                 Exit Sub
