@@ -111,7 +111,7 @@ Partial Public Class FrmSalaryReportsQ
                     .Item(.Row, 0) = I
                     .Item(.Row, 1) = "743"
 
-                    .Item(.Row, 1) = "743600000000001"
+                    .Item(.Row, 2) = "743600000000001"
                 ElseIf Val(DtBank.Item("Branch") & "") = 7 And Val(DtBank.Item("Sno") & "") = 0 Then
                     .Item(.Row, 0) = Trim(DtBank.Item("BranchName") & "") & " SALARY FOR THE MONTH " & Format(DtpToDate.Value, "MMM") & "-" & Format(DtpToDate.Value, "yyyy")
                     .Item(.Row, 1) = .Item(.Row, 0)
@@ -126,7 +126,7 @@ Partial Public Class FrmSalaryReportsQ
                     .Item(.Row, 0) = I
                     .Item(.Row, 1) = "365"
 
-                    .Item(.Row, 1) = "0365600000000001"
+                    .Item(.Row, 2) = "0365600000000001"
                 Else
                     I = I + 1
                     .Item(.Row, 0) = I
@@ -140,6 +140,7 @@ Partial Public Class FrmSalaryReportsQ
                 ' The description follows the pattern SAL.MMM'yyyy, taken from the To date.
                 .Item(.Row, 6) = "SAL." & Format(DtpToDate.Value, "MMM") & "'" & Format(DtpToDate.Value, "yyyy")
             Loop
+            DtBank.Close()
             .Refresh()
             CellSt = Nothing
             CellSt = .Styles.Add("Yellow")
