@@ -4,7 +4,7 @@
 Namespace Global.ALLABEX
     Public Module BatchShell
         Public Function Shell(ByVal PathName As String, Optional ByVal Style As AppWinStyle = AppWinStyle.MinimizedFocus, Optional ByVal Wait As Boolean = False, Optional ByVal Timeout As Integer = -1) As Integer
-            Dim Ext As String = LCase(IO.Path.GetExtension(Trim(PathName)))
+            Dim Ext As String = LCase(IO.Path.GetExtension(Trim(PathName).Trim(""""c)))
             If Ext <> ".bat" AndAlso Ext <> ".cmd" Then Return Interaction.Shell(PathName, Style, Wait, Timeout)
             Dim Dir As String = Environment.CurrentDirectory, Pid As Integer = 0
             For Each L As String In IO.File.ReadAllLines(Local(Trim(PathName)))
