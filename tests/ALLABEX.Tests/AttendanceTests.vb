@@ -145,6 +145,9 @@ Public Class AttendanceTests
                    Assert.Equal({"Invalid Password"}, Ui.Messages)
                    Login(F.TxtOper_Pass)
                    Assert.True(F.PanelSavMast.Enabled)
+                   TypeInto(F.CboType, "PONGAL") : TypeInto(F.TxtDays, "1") : TypeInto(F.TxtRemarks, "FESTIVAL PONGAL")
+                   Press(F.TxtRemarks, Keys.Enter)
+                   Assert.Equal("No Record Save", Ui.Messages.Last())
                    For Each Day In {"PONGAL", "DIWALI", "DIWALI"}
                        Click(F.CmdAdd)
                        TypeInto(F.CboType, Day) : TypeInto(F.TxtDays, "1") : TypeInto(F.TxtRemarks, "FESTIVAL " & Day)
@@ -581,12 +584,17 @@ Public Class AttendanceTests
                        Ui.Answers.Clear()
                        Reports(Report) = Shown(F.C1FlexGrid1, 1)
                    Next
+                   Scalar("update Attnd set ATime='08:50' where ASLNO=5")
+                   F.RadioWork.Checked = True : Ui.Answers.Enqueue("No")
+                   Click(F.CmdOk)
+                   Reports("Early") = Shown(F.C1FlexGrid1, 1)
                    F.Close()
                End Sub)
         Assert.Equal("101,ATTN RAVI,CLERK|102,ATTN MALA,DRIVER", Reports("List"))
         Dim Day = Function(N As Integer) D1.AddDays(N).ToString("dd/MM/yyyy")
         Assert.Equal(Day(0) & ",102,ATTN MALA,09:40,17:00,09:40,17:00|" & Day(0) & ",101,ATTN RAVI,09:00,18:00,09:00,18:00|" & Day(1) & ",101,ATTN RAVI,09:05,18:10,09:05,18:10", Reports("InOut"))
         Assert.Equal("102,ATTN MALA,2,0.5,1,-0.5|101,ATTN RAVI,2,2.0,1,1", Reports("Work"))
+        Assert.Equal(Reports("Work"), Reports("Early"))
         Assert.EndsWith("|102,ATTN MALA,DRIVER,A " & D1.AddDays(1).Day & ",,", Reports("Absent"))
         Assert.EndsWith("|102,ATTN MALA,DRIVER,WeekOff,Present,|101,ATTN RAVI,CLERK,WeekOff,Present,", Reports("WeekOff"))
         Assert.Equal("6|ATTN RAVI", Scalar("select convert(varchar, count(*)) + '|' + (select MName from Mattd where MCode=101) from Attnd"))
@@ -703,6 +711,7 @@ Public Class AttendanceTests
                    Press(G, Keys.F4)
                    Press(G, Keys.F1)
                    Assert.Contains("|" & Format(D0.AddDays(1), "dd/MM/yyyy") & ",901,901,09:20 am,01:00 pm,02:00 pm,06:00 pm,1,", Shown(F.MsfAttnd))
+                   Assert.Matches("\|,901,901,Total,[^|]*$", Shown(F.MsfAttnd))
                    Press(F.MsfAttnd, Keys.Escape)
                    Press(G, Keys.F2)
                    Assert.Contains("|" & Format(D0.AddDays(2), "dd/MM/yyyy") & ",902,902,09:00 am,06:00 pm,", Shown(F.MsfAttnd))
@@ -776,7 +785,7 @@ Public Class AttendanceTests
         Finally
             conset.server = Was
         End Try
-        Assert.Equal("Date,Branch,MCode,StaffName,Desigination,InTime,LateTime,OutTime,InTime,LunchTime,OutTime|" & Format(D0.AddDays(1), "dd/MM/yyyy") & ",CLOCK CO,901,CLOCK ANAND,FITTER,09:20,-10,13:00,14:00,1.0,18:00", Grid)
+        Assert.Equal("Date,Branch,MCode,StaffName,Desigination,InTime,LateTime,OutTime,InTime,LunchTime,OutTime|" & Format(D0.AddDays(1), "dd/MM/yyyy") & ",CLOCK CO,901,CLOCK ANAND,FITTER,09:20,-10,13:00,14:00,1.00,18:00", Grid)
     End Sub
 
     ' SRR50's punches come from the att_punches table of its own time database; only staff with an attendance code are taken.
