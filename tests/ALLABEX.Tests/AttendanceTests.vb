@@ -420,6 +420,9 @@ Public Class AttendanceTests
         Ui.Run(Sub()
                    Click(Forms.MainForm.MnuAttendanceTransactions)
                    Dim F = Forms.FrmAttendanceTran
+                   Ui.Messages.Clear()
+                   Press(F.TxtOper_Pass, Keys.OemPeriod) : Press(F.TxtOper_Pass, Keys.Enter)
+                   Assert.Equal({"Invalid Password"}, Ui.Messages)
                    Login(F.TxtOper_Pass)
                    F.DtpFrDate.Value = Today : F.DtpToDate.Value = Today : TypeInto(F.cboDepartment, "ATTN DEPT`91")
                    Click(F.CmdView)
@@ -515,6 +518,7 @@ Public Class AttendanceTests
                                Click(F.CmdAdd)
                                TypeInto(F.TxtRemarks, "ATTN BULK")
                                Click(F.cmdBulkAttnd)
+                               Assert.Equal(1, F.MsfBulk.Row)
                                Dim G = F.MsfBulk, At = {"ATTN ANAND", "ATTN BALU"}.Select(Function(Who) Enumerable.Range(1, G.Rows.Count - 1).First(Function(R) G(R, 1) = Who)).ToList()
                                For Each Row In At
                                    G.Row = Row : G.Col = 3

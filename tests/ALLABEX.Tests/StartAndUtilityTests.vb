@@ -555,6 +555,7 @@ Public Class StartAndUtilityTests
                        F.CboOperator.Text = Attempt.Item1
                        Press(F.CboOperator, Keys.Enter)
                        F.TxtOper_Pass.Focus()
+                       If Attempt.Item2 = "1234" Then TypeKeys(F.TxtOper_Pass, "5") : Press(F.TxtOper_Pass, Keys.Escape)
                        TypeKeys(F.TxtOper_Pass, Attempt.Item2)
                        Press(F.TxtOper_Pass, Keys.Enter)
                    Next
@@ -674,7 +675,7 @@ Public Class StartAndUtilityTests
     Public Sub SmsSenderSendsPendingRowsMarksThemAndArchivesThem()
         Dim LongText = "R8 LONG " & New String("X"c, 160)
         Sql("KPAYRMAIN", "insert into SMSTable (Message,Mobile,Send,Node_Id,InsertDate,InsertTime,UpStaff) values ('R8 HELLO','9876500901','N','0001','2026-04-01','10:00:00',1)," &
-            "('" & LongText & "','9876500902','N','0001','2026-04-01','10:01:00',1),('R8 HELLO','9876500909','N','0001','2026-04-01','10:02:00',1),('R8 DROP','9876500903','N','0001','2026-04-01','10:03:00',1)")
+            "('" & LongText & "','9876500902','N','0001','2026-04-01','10:01:00',1),('R8 HELLO','9876500909','N','0001','2026-04-01','10:02:00',1),('R8 DROP','9876500903','N','0001','2026-04-01','10:03:00',1),('R8 TEA & SNACKS','9876510904','N','0001','2026-04-01','10:04:00',1)")
         Dim Requests = AsSmsCompany("SRR09", Function(Url) If(Url.Contains("9876500909"), "Invalid Number", "The messages has been sent. Message Id_1"),
             Sub()
                 RunSmsLoop(Sub(F)
@@ -704,6 +705,7 @@ Public Class StartAndUtilityTests
             End Sub)
         Assert.Contains(Requests, Function(U) U.StartsWith("http://www.smsjust.com/sms/user/urlsms.php?") AndAlso U.Contains("dest_mobileno=9876500901&message=R8%20HELLO&"))
         Assert.Equal(2, Requests.Where(Function(U) U.Contains("9876500902")).Count())
+        Assert.Contains(Requests, Function(U) U.Contains("dest_mobileno=9876510904&message=R8%20TEA%20%26%20SNACKS&"))
         Assert.Equal("N|", Sql("KPAYRMAIN", "select Send + '|' + isnull(ErrMsg,'') from SMSTable where Mobile='9876500909'"))
         Assert.Equal(0, Sql("KPAYRMAIN", "select count(*) from SMSTable where Mobile in ('9876500901','9876500902','9876500903')"))
         Assert.Equal(3, Sql(BackDb, "select count(*) from SMSTable where Mobile in ('9876500901','9876500902','9876500903') and Transfered='Y'"))
