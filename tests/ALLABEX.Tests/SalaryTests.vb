@@ -88,6 +88,7 @@ Public Class SalaryTests
                                Dim F = Forms.frmSalary
                                Ui.Messages.Clear()
                                LogIn(F.TxtOper_Pass, True)
+                               Press(F.TxtOper_Pass, Keys.D9) : Press(F.TxtOper_Pass, Keys.Escape)   ' typed, then cleared with Escape
                                LogIn(F.TxtOper_Pass)
                                Assert.Equal("ADMIN", F.lblUserName.Text)
                                Click(F.CmdAdd)
@@ -276,6 +277,9 @@ Public Class SalaryTests
                        F.DtpFrDate.Value = Month1 : F.DtpToDate.Value = Month1.AddMonths(1).AddDays(-1)
                        Ui.Answers.Enqueue("No")
                        Click(F.CmdSalarySlip)
+                       F.MsfReport.Row = Enumerable.Range(1, F.MsfReport.Rows.Count - 2).First(Function(I) Val(F.MsfReport.Item(I, "Oper_Code")) = 1402)
+                       Ui.Dialogs.Enqueue(Sub(D) Buttons(D).First(Function(X) X.Text.Replace("&", "") = "Cancel").PerformClick())
+                       Press(F.MsfReport, Keys.M)                          ' the cell number box cancelled
                        F.MsfReport.Row = Enumerable.Range(1, F.MsfReport.Rows.Count - 2).First(Function(I) Val(F.MsfReport.Item(I, "Oper_Code")) = 1401)
                        Press(F.MsfReport, Keys.Space)
                        Ui.Dialogs.Enqueue(Answer("9876501401"))
@@ -289,9 +293,11 @@ Public Class SalaryTests
                    End Function)
             Net.WebRequest.DefaultWebProxy = Proxy
             Assert.Equal("9876501401", Sql("Main", "SELECT Cell FROM Operator WHERE Oper_Code=1401"))
+            Assert.Equal("984001402", Sql("Main", "SELECT Cell FROM Customer WHERE CusCode=1402"))   ' kept by the cancelled box
             Assert.Equal(1, Gateway.Requests.Count)
             Assert.Contains("mobile=9876501401", Gateway.Requests(0))
             Assert.Contains("NET.PAY: 12000", Uri.UnescapeDataString(Gateway.Requests(0)))
+            Assert.Contains(" (" & Month1.AddMonths(1).AddDays(-1).ToString("MMM/yyyy") & ") MONTHLY SALARY", Uri.UnescapeDataString(Gateway.Requests(0)))   ' the month set off from the days
         End Using
         Assert.Equal({"Ascending By Department Wise", "Cell No UpDate Success", "Salary Slip Print", "[1] Records Selected", "Cover Print"}, Ui.Messages)
         Printed(Since, "(?s)Salary Slip for .*Employee +SLIPA STAFF.*Net Pay\W+12000\.00.*Rupees Twelve Thousand Only.*BETTA\W+100\.00 OPENING.*BALANCE")
@@ -329,6 +335,7 @@ Public Class SalaryTests
                                Click(C("cmdBank"))
                                Dim Bank As C1.Win.C1FlexGrid.C1FlexGrid = C("MsfReport1")
                                Seen.Add(String.Join(",", Enumerable.Range(1, Bank.Rows.Count - 1).Where(Function(I) (Bank.Item(I, 3) & "").StartsWith(P & "VIEW")).Select(Function(I) Bank.Item(I, 3) & "=" & Val(Bank.Item(I, 4)))))
+                               Seen.Add(String.Join(",", Enumerable.Range(1, Bank.Rows.Count - 1).Where(Function(I) Bank.Item(I, 1) & "" = "743").Select(Function(I) Bank.Item(I, 2) & "")))   ' branch 1's debit line: its account
                                Ui.Dialogs.Enqueue(Answer(Xls))
                                Press(C("MsfReport1"), Keys.F4)
                                Application.OpenForms.Cast(Of Form).First(Function(X) X.Text = "Excel").Close()
@@ -354,6 +361,7 @@ Public Class SalaryTests
         Dim Both = P & "VIEWA STAFF," & P & "VIEWB STAFF,TOTAL"
         Dim Expected As New List(Of String)(Enumerable.Repeat(Both, 6))
         Expected.Add(P & "VIEWA STAFF=11000," & P & "VIEWB STAFF=7000")
+        Expected.Add(If(Company = "KPAYR", "000000000000001", "743600000000001"))
         If Company = "KPAYR" Then Expected.Add(Both)
         Expected.AddRange({"True", "True"})
         Assert.Equal(Expected, Shown)
@@ -533,7 +541,8 @@ Public Class SalaryTests
         Staff(2002, "FILEB STAFF", 6000)
         Dim Xls = Sheet(IO.Path.Combine(IO.Path.GetTempPath(), "salary2001.xls"),
                         New Object() {2001, "FILEA STAFF", 1500, 12000, 0, 0, 0, 0, 300, 100, 0, 0, 13500, 0, 0, 0, "01/01/2020", "RAMAN", "STAFF", ""},
-                        New Object() {2002, "FILEB STAFF", 900, 8000, 0, 0, 0, 0, 200, 50, 0, 0, 8900, 0, 0, 0, "01/01/2021", "KUMAR", "STAFF", ""})
+                        New Object() {2002, "FILEB STAFF", 900, 8000, 0, 0, 0, 0, 200, 50, 0, 0, 8900, 0, 0, 0, "01/01/2021", "KUMAR", "STAFF", ""},
+                        New Object() {2099, "FILEX NOBODY", 700, 5000, 0, 0, 0, 0, 100, 20, 0, 0, 5700, 0, 0, 0, "01/01/2022", "RAJAN", "STAFF", ""})   ' no such staff
         Dim Ps = IO.Path.Combine(IO.Path.GetTempPath(), "slip2002.ps")
         Ui.Run(Sub()
                    Click(Forms.MainForm.MnuSalaryFile)
@@ -544,8 +553,10 @@ Public Class SalaryTests
                    Ui.Dialogs.Enqueue(AddressOf Ok)
                    Press(F.TxtSalaryPeriod, Keys.Enter)             ' load the sheet and the print settings
                    Assert.True(F.comboPaperSize.Items.Count > 1)
-                   F.DataGrid.CurrentCell = F.DataGrid.Item(1, 1)
-                   Press(F.DataGrid, Keys.Space)                    ' mark FILEB
+                   For R = 0 To 2                                   ' mark all three: two slips a page
+                       F.DataGrid.CurrentCell = F.DataGrid.Item(1, R)
+                       Press(F.DataGrid, Keys.Space)
+                   Next
                    F.SKPrint.PrinterSettings.PrintToFile = True : F.SKPrint.PrinterSettings.PrintFileName = Ps
                    Ui.Dialogs.Enqueue(Answer("1")) : Ui.Dialogs.Enqueue(Answer("1"))
                    Click(F.cmdPrint)
@@ -554,6 +565,7 @@ Public Class SalaryTests
                End Sub)
         Assert.Equal({"Invalid File Name", "UpDate Over"}, Ui.Messages)
         Assert.StartsWith("%!PS", IO.File.ReadAllText(Ps))
+        Assert.Contains("%%Pages: 2", IO.File.ReadAllText(Ps))          ' three slips, the first row's too
         IO.File.Delete(Ps) : IO.File.Delete(Xls)
         Assert.Equal(8000D, CDec(Sql("Main", "SELECT Basic FROM SalaryMaster WHERE Oper_Code=2002 AND De='N'")))
         Assert.Equal(900D, CDec(Sql("Main", "SELECT Da FROM SalaryMaster WHERE Oper_Code=2002 AND De='N'")))
