@@ -426,6 +426,11 @@ Public Class SalaryTests
                               Dim R = Enumerable.Range(1, F.Msf.Rows.Count - 1).First(Function(I) Val(F.Msf.Item(I, 19)) = 1801)
                               Shown.Add(F.Msf.Item(R, 3) & "=" & F.Msf.Item(R, 6))
                               F.Msf.Row = R
+                              For Each K In {Keys.L, Keys.L}              ' recalculated twice, no leave adjusted
+                                  Ui.Dialogs.Enqueue(Answer("0")) : Press(F.Msf, K)
+                              Next
+                              Shown.Add(F.Msf.Item(R, 55) & "," & F.Msf.Item(R, 72))   ' the salary adjustment and the fine, once
+                              F.Msf.Row = R
                               TypeInto(F.TxtName, "msta")
                               Ui.Answers.Enqueue("Yes")
                               Press(F.TxtName, Keys.Enter)                 ' not below: found again from the top
@@ -443,12 +448,16 @@ Public Class SalaryTests
                               Click(F.CmdSalarySlip)
                               Shown.Add(String.Join(",", Enumerable.Range(1, F.MsfReport.Rows.Count - 1).Select(Function(I) F.MsfReport.Item(I, "StaffName") & "").Where(Function(N) N.StartsWith("MST"))))
                               F.SKPrint.PrinterSettings.PrintToFile = True : F.SKPrint.PrinterSettings.PrintFileName = Ps
+                              IO.File.Delete(Ps)
+                              Ui.Dialogs.Enqueue(Sub(D) D.Close())
+                              Press(F.MsfReport, Keys.P)                   ' the print dialog cancelled: nothing printed
+                              Shown.Add(CStr(IO.File.Exists(Ps)))
                               Ui.Dialogs.Enqueue(AddressOf Ok)
                               Press(F.MsfReport, Keys.P)
                               F.Close()
                               Return Shown
                           End Function)
-        Assert.Equal({"MSTA STAFF=15000", "True", "MSTA STAFF", "MSTA STAFF", "MSTA STAFF", "MSTA STAFF"}, Seen)
+        Assert.Equal({"MSTA STAFF=15000", "400,-200", "True", "MSTA STAFF", "MSTA STAFF", "MSTA STAFF", "MSTA STAFF", "False"}, Seen)
         Assert.Equal({"No Record Found Are You Find First", "Do You Want UpDate", "UpDate Records Count =1", "PERFOMANCE   [YES]     ESI PF  [NO]     SUMMARY [CANCEL]"}, Ui.Messages)
         Assert.Equal(0, CInt(Sql("Main", "SELECT COUNT(*) FROM StaffSalary WHERE Oper_Code=1802")))
         Assert.StartsWith("%!PS", IO.File.ReadAllText(Ps))
