@@ -465,6 +465,33 @@ Public Class SalaryTests
     End Sub
 
     <Fact>
+    Public Sub SalaryMastersPrintsTwoMarkedSlipsOnOnePage()
+        Staff(1811, "PAGEA STAFF", 9000) : Posted(1811, 9000)
+        Staff(1812, "PAGEB STAFF", 9000) : Posted(1812, 9000)
+        Staff(1813, "PAGEC STAFF", 9000) : Posted(1813, 9000)
+        Dim Ps = IO.Path.Combine(IO.Path.GetTempPath(), "slip1811.ps")
+        IO.File.Delete(Ps)
+        AsCompany("ANNAI", Function()
+                               Click(Forms.MainForm.MnuSalaryReport)
+                               Dim F = Forms.FrmSalaryMasters
+                               TypeInto(F.cboStaff, "")
+                               F.DtpFrDate.Value = Month1 : F.DtpToDate.Value = Month1.AddMonths(1).AddDays(-1)
+                               Click(F.CmdSalarySlip)
+                               For Each Name In {"PAGEA STAFF", "PAGEB STAFF"}   ' the unmarked PAGEC row follows the last marked one
+                                   F.MsfReport.Row = Enumerable.Range(1, F.MsfReport.Rows.Count - 1).First(Function(I) F.MsfReport.Item(I, "StaffName") & "" = Name)
+                                   Press(F.MsfReport, Keys.Space)
+                               Next
+                               F.SKPrint.PrinterSettings.PrintToFile = True : F.SKPrint.PrinterSettings.PrintFileName = Ps
+                               Ui.Dialogs.Enqueue(AddressOf Ok)
+                               Press(F.MsfReport, Keys.P)
+                               F.Close()
+                               Return 0
+                           End Function)
+        Assert.Equal(1, System.Text.RegularExpressions.Regex.Matches(IO.File.ReadAllText(Ps), "^%%Page:", System.Text.RegularExpressions.RegexOptions.Multiline).Count)
+        IO.File.Delete(Ps)
+    End Sub
+
+    <Fact>
     Public Sub SalarySGeneratesPostsAndGivesItsStatutoryReportsAndSlips()
         Staff(1901, "STATA STAFF", 15000) : Month(1901)
         Sql("Main", "UPDATE StaffAttndDetailss SET Dayss=30, ExDw=0, ExNW=0 WHERE Oper_Code=1901")   ' 24 present + 4 off of 30 days: 2 days' leave
