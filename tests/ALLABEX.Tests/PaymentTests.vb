@@ -378,7 +378,7 @@ Public Class PaymentTests
     <Fact>
     Public Sub AdvanceIsPaidRecoveredAgainstItsBillAndPrinted()
         Staff(1, "650:ADV MANI", "651:ADV NIRMALA")
-        Dim Bills = "", Statement = ""
+        Dim Bills = "", Statement = "", Credit = ""
         Ui.Messages.Clear()
         Ui.Run(Sub()
                    Click(Forms.MainForm.MnuAdvance)
@@ -393,6 +393,9 @@ Public Class PaymentTests
                    Pick(F.CmbParty, "ADV MANI") : Press(F.CmbParty, Keys.Enter)
                    Press(F.Msf, Keys.P)
                    Statement = IO.File.ReadAllText("OutStandPrint.txt")
+                   ' Enter clears the bill's credit, the next Enter fills in what is still owed on it
+                   F.TxtTotal.Text = "1000.00" : F.Msf.Row = 1 : Press(F.Msf, Keys.Enter) : Press(F.Msf, Keys.Enter)
+                   Credit = F.Msf.Item(1, 6) & ""
                    F.Close()
                End Sub)
         Assert.Equal("Invalid Amount", Ui.Messages(0))
@@ -402,6 +405,7 @@ Public Class PaymentTests
         Assert.Equal("I,1000.00," & Bill & ",FESTIVAL ADVANCE," & Due & "|R,300.00," & Bill & ",SALARY ADJT," & Due, Outstanding(650))
         Assert.Equal("I,500.00,", Outstanding(651).Substring(0, 9))
         Assert.Contains("ADV MANI", Statement) : Assert.Contains("700.00", Statement)
+        Assert.Equal("700.00", Credit)
         Dim Slip = IO.File.ReadAllText("ISSPrint.txt")
         Assert.Contains("ADV MANI", Slip) : Assert.Contains("300.00", Slip)
     End Sub
@@ -505,10 +509,11 @@ Public Class PaymentTests
 
     <Fact>
     Public Sub OutstandingReportListsPartiesBillsStatementAndDrillsDown()
-        Staff(1, "680:OUT THANGAM")
+        Staff(1, "680:OUT THANGAM", "681:OUT UMA")
         Advances(680, "I,800,10,PB,FIRST BILL", "R,300,0,PB,PART PAID", "I,200,5,PB,SECOND BILL")
-        Sql(conset.TRANDB, "update OutStanding set BillNo='B680b' where CusCode=680 and Remarks='SECOND BILL'")
-        Dim Parties = False, Bills = "", Trans = "", Statement = "", OneBill = "", Drill = ""
+        Advances(681, "I,100,3,PB,SETTLED BILL", "R,100,0,PB,SETTLED")
+        Sql(conset.TRANDB, "update OutStanding set BillNo='B680b' where CusCode=680 and Remarks='SECOND BILL'; update OutStanding set BillNo='B680' where CusCode=681")
+        Dim Parties = False, Bills = "", Trans = "", Statement = "", OneBill = "", Drill = "", AllOpen = ""
         Ui.Messages.Clear()
         Ui.Run(Sub()
                    Click(Forms.MainForm.MnuOutStandingReport)
@@ -527,6 +532,11 @@ Public Class PaymentTests
                    Statement = String.Join(";", Enumerable.Range(1, G.Rows.Count - 1).Select(Function(R) G.Item(R, 2) & "=" & G.Item(R, 5)))
                    F.TxtTranNo.Text = "B680b" : Press(F.CmbParty, Keys.F3)
                    OneBill = String.Join(";", Enumerable.Range(1, G.Rows.Count - 1).Select(Function(R) G.Item(R, 7) & "=" & G.Item(R, 5)))
+                   ' every party's open bills: OUT UMA's settled B680 is not OUT THANGAM's open one
+                   F.TxtTranNo.Text = "" : F.CmbParty.Text = "" : F.ChkSummary.Checked = False : Press(F.CmbParty, Keys.Enter)
+                   Dim Open = Function() String.Join(";", Enumerable.Range(1, G.Rows.Count - 1).Where(Function(R) (G.Item(R, 2) & "").StartsWith("OUT ")).Select(Function(R) G.Item(R, 2) & "=" & G.Item(R, 7)))
+                   AllOpen = Open()
+                   F.CboCategory.Text = "STAFF" : Press(F.CmbParty, Keys.Enter) : AllOpen &= "/" & Open()
                    F.Close()
                End Sub)
         Assert.Equal("Invalid Party", Ui.Messages(0))
@@ -537,6 +547,7 @@ Public Class PaymentTests
         Assert.Equal("=800.00/;B680b=200.00/;B680=/300.00", Trans)
         Assert.Equal("CREDIT=-500.00;TOTAL=-500.00;CREDIT=-200.00;TOTAL=-200.00", Statement)
         Assert.Equal("B680b=-200.00;=-200.00", OneBill)
+        Assert.Equal("OUT THANGAM=B680;OUT THANGAM=B680b/OUT THANGAM=B680;OUT THANGAM=B680b", AllOpen)
     End Sub
 
     <Fact>
