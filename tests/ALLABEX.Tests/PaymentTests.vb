@@ -232,7 +232,7 @@ Public Class PaymentTests
             "insert into AgentMaster values (5,'AGENT KANNAN');insert into Operator values (9,'GI',70);insert into Customer values (70,5)")
         Sql("SRRI0" & Yy, "create table SavMaster(JDate datetime,Branch numeric(18,0),AgentCode numeric(18,0),Amount numeric(18,2),De varchar(10));insert into SavMaster values (" & Day & ",4,5,10000,'N')")
         Sql(conset.MAINDB, "update Operator set Oper_ShName='GI' where Oper_Code=620;insert into StaffAttnd(Oper_Code,ADate,De) values (620," & Day & ",'N'),(621," & Day & ",'N')")
-        Dim Listed = "", Viewed = ""
+        Dim Listed = "", Viewed = "", Out As String() = Nothing
         Ui.Messages.Clear()
         Ui.Run(Sub()
                    Click(Forms.MainForm.MnuIncentive)
@@ -258,6 +258,7 @@ Public Class PaymentTests
                        Next
                        Click(F.cmdViewI)
                        Viewed = G.Item(Row(G, "Name", "GEN JAYA"), "TOTAL") & ""
+                       Out = PrintAndExport(G)
                    Finally
                        conset.compcode = "KPAYR"
                    End Try
@@ -266,6 +267,7 @@ Public Class PaymentTests
         Assert.Equal({"Please Set SAVINGSCODE in ParamControl", "Do You Want UpDate", "Invalid  Password", "Do You Want UpDate", "UpDate Success"}, Ui.Messages)
         Assert.Equal("AGENT KANNAN [ GI ]/5000", Listed)
         Assert.Equal("5000", Viewed)
+        Assert.Equal("INCENTIVEREPORT", Out(0)) : Assert.NotEqual("", Out(1))
         Assert.Equal("5000.00,AUTO-GENERAL STAFF,R", Rows("INCENTIVE", 621))
     End Sub
 
