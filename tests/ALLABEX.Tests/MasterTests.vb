@@ -47,6 +47,7 @@ Public Class MasterTests
                    Press(F.CboReligion, Keys.Enter)
                    TypeInto(F.TxtName, "AGENT A")
                    Assert.Equal(2, F.cusflx.Items.Count)
+                   Press(F.cusflx, Keys.Enter)   ' no row picked yet: nothing happens
                    F.cusflx.Items(1).Selected = True
                    Press(F.cusflx, Keys.Enter)
                    Assert.Equal("AGENT ASH", F.TxtName.Text)
@@ -157,6 +158,9 @@ Public Class MasterTests
                    Next
                    Click(F.CmdAdd)
                    Click(F.CmdSave)
+                   TypeInto(F.TxtName, "HEAD NOBODY")
+                   Assert.Equal(0, F.cusflx.Items.Count)
+                   Press(F.TxtName, Keys.Down)   ' an empty list: focus stays in the name
                    TypeInto(F.TxtSealSearch, "HZ")
                    Assert.Equal(1, F.cusflx.Items.Count)
                    F.cusflx.Items(0).Selected = True
@@ -395,6 +399,27 @@ Public Class MasterTests
             Assert.True(IO.File.Exists(IO.Path.Combine(Program.Folder, "Pictures", "Staff", CStr(Scalar("KPAYRMAIN", "select LicensePath from Operator where OperName='" & Name & "'")))))
             Assert.Equal(1, CInt(Scalar("KPAYRMAIN", "select count(*) from OperDepartment d join Operator o on o.Oper_Code=d.Oper_Code where o.OperName='" & Name & "' and d.De='N'")))
         Next
+    End Sub
+    <Fact>
+    Public Sub DriverMasterStartsAtCodeOneWhenTheCodeCounterIsBlank()
+        Dim Counter = Scalar("KPAYRMAIN", "select Operator from Code"), Code = ""
+        Scalar("KPAYRMAIN", "update Code set Operator=NULL")
+        Try
+            Ui.Run(Sub()
+                       Click(Forms.MainForm.MnuDriverMaster)
+                       Click(Forms.FrmDriverMaster.CmdAdd)
+                       Code = Forms.FrmDriverMaster.TxtOper_Code.Text
+                       Forms.FrmDriverMaster.Close()
+                       conset.VFrmDriverMaster = False
+                   End Sub)
+        Finally
+            Using Con = Program.Connect("KPAYRMAIN")
+                Dim Cmd As New SqlCommand("update Code set Operator=@Counter", Con)
+                Cmd.Parameters.AddWithValue("@Counter", Counter)
+                Cmd.ExecuteNonQuery()
+            End Using
+        End Try
+        Assert.Equal("1", Code)
     End Sub
     <Fact>
     Public Sub StaffDetailsOpensFromItsMenuOnce()
