@@ -330,7 +330,7 @@ Public Class PaymentTests
     <Fact>
     Public Sub DriverPaymentListSearchAndSoftDeleteWithAReason()
         Driver(640, "DRIVER LAKSHMAN")
-        Dim Found = -1, Listed = -1
+        Dim Found = -1, Listed = -1, Relisted = False
         Ui.Messages.Clear()
         Ui.Run(Sub()
                    Click(Forms.MainForm.MnuCarToken)
@@ -343,11 +343,15 @@ Public Class PaymentTests
                    Answer("Yes") : Reply("WRONG") : Press(F.DataView, Keys.Delete)
                    Answer("Yes") : Reply("PAID TWICE BY MISTAKE") : Press(F.DataView, Keys.Delete)
                    Listed = F.DataView.Rows.Cast(Of DataGridViewRow).Count(Function(R) R.Cells("CusName").Value & "" = "DRIVER LAKSHMAN")
+                   ' With the payment deleted its bills are open again, so F1 lists the driver again.
+                   Press(F.CmbParty, Keys.F1)
+                   Relisted = F.CmbParty.Items.Cast(Of Object).Any(Function(I) I.ToString().StartsWith("DRIVER LAKSHMAN"))
                    F.Close()
                End Sub)
         Assert.Equal(1, Found)
         Assert.Contains("Reason Minimum 10 Letters", Ui.Messages)
         Assert.Equal(0, Listed)
+        Assert.True(Relisted)
         Using Con = Program.Connect(conset.TRANDB)
             Assert.Equal("2/3", New SqlCommand("select cast((select count(*) from OutStanding where CusCode=640 and De='Y' and DelReason='PAID TWICE BY MISTAKE') as varchar)+'/'+cast((select count(*) from Collection where TCusCode=640 and De='Y') as varchar)", Con).ExecuteScalar())
         End Using
