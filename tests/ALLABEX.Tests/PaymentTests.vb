@@ -327,6 +327,27 @@ Public Class PaymentTests
         Assert.Contains("DRIVER BATA", Slip) : Assert.Contains("700.00", Slip) : Assert.Contains("BATA SETTLED", Slip)
     End Sub
 
+    ' A sales bill among a driver's bills shows with the driver's scheme points and credit balance.
+    <Fact>
+    Public Sub DriverPaymentShowsASalesBillWithSchemeAndCreditBalance()
+        Driver(660, "DRIVER MOHAN")
+        Dim D = "'" & Today.AddDays(-5).ToString("yyyy-MM-dd") & "'"
+        Sql(conset.TRANDB, "insert into OutStanding(CusCode,AgainstCusCode,RDate,BillDate,BillNo,Amount,RefNo,RecIssNo,YearControl,ProjectCode,Flag,RecIss,De) values (660,7," & D & "," & D & ",'SB660',250,95,5,'1',5,'DRI','R','N');" &
+            "insert into Sales(BillNo,RDate,RefNo,RecIssNo,YearControl,Branch,TCusCode,Pieces,Rate,Total,returncash,De) values ('SB660'," & D & ",95,5,'1',1,660,1,250,250,20,'N');" &
+            "insert into Collection(CusCode,TCusCode,RDate,RefNo,RecIssNo,YearControl,Branch,CashCounterCode,UpStaff,Amount,Flag,RecIss,De) values (1,660," & D & ",95,5,'1',1,1,1,250,'CR','I','N');" &
+            "insert into CustomerPoints(CusCode,Amount,RecIss,De) values (660,75,'R','N')")
+        Dim Shown = ""
+        Ui.Run(Sub()
+                   Click(Forms.MainForm.MnuCarToken)
+                   Dim F = Forms.FrmDriverPayment, G = F.C1FlexGrid2
+                   Click(F.CmdAdd) : Pick(F.CmbParty, "DRIVER MOHAN") : Press(F.CmbParty, Keys.Enter)
+                   F.Msf.Row = Row(F.Msf, 7, "SB660") : Click(F.Msf)
+                   Shown = String.Join(";", Enumerable.Range(0, G.Rows.Count).Select(Function(R) G.Item(R, 1) & "").Where(Function(T) T Like "Scheme*" Or T Like "Credit*"))
+                   F.Close()
+               End Sub)
+        Assert.Equal("Scheme : 75.00;Credit : 950.00", Shown)
+    End Sub
+
     <Fact>
     Public Sub DriverPaymentListSearchAndSoftDeleteWithAReason()
         Driver(640, "DRIVER LAKSHMAN")
