@@ -39,13 +39,17 @@ Partial Public Class FrmSalaryReportsQ
             sav.Filter = ("(*.xls)|*.xls")
             If sav.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                 filename = sav.FileName
-                sav.Dispose()
             End If
+            sav.Dispose()
             ' A cancelled dialog leaves the name empty, so nothing is saved or opened.
             If Trim(filename) = "" Then MsgBox("InValid File") : Exit Sub
             MsfReport1.SaveExcel(filename, "REPORT", FileFlags.IncludeFixedCells)
             ' Late binding through Object means no Excel reference is needed at compile time.
-            xlAppType = CreateObject("Excel.Application") 'Creating Excel.Application Object
+            Try
+                xlAppType = CreateObject("Excel.Application") 'Creating Excel.Application Object
+            Catch
+                xlAppType = Nothing
+            End Try
             If xlAppType Is Nothing Then 'Error Message If Excel Is Not Installed
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Return

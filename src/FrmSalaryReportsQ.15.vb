@@ -57,8 +57,8 @@ Partial Public Class FrmSalaryReportsQ
             ofd.Filter = "(*.xls)|*.xls"
             If ofd.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 fname = ofd.FileName
-                ofd.Dispose()
             End If
+            ofd.Dispose()
             ' A cancelled save dialog leaves fname empty, and this check stops the export there.
             Select Case Trim(fname)
                 Case ""
@@ -71,7 +71,11 @@ Partial Public Class FrmSalaryReportsQ
             MsfBata.SaveExcel(fname, "STAFFBETALIST", FileFlags.IncludeFixedCells)
 
             Dim xlApp As [Object]
-            xlApp = CreateObject("Excel.Application")
+            Try
+                xlApp = CreateObject("Excel.Application")
+            Catch
+                xlApp = Nothing
+            End Try
 
 
             If xlApp Is Nothing Then

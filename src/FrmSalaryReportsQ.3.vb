@@ -14,8 +14,8 @@ Partial Public Class FrmSalaryReportsQ
             save.Filter = "(*.xls)|*.xls"
             If save.ShowDialog = Windows.Forms.DialogResult.OK Then
                 Filename = save.FileName
-                save.Dispose()
             End If
+            save.Dispose()
             ' A cancelled dialog leaves Filename empty, so cancelling ends here.
             If Trim(Filename) = "" Then
                 MsgBox("InValid File")
@@ -23,7 +23,11 @@ Partial Public Class FrmSalaryReportsQ
             End If
             ' The grid is saved including fixed cells, so headings appear in the file.
             Msf.SaveExcel(Filename, StrType & "REPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-            xlBook = CreateObject("Excel.Application")
+            Try
+                xlBook = CreateObject("Excel.Application")
+            Catch
+                xlBook = Nothing
+            End Try
             If xlBook Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

@@ -287,8 +287,8 @@ Partial Public Class FrmSalaryReportsQ
             ' If the dialog is cancelled, Fs stays empty and the export stops below.
             If sfd.ShowDialog() = DialogResult.OK Then
                 Fs = sfd.FileName
-                sfd.Dispose()
             End If
+            sfd.Dispose()
             If Trim(Fs) = "" Then
                 MsgBox("InValid File")
                 Exit Sub
@@ -298,7 +298,11 @@ Partial Public Class FrmSalaryReportsQ
 
             Dim xlApp As Object
             ' Excel is late-bound, so no compile-time reference to it is needed.
-            xlApp = CreateObject("Excel.Application")
+            Try
+                xlApp = CreateObject("Excel.Application")
+            Catch
+                xlApp = Nothing
+            End Try
             If xlApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

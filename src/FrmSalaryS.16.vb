@@ -89,7 +89,12 @@ Partial Public Class FrmSalaryS
             If Fname.ShowDialog() = Windows.Forms.DialogResult.OK Then Sfname = Fname.FileName
             If Trim(Sfname) = "" Then MsgBox("InValid File") : Exit Sub
             MsfReport1.SaveExcel(Sfname, "REPORT", FileFlags.IncludeFixedCells)
-            Dim excel As Object = CreateObject("Excel.Application")
+            Dim excel As Object
+            Try
+                excel = CreateObject("Excel.Application")
+            Catch
+                excel = Nothing
+            End Try
             If excel Is Nothing Then MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical) : Exit Sub
             excel.Workbooks.Open(Sfname)
             excel.Visible = True

@@ -16,8 +16,8 @@ Partial Public Class FrmSalaryS
       xlsSave.Filter = "(*.xls)|*.xls"
       If xlsSave.ShowDialog() = Windows.Forms.DialogResult.OK Then
         xfilename = xlsSave.FileName
-        xlsSave.Dispose()
       End If
+      xlsSave.Dispose()
       ' Cancelling the dialog leaves the name empty, so nothing is saved.
       If Trim(xfilename) = "" Then
         MsgBox("InValid File")
@@ -27,7 +27,11 @@ Partial Public Class FrmSalaryS
       ' headers are exported too.
       Msf.SaveExcel(xfilename, Me.StrType & "REPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
       ' Excel is bound late through COM, so no Excel reference is needed to build.
-      xlApp = CreateObject("Excel.Application")
+      Try
+        xlApp = CreateObject("Excel.Application")
+      Catch
+        xlApp = Nothing
+      End Try
       If xlApp Is Nothing Then
         MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
         Exit Sub

@@ -121,8 +121,8 @@ NewPrint:
             SaveExcelFile.Filter = "(*.xls)|*.xls"
             If SaveExcelFile.ShowDialog() = DialogResult.OK Then
                 StrFName1 = SaveExcelFile.FileName
-                SaveExcelFile.Dispose()
             End If
+            SaveExcelFile.Dispose()
             ' Cancelling the dialog leaves the name empty, so nothing is saved.
             If Trim(StrFName1) = "" Then MsgBox("InValid File") : Exit Sub
             ' IncludeFixedCells writes the header row into the sheet as well.

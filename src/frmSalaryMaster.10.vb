@@ -81,15 +81,19 @@ Partial Public Class frmSalaryMaster
             savDig.Filter = "(*.xls)|*.xls"
             If savDig.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                 File = savDig.FileName
-                savDig.Dispose()
             End If
+            savDig.Dispose()
             ' A cancelled dialog leaves File empty, so nothing is saved.
             If Trim(File) = "" Then MsgBox("InValid File") : Exit Sub
             ' The spreadsheet is written before Excel is started, so it stays on disk even if
             ' Excel cannot be opened.
             MsfSalView.SaveExcel(File, "SALARYREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             Dim excel As Object
-            excel = CreateObject("Excel.Application")
+            Try
+                excel = CreateObject("Excel.Application")
+            Catch
+                excel = Nothing
+            End Try
             ' Program ID for Excel
             If excel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)

@@ -133,13 +133,18 @@ ERRGET:
         If e.KeyCode = Keys.F3 Then Call BankAmtChange() : Exit Sub
         If e.KeyCode = Keys.F4 Then
             Dim f As New SaveFileDialog, sFilename As String : sFilename = ""
-            f.Filter = "(*.xls)|*.xls" : If f.ShowDialog() = DialogResult.OK Then sFilename = f.FileName : f.Dispose()
+            f.Filter = "(*.xls)|*.xls" : If f.ShowDialog() = DialogResult.OK Then sFilename = f.FileName
+            f.Dispose()
             ' An empty name means the dialog was cancelled.
             If Trim(sFilename) = "" Then MsgBox("InValid File") : Exit Sub
             Msf.SaveExcel(sFilename, "SALARYREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             Dim objExcel As Object
             ' The saved file is opened in Excel only for viewing.
-            objExcel = CreateObject("Excel.Application")
+            Try
+                objExcel = CreateObject("Excel.Application")
+            Catch
+                objExcel = Nothing
+            End Try
             If objExcel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This " & "operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Return
