@@ -37,9 +37,8 @@ Partial Public Class FrmSalaryS
         StrToolTip.SetToolTip(CmdView, "Entry View")
         StrToolTip.SetToolTip(CmdExit, "Exit The Window")
 
-        ' Only the branch that owns this node's active cash counter is listed. The subquery uses
-        ' "=", so it expects at most one matching cash counter row.
-        CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter where node_id='" & Trim(Node_Id) & "' and isnull(active,'')<>'N')", MainCon, "")
+        ' Only the branch that owns this node's active cash counter is listed.
+        CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode in(select branchcode from cashcounter where node_id='" & Trim(Node_Id) & "' and isnull(active,'')<>'N')", MainCon, "")
         CboCashCounter = FillComboBox(CboCashCounter, "select CashCounter Name,CashcounterCode Code from CashCounter where isnull(Active,'')<>'N' and node_id='" & Trim(Node_Id) & "'", MainCon, "")
         cboProject = FillComboBox(cboProject, "select ProjectName Name,ProjectCode Code from Project where isnull(active,'')<>'N' Order By ProjectCode", MainCon, "")
         ' An empty list only shows a message; loading goes on with nothing selected.
