@@ -254,7 +254,7 @@ last:
             End If
             ' Each key other than Enter and Escape adds one mapped character. Digit keys (48–57)
             ' get an extra 48 before the mapping.
-            PassStr = PassStr & Chr(CInt(strh))
+            If Val(strh) > 255 Then PassStr = PassStr & ChrW(CInt(strh)) Else PassStr = PassStr & Chr(CInt(strh))
 
         End If
     End Sub
