@@ -102,7 +102,7 @@ Partial Public Class FrmSalaryReportsQ
                          "Null CusCode,Null Designation,sum(Basic) Basic,sum(BasicDA)  BasicDA,sum(HRA),sum(Conveyance)  Convey," & _
                          "sum(LeaveAmt)  [LeaveSal(-)],sum(EMPLOYER_PF),"
         SqlStr = SqlStr & "sum(EMPLOYER_ESI),sum(EMPLOYEE_PF),sum(EMPLOYERE_ESI),sum(SALARY),sum(DEDUCT),sum(PAYMENT),sum(PAID),Null Diff,sum(BANK),sum(CASH),Null CashBank,Null Oper_Code,Null DA,1 Sno from staffESIPF d "
-        SqlStr = SqlStr & "where ISNULL(de,'')<>'Y' and FrDate=@FrDate and ToDate=@ToDate "
+        SqlStr = SqlStr & "where ISNULL(de,'')<>'Y' and FrDate=@FrDate and ToDate=@ToDate and isnull(Oper_Code,0) in(select oper_code from SalaryMaster where isnull(Da,0)>=@DA and isnull(de,'')<>'Y') "
         If Val(Mid(Trim(cboStaff.Text), InStr(Trim(cboStaff.Text), "`") + 1)) > 0 Then
             SqlStr = SqlStr & " and isnull(Oper_Code,0)=@OperCode"
         End If
