@@ -254,7 +254,9 @@ Partial Public Class FrmSalaryReportsQ
                         SKPrint.DefaultPageSettings.Landscape = True
                         SKPrint.PrinterSettings.Copies = 1
                     Else
-                        SKPrintDialog.ShowDialog()
+                        If SKPrintDialog.ShowDialog() <> DialogResult.OK Then
+                            Exit Sub
+                        End If
                         SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
                         SKPrint.PrinterSettings.Copies = 1
                         SKPrint.DefaultPageSettings.Landscape = True

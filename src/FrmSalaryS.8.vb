@@ -88,7 +88,9 @@ Partial Public Class FrmSalaryS
                 TotalRecord = 0
                 TotalRecord = MsfReport.Rows.Count - 1
                 currow = 0
-                SKPrintDialog.ShowDialog()
+                If SKPrintDialog.ShowDialog() <> DialogResult.OK Then
+                    Exit Sub
+                End If
                 SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
                 SKPrint.PrinterSettings.Copies = 1
                 SKPrint.DefaultPageSettings.Landscape = True
