@@ -479,7 +479,7 @@ Partial Public Class frmSalary
             FileOpen(1, conset.SKCurDir & "\SupSalPrint.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
             ' "type ... >Prn" copies the file byte for byte to the PRN device, so the escape codes
             ' reach the printer unchanged.
-            PrintLine(1, "type " & conset.SKCurDir & "\SupSales.txt>Prn")
+            PrintLine(1, "type """ & conset.SKCurDir & "\SupSales.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If
@@ -490,13 +490,13 @@ Partial Public Class frmSalary
             ' This batch is rewritten every time because the chosen printer can change between
             ' prints.
             FileOpen(1, conset.SKCurDir & "\SupSalPrintNet.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-            PrintLine(1, "type " & conset.SKCurDir & "\SupSales.txt>""" & SKPrintDialog.PrinterSettings.PrinterName & """")
+            PrintLine(1, "type """ & conset.SKCurDir & "\SupSales.txt"">""" & SKPrintDialog.PrinterSettings.PrinterName & """")
             PrintLine(1, "Exit")
             FileClose(1)
             ' Shell returns without waiting, so printing continues after this method ends.
-            Shell(conset.SKCurDir & "\SupSalPrintNet.Bat", AppWinStyle.MinimizedFocus)
+            Shell("""" & conset.SKCurDir & "\SupSalPrintNet.Bat""", AppWinStyle.MinimizedFocus)
         Else
-            Shell(conset.SKCurDir & "\SupSalPrint.Bat", AppWinStyle.MinimizedFocus)
+            Shell("""" & conset.SKCurDir & "\SupSalPrint.Bat""", AppWinStyle.MinimizedFocus)
         End If
     End Sub
 

@@ -468,7 +468,7 @@ Partial Public Class frmSalary
             ' The local batch file is written only when missing and is reused after that. It types
             ' SupSales.txt to PRN.
             FileOpen(1, conset.SKCurDir + "\" + "SupSalPrint.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-            PrintLine(1, "type " + conset.SKCurDir + "\SupSales.txt>Prn")
+            PrintLine(1, "type """ + conset.SKCurDir + "\SupSales.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If
@@ -478,12 +478,12 @@ Partial Public Class frmSalary
             ' The network batch file is rewritten on every run, with the chosen printer name in
             ' quotes. Shell starts it and returns without waiting.
             FileOpen(1, conset.SKCurDir + "\" + "SupSalPrintNet.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-            PrintLine(1, "type " + conset.SKCurDir + "\SupSales.txt>""" + SKPrintDialog.PrinterSettings.PrinterName + """")
+            PrintLine(1, "type """ + conset.SKCurDir + "\SupSales.txt"">""" + SKPrintDialog.PrinterSettings.PrinterName + """")
             PrintLine(1, "Exit")
             FileClose(1)
-            Shell(conset.SKCurDir + "\" + "SupSalPrintNet.Bat")
+            Shell("""" + conset.SKCurDir + "\" + "SupSalPrintNet.Bat""")
         Else
-            Shell(conset.SKCurDir + "\" + "SupSalPrint.Bat")
+            Shell("""" + conset.SKCurDir + "\" + "SupSalPrint.Bat""")
         End If
 
 
