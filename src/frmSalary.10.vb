@@ -484,9 +484,7 @@ Partial Public Class frmSalary
             FileClose(1)
         End If
         If MsgBox("Do You Want Network Printer", MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2) = MsgBoxResult.Yes Then
-            ' The dialog result is not checked. On Cancel, the batch uses whatever printer
-            ' PrinterSettings already holds.
-            SKPrintDialog.ShowDialog()
+            If SKPrintDialog.ShowDialog() <> DialogResult.OK Then Exit Sub
             ' This batch is rewritten every time because the chosen printer can change between
             ' prints.
             FileOpen(1, conset.SKCurDir & "\SupSalPrintNet.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))

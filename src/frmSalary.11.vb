@@ -474,7 +474,7 @@ Partial Public Class frmSalary
         End If
 
         If MsgBox("Do You Want Network Printer", vbYesNo + vbDefaultButton2) = vbYes Then
-            SKPrintDialog.ShowDialog()
+            If SKPrintDialog.ShowDialog() <> DialogResult.OK Then Exit Sub
             ' The network batch file is rewritten on every run, with the chosen printer name in
             ' quotes. Shell starts it and returns without waiting.
             FileOpen(1, conset.SKCurDir + "\" + "SupSalPrintNet.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
