@@ -240,6 +240,7 @@ last:
         ElseIf e.KeyCode = Keys.Escape Then
             ' With StrPass False, leaving the box does not check the password again.
             StrPass = False
+            PassStr = Nothing
             TxtOper_Pass.Text = ""
             lblUserCode.Text = ""
             lblUserName.Text = ""
