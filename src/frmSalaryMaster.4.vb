@@ -301,8 +301,8 @@ last:
         TxtPF.Text = ""
         TxtTotal.Text = ""
         CmbParty.Text = ""
-        ' The entry panel is enabled only once a password has been typed.
-        If Trim(TxtOper_Pass.Text) = "" Then TxtOper_Pass.Focus() : Exit Sub Else PanelSavMast.Enabled = True : cboStaff.Focus()
+        ' The entry panel is enabled only once a password has been typed and an operator found for it.
+        If Trim(TxtOper_Pass.Text) = "" Or Trim(lblUserCode.Text) = "" Then TxtOper_Pass.Focus() : Exit Sub Else PanelSavMast.Enabled = True : cboStaff.Focus()
     End Sub
     Private Sub cmdPwdClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPwdClear.Click
         Call SKimage(CmdAdd, 0)
