@@ -411,6 +411,7 @@ Partial Public Class FrmSalaryS
           Dim DataRs As SqlDataReader
           ' Fine receipts count as positive and issues as negative for the To date's month. Each
           ' Flag/BType group is added into column 72.
+          .Item(.Row, 72) = 0
           DataRs = conset.SKDATA("Select sum(case when RecIss='R' then Amount else -Amount end) BalAmount,isnull(Flag,'') Flag,isnull(BType,'') Btype from FineTrans where isnull(de,'')<>'Y' and month(RDate)= " & Month(Format(Me.DtpToDate.Value, "dd/MMM/yyyy")) & " and year(RDate)=" & Year(Format(Me.DtpToDate.Value, "dd/MMM/yyyy")) & " and Cuscode=" & Val(.Item(.Row, 4) & "") & " group by isnull(Flag,''),isnull(BType,'') ", conset.TranCon)
           While DataRs.Read
             Msf.Item(Msf.Row, 72) = Val(Msf.Item(Msf.Row, 72) & "") + Val(DataRs.Item("BalAmount") & "")
@@ -634,6 +635,7 @@ Partial Public Class FrmSalaryS
           ' These are this month's SALARY ADJT receipts. BREC and BPAY types count as bank and all
           ' others as cash. Flag PB adds to the advance column 54, and other flags add to the
           ' jewel column 55.
+          .Item(.Row, 54) = 0 : .Item(.Row, 55) = 0
           DataRs = conset.SKDATA("Select sum(case when RecIss='R' then Amount else 0 end) BalAmount,isnull(Flag,'') Flag,isnull(BType,'') Btype from outstanding where isnull(de,'')<>'Y' and  month(RDate)= " & Month(Format(Me.DtpToDate.Value, "dd/MMM/yyyy")) & " and year(RDate)=" & Year(Format(Me.DtpToDate.Value, "dd/MMM/yyyy")) & "  and Remarks='SALARY ADJT' and Cuscode=" & Val(.Item(.Row, 4) & "") & " group by isnull(Flag,''),isnull(BType,'') ", conset.TranCon)
           While DataRs.Read
 
