@@ -100,27 +100,27 @@ Partial Public Class FrmSalaryReportsQ
                     ' user, date, time and reason) whose FrDate falls in the period. It then does
                     ' the same for rows whose ToDate falls in it, so records overlapping either
                     ' end are retired. The ToDate pass runs only if the FrDate pass succeeded. A
-                    ' failure only shows a message, and the inserts below still run.
+                    ' failure shows a message and stops the posting.
                     If conset.SKCREATE("Update StaffPerfomance set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where frdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' and Oper_Code=" & Val(Msf(i, 15) & ""), conset.MainCon) Then
                         If conset.SKCREATE("Update StaffPerfomance set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y'  and Oper_Code=" & Val(Msf(i, 15) & ""), conset.MainCon) = False Then
-                            MsgBox("Create Error Kindly ReTry")
+                            MsgBox("Create Error Kindly ReTry") : Exit Sub
                         End If
                     Else
-                        MsgBox("Create Error Kindly ReTry")
+                        MsgBox("Create Error Kindly ReTry") : Exit Sub
                     End If
                     If conset.SKCREATE("Update StaffESIPF set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where frdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' and Oper_Code=" & Val(Msf(i, 15) & ""), conset.MainCon) Then
                         If conset.SKCREATE("Update StaffESIPF set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y'  and Oper_Code=" & Val(Msf(i, 15) & ""), conset.MainCon) = False Then
-                            MsgBox("Create Error Kindly ReTry")
+                            MsgBox("Create Error Kindly ReTry") : Exit Sub
                         End If
                     Else
-                        MsgBox("Create Error Kindly ReTry")
+                        MsgBox("Create Error Kindly ReTry") : Exit Sub
                     End If
                     If conset.SKCREATE("Update StaffSalary set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where frdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' and Oper_Code=" & Val(Msf(i, 15) & ""), conset.MainCon) Then
                         If conset.SKCREATE("Update StaffSalary set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y'  and Oper_Code=" & Val(Msf(i, 15) & ""), conset.MainCon) = False Then
-                            MsgBox("Create Error Kindly ReTry")
+                            MsgBox("Create Error Kindly ReTry") : Exit Sub
                         End If
                     Else
-                        MsgBox("Create Error Kindly ReTry")
+                        MsgBox("Create Error Kindly ReTry") : Exit Sub
                     End If
                     ' Qty is counted before the inserts. A failed insert exits the sub, so later
                     ' selected rows are not posted and the final count message is not shown.
