@@ -870,6 +870,7 @@ Partial Public Class FrmSalaryReportsQ
                         iSum1 = iSum1 + Val(dtN("BalAmount") & "")
                     End If
                 End While
+                dtN.Close()
 
 
                 MsgBox("Cash Adjt : " & iSum1 & vbCrLf & " Bank Adjt : " & iSum)

@@ -854,6 +854,7 @@ Partial Public Class FrmSalaryS
             issamount = issamount + Val(AdjRs.Item("BalAmount") & "")
           End If
         End While
+        AdjRs.Close()
         MsgBox("Cash Adjt : " & issamount & vbCrLf & " Bank Adjt : " & recamount)
       End With
 
