@@ -127,6 +127,7 @@ Partial Public Class FrmSalaryReportsQ
         ' The table name includes Node_Id, so the DataSource lookup below must build the same
         ' name.
         SqlSalarysDataAdapter1.Fill(SqlSalarysDataSet1, "SKSALARYSReport" & Node_Id)
+        SqlSalarysConnection1.Close()
         With MsfReport
             .Visible = True
             .DataSource = Nothing

@@ -144,6 +144,7 @@ Partial Public Class FrmSalaryS
         ' The table name includes Node_Id and must match the name used when binding the grid
         ' below.
         AdpAdvance.Fill(DtsAdvance, "SKSALARYSReport" & Node_Id)
+        AdvCon.Close()
 
         Dim MsfRpt As C1.Win.C1FlexGrid.C1FlexGrid
         ' The grid's DataSource is cleared before the new table is bound.
