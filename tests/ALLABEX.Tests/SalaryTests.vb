@@ -135,6 +135,7 @@ Public Class SalaryTests
                    Dim F = Forms.frmSalaryMaster
                    Ui.Messages.Clear()
                    LogIn(F.TxtOper_Pass, True)
+                   Press(F.TxtOper_Pass, Keys.D9) : Press(F.TxtOper_Pass, Keys.Escape)   ' typed, then cleared with Escape
                    LogIn(F.TxtOper_Pass)
                    For Each Code In {1201, 1202}
                        Click(F.CmdAdd)
@@ -509,6 +510,8 @@ Public Class SalaryTests
                               Dim R = Enumerable.Range(1, F.Msf.Rows.Count - 1).First(Function(I) Val(F.Msf.Item(I, 19)) = 1901)
                               Shown.Add(F.Msf.Item(R, 3) & "=" & F.Msf.Item(R, 6))
                               F.Msf.Row = R
+                              Ui.Dialogs.Enqueue(Answer(F.Msf.Item(R, 9) & "")) : Press(F.Msf, Keys.L)   ' recalculated again, the same leave
+                              Shown.Add(F.Msf.Item(R, 55) & "," & F.Msf.Item(R, 72))   ' the salary adjustment and the fine, once
                               TypeInto(F.TxtName, "stata")
                               Ui.Answers.Enqueue("Yes")
                               Press(F.TxtName, Keys.Enter)
@@ -544,7 +547,7 @@ Public Class SalaryTests
                               F.Close()
                               Return Shown
                           End Function)
-        Assert.Equal({"STATA STAFF=15000", "True", "STATA STAFF", "STATA STAFF", "STATA STAFF", "STATA STAFF", "True", "True", "True", "True", "True", "STATA STAFF", "-600=-600.00"}, Seen)   ' the slip: the pay less the fine 200 and jewel 400; the bank takes the pay
+        Assert.Equal({"STATA STAFF=15000", "400,-200", "True", "STATA STAFF", "STATA STAFF", "STATA STAFF", "STATA STAFF", "True", "True", "True", "True", "True", "STATA STAFF", "-600=-600.00"}, Seen)   ' the slip: the pay less the fine 200 and jewel 400; the bank takes the pay
         Assert.Equal({"No Record Found Are You Find First", "Do You Want UpDate", "UpDate Records Count =1", "PERFOMANCE   [YES]     ESI PF  [NO]     SUMMARY [CANCEL]"}, Ui.Messages)
         Assert.StartsWith("%!PS", IO.File.ReadAllText(Ps))
         Assert.True(IO.File.Exists(Xls)) : IO.File.Delete(Xls)
