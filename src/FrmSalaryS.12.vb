@@ -371,8 +371,9 @@ Partial Public Class FrmSalaryS
                     ROW = 0
                     rowind = 16
                     currow = Ind
-                    ' Another page is requested only while unscanned rows remain.
-                    If (TotalRecord > 0) Then
+                    ' Another page is requested only while unscanned rows remain and a ticked row is
+                    ' among them.
+                    If (TotalRecord > 0) AndAlso HasTickedRowAfter(Ind) Then
                         e.HasMorePages = True
 
                     End If
@@ -391,6 +392,14 @@ Partial Public Class FrmSalaryS
         End If
 
     End Sub
+
+    Private Function HasTickedRowAfter(ByVal row As Integer) As Boolean
+        Dim r As Integer
+        For r = row + 1 To MsfReport.Rows.Count - 1
+            If MsfReport(r, "Sele") = "Y" Then Return True
+        Next
+        Return False
+    End Function
 
 
 End Class
