@@ -390,6 +390,7 @@ Partial Public Class FrmSalaryS
         If TotalRecord = 0 Then
             e.HasMorePages = False
         End If
+        PPR.Dispose()
 
     End Sub
 
