@@ -119,7 +119,7 @@ Partial Public Class FrmHolidays
             Else
                 G = e.KeyCode + 138
             End If
-            b = b & Chr(G)
+            If Val(G) > 255 Then b = b & ChrW(G) Else b = b & Chr(G)
         End If
     End Sub
     Private Sub CmdAdd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdAdd.Click

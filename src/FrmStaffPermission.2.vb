@@ -119,7 +119,7 @@ Partial Public Class FrmStaffPermission
             Else
                 v = e.KeyCode + 138
             End If
-            b = b & Chr(CInt(v))
+            If Val(v) > 255 Then b = b & ChrW(CInt(v)) Else b = b & Chr(CInt(v))
         End If
     End Sub
 

@@ -128,7 +128,7 @@ Partial Public Class FrmStaffShifts
             Else
                 StrCTemp = CInt(e.KeyCode) + 138
             End If
-            StrPassword = StrPassword & Chr(StrCTemp)
+            If Val(StrCTemp) > 255 Then StrPassword = StrPassword & ChrW(StrCTemp) Else StrPassword = StrPassword & Chr(StrCTemp)
         End If
 
     End Sub

@@ -164,7 +164,7 @@ Public Class FrmWorkHours
             Else
                 ch = e.KeyCode + 138
             End If
-            b = b + Chr(ch)
+            If Val(ch) > 255 Then b = b + ChrW(ch) Else b = b + Chr(ch)
         End If
     End Sub
     Private Sub TxtOper_Pass_Leave(sender As Object, e As System.EventArgs) Handles TxtOper_Pass.Leave

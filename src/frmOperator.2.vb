@@ -111,7 +111,7 @@ Partial Public Class frmOperator
             Else
                 a = CStr(e.KeyCode + 138) 'this for letters
             End If
-            b = b + Chr(a)
+            If Val(a) > 255 Then b = b + ChrW(a) Else b = b + Chr(a)
         End If
     End Sub
     Sub BackColorSk(ByVal Str As Object, ByVal Pattern As Integer)
@@ -156,7 +156,7 @@ Partial Public Class frmOperator
             Else
                 a = CStr(e.KeyCode + 138) 'this for letters
             End If
-            b = b + Chr(a)
+            If Val(a) > 255 Then b = b + ChrW(a) Else b = b + Chr(a)
         End If
 
 

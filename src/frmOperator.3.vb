@@ -46,7 +46,7 @@ Partial Public Class frmOperator
             If EntMode = 1 Then
 
                 StrColumn = "OperName," : StrInsert = "'" & UCase(Trim(TxtOper_Name.Text)) & "',"
-                StrColumn = StrColumn & "OperPass," : StrInsert = StrInsert & "'" & Trim(TxtOper_Pass.Text) & "',"
+                StrColumn = StrColumn & "OperPass," : StrInsert = StrInsert & "N'" & Trim(TxtOper_Pass.Text) & "',"
                 StrColumn = StrColumn & "OperLevel," : StrInsert = StrInsert & "'" & Mid(Trim(CboSuperUser.Text), 1, 1) & "',"
                 StrColumn = StrColumn & "Active," : StrInsert = StrInsert & "'" & Mid(Trim(CboActive.Text), 1, 1) & "',"
                 StrColumn = StrColumn & "Qualy," : StrInsert = StrInsert & "'" & UCase(Trim(TxtQualify.Text)) & "',"
@@ -360,7 +360,7 @@ TakeMaxCode:
                 End If
                 EndDate = ""
                 StrColumn = "OperName=" : StrColumn = StrColumn & "'" & UCase(Trim(TxtOper_Name.Text)) & "',"
-                StrColumn = StrColumn & "OperPass=" : StrColumn = StrColumn & "'" & Trim(TxtOper_Pass.Text) & "',"
+                StrColumn = StrColumn & "OperPass=" : StrColumn = StrColumn & "N'" & Trim(TxtOper_Pass.Text) & "',"
                 StrColumn = StrColumn & "OperLevel=" : StrColumn = StrColumn & "'" & Mid(Trim(CboSuperUser.Text), 1, 1) & "',"
                 StrColumn = StrColumn & "Active=" : StrColumn = StrColumn & "'" & Mid(Trim(CboActive.Text), 1, 1) & "',"
                 StrColumn = StrColumn & "Qualy=" : StrColumn = StrColumn & "'" & UCase(Trim(TxtQualify.Text)) & "',"
