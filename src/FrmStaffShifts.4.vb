@@ -69,7 +69,7 @@ Partial Public Class FrmStaffShifts
                 cboPost = FillComboBox1(cboPost, "Select top 1 Designation Name,DesignationCode Code from Designation where isnull(Active,'')<>'N' and DesignationCode=(select top 1 DesignationCode from Operator where Oper_Code=" & (Val(Mid(Trim(cboStaff.Text), InStr(Trim(cboStaff.Text), "`") + 1))) & ")", MainCon, "", 1)
                 If cboPost.Items.Count > 0 Then cboPost.Text = cboPost.Items.Item(0)
             End If
-            If cboPost.Items.Count < 0 Then
+            If cboPost.Items.Count = 0 Then
                 cboPost = FillComboBox1(cboPost, "select DISTINCT Designation Name,DesignationCode Code from Designation where isnull(active,'')<>'N' and DesignationCode=(select Top 1 Designationcode from SalaryMaster where Cuscode=(select top 1 Cuscode From Operator where Oper_Code=" & (Val(Trim(Mid(cboStaff.Text, InStr(Trim(cboStaff.Text), "`") + 1)))) & ")and isnull(de,'')<>'Y' and isnull(Active,'')<>'N' order by UpDated Desc,UpTime desc) order by Designation", MainCon, "", 1)
                 If cboPost.Items.Count > 0 Then
                     cboPost.Text = cboPost.Items.Item(0)

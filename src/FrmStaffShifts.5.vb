@@ -51,7 +51,7 @@ Partial Public Class FrmStaffShifts
         If cboPost.Items.Count > 0 Then
             cboPost.Text = cboPost.Items(0)
         End If
-        If cboPost.Items.Count < 0 Then
+        If cboPost.Items.Count = 0 Then
             cboPost = FillComboBox1(cboPost, "select DISTINCT Designation Name,DesignationCode Code from Designation where isnull(active,'')<>'N' and DesignationCode=(select Top 1 Designationcode from SalaryMaster where Cuscode=(select top 1 Cuscode From Operator where Oper_Code=" & Val(Trim(Mid(cboStaff.Text, InStr(Trim(cboStaff.Text), "`") + 1))) & ")and isnull(de,'')<>'Y' and isnull(Active,'')<>'N' order by UpDated Desc,UpTime desc) order by Designation", MainCon, "", 1)
             If cboPost.Items.Count > 0 Then
                 cboPost.Text = cboPost.Items(0)
