@@ -189,7 +189,7 @@ Partial Public Class frmOperator
                 TxtLunchHrs.Text = Val(DateDiff(DateInterval.Minute, DtpFOutTime.Value, DtpSInTime.Value))
                 ' The label shows hours, a dot, then minutes, not decimal hours, e.g. 90 shows
                 ' "1.30 Hours". Zero or negative leaves the label as it was.
-                If Val(TxtLunchHrs.Text) > 0 Then LblHrs.Text = Val(TxtLunchHrs.Text) \ 60 & "." & Val(TxtLunchHrs.Text) Mod 60 & " Hours"
+                If Val(TxtLunchHrs.Text) > 0 Then LblHrs.Text = Val(TxtLunchHrs.Text) \ 60 & "." & Format(Val(TxtLunchHrs.Text) Mod 60, "00") & " Hours"
             End If
             TxtLunchHrs.Focus()
         End If
@@ -203,7 +203,7 @@ Partial Public Class frmOperator
 
     Private Sub TxtLunchHrs_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtLunchHrs.KeyDown
         If e.KeyCode = Keys.Enter Then
-            If Val(TxtLunchHrs.Text) > 0 Then LblHrs.Text = Val(TxtLunchHrs.Text) \ 60 & "." & Val(TxtLunchHrs.Text) Mod 60 & " Hours"
+            If Val(TxtLunchHrs.Text) > 0 Then LblHrs.Text = Val(TxtLunchHrs.Text) \ 60 & "." & Format(Val(TxtLunchHrs.Text) Mod 60, "00") & " Hours"
             cboWeekOff.Focus()
         End If
     End Sub
