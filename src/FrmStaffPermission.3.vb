@@ -192,7 +192,7 @@ Partial Public Class FrmStaffPermission
         PhotoPicture1.Refresh()
         ' The capture window is created as a child of PhotoPicture1 at its size. A zero handle
         ' means creation failed, and then no camera messages are sent.
-        hCap = capCreateCaptureWindow("Take a Camera Shot", WS_VISIBLE + WS_CHILD, 0, 0, PixelsToTwipsX(PhotoPicture1.Width), PixelsToTwipsY(PhotoPicture1.Height), PhotoPicture1.Handle.ToInt32, 0)
+        hCap = capCreateCaptureWindow("Take a Camera Shot", WS_VISIBLE + WS_CHILD, 0, 0, PhotoPicture1.Width, PhotoPicture1.Height, PhotoPicture1.Handle.ToInt32, 0)
         If hCap Then
             SendMessage(hCap, WM_CAP_DRIVER_CONNECT, 0, 0)
             ' The preview rate is in milliseconds, so 66 gives about 15 frames a second.
@@ -204,6 +204,8 @@ Partial Public Class FrmStaffPermission
 
     Private Sub cmdCloseCamara_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCloseCamara.Click
         Dim bReturn As Int32 = SendMessage(hCap, WM_CAP_DRIVER_DISCONNECT, False, 0)
+        'Destroy the capture window 
+        SendMessage(hCap, &H10, 0, 0)
         PhotoPicture.Visible = True
         PhotoPicture1.Visible = False
         PhotoPicture.Refresh()

@@ -248,7 +248,7 @@ Partial Public Class FrmStaffShifts
 
         ' The capture window is a child of PhotoPicture1. hCap is kept for the snap and close
         ' handlers.
-        hCap = capCreateCaptureWindow("Take a Camera Shot", &H50000000, 0, 0, CInt(Support.PixelsToTwipsX(PhotoPicture1.Width)), CInt(Support.PixelsToTwipsY(PhotoPicture1.Height)), PhotoPicture1.Handle.ToInt32, 0)
+        hCap = capCreateCaptureWindow("Take a Camera Shot", &H50000000, 0, 0, PhotoPicture1.Width, PhotoPicture1.Height, PhotoPicture1.Handle.ToInt32, 0)
         ' A zero handle means no capture window exists, so no messages are sent.
         If hCap = 0 Then Exit Sub
 
@@ -260,6 +260,8 @@ Partial Public Class FrmStaffShifts
 
     Private Sub cmdCloseCamara_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCloseCamara.Click
         SendMessage(hCap, 1035, 0, 0)
+        'Destroy the capture window 
+        SendMessage(hCap, &H10, 0, 0)
         PhotoPicture.Visible = True
         PhotoPicture1.Visible = False
         PhotoPicture.Refresh()

@@ -58,7 +58,7 @@ Partial Public Class frmOperator
         PhotoPicture1.Width = 625 : PhotoPicture1.Height = 500
         PhotoPicture1.Top = 0 : PhotoPicture1.Left = 0
         PhotoPicture.Refresh() : PhotoPicture1.Refresh()
-        hCap = capCreateCaptureWindow("Take a Camera Shot", WS_CHILD Or WS_VISIBLE, 0, 0, CInt(PixelsToTwipsX(PhotoPicture1.Width)), CInt(PixelsToTwipsY(PhotoPicture1.Height)), PhotoPicture1.Handle.ToInt32(), 0)
+        hCap = capCreateCaptureWindow("Take a Camera Shot", WS_CHILD Or WS_VISIBLE, 0, 0, PhotoPicture1.Width, PhotoPicture1.Height, PhotoPicture1.Handle.ToInt32(), 0)
         If hCap <> 0 Then
             SendMessage(hCap, WM_CAP_CONNECT, 0, 0)
             SendMessage(hCap, WM_CAP_SET_PREVIEWRATE, 66, 0)
@@ -69,6 +69,8 @@ Partial Public Class frmOperator
     Private Sub cmdCloseCamara_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCloseCamara.Click
         Dim cmdbtn As Integer
         cmdbtn = SendMessage(hCap, WM_CAP_DISCONNECT, 0, 0)
+        'Destroy the capture window 
+        SendMessage(hCap, &H10, 0, 0)
         PhotoPicture.Visible = True : PhotoPicture1.Visible = False
         PhotoPicture.Refresh() : PhotoPicture1.Refresh()
     End Sub
