@@ -151,8 +151,8 @@ NEXT_ROW:               .TopRow = R
 
             If fd.ShowDialog = Windows.Forms.DialogResult.OK Then
                 stFileName = fd.FileName
-                fd.Dispose()
             End If
+            fd.Dispose()
             ' A cancelled dialog leaves the name empty, which ends here.
             If Trim(stFileName) = "" Then
                 MsgBox("InValid File")
@@ -164,7 +164,11 @@ NEXT_ROW:               .TopRow = R
             Dim vobject As Object
             ' Excel is late-bound, so no reference to it is needed at build time. The saved file
             ' is opened for viewing.
-            vobject = CreateObject("Excel.Application")
+            Try
+                vobject = CreateObject("Excel.Application")
+            Catch ex As Exception
+                vobject = Nothing
+            End Try
             If vobject Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine." & " This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

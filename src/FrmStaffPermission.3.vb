@@ -146,8 +146,8 @@ Partial Public Class FrmStaffPermission
             pBox.Filter = "(*.xls)|*.xls"
             If pBox.ShowDialog = DialogResult.OK Then
                 PFname = pBox.FileName
-                pBox.Dispose()
             End If
+            pBox.Dispose()
             If Trim(PFname) = "" Then
                 MsgBox("InValid File")
                 Exit Sub
@@ -156,7 +156,11 @@ Partial Public Class FrmStaffPermission
             ' be opened afterwards.
             DataGrid.SaveExcel(PFname, Trim(CboType.Text), FileFlags.IncludeFixedCells)
             Dim ExcelObj As New Object
-            ExcelObj = CreateObject("Excel.Application")
+            Try
+                ExcelObj = CreateObject("Excel.Application")
+            Catch ex As Exception
+                ExcelObj = Nothing
+            End Try
             If ExcelObj Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

@@ -195,8 +195,8 @@ Partial Public Class FrmStaffShifts
             If SaveDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
                 str = SaveDialog.FileName
 
-                SaveDialog.Dispose()
             End If
+            SaveDialog.Dispose()
 
             ' A cancelled save dialog leaves str empty.
             If Trim(str) = "" Then
@@ -211,7 +211,11 @@ Partial Public Class FrmStaffShifts
 
             ' Late binding through Object means the project needs no Excel reference at build
             ' time.
-            oExcel = CreateObject("Excel.Application")
+            Try
+                oExcel = CreateObject("Excel.Application")
+            Catch ex As Exception
+                oExcel = Nothing
+            End Try
 
             If oExcel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. " & "This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)

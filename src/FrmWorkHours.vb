@@ -595,8 +595,8 @@ Public Class FrmWorkHours
             fileName.Filter = "(*.xls)|*.xls"
             If fileName.ShowDialog = Windows.Forms.DialogResult.OK Then
                 Fl = fileName.FileName
-                fileName.Dispose()
             End If
+            fileName.Dispose()
             If Trim(Fl) = "" Then
                 MsgBox("InValid File")
                 Exit Sub

@@ -19,8 +19,8 @@ Partial Public Class frmOperator
             SFD.Filter = "(*.xls)|*.xls"
             If SFD.ShowDialog = Windows.Forms.DialogResult.OK Then
                 strFile = SFD.FileName
-                SFD.Dispose()
             End If
+            SFD.Dispose()
             ' A cancelled dialog leaves strFile empty, so nothing is written or opened.
             If Trim(strFile) = "" Then MsgBox("InValid File") : Exit Sub
 
