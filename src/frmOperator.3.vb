@@ -145,7 +145,7 @@ TakeMaxCode:
                 MainForm.RSS = MainForm.StrSql.ExecuteReader
                 CusCode = 1
                 If MainForm.RSS.Read Then
-                    CusCode = IIf(MainForm.RSS!cuscode & "" = "", 1, MainForm.RSS!cuscode + 1)
+                    CusCode = If(MainForm.RSS!cuscode & "" = "", 1, MainForm.RSS!cuscode + 1)
                 End If
                 StrColumn = StrColumn & "CusCode," : StrInsert = StrInsert & CusCode & ","
 
@@ -272,7 +272,7 @@ TakeMaxCode:
                     MainForm.RSS = MainForm.StrSql.ExecuteReader
                     CusCode = 1
                     If MainForm.RSS.Read Then
-                        CusCode = IIf(MainForm.RSS!cuscode & "" = "", 1, MainForm.RSS!cuscode + 1)
+                        CusCode = If(MainForm.RSS!cuscode & "" = "", 1, MainForm.RSS!cuscode + 1)
                     End If
                     If Not MainForm.RSS.IsClosed Then MainForm.RSS.Close()
                     MainForm.StrSqlT = New SqlCommand("Select * from Operator", HeadMainCon)

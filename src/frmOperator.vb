@@ -194,7 +194,7 @@ Partial Public Class frmOperator
         MainForm.StrSql.Connection.Open() : MainForm.RSS = MainForm.StrSql.ExecuteReader
         ' The proposed code is the stored Operator value plus one. For example, 41 gives 42, and a
         ' blank value gives 1.
-        If MainForm.RSS.Read Then TxtOper_Code.Text = IIf(MainForm.RSS.Item("Operator") & "" = "", 1, MainForm.RSS.Item("Operator") + 1)
+        If MainForm.RSS.Read Then TxtOper_Code.Text = If(MainForm.RSS.Item("Operator") & "" = "", 1, MainForm.RSS.Item("Operator") + 1)
         With CboActive : .Items.Clear() : .Items.Add("YES") : .Items.Add("NO") : End With
         With CboSuperUser : .Items.Clear() : .Items.Add("YES") : .Items.Add("NO") : End With
         ' For these company codes, only the branches in MULTYBRANCHCODE are listed. When that is
