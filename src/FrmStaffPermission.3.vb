@@ -271,7 +271,7 @@ Partial Public Class FrmStaffPermission
         End If
     End Sub
     Private Sub CmdAdd_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdAdd.LostFocus
-        SKimage(CmdAdd, 1)
+        SKimage(CmdAdd, 0)
         SKimage(CmdSave, 0)
         SKimage(CmdExit, 0)
         SKimage(CmdEdit, 0)

@@ -334,7 +334,7 @@ Partial Public Class FrmStaffShifts
     End Sub
 
     Private Sub CmdAdd_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdAdd.LostFocus
-        SKimage(CmdAdd, 1)
+        SKimage(CmdAdd, 0)
         SKimage(CmdSave, 0)
         SKimage(CmdExit, 0)
         SKimage(CmdEdit, 0)
@@ -364,8 +364,8 @@ Partial Public Class FrmStaffShifts
     Private Sub CmdEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdEdit.Click
         SKimage(CmdAdd, 0)
         SKimage(CmdSave, 0)
-        SKimage(CmdExit, 1)
-        SKimage(CmdEdit, 0)
+        SKimage(CmdExit, 0)
+        SKimage(CmdEdit, 1)
         SKimage(CmdDelete, 0)
         SKimage(CmdView, 0)
         SKimage(cmdPwdClear, 0)
