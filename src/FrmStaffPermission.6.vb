@@ -62,7 +62,7 @@ Partial Public Class FrmStaffPermission
         If EntMode = 2 Then
             res = MsgBox("Do You Want Edit Record", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Lantalor Question?")
         End If
-        If res = vbYes Then
+        If Val(res) = vbYes Then
             ' StrColumn and StrInsert are built in step. Each column must be followed by its value
             ' in the same position, or values land in the wrong columns.
             StrColumn = "Oper_Code,"
@@ -96,7 +96,7 @@ Partial Public Class FrmStaffPermission
             StrInsert = StrInsert & "'" & "N" & "'"
 
 
-            On Error GoTo 0
+            On Error GoTo SaveErr
             Con = New SqlClient.SqlConnection(MainStr)
             Con.Open()
             ' The reader has to be closed before BeginTransaction, because the connection cannot
@@ -112,7 +112,7 @@ Partial Public Class FrmStaffPermission
             cmd.Parameters.AddWithValue("@AttndType", UCase(Trim(CboType.Text)))
             cmd.Parameters.AddWithValue("@Remarks", Trim(TxtRemarks.Text))
             cmd.ExecuteNonQuery()
-0:
+SaveErr:
             If Trim(Err.Description) <> "" Then
                 MsgBox(Err.Description)
                 TRANS.Rollback()
@@ -121,6 +121,7 @@ Partial Public Class FrmStaffPermission
                 MsgBox("SAVED ", MsgBoxStyle.MsgBoxSetForeground + MsgBoxStyle.Information, "LantaLor Message")
                 CmdAdd_Click(CmdAdd, SKClick)
             End If
+            If Not Con Is Nothing Then Con.Close()
         Else
             MsgBox("No Record Save")
         End If

@@ -54,8 +54,8 @@ Partial Public Class FrmStaffShifts
         ' through to "No Record Save".
         If EntMode = 1 Then Bval = MsgBox("Do You Want Add Record", vbQuestion + vbYesNo, "Lantalor Question?")
         If EntMode = 2 Then Bval = MsgBox("Do You Want Edit Record", vbQuestion + vbYesNo, "Lantalor Question?")
-        If Bval = vbYes Then
-            On Error GoTo 0
+        If Val(Bval) = vbYes Then
+            On Error GoTo SaveErr
             Acon = New SqlConnection(MainStr) : Acon.Open()
             Acmd = New SqlCommand("Select * from sysobjects", Acon)
             myreader = Acmd.ExecuteReader : If myreader.IsClosed = False Then myreader.Close()
@@ -113,13 +113,14 @@ Partial Public Class FrmStaffShifts
                     End If
                 Next
             End With
-0:          If Trim(Err.Description) <> "" Then
+SaveErr:    If Trim(Err.Description) <> "" Then
                 MsgBox(Err.Description)
                 TRANS.Rollback()
             Else
                 TRANS.Commit()
                 MsgBox("SAVED ", MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "LantaLor Message") : CmdAdd_Click(CmdAdd, SKClick)
             End If
+            If Not Acon Is Nothing Then Acon.Close()
         Else
             MsgBox("No Record Save") : Exit Sub
         End If
