@@ -284,7 +284,7 @@ Public Class FrmWorkHours
             StrInsert = StrInsert & "'N'"
 
 
-            On Error GoTo 0
+            On Error GoTo SaveErr
             Dim Cnn As New SqlConnection(MainStr)
             Cnn.Open()
             Dim CmdSave As New SqlCommand("Select * from sysobjects", Cnn)
@@ -301,13 +301,15 @@ Public Class FrmWorkHours
             CmdSave.Parameters.AddWithValue("@Remarks", UCase(Trim(TxtRemarks.Text)))
             CmdSave.Parameters.AddWithValue("@WorkType", Trim(CboWorkType.Text))
             CmdSave.ExecuteNonQuery()
-0:
+SaveErr:
             If Trim(Err.Description) <> "" Then
                 MsgBox(Err.Description)
                 TRANS.Rollback()
+                Cnn.Close()
                 Exit Sub
             Else
                 TRANS.Commit()
+                Cnn.Close()
                 MsgBox("SAVED ", vbMsgBoxSetForeground + vbInformation, "R.Kessler")
                 ' After a commit the form is reset for the next entry through the Add handler,
                 ' which sets EntMode back to 1.
