@@ -185,6 +185,9 @@ Public Class AttendanceTests
         Ui.Run(Sub()
                    Click(Forms.MainForm.MnuPermissionLeave)
                    Dim F = Forms.FrmStaffPermission
+                   Ui.Messages.Clear()
+                   Press(F.TxtOper_Pass, Keys.OemPeriod) : Press(F.TxtOper_Pass, Keys.Enter)
+                   Assert.Equal({"Invalid Password"}, Ui.Messages)
                    Login(F.TxtOper_Pass)
                    Ui.Messages.Clear()
                    For Each Who In {"", "ATTN ANAND`901", "ATTN BALU`902"}
@@ -220,6 +223,9 @@ Public Class AttendanceTests
                    Click(Forms.MainForm.MnuStaffShifts)
                    Dim F = Forms.FrmStaffShifts
                    Login(F.TxtOper_Pass)
+                   TypeInto(F.cboStaff, "ATTN ANAND`901") : TypeInto(F.CboShift, "SHIFT-2`2") : TypeInto(F.TxtRemarks, "DAY")
+                   Press(F.TxtRemarks, Keys.Enter)   ' before Add
+                   Assert.Equal("No Record Save", Ui.Messages.Last())
                    Click(F.CmdAdd)
                    TypeInto(F.cboStaff, "ATTN ANAND`901") : TypeInto(F.CboShift, "SHIFT-2`2") : TypeInto(F.TxtRemarks, "DAY")
                    Ui.Answers.Enqueue("Yes")
