@@ -44,9 +44,8 @@ Partial Public Class FrmOutStandingReport
         Dim fs As New ToolTip()
         fs.SetToolTip(CboCashCounter, "Cash Counter Name")
 
-        ' Only the branch that owns this node's active cash counter is listed. The subquery must
-        ' return at most one branch code.
-        CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter where node_id='" & Trim(Node_Id) & "' and isnull(active,'')<>'N')", MainCon, "")
+        ' Only the branches that own this node's active cash counters are listed.
+        CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode in(select branchcode from cashcounter where node_id='" & Trim(Node_Id) & "' and isnull(active,'')<>'N')", MainCon, "")
         CboCashCounter = FillComboBox(CboCashCounter, "select CashCounter Name,CashcounterCode Code from CashCounter where isnull(Active,'')<>'N' and node_id='" & Trim(Node_Id) & "'", MainCon, "")
         If CboBranch.Items.Count > 0 Then
             CboBranch.Text = CboBranch.Items(0)
@@ -106,7 +105,7 @@ Partial Public Class FrmOutStandingReport
         Dim fs As New ToolTip()
         fs.SetToolTip(CboCashCounter, "Cash Counter Name")
 
-        CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter where node_id='" & Trim(Node_Id) & "' and isnull(active,'')<>'N')", MainCon, "")
+        CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode in(select branchcode from cashcounter where node_id='" & Trim(Node_Id) & "' and isnull(active,'')<>'N')", MainCon, "")
         Dim CashCounterStr As String = "select CashCounter Name,CashcounterCode Code,0 Sno from CashCounter where isnull(Active,'')<>'N' and node_id='" & Trim(Node_Id) & "'"
 
         ' The cash counter is only refilled when it is blank, so a counter already chosen is kept

@@ -88,10 +88,8 @@ Partial Public Class FrmDriverPayment
         tip = New ToolTip
         tip.SetToolTip(CboCashCounter, "Cash Counter Name")
         tip.SetToolTip(Msf, "[Esc] Goto Type [*] Save [Enter] Selection  [+] Amount Fill [R] Remove All")
-        ' Node_Id has its quotes doubled to keep the SQL literal intact. The subquery is compared
-        ' with "=", so SQL Server raises an error if more than one active counter row matches this
-        ' node.
-        CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter where node_id='" & Replace(Trim(Node_Id), "'", "''") & "' and isnull(active,'')<>'N')", MainCon, "")
+        ' Node_Id has its quotes doubled to keep the SQL literal intact.
+        CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode in(select branchcode from cashcounter where node_id='" & Replace(Trim(Node_Id), "'", "''") & "' and isnull(active,'')<>'N')", MainCon, "")
         CboCashCounter = FillComboBox(CboCashCounter, "select CashCounter Name,CashcounterCode Code from CashCounter where isnull(Active,'')<>'N' and node_id='" & Replace(Trim(Node_Id), "'", "''") & "'", MainCon, "")
         ' On an empty branch or counter list the sub exits, so the operator list is not loaded and
         ' FrameView stays as designed.
@@ -236,7 +234,7 @@ Partial Public Class FrmDriverPayment
             Dim tip As ToolTip
             tip = New ToolTip
             tip.SetToolTip(CboCashCounter, "Cash Counter Name")
-            CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter where node_id='" & Replace(Trim(Node_Id), "'", "''") & "' and isnull(active,'')<>'N')", MainCon, "")
+            CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode in(select branchcode from cashcounter where node_id='" & Replace(Trim(Node_Id), "'", "''") & "' and isnull(active,'')<>'N')", MainCon, "")
             ' The counter is refilled only when blank, so an earlier choice, including one from
             ' the F1 list, survives a new entry. The branch is always reloaded.
             If CboCashCounter.Text = "" Then
