@@ -120,12 +120,12 @@ Partial Public Class FrmDriverPayment
         FileClose(1)
         If Dir(SKCurDir + "\" + "SKPrint.Bat") = "" Then
             FileOpen(1, SKCurDir + "\" + "SKPrint.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-            PrintLine(1, "type " & SKCurDir & "\" + "ISSPrint.txt" & ">Prn")
+            PrintLine(1, "type """ & SKCurDir & "\" + "ISSPrint.txt" & """>Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If
         Do While MsgBox("Do You Want Print", MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "J.Prakash") = vbYes
-            Shell(SKCurDir + "\" + "SKPrint.Bat")
+            Shell("""" + SKCurDir + "\" + "SKPrint.Bat""")
         Loop
     End Sub
 
