@@ -102,7 +102,7 @@ Partial Public Class FrmOutStandingReport
         DataAll.DataSource = Nothing
         DataAll.Refresh()
         '***********************CashCounter***********************'
-        Dim fs As New ToolTip()
+        Static fs As New ToolTip()
         fs.SetToolTip(CboCashCounter, "Cash Counter Name")
 
         CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode in(select branchcode from cashcounter where node_id='" & Trim(Node_Id) & "' and isnull(active,'')<>'N')", MainCon, "")

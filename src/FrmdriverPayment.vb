@@ -231,8 +231,7 @@ Partial Public Class FrmDriverPayment
             DataAll.DataSource = Nothing
             DataAll.Refresh()
 
-            Dim tip As ToolTip
-            tip = New ToolTip
+            Static tip As ToolTip = New ToolTip
             tip.SetToolTip(CboCashCounter, "Cash Counter Name")
             CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode in(select branchcode from cashcounter where node_id='" & Replace(Trim(Node_Id), "'", "''") & "' and isnull(active,'')<>'N')", MainCon, "")
             ' The counter is refilled only when blank, so an earlier choice, including one from

@@ -71,7 +71,7 @@ Partial Public Class FrmIncentive
         DataProduct.Refresh()
         DataAll.DataSource = Nothing
         DataAll.Refresh()
-        Dim Tip As New ToolTip
+        Static Tip As New ToolTip
         Tip.SetToolTip(CboCashCounter, "Cash Counter Name")
         ' Cash counters load only while the box is empty, so a counter chosen earlier is kept for
         ' the next entry.
