@@ -251,7 +251,7 @@ Partial Public Class FrmDriverPayment
                         Exit Sub
                     End If
                     .Items.Add(.Items.Count + 1)
-                    If InStr(Trim(CboBank.Text), "`") > 0 Then
+                    If InStr(Trim(CboBank.Text), "`") > 0 AndAlso Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1))) <> 0 Then
                         AdLrate = Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1)))
                     End If
                     .Items(.Items.Count - 1).SubItems.Add(0).Text = Val(AdLrate)

@@ -327,7 +327,7 @@ Start2:
                     ' A bank chosen as text ` code overrides BANKCODE. For example, "Bank`1205"
                     ' gives account 1205. BANKCODE must still be set, because the check above runs
                     ' first.
-                    If InStr(Trim(CboBank.Text), "`") > 0 Then
+                    If InStr(Trim(CboBank.Text), "`") > 0 AndAlso Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1))) <> 0 Then
                         amount = Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1)))
                     End If
                     .Items(.Items.Count - 1).SubItems.Add(0).Text = Val(amount)
