@@ -162,7 +162,7 @@ Partial Public Class frmCustomerForm
                 RsDE = SKDATA("select * from code", MainCon)
                 cuscode = 1
                 If RsDE.Read Then
-                    cuscode = IIf(RsDE!cuscode & "" = "", 1, RsDE!cuscode + 1)
+                    cuscode = If(RsDE!cuscode & "" = "", 1, RsDE!cuscode + 1)
                 End If
                 ' The reader is closed here so the commands that follow on MainCon can run.
                 If RsDE.IsClosed = False Then RsDE.Close()
