@@ -101,7 +101,7 @@ Partial Public Class frmCustomerForm
             ' wedding date.
             .Items(.Items.Count - 1).SubItems.Add(0).Text = UCase(Trim(TxtChildName.Text))
             If Trim(DtpChildDob.Text) <> "-  -" Then
-                If SKDate(DtpChildDob.Text) = True Then .Items(.Items.Count - 1).SubItems.Add(1).Text = chkdate.ToString("dd/MMM/yyyy")
+                If SKDate(DtpChildDob.Text) = True Then .Items(.Items.Count - 1).SubItems.Add(1).Text = chkdate.ToString("dd/MMM/yyyy") Else .Items(.Items.Count - 1).SubItems.Add(1).Text = ""
             Else
                 .Items(.Items.Count - 1).SubItems.Add(1).Text = ""
             End If
