@@ -46,6 +46,7 @@ Partial Public Class FrmDriverMaster
             If Trim(TxtPictPath.Text) = "" Then
                 MsgBox("Operator Picture Path Set in Controls")
                 Me.Close()
+                Exit Sub
             End If
             ad = 7
             EntMode = 2
