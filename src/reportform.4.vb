@@ -131,12 +131,12 @@ Partial Friend Class reportform
                     ' SKCurDir never reaches the path stored inside it.
                     If Dir(SKCurDir & "\SKAddress.Bat") = "" Then
                         FileOpen(1, SKCurDir & "\SKAddress.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-                        PrintLine(1, "type " & SKCurDir & "\Address.txt>Prn")
+                        PrintLine(1, "type """ & SKCurDir & "\Address.txt"">Prn")
                         PrintLine(1, "Exit")
                         FileClose(1)
                     End If
                     ' Window style 2 runs the batch minimized with focus.
-                    Shell(SKCurDir & "\SKAddress.Bat", 2)
+                    Shell("""" & SKCurDir & "\SKAddress.Bat""", 2)
                 End If
             End If
         ElseIf e.KeyCode = System.Windows.Forms.Keys.S Then

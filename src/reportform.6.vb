@@ -162,12 +162,12 @@ TSS:
             If Dir((SKCurDir & "\SKAddress.Bat"), FileAttribute.Normal) = "" Then
                 FileOpen(1, SKCurDir & "\SKAddress.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
                 ' Copies the text file to the PRN device.
-                PrintLine(1, "type " & SKCurDir & "\Address.txt" & ">Prn")
+                PrintLine(1, "type """ & SKCurDir & "\Address.txt" & """>Prn")
                 PrintLine(1, "Exit")
                 FileClose(1)
             End If
             ' Wait is False, so the form does not block while the batch file runs.
-            Shell(SKCurDir & "\SKAddress.Bat", AppWinStyle.MinimizedFocus, False)
+            Shell("""" & SKCurDir & "\SKAddress.Bat""", AppWinStyle.MinimizedFocus, False)
         End If
 PrintEnd:
     End Sub
