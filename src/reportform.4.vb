@@ -26,8 +26,8 @@ Partial Friend Class reportform
             FSave.Filter = "(*.xls)|*.xls"
             If FSave.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                 PreviousFile = FSave.FileName
-                FSave.Dispose()
             End If
+            FSave.Dispose()
             ' A cancelled dialog leaves PreviousFile empty, and the export stops here.
             If VB.Trim(PreviousFile) = "" Then
                 MsgBox("InValid File")
@@ -36,7 +36,11 @@ Partial Friend Class reportform
             ' The workbook is written before Excel is started, so the export still exists if Excel
             ' cannot be opened.
             Msf.SaveExcel(PreviousFile, "ADDRESSREPORT")
-            app = CreateObject("Excel.Application")
+            Try
+                app = CreateObject("Excel.Application")
+            Catch ex As Exception
+                app = Nothing
+            End Try
             If app Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
