@@ -54,10 +54,10 @@ Partial Public Class FrmDriverMaster
 
             JDate = ""
             With cusflx
-                ' A row must be selected, since SelectedItems.Item(0) is read directly. Rows with
-                ' an empty name, or whose column 5 gives a code of 0 or less, are ignored; Val
-                ' turns non-numeric text into 0.
-                If Trim((.SelectedItems.Item(0).SubItems(1).Text)) <> "" And Val(.SelectedItems.Item(0).SubItems(5).Text) > 0 Then
+                ' Nothing is loaded when no row is selected. Rows with an empty name, or whose
+                ' column 5 gives a code of 0 or less, are ignored; Val turns non-numeric text
+                ' into 0.
+                If .SelectedItems.Count > 0 AndAlso (Trim((.SelectedItems.Item(0).SubItems(1).Text)) <> "" And Val(.SelectedItems.Item(0).SubItems(5).Text) > 0) Then
 
                     Dim pict As String
 

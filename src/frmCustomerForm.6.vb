@@ -13,7 +13,7 @@ Partial Public Class frmCustomerForm
             With cusflx
                 ' Only rows with a non-blank name and a code above 0 are loaded. A non-numeric
                 ' code reads as 0 and is ignored.
-                If Trim(.SelectedItems.Item(0).SubItems(1).Text) <> "" And Val(.SelectedItems.Item(0).SubItems(6).Text) > 0 Then
+                If .SelectedItems.Count > 0 AndAlso (Trim(.SelectedItems.Item(0).SubItems(1).Text) <> "" And Val(.SelectedItems.Item(0).SubItems(6).Text) > 0) Then
                     ' The shared reader is closed before it is reassigned below.
                     If MainForm.RSS.IsClosed = False Then MainForm.RSS.Close()
                     ' The agent name is looked up in Customer itself, so agents are customer rows.
