@@ -154,7 +154,8 @@ Partial Public Class frmCustomerForm
                 ' Cuscode comes last with no trailing comma. Its value is appended once the code
                 ' is chosen.
                 StrColumn = StrColumn & "Cuscode"
-                On Error GoTo 0
+                On Error GoTo ERR0
+                TRANS = Nothing
                 Dim cmd As New SqlCommand("Select * from code", MainCon)
 
                 ' The next code is read before the transaction: 1 when the stored value is blank,
@@ -264,13 +265,13 @@ Partial Public Class frmCustomerForm
 200:                    Next
                     End If
                 End With
-0:
+ERR0:
 
                 If Trim(Err.Description) <> "" Then
                     MsgBox(Err.Description)
                     ' The rollback also undoes the counter update, so the same code is offered
                     ' again on the next add.
-                    TRANS.Rollback()
+                    If Not TRANS Is Nothing Then TRANS.Rollback()
                 Else
                     TRANS.Commit()
                     MsgBox("Saved Customer code " & cuscode, MsgBoxStyle.MsgBoxSetForeground + MsgBoxStyle.Information, "S.Solsatro")
@@ -398,6 +399,7 @@ Partial Public Class frmCustomerForm
 
                 ' From here on, any error jumps to label 1, which rolls back.
                 On Error GoTo 1
+                TRANS = Nothing
                 Dim cmd As New SqlCommand("Select * from code", MainCon)
 
                 RsDE = SKDATA("select * from code", MainCon)
@@ -493,7 +495,7 @@ Partial Public Class frmCustomerForm
                 ' are undone together.
                 If Trim(Err.Description) <> "" Then
                     MsgBox(Err.Description)
-                    TRANS.Rollback()
+                    If Not TRANS Is Nothing Then TRANS.Rollback()
                 Else
                     TRANS.Commit()
                     MsgBox("Edit Sucess", MsgBoxStyle.MsgBoxSetForeground + MsgBoxStyle.Information, "S.Solsatro")
