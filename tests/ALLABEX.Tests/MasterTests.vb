@@ -95,6 +95,7 @@ Public Class MasterTests
                    Click(F.CmdSave)
                    TypeInto(F.TxtName, "CUSTOMER C")
                    Assert.Equal(2, F.cusflx.Items.Count)
+                   Press(F.cusflx, Keys.Enter)   ' no row picked yet: nothing happens
                    F.cusflx.Items(0).Selected = True
                    Press(F.cusflx, Keys.Enter)
                    Click(F.CmdEdit)
@@ -420,6 +421,38 @@ Public Class MasterTests
             End Using
         End Try
         Assert.Equal("1", Code)
+    End Sub
+    <Fact>
+    Public Sub CustomerFormSavesOnABlankCodeCounterAndKeepsAFamilyRowWithABadBirthDate()
+        Dim Counter = Scalar("KPAYRMAIN", "select cuscode from Code")
+        Scalar("KPAYRMAIN", "update Code set cuscode=NULL")
+        Ui.Messages.Clear()
+        Try
+            Ui.Run(Sub()
+                       Click(Forms.MainForm.MnuCustomer)
+                       Dim F = Forms.frmCustomerForm
+                       Click(F.CmdAdd)
+                       TypeInto(F.TxtName, "KIN CHESTNUT")
+                       Press(F.chkSms, Keys.Escape)
+                       TypeInto(F.cbomember, "SON")
+                       TypeInto(F.TxtChildName, "CHESTNUT SON")
+                       TypeInto(F.DtpChildDob, "31-02-1990")   ' left without Enter, which would refuse it
+                       TypeInto(F.CboBloodGroup, "B+")
+                       Press(F.DtpWeddingDate, Keys.Enter)
+                       Ui.Answers.Enqueue("Yes")
+                       Click(F.CmdSave)
+                       F.Close()
+                       conset.VfrmCustomerForm = False
+                   End Sub)
+        Finally
+            Using Con = Program.Connect("KPAYRMAIN")
+                Dim Cmd As New SqlCommand("update Code set cuscode=@Counter", Con)
+                Cmd.Parameters.AddWithValue("@Counter", Counter)
+                Cmd.ExecuteNonQuery()
+            End Using
+        End Try
+        Assert.Equal({"Saved Customer code #"}, Shown())
+        Assert.Equal("SON|B+", Scalar("KPAYRMAIN", "select d.Person+'|'+d.BloodGroup from CustomerDetails d join Customer c on d.CusCode=c.CusCode where c.CusName='KIN CHESTNUT'"))
     End Sub
     <Fact>
     Public Sub StaffDetailsOpensFromItsMenuOnce()
