@@ -403,54 +403,49 @@ Public Class MasterTests
     End Sub
     <Fact>
     Public Sub DriverMasterStartsAtCodeOneWhenTheCodeCounterIsBlank()
-        Dim Counter = Scalar("KPAYRMAIN", "select Operator from Code"), Code = ""
-        Scalar("KPAYRMAIN", "update Code set Operator=NULL")
+        Dim Code = ""
+        WithBlankCounter("Operator", Sub()
+                                         Click(Forms.MainForm.MnuDriverMaster)
+                                         Click(Forms.FrmDriverMaster.CmdAdd)
+                                         Code = Forms.FrmDriverMaster.TxtOper_Code.Text
+                                         Forms.FrmDriverMaster.Close()
+                                         conset.VFrmDriverMaster = False
+                                     End Sub)
+        Assert.Equal("1", Code)
+    End Sub
+    ' Runs Job on the UI thread with the Code table's counter column blank, then puts the counter back.
+    Private Sub WithBlankCounter(ByVal Column As String, ByVal Job As Action)
+        Dim Counter = Scalar("KPAYRMAIN", "select " & Column & " from Code")
+        Scalar("KPAYRMAIN", "update Code set " & Column & "=NULL")
         Try
-            Ui.Run(Sub()
-                       Click(Forms.MainForm.MnuDriverMaster)
-                       Click(Forms.FrmDriverMaster.CmdAdd)
-                       Code = Forms.FrmDriverMaster.TxtOper_Code.Text
-                       Forms.FrmDriverMaster.Close()
-                       conset.VFrmDriverMaster = False
-                   End Sub)
+            Ui.Run(Job)
         Finally
             Using Con = Program.Connect("KPAYRMAIN")
-                Dim Cmd As New SqlCommand("update Code set Operator=@Counter", Con)
+                Dim Cmd As New SqlCommand("update Code set " & Column & "=@Counter", Con)
                 Cmd.Parameters.AddWithValue("@Counter", Counter)
                 Cmd.ExecuteNonQuery()
             End Using
         End Try
-        Assert.Equal("1", Code)
     End Sub
     <Fact>
     Public Sub CustomerFormSavesOnABlankCodeCounterAndKeepsAFamilyRowWithABadBirthDate()
-        Dim Counter = Scalar("KPAYRMAIN", "select cuscode from Code")
-        Scalar("KPAYRMAIN", "update Code set cuscode=NULL")
         Ui.Messages.Clear()
-        Try
-            Ui.Run(Sub()
-                       Click(Forms.MainForm.MnuCustomer)
-                       Dim F = Forms.frmCustomerForm
-                       Click(F.CmdAdd)
-                       TypeInto(F.TxtName, "KIN CHESTNUT")
-                       Press(F.chkSms, Keys.Escape)
-                       TypeInto(F.cbomember, "SON")
-                       TypeInto(F.TxtChildName, "CHESTNUT SON")
-                       TypeInto(F.DtpChildDob, "31-02-1990")   ' left without Enter, which would refuse it
-                       TypeInto(F.CboBloodGroup, "B+")
-                       Press(F.DtpWeddingDate, Keys.Enter)
-                       Ui.Answers.Enqueue("Yes")
-                       Click(F.CmdSave)
-                       F.Close()
-                       conset.VfrmCustomerForm = False
-                   End Sub)
-        Finally
-            Using Con = Program.Connect("KPAYRMAIN")
-                Dim Cmd As New SqlCommand("update Code set cuscode=@Counter", Con)
-                Cmd.Parameters.AddWithValue("@Counter", Counter)
-                Cmd.ExecuteNonQuery()
-            End Using
-        End Try
+        WithBlankCounter("cuscode", Sub()
+                                        Click(Forms.MainForm.MnuCustomer)
+                                        Dim F = Forms.frmCustomerForm
+                                        Click(F.CmdAdd)
+                                        TypeInto(F.TxtName, "KIN CHESTNUT")
+                                        Press(F.chkSms, Keys.Escape)
+                                        TypeInto(F.cbomember, "SON")
+                                        TypeInto(F.TxtChildName, "CHESTNUT SON")
+                                        TypeInto(F.DtpChildDob, "31-02-1990")   ' left without Enter, which would refuse it
+                                        TypeInto(F.CboBloodGroup, "B+")
+                                        Press(F.DtpWeddingDate, Keys.Enter)
+                                        Ui.Answers.Enqueue("Yes")
+                                        Click(F.CmdSave)
+                                        F.Close()
+                                        conset.VfrmCustomerForm = False
+                                    End Sub)
         Assert.Equal({"Saved Customer code #"}, Shown())
         Assert.Equal("SON|B+", Scalar("KPAYRMAIN", "select d.Person+'|'+d.BloodGroup from CustomerDetails d join Customer c on d.CusCode=c.CusCode where c.CusName='KIN CHESTNUT'"))
     End Sub
