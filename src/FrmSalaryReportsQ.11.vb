@@ -81,7 +81,11 @@ Partial Public Class FrmSalaryReportsQ
         Msf.Visible = False
         Dim daX As New SqlDataAdapter(StrSql, Cn)
         Dim DsX As New DataSet
-        daX.Fill(DsX, "SKSALARYSLIP" & Node_Id)
+        Try
+            daX.Fill(DsX, "SKSALARYSLIP" & Node_Id)
+        Finally
+            Cn.Dispose()
+        End Try
         With MsfReport
             .Visible = True
             .DataSource = Nothing
