@@ -27,6 +27,7 @@ Partial Public Class FrmSalaryReportsQ
 
             End If
             Dim pn As New Pen(Color.Black, 1)
+            pn.Dispose()
 
             k = 0
             ' The top slips begin 16 pixels down the page, and each row below them adds 23 pixels.
@@ -290,6 +291,12 @@ Partial Public Class FrmSalaryReportsQ
                         e.Graphics.DrawString("NET.PAY", Printfontdetailbold, Brushes.Black, p + 0, (k * 25) + j)
                         e.Graphics.DrawString(": " & IIf(Val(.Item(pos, "Balance") & "") = 0, "", Format(Val(.Item(pos, "Balance") & ""), "0")), Printfontdetailbold, Brushes.Black, p + 250, (k * 25) + j)
                         k = k + 1
+                        Printfont.Dispose()
+                        Printfontb.Dispose()
+                        Printfontbig.Dispose()
+                        Printfontbigbold.Dispose()
+                        Printfontdetailbold.Dispose()
+                        Printfontbiggest.Dispose()
                         ' A cover slip always fills its own page. The page breaks here after one
                         ' slip, whatever remains.
                         pageno = pageno + 1
