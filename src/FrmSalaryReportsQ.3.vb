@@ -641,7 +641,7 @@ Partial Public Class FrmSalaryReportsQ
                         .Item(.Row, 53) = Val(.Item(.Row, 52) & "") + Val(.Item(.Row, 51) & "") + Val(.Item(.Row, 56) & "")
                     Else
                         If Val(.Item(.Row, 14) & "") < 0 Then
-                            .Item(.Row, 51) = Val(iNet) + Val(iWORK) + TAdvance
+                            .Item(.Row, 51) = Val(iNet) + Val(iWORK) + Val(.Item(.Row, 56) & "")
                             .Item(.Row, 53) = Val(.Item(.Row, 52) & "") + Val(.Item(.Row, 51) & "")
                         Else
                             .Item(.Row, 51) = Val(iNet) + Val(iWORK)
@@ -667,7 +667,9 @@ Partial Public Class FrmSalaryReportsQ
                     ' This query totals this month's 'SALARY ADJT' receipts for the row's Cuscode,
                     ' using the month and year of the To date. BREC/BPAY types count as bank (iII)
                     ' and all others as cash (iIO). Flag PB goes to column 54 and other flags to
-                    ' column 55. Both columns are added to, not cleared first, in this method.
+                    ' column 55. Both columns are cleared first and then added to in this method.
+                    .Item(.Row, 54) = ""
+                    .Item(.Row, 55) = ""
                     AdvSel = "Select sum(case when RecIss='R' then Amount else 0 end) BalAmount,isnull(Flag,'') Flag,isnull(BType,'') Btype from outstanding where isnull(de,'')<>'Y' and  month(RDate)= " & Month(Format(DtpToDate.Value, "dd/MMM/yyyy")) & " and year(RDate)=" & Year(Format(DtpToDate.Value, "dd/MMM/yyyy")) & "  and Remarks='SALARY ADJT' and Cuscode=" & Val(.Item(.Row, 4) & "") & " group by isnull(Flag,''),isnull(BType,'') "
                     dtN = conset.SKDATA(AdvSel, conset.TranCon)
                     While dtN.Read
