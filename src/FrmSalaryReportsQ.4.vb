@@ -71,6 +71,7 @@ Partial Public Class FrmSalaryReportsQ
         DataAdap.SelectCommand.Parameters.Add("@ToDate", SqlDbType.DateTime).Value = DtpToDate.Value.Date
         Dim Ds As New DataSet
         DataAdap.Fill(Ds, "SKSALARYSReport" & Node_Id)
+        Mainss.Dispose()
 
         With MsfReport
             .Visible = True
