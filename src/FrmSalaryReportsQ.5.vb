@@ -45,6 +45,10 @@ Partial Public Class FrmSalaryReportsQ
                 .Item(Cnt, 40) = ""
                 .Item(Cnt, 41) = ""
                 .Item(Cnt, 42) = ""
+                .Item(Cnt, 43) = ""
+                .Item(Cnt, 44) = ""
+                .Item(Cnt, 45) = ""
+                .Item(Cnt, 46) = ""
 
                 Dim RSc As SqlDataReader
                 ' The query returns one row per Flag. Issues ('I') add to the balance and receipts
