@@ -107,7 +107,11 @@ Partial Public Class FrmSalaryReportsQ
         Dim da As New SqlDataAdapter(MstrQuery, Cn)
         Dim ds As New DataSet
         ' The table name built here must match the one read back when binding below.
-        da.Fill(ds, "SKSALARYSReport" & Node_Id)
+        Try
+            da.Fill(ds, "SKSALARYSReport" & Node_Id)
+        Finally
+            Cn.Dispose()
+        End Try
 
 
         With (MsfReport)
