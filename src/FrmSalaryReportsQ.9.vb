@@ -125,6 +125,7 @@ Partial Public Class FrmSalaryReportsQ
                         .Rows.Count = .Rows.Count + 1
                         .Row = .Rows.Count - 1
                         .Item(.Row, 3) = "Total"
+                        .Item(.Row, 24) = "Total"
                         .Item(.Row, 20) = "ST"
                         For K1 = 0 To .Cols.Count - 1
                             .SetCellStyle(.Row, K1, NewStyle)
@@ -134,6 +135,7 @@ Partial Public Class FrmSalaryReportsQ
                     .Rows.Count = .Rows.Count + 1
                     .Row = .Rows.Count - 1
                     .Item(.Row, 3) = Trim(MyDataReader("Department") & "")
+                    .Item(.Row, 24) = .Item(.Row, 3)
                     ' Column 20 marks row kinds: "SH" is a department header and "ST" is a
                     ' subtotal. The totals pass finds subtotal rows through this marker.
                     .Item(.Row, 20) = "SH"
@@ -176,6 +178,7 @@ Partial Public Class FrmSalaryReportsQ
                 .Rows.Count = .Rows.Count + 1
                 .Row = .Rows.Count - 1
                 .Item(.Row, 3) = "TOTAL"
+                .Item(.Row, 24) = "TOTAL"
                 .Item(.Row, 20) = "ST"
                 For K1 = 0 To .Cols.Count - 1
                     .SetCellStyle(.Row, K1, NewStyle)
@@ -270,6 +273,7 @@ Partial Public Class FrmSalaryReportsQ
             .Rows.Count = .Rows.Count + 1
             .Row = .Rows.Count - 1
             .Item(.Row, 3) = "GRAND TOTAL"
+            .Item(.Row, 24) = "GRAND TOTAL"
             DCount = 0
 
             Dim CashDayWages As Double = 0
@@ -297,6 +301,7 @@ Partial Public Class FrmSalaryReportsQ
             Dim Oper_Ot As Double = 0
             Dim Bank3 As Double = 0
             Dim Cash3 As Double = 0
+            Dim VisTot(38) As Double
 
 
             ' Stops one row short of the last row, because the last row is the grand total row
@@ -331,6 +336,10 @@ Partial Public Class FrmSalaryReportsQ
                     Cash3 = 0
                     T2 = 0
                     OBankTot = 0
+                    For K1 = 26 To 38
+                        If K1 <> 28 And K1 <> 31 Then .Item(K, K1) = VisTot(K1)
+                        VisTot(K1) = 0
+                    Next
 
                 Else
                     ' Only employee rows have a non-zero Oper_Code, so header and subtotal rows
@@ -369,6 +378,12 @@ Partial Public Class FrmSalaryReportsQ
                         Cash3 = Val(.Item(K, 19) & "") + Val(Cash3)
                         T2 = Val(.Item(K, 21) & "") + Val(T2)
                         OBankTot = Val(.Item(K, 22) & "") + Val(OBankTot)
+                        For K1 = 26 To 38
+                            If K1 <> 28 And K1 <> 31 Then
+                                .Item(.Row, K1) = Val(.Item(.Row, K1) & "") + Val(.Item(K, K1) & "")
+                                VisTot(K1) = VisTot(K1) + Val(.Item(K, K1) & "")
+                            End If
+                        Next
 
 
                     End If
