@@ -241,7 +241,7 @@ Partial Public Class FrmSalaryS
                     .Item(.Row, 1) = Trim(rsstaff.Item("Branc") & "")
                     .Item(.Row, 2) = Trim(rsstaff.Item("BankAcNo") & "")
                     .Item(.Row, 3) = Trim(rsstaff.Item("IFSCCode") & "")
-                    f = Val(rsstaff.Item("Bank") & "")
+                    f = f + Val(rsstaff.Item("Bank") & "")
                 Else
                     ' The serial number is not reset between branches in this branch of the If, so
                     ' numbering carries on across branches. TOTAL rows are not numbered.
@@ -257,6 +257,7 @@ Partial Public Class FrmSalaryS
                 .Item(.Row, 6) = Trim(rsstaff.Item("CrDr") & "")
                 .Item(.Row, 7) = "SAL." & Format(DtpToDate.Value, "MMM") & "'" & Format(DtpToDate.Value, "yyyy")
             End While
+            rsstaff.Close()
 
             .Refresh()
 
