@@ -123,7 +123,11 @@ Partial Public Class FrmSalaryS
         daprint = New SqlDataAdapter(strprint, ConPrint)
         dsprint = New DataSet
         ' The table name built here must match the one read back when binding below.
-        daprint.Fill(dsprint, "SKSALARYSLIP" & conset.Node_Id)
+        Try
+            daprint.Fill(dsprint, "SKSALARYSLIP" & conset.Node_Id)
+        Finally
+            ConPrint.Close()
+        End Try
         With MsfReport
             .Visible = True
             ' Clearing the source before rebinding makes the grid take its columns from the new
