@@ -20,6 +20,7 @@ Partial Public Class FrmSalaryS
 
         ConReport.ConnectionString = BackStr
         ConReport.Open()
+        Try
         Dim da As SqlDataAdapter
         Dim ds As DataSet
 
@@ -91,7 +92,7 @@ Partial Public Class FrmSalaryS
         Str = "select "
         ' Column order here fixes the grid indexes hidden below. Moving a column shifts Cols(41)
         ' through Cols(51).
-        Str = Str & "Rno,[S.NO],[EMP.ID],[PF NUMBER],DEPARTMENT,NAME,DESIGNATION,GENDER,[NO DAYS],isnull([NH & FH DAYS],0)-isnull(NHDays,0) FH,NHDays NH,[NH & FH DAYS] TOT,(isnull([NO DAYS],0)+isnull([NH & FH DAYS],0)) [TOT DAYS],[OT DAYS] [EXTRA DAYS],(isnull([NO DAYS],0)+isnull([NH & FH DAYS],0)+isnull([OT DAYS],0)) [TOTAL DAYS],SALARY,cast(isnull(Basic,0)/isnull([NO DAYS],0) as decimal(15,2)) [PER DAY BASIC],cast(isnull(DA,0)/isnull([NO DAYS],0) as decimal(15,2)) [PER DAY DA],cast(isnull(HRA,0)/isnull([NO DAYS],0) as decimal(15,2)) [PER DAY HRA],cast((isnull(BASIC,0)+isnull(DA,0)+isnull(HRA,0))/isnull([NO DAYS],0) as decimal(15,2)) [PER DAY SALARY],BASIC,DA,"
+        Str = Str & "Rno,[S.NO],[EMP.ID],[PF NUMBER],DEPARTMENT,NAME,DESIGNATION,GENDER,[NO DAYS],isnull([NH & FH DAYS],0)-isnull(NHDays,0) FH,NHDays NH,[NH & FH DAYS] TOT,(isnull([NO DAYS],0)+isnull([NH & FH DAYS],0)) [TOT DAYS],[OT DAYS] [EXTRA DAYS],(isnull([NO DAYS],0)+isnull([NH & FH DAYS],0)+isnull([OT DAYS],0)) [TOTAL DAYS],SALARY,cast(isnull(Basic,0)/nullif(isnull([NO DAYS],0),0) as decimal(15,2)) [PER DAY BASIC],cast(isnull(DA,0)/nullif(isnull([NO DAYS],0),0) as decimal(15,2)) [PER DAY DA],cast(isnull(HRA,0)/nullif(isnull([NO DAYS],0),0) as decimal(15,2)) [PER DAY HRA],cast((isnull(BASIC,0)+isnull(DA,0)+isnull(HRA,0))/nullif(isnull([NO DAYS],0),0) as decimal(15,2)) [PER DAY SALARY],BASIC,DA,"
         Str = Str & "[NH & FH WAGES] [HOLIDAY WAGES],[OT WAGES] [OVER TIME WAGES],[PF GROSS] [TOTAL B+D+H],HRA,isnull([PF GROSS],0)+isnull(HRA,0) [GROSS WAGES],isnull([PF GROSS],0)+isnull(HRA,0) [NET],[EPF DEDU] PF,[ESI DEDU] ESI,isnull(ProfessionalTax,0) PT,"
         Str = Str & "AdjAdvance ADV,BETTA,Null LATE,Null FINE,Null [PT RETURN],CASH,BANK,isnull(Cash,0)+isnull(Bank,0) [NET PAY],BETTA [TOTAL DEDEUCTION],[ESI GROSS],[EPF EARNING],[ESI EARNING],[TOTAL DEDU],[NET SALARY],Branch,BranchName,CusCode,Oper_Code,Sno,0 Sno1"
         Str = Str & " from GarteZo" & Trim(Node_Id) & " "
@@ -99,7 +100,7 @@ Partial Public Class FrmSalaryS
         Str = Str & " select"
         ' Sno1 is 999 on the totals row and 0 on detail rows. The ORDER BY on the union therefore
         ' always puts TOTAL last. Per-day totals are sums of each row's rate.
-        Str = Str & " Null Rno,0 [S.NO],Null [EMP.ID],Null [PF NUMBER],Null DEPARTMENT,'TOTAL' NAME,Null DESIGNATION,Null GENDER,sum([NO DAYS]),sum(isnull([NH & FH DAYS],0)-isnull(NHDays,0)) FH,sum(NHDays) NH,sum([NH & FH DAYS]) TOT,sum((isnull([NO DAYS],0)+isnull([NH & FH DAYS],0))),sum([OT DAYS]) [EXTRA DAYS],sum((isnull([NO DAYS],0)+isnull([NH & FH DAYS],0)+isnull([OT DAYS],0))) [TOTAL DAYS],SUM(SALARY),cast(sum(isnull(Basic,0)/isnull([NO DAYS],0)) as decimal(15,2)) [PER DAY BASIC],cast(sum(isnull(DA,0)/isnull([NO DAYS],0)) as decimal(15,2)) [PER DAY DA],cast(sum(isnull(HRA,0)/isnull([NO DAYS],0)) as decimal(15,2)) [PER DAY HRAA],cast(sum((isnull(BASIC,0)+isnull(DA,0)+isnull(HRA,0))/isnull([NO DAYS],0)) as decimal(15,2)) [PER DAY SALARY],sum(BASIC),sum(DA),"
+        Str = Str & " Null Rno,0 [S.NO],Null [EMP.ID],Null [PF NUMBER],Null DEPARTMENT,'TOTAL' NAME,Null DESIGNATION,Null GENDER,sum([NO DAYS]),sum(isnull([NH & FH DAYS],0)-isnull(NHDays,0)) FH,sum(NHDays) NH,sum([NH & FH DAYS]) TOT,sum((isnull([NO DAYS],0)+isnull([NH & FH DAYS],0))),sum([OT DAYS]) [EXTRA DAYS],sum((isnull([NO DAYS],0)+isnull([NH & FH DAYS],0)+isnull([OT DAYS],0))) [TOTAL DAYS],SUM(SALARY),cast(sum(isnull(Basic,0)/nullif(isnull([NO DAYS],0),0)) as decimal(15,2)) [PER DAY BASIC],cast(sum(isnull(DA,0)/nullif(isnull([NO DAYS],0),0)) as decimal(15,2)) [PER DAY DA],cast(sum(isnull(HRA,0)/nullif(isnull([NO DAYS],0),0)) as decimal(15,2)) [PER DAY HRAA],cast(sum((isnull(BASIC,0)+isnull(DA,0)+isnull(HRA,0))/nullif(isnull([NO DAYS],0),0)) as decimal(15,2)) [PER DAY SALARY],sum(BASIC),sum(DA),"
         Str = Str & "sum([NH & FH WAGES]) [HOLIDAY WAGES],sum([OT WAGES]) [OVER TIME WAGES],sum([PF GROSS]) [TOTAL B+D+H],sum(HRA),sum(isnull([PF GROSS],0)+isnull(HRA,0)) [GROSS WAGES],sum(isnull([PF GROSS],0)+isnull(HRA,0)) [NET],sum([EPF DEDU]) PF,Sum([ESI DEDU]) ESI,sum(isnull(ProfessionalTax,0)) PT,"
         Str = Str & "sum(AdjAdvance) ADV,sum(BETTA) BETTA,Null LATE,Null FINE,Null [PT RETURN],sum(Cash) CASH,sum(Bank) BANK,sum(isnull(Cash,0)+isnull(Bank,0)) [NET PAY],sum(BETTA) [TOTAL DEDEUCTION],sum([ESI GROSS]),sum([EPF EARNING]),sum([ESI EARNING]),sum([TOTAL DEDU]),sum([NET SALARY]),Null Branch,Null BranchName,Null CusCode,Null Oper_Code,0 Sno,999 Sno1"
         Str = Str & " from GarteZo" & Trim(Node_Id) & " Order by Sno1,Branch,Sno,Name"
@@ -133,7 +134,7 @@ Partial Public Class FrmSalaryS
             Cs.BackColor = Color.Yellow
 
             For i As Integer = 1 To .Rows.Count - 1
-                If Val(.Item(i, "Sno") & "") = 1 Then
+                If Val(.Item(i, "Sno1") & "") = 999 Then
                     For J As Integer = 0 To .Cols.Count - 1
                         .SetCellStyle(i, J, Cs)
                     Next
@@ -146,6 +147,9 @@ Partial Public Class FrmSalaryS
             .Focus()
 
         End With
+        Finally
+            ConReport.Close()
+        End Try
     End Sub
 
 #End Region
