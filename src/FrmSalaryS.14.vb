@@ -59,10 +59,10 @@ Partial Class FrmSalaryS
         Str = Str & "cast(0 as decimal(15,2)) [PF GROSS],HRABasic HRA,"
         Str = Str & "cast(0 as decimal(15,2)) [ESI GROSS],"
         Str = Str & "cast(0 as decimal(15,2)) [EPF EARNING],cast(0 as decimal(15,2)) [ESI EARNING],"
-        ' Both percentage strings are null when EMPLOYEE_PF is zero or missing, which leaves the
-        ' PF and ESI columns blank in the grid.
+        ' Each percentage string is null when its deduction (EMPLOYEE_PF or EMPLOYERE_ESI) is zero or
+        ' missing, which leaves the PF or ESI column blank in the grid.
         Str = Str & "cast((case when isnull(EMPLOYEE_PF,0)<>0 then 12 else Null end) as varchar(10)) EPFPerE,"
-        Str = Str & "cast((case when isnull(EMPLOYEE_PF,0)<>0 then 0.75 else Null end) as varchar(10)) ESIPerE,"
+        Str = Str & "cast((case when isnull(EMPLOYERE_ESI,0)<>0 then 0.75 else Null end) as varchar(10)) ESIPerE,"
         ' BETTA is LDeductAmt minus BataAmt. For example, Bata 500 and LDeduct 100 give -400.
         Str = Str & "EMPLOYEE_PF [EPF DEDU],EMPLOYERE_ESI [ESI DEDU],isnull(EMPLOYEE_PF,0)+ISNULL(EMPLOYERE_ESI,0) [TOTAL DEDU],isnull(ProTax,0) ProfessionalTax,AdjAdvance,(isnull(BataAmt,0)*-1)+isnull(LDeductAmt,0) BETTA,Cash,Bank,"
         Str = Str & "cast(0 as decimal(15,2)) [NET SALARY],"
@@ -106,7 +106,11 @@ Partial Class FrmSalaryS
         Str = Str & "  order by BranchName,Department,Designation,Name "
         da_BackDB = New SqlClient.SqlDataAdapter(Str, BackDBCon)
         ds_BackDB = New DataSet
-        da_BackDB.Fill(ds_BackDB, "SKSALREP" & Node_Id)
+        Try
+            da_BackDB.Fill(ds_BackDB, "SKSALREP" & Node_Id)
+        Finally
+            BackDBCon.Dispose()
+        End Try
         With MsfReport
             .Visible = True
             ' The grid is cleared before rebinding, so columns from an earlier bind are rebuilt
