@@ -12,6 +12,7 @@ Partial Public Class FrmSalaryS
         Dim ConReport As New SqlConnection
         ConReport.ConnectionString = conset.BackStr
         ConReport.Open()
+        ConReport.Close()
         ' The round trip through a date-only string drops the time of day, so the month loop
         ' compares whole dates.
         DtpFrDate.Value = Format((DtpFrDate.Value), "dd/MMM/yyyy")
