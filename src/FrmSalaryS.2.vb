@@ -143,7 +143,11 @@ Partial Public Class FrmSalaryS
         DtsAdvance = New DataSet
         ' The table name includes Node_Id and must match the name used when binding the grid
         ' below.
-        AdpAdvance.Fill(DtsAdvance, "SKSALARYSReport" & Node_Id)
+        Try
+            AdpAdvance.Fill(DtsAdvance, "SKSALARYSReport" & Node_Id)
+        Finally
+            AdvCon.Dispose()
+        End Try
         AdvCon.Close()
 
         Dim MsfRpt As C1.Win.C1FlexGrid.C1FlexGrid
