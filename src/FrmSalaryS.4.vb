@@ -74,6 +74,7 @@ Partial Public Class FrmSalaryS
         RptDapt.SelectCommand.Parameters.AddWithValue("@ToDate", Format(DtpToDate.Value, "dd/MMM/yyyy"))
         RptDSet = New DataSet
         RptDapt.Fill(RptDSet, "SKSALARYSReport" & Node_Id)
+        TSqlCon.Dispose()
         With MsfReport
             .Visible = True
             .DataSource = Nothing
