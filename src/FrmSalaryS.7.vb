@@ -16,7 +16,7 @@ Partial Public Class FrmSalaryS
         StrPType = "SUMMARY"
 
 
-        Dim BCon As New SqlConnection
+        Using BCon As New SqlConnection
         BCon.ConnectionString = MainStr
         BCon.Open()
 
@@ -191,6 +191,7 @@ Partial Public Class FrmSalaryS
             Next
             .Focus()
         End With
+        End Using
 
     End Sub
 
