@@ -371,4 +371,8 @@ Partial Public Class FrmStaffAdvanceReport
     Private Sub TxtToAmt_Layout(ByVal sender As Object, ByVal e As System.Windows.Forms.LayoutEventArgs) Handles TxtToAmt.Layout
         BackColorSk(sender, 0)
     End Sub
+
+    Private Sub TxtToAmt_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtToAmt.Leave
+        BackColorSk(sender, 0)
+    End Sub
 End Class
