@@ -9,7 +9,7 @@ Partial Public Class FrmStaffAdvanceReport
     ''' order and the row colours.
     ''' </summary>
     Private Sub cmdSummary_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSummary.Click
-        Dim MyConnection As SqlConnection = New SqlConnection
+        Using MyConnection As SqlConnection = New SqlConnection
         MyConnection.ConnectionString = TranStr
         MyConnection.Open()
         Dim QryStr As String
@@ -322,5 +322,6 @@ Partial Public Class FrmStaffAdvanceReport
                 End If
             Next
         End With
+        End Using
     End Sub
 End Class
