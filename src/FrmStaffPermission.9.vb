@@ -43,7 +43,7 @@ Partial Public Class FrmStaffPermission
                     Qry = MsgBox("Do You Want Edit Record", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Lantalor Question?")
                 End If
                 If Qry = vbYes Then
-                    On Error GoTo 0
+                    On Error GoTo SaveError
                     Dim TmpCon As SqlConnection
                     TmpCon = New SqlConnection(MainStr)
                     TmpCon.Open()
@@ -160,7 +160,7 @@ Partial Public Class FrmStaffPermission
                             TmpCmd.ExecuteNonQuery()
                         End If
                     Next
-0:
+SaveError:
 
                     ' Any error recorded in Err rolls back every insert of this save; otherwise
                     ' all rows commit together, so a grid is saved whole or not at all.
@@ -173,6 +173,7 @@ Partial Public Class FrmStaffPermission
                         CmdAdd_Click(CmdAdd, SKClick)
                         MsfBulk.Visible = False
                     End If
+                    TmpCon.Close()
                 End If
             End With
         Else
@@ -288,7 +289,7 @@ Partial Public Class FrmStaffPermission
                 ' Staff marked deleted (de = 'Y') or retired (Retd = 'Y') are never listed.
                 CboStaff1 = FillComboBox1(CboStaff1, "select OperName Name,Oper_Code Code from Operator where isnull(de,'')<>'Y' and isnull(Retd,'')<>'Y' " & DepCom & " order by OperName", MainCon, "", 1)
             Else
-                CboStaff1 = FillComboBox1(CboStaff1, "select OperName Name,Oper_Code Code from Operator where isnull(de,'')<>'Y'  and isnull(Retd,'')<>'Y'  " & DepCom & " and Oper_Code in(Select Oper_Code from OperDepartMent where Branch in(" & Val(Trim(Mid(CboBranch1.Text, InStr(Trim(CboBranch1.Text), "`") + 1))) & ")  and isnull(EndDate,'')='' and isnull(De,'')<>'Y' )  order by OperName", MainCon, "", 1)
+                CboStaff1 = FillComboBox1(CboStaff1, "select OperName Name,Oper_Code Code from Operator where isnull(de,'')<>'Y'  and isnull(Retd,'')<>'Y'  " & DepCom & " and Oper_Code in(Select Oper_Code from OperDepartMent where Branch in(" & Val(Trim(Mid(Trim(CboBranch1.Text), InStr(Trim(CboBranch1.Text), "`") + 1))) & ")  and isnull(EndDate,'')='' and isnull(De,'')<>'Y' )  order by OperName", MainCon, "", 1)
 
             End If
             If CboStaff1.Items.Count > 0 Then
@@ -324,7 +325,7 @@ Partial Public Class FrmStaffPermission
         End If
     End Sub
     Private Sub TxtDays_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtDays.Leave
-        BackColorSk(sender, 1)
+        BackColorSk(sender, 0)
     End Sub
 
     Private Sub TxtDays_TextChanged(sender As Object, e As EventArgs) Handles TxtDays.TextChanged
