@@ -34,6 +34,7 @@ Partial Public Class FrmStaffShifts
         ' Node_Id is appended to the table name, and the DataSource lookup below must use the same
         ' name.
         DAP.Fill(DS, "StaffS" & Node_Id)
+        CON.Close()
 
         With MsfStaff
             .Width = 970
