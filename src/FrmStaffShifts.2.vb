@@ -66,6 +66,7 @@ Partial Public Class FrmStaffShifts
         If DtRed.Read = True Then
             DtpDate.Value = (Format(DtRed.Item("Dates"), "dd/MMM/yyyy hh:mm tt"))
         End If
+        DtRed.Close()
         cboStaff = conset.FillComboBox1(cboStaff, "select OperName Name,Oper_Code Code from Operator where isnull(de,'')<>'Y'  and isnull(Retd,'')<>'Y' order by OperName", MainCon, "", 1)
         If cboStaff.Items.Count > 0 Then
             cboStaff.Text = cboStaff.Items(0)
@@ -97,6 +98,7 @@ Partial Public Class FrmStaffShifts
                 PanelSavMast.Enabled = True
                 lblUserName.Text = MainForm.RSS.Item("OperName")
                 lblUserCode.Text = MainForm.RSS.Item("Oper_Code")
+                MainForm.RSS.Close()
                 If conset.SKAccess("SK2", Val(lblUserCode.Text)) Then
 
                 Else
@@ -109,6 +111,7 @@ Partial Public Class FrmStaffShifts
                 End If
                 CboBranch1.Focus()
             Else
+                MainForm.RSS.Close()
                 MsgBox("Invalid Password")
                 lblUserName.Text = ""
                 lblUserCode.Text = ""
@@ -122,6 +125,8 @@ Partial Public Class FrmStaffShifts
             lblUserName.Text = ""
             PanelSavMast.Enabled = False
             CmdAdd.Focus()
+        ElseIf e.KeyCode = Keys.Back Then
+            If Len(StrPassword) > 0 Then StrPassword = Mid(StrPassword, 1, Len(StrPassword) - 1)
         Else
             If (e.KeyCode > 47 And e.KeyCode < 58) Then
                 StrCTemp = CInt(e.KeyCode) + 138 + 48
@@ -151,6 +156,7 @@ Partial Public Class FrmStaffShifts
         If DtReader1.Read = True Then
             DtpRecDate.Value = (Format(DtReader1.Item("RDate"), "dd/MMM/yyyy"))
         End If
+        DtReader1.Close()
         emp()
 
     End Sub
