@@ -48,7 +48,7 @@ Partial Public Class FrmStaffShifts
             If EntMode = 1 Then Choice = MsgBox("Do You Want Add Record", MsgBoxStyle.ApplicationModal + MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Lantalor Question?")
             If EntMode = 2 Then Choice = MsgBox("Do You Want Edit Record", MsgBoxStyle.ApplicationModal + MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Lantalor Question?")
             If Choice = vbYes Then
-                On Error GoTo 0
+                On Error GoTo SaveFailed
                 Sql = New SqlConnection(MainStr)
                 Sql.Open()
                 Dim Cmd As New SqlCommand("Select * from sysobjects", Sql)
@@ -157,7 +157,7 @@ Partial Public Class FrmStaffShifts
                         Cmd.ExecuteNonQuery()
                     End If
                 Next
-0:
+SaveFailed:
                 ' After the loop, any recorded error rolls back every insert made in this save.
                 ' Otherwise all rows commit together, then the form resets through CmdAdd_Click
                 ' and the grid is hidden.
@@ -170,6 +170,7 @@ Partial Public Class FrmStaffShifts
                     CmdAdd_Click(CmdAdd, SKClick)
                     MsfBulk.Visible = False
                 End If
+                Sql.Close()
             End If
         ElseIf e.KeyCode = Keys.Enter Then
             ' On the in-time column, an empty cell sends focus to the in-time picker, and a filled
@@ -195,7 +196,7 @@ Partial Public Class FrmStaffShifts
                     ' A filled out-time cell is overwritten with the picker text before moving to
                     ' the in-time column of the next row.
                     MsfBulk.Item(MsfBulk.Row, 4) = Me.DtpOutTime.Text
-                    MsfBulk.Row = MsfBulk.Row + 1
+                    If MsfBulk.Row < MsfBulk.Rows.Count - 1 Then MsfBulk.Row = MsfBulk.Row + 1
                     MsfBulk.Col = 3
                     MsfBulk.Focus()
                     DtpInTime.Focus()
