@@ -103,10 +103,13 @@ Partial Public Class FrmWorkScheduleTran
         If CON.State Then CON.Close()
         CON.ConnectionString = conset.MainStr
         CON.Open()
+        CON.Close()
 
         Dim LstrSql As String
+        Dim LblnAllItems As Boolean = False
         MainForm.RSS = (SKDATA("select * from Operator where oper_code=" & Val(UserCode) & " and isnull(operlevel,'')='Y' ", MainCon))
         If MainForm.RSS.Read = True Then
+            LblnAllItems = True
 
             MainForm.RSS.Close()
             LstrSql = "select * from WorkTran where isnull(de,'')<>'Y' and isnull(status,'')<>'Y' order by TranDate,TranID "
@@ -118,10 +121,13 @@ Partial Public Class FrmWorkScheduleTran
         MainForm.RSS.Close()
 
         Dim LstrGrid As String
-        ' This query always limits rows to items where UserCode is the upstaff or the Person,
-        ' whatever the operlevel check found. The left join keeps items whose Person has no
+        ' Unless the operlevel check passed, this query limits rows to items where UserCode is the
+        ' upstaff or the Person. The left join keeps items whose Person has no
         ' Operator row in MAINDB; OperName is then null.
-        LstrGrid = "select OperName,W.TranDate,W.TranId,W.WorkDetail,W.DueDate,W.Branch,W.Department,W.RefNo,W.Yearcontrol,W.Person,W.Node_Id,W.ProjectCode from WorkTran W left join " & MAINDB & ".Dbo.Operator O on O.Oper_Code=W.person where isnull(W.de,'')<>'Y' and isnull(W.status,'')<>'Y' and (W.upstaff=" & UserCode & " or W.Person=" & UserCode & ") "
+        LstrGrid = "select OperName,W.TranDate,W.TranId,W.WorkDetail,W.DueDate,W.Branch,W.Department,W.RefNo,W.Yearcontrol,W.Person,W.Node_Id,W.ProjectCode from WorkTran W left join " & MAINDB & ".Dbo.Operator O on O.Oper_Code=W.person where isnull(W.de,'')<>'Y' and isnull(W.status,'')<>'Y' "
+        If Not LblnAllItems Then
+            LstrGrid = LstrGrid & " and (W.upstaff=" & UserCode & " or W.Person=" & UserCode & ") "
+        End If
         ' An empty or "ALL" selection adds no filter for that column.
         If (Trim(CboPersonR.Text) <> "") And (Trim(CboPersonR.Text) <> "ALL") Then
             ' The combo text keeps the code after the first backtick, so "Stores`12" gives InStr
