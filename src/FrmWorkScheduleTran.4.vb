@@ -69,12 +69,15 @@ B_Control:
             Firstsave = 1
 
             If sql.Connection.State <> 0 Then sql.Connection.Close()
-            ' The counters are read through MainCon from the TRANDB copy of BControl, so this read
-            ' is not part of TRANS.
+            ' The BControl row is locked inside TRANS before the counters are read, and the
+            ' counters are read as part of TRANS, so a second save waits here until the first commits.
             sql = New SqlCommand("Select * from " & conset.TRANDB & ".Dbo.BControl", conset.MainCon)
             sql.Connection.Open()
             sql.ExecuteNonQuery()
-            MainForm.RSS = sql.ExecuteReader
+            Dim lockCmd As New SqlCommand("Update Bcontrol set Lok='Y'", conset.TranCon, TRANS)
+            lockCmd.ExecuteNonQuery()
+            lockCmd.CommandText = "Select * from BControl"
+            MainForm.RSS = lockCmd.ExecuteReader
             Dim WorkTranID As Long = 0
             TranRefNo = 0
             Yearcontrol = ""
@@ -404,7 +407,7 @@ errpart:
                     ' before BeginTransaction.
                     If Firstsave = 1 Then TRANS.Rollback()
                     Err.Description = ""
-                    GoTo StartSave
+                    Resume StartSave
                 End If
                 ' If the user declines, the work is rolled back and the form is still cleared
                 ' below, so the entry is lost.
@@ -418,6 +421,9 @@ errpart:
                 ' Print.txt is overwritten on every successful save using file number 1. Each
                 ' label is padded to 12 characters, so the colons line up; for example, "RefNo"
                 ' plus 7 spaces is 12.
+                ' The record is already committed, so a failure writing Print.txt is passed over
+                ' and FileClose still runs.
+                On Error Resume Next
                 FileOpen(1, conset.SKCurDir & "\Print.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
                 PrintLine(1, "RefNo" & Space(7) & ":" & Val(TranRefNo))
                 PrintLine(1, "RecIssNo" & Space(4) & ":" & Val(WorkTranID))
