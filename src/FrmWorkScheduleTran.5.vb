@@ -84,9 +84,12 @@ Partial Public Class FrmWorkScheduleTran
     ''' when the list is empty.
     ''' </summary>
     Private Sub cboProject_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboProject.GotFocus
+        Static EmptyShown As Boolean
         If cboProject.Items.Count > 0 Then
+            EmptyShown = False
             cboProject.Text = cboProject.Items(0)
-        Else
+        ElseIf Not EmptyShown Then
+            EmptyShown = True
             MsgBox("Project Name Empty")
         End If
         SendKeys.Send("{f4}")
@@ -136,6 +139,7 @@ Partial Public Class FrmWorkScheduleTran
         Dsh = New DataSet
         ' The table name carries Node_Id, and the DataSource line must build the same name.
         Adp.Fill(Dsh, "SKWorkTran" & Node_Id)
+        CnTran.Close()
 
 
         ' This is the grid's own header style object, so the changes apply directly. Setting it to
@@ -177,7 +181,7 @@ Partial Public Class FrmWorkScheduleTran
         If e.KeyCode = Keys.Escape Then
             EntMode = 1
             DataGrid.Visible = False
-        ElseIf e.KeyCode = Keys.Enter Then
+        ElseIf e.KeyCode = Keys.Enter AndAlso DataGrid.CurrentRow IsNot Nothing Then
             ' Runs the Add handler first so the form is reset before the selected task's values
             ' are written over it.
             CmdAdd_Click(CmdAdd, E1)
@@ -293,6 +297,7 @@ Partial Public Class FrmWorkScheduleTran
                 End If
 
             Loop
+            RSS.Close()
             DataGrid.Visible = False
             ' The transaction date is part of the key used to load the task, so it is locked while
             ' editing.
