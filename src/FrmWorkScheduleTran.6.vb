@@ -28,6 +28,7 @@ Partial Public Class FrmWorkScheduleTran
                 End If
                 I = I + 1
             Loop
+            DR.Close()
         End With
         Return combo
     End Function
@@ -141,7 +142,7 @@ L1:
 
     ''' <summary>
     ''' In EntMode 1 the status box is unchecked and locked, and focus jumps to Save. In other modes
-    ''' TxtRemarks must be non-blank before the status box is enabled.
+    ''' TxtFinishedRemarks must be non-blank before the status box is enabled.
     ''' </summary>
     Private Sub TxtFinishedRemarks_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtFinishedRemarks.KeyDown
 
@@ -152,7 +153,7 @@ L1:
                 CmdSave.Enabled = True
                 CmdSave.Focus()
             Else
-                If Trim(TxtRemarks.Text) = "" Then
+                If Trim(TxtFinishedRemarks.Text) = "" Then
                     MsgBox("Please Fill Finished Remarks")
                 Else
                     chkstatus.Enabled = True
