@@ -128,17 +128,19 @@ Partial Public Class MainForm
         Me.Text = " LANVALIO SOFTWARE SERVICES 90000 00001, 90000 00002 (" & conset.TRANDB & " - " & conset.server & ")    Release   " & conset.TimeCaption & "   " & conset.UserName & " - " & Val(lblUserCode.Text) & "   [" & conset.DefaultBranchName & "]"
 
         FileOpen(1, conset.SKCurDir & "\YEAR.TXT", OpenMode.Input)
-        Dim str1 As Object, i1 As Object = 0
+        Dim str1 As Object, i1 As Object = 0, YearFr As String = Nothing, YearTo As String = Nothing
         While Not EOF(1)
             i1 = i1 + 1
             str1 = LineInput(1)
             If i1 = 1 Then
-                conset.FrDate = Mid(Trim(str1), 13)
+                YearFr = Mid(Trim(str1), 13)
             End If
-            If i1 = 2 Then conset.ToDate = Mid(Trim(str1), 13)
+            If i1 = 2 Then YearTo = Mid(Trim(str1), 13)
             If i1 = 3 Then conset.dirr = Mid(Trim(str1), 13)
         End While
         FileClose(1)
+        If YearFr IsNot Nothing Then conset.FrDate = YearFr
+        If YearTo IsNot Nothing Then conset.ToDate = YearTo
         ' The same 800 by 600 call is repeated at the end of Load. MnuExit_Click passes the
         ' DispSet size instead.
         resChanger.changeRes(800, 600)
@@ -255,6 +257,8 @@ Partial Public Class MainForm
         sda.SelectCommand.Parameters.AddWithValue("@Node_Id", Trim(conset.Node_Id))
         Dim dsdep As New DataSet
         sda.Fill(dsdep, "SKViewMaster" & conset.Node_Id)
+        con.Close()
+        con.Dispose()
         With DataProduct.ColumnHeadersDefaultCellStyle
             .Alignment = DataGridViewContentAlignment.TopLeft
             .BackColor = System.Drawing.ColorTranslator.FromOle(&H80FF80)
