@@ -21,7 +21,7 @@ Partial Public Class MainForm
                     ' A recent view reopens only if the operator still has permission for it. The
                     ' scan stops at the first match, so items after it are not checked on this
                     ' pass.
-                    If topItem.Visible = True And topItem.Tag = StrMenuName Then topItem.PerformClick() : MenuVisibleShow = True : MenuShow = MenuVisibleShow : Exit Function
+                    If topItem.Visible = True And topItem.Tag = StrMenuName Then SkDr1.Close() : topItem.PerformClick() : MenuVisibleShow = True : MenuShow = MenuVisibleShow : Exit Function
                 Else
                     ' With no permission row the item is hidden for the rest of the scan and for
                     ' later scans.
@@ -52,7 +52,7 @@ ERR1:   MsgBox(Err.Description)
                 SkDr1 = conset.SKDATA("select * from SecurityMast with (nolock) where isnull(visible,'')='Y' and ControlCode='" & submenuItem.Tag & "' and Oper_Code=" & Val(StrUserCode), MainCon)
                 If SkDr1.Read Then
                     ' Setting MenuShow makes every caller up the chain stop scanning.
-                    If submenuItem.Visible = True And submenuItem.Tag = StrMenuName Then submenuItem.PerformClick() : MenuShow = True : Exit Sub
+                    If submenuItem.Visible = True And submenuItem.Tag = StrMenuName Then SkDr1.Close() : submenuItem.PerformClick() : MenuShow = True : Exit Sub
                 Else
                     submenuItem.Visible = False
                 End If
@@ -72,6 +72,7 @@ ERR1:   MsgBox(Err.Description)
         With DataProduct
             ' StrMenuName is cleared first so a blank row cannot reopen the view picked before it.
             MenuShow = False : StrMenuName = ""
+            If .CurrentCell Is Nothing Then Exit Sub
             ' Appending "" turns a null cell into an empty string so Trim does not fail.
             StrMenuName = Trim(.Item("ViewName", .CurrentCell.RowIndex).Value & "")
             ViewCode = Val(Trim(.Item("ViewCode", .CurrentCell.RowIndex).Value & ""))
@@ -84,6 +85,7 @@ ERR1:   MsgBox(Err.Description)
         If e.KeyCode = 13 Then
             With DataProduct
                 MenuShow = False : StrMenuName = ""
+                If .CurrentCell Is Nothing Then Exit Sub
                 StrMenuName = Trim(.Item("ViewName", .CurrentCell.RowIndex).Value & "")
                 ViewCode = Val(Trim(.Item("ViewCode", .CurrentCell.RowIndex).Value & ""))
                 If Trim(StrMenuName) <> "" Then MenuVisibleShow(lblUserCode.Text)
