@@ -36,13 +36,14 @@ retry1:
                 SKPARAMCONTROL = REC.Item("PARAM")
             End If
         End If
+        REC.Close()
         Exit Function
 retryerr:
         If Trim(Err.Description) <> "" Then
             ' Answering No, or an empty error text, ends the retry loop and leaves the return
             ' value unset.
             If MsgBox(Err.Description & " Are You Retry", MsgBoxStyle.YesNo) = vbYes Then
-                GoTo retry1
+                Resume retry1
             End If
         End If
     End Function
