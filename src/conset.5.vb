@@ -191,6 +191,7 @@ Partial Module conset
                 .Items.Add(LSet(IIf(dr("MetalName") & "" = "", "", Trim(dr("MetalName"))), 100) & "`" & IIf(dr("MetalCode") & "" = "", "", dr("MetalCode")))
                 rowCount = rowCount + 1
             Loop
+            dr.Close()
         End With
         Return combo
     End Function
@@ -211,6 +212,7 @@ Partial Module conset
                 End If
                 rowCount = rowCount + 1
             Loop
+            dr.Close()
             ' The blank entry is added only when the query returned no rows at all. If every row
             ' had a NULL name, the list stays empty.
             If rowCount = 0 Then
@@ -235,6 +237,7 @@ Partial Module conset
                 .Items.Add(LSet(IIf(dr("MetalName") & "" = "", "", Trim(dr("MetalName"))), 100) & "`" & IIf(dr("MetalCode") & "" = "", "", dr("MetalCode")))
                 rowCount = rowCount + 1
             Loop
+            dr.Close()
         End With
         Return combo
     End Function
@@ -252,6 +255,7 @@ Partial Module conset
                 End If
                 rowCount = rowCount + 1
             Loop
+            dr.Close()
             If rowCount = 0 Then
                 list.Add(New BeldaVanClass("", ""))
             End If
@@ -273,6 +277,7 @@ Partial Module conset
                 .Items.Add(IIf(dr("MetalName") & "" = "", "", Trim(dr("MetalName"))) & "`" & Val(IIf(dr("MetalCode") & "" = "", "", dr("MetalCode"))))
                 rowCount = rowCount + 1
             Loop
+            dr.Close()
         End With
         Return combo
     End Function
