@@ -132,6 +132,7 @@ Partial Module conset
                 .Items.Add(LSet(IIf((Reader("Name") & "") = "", "", Trim(Reader("Name") & "")), 100) & "`" & IIf((Reader("Code") & "") = "", "", Reader("Code") & ""))
                 icount += 1
             End While
+            Reader.Close()
         End With
         Return List
     End Function
@@ -149,6 +150,7 @@ Partial Module conset
                 .Items.Add(LSet(IIf((Reader("Name") & "") = "", "", Trim(Reader("Name") & "")), 100) & "`" & IIf((Reader("Code") & "") = "", "", Reader("Code") & ""))
                 icount += 1
             End While
+            Reader.Close()
         End With
         Return List
     End Function
@@ -176,6 +178,7 @@ Partial Module conset
                 .Items.Add(LSet(IIf((Reader("Name") & "") = "", "", Trim(Reader("Name") & "")), 100) & "`" & IIf((Reader("Code") & "") = "", "", Reader("Code") & ""))
                 icount += 1
             End While
+            Reader.Close()
         End With
         Return ListView
     End Function
@@ -201,6 +204,7 @@ Partial Module conset
                 .Items.Add(IIf((Reader("Name") & "") = "", "", Trim(Reader("Name") & "")))
                 icount += 1
             End While
+            Reader.Close()
         End With
         Return ListView
     End Function
@@ -213,6 +217,7 @@ Partial Module conset
         If reader.Read = True Then
             ar = True
         End If
+        reader.Close()
         Return ar
     End Function
 
@@ -228,6 +233,7 @@ Partial Module conset
                 .Items.Add(IIf(Reader("MetalName") & "" = "", "", Trim(Reader("MetalName"))))
                 icount += 1
             End While
+            Reader.Close()
         End With
         Return combo
     End Function
@@ -241,6 +247,7 @@ Partial Module conset
                 .Items.Add(IIf(Reader("MetalName") & "" = "", "", Trim(Reader("MetalName"))))
                 icount += 1
             End While
+            Reader.Close()
         End With
         Return combo
     End Function
@@ -254,6 +261,7 @@ Partial Module conset
                 .Items.Add(IIf(Reader("MetalName") & "" = "", "", Trim(Reader("MetalName"))))
                 icount += 1
             End While
+            Reader.Close()
         End With
         Return combo
     End Function
@@ -276,6 +284,7 @@ Partial Module conset
                 End If
                 icount += 1
             End While
+            Reader.Close()
         End With
         Return combo
     End Function
@@ -289,6 +298,7 @@ Partial Module conset
                 .Items.Add(IIf(Reader("MetalName") & "" = "", "", Trim(Reader("MetalName"))))
                 icount += 1
             End While
+            Reader.Close()
         End With
         Return combo
     End Function
@@ -302,6 +312,7 @@ Partial Module conset
                 .Items.Add(IIf(Reader("MetalName") & "" = "", "", Trim(Reader("MetalName"))))
                 icount += 1
             End While
+            Reader.Close()
         End With
         Return combo
     End Function
@@ -315,8 +326,10 @@ Partial Module conset
         ' goes in as a bare number.
         Reader = SKDATA("select * from SecurityMast where controlcode='" & Replace(Trim(ControlCode), "'", "''") & "' and Oper_Code=" & Val(Oper_Code) & " and  isnull(Visible,'')='Y' and isnull(active,'')<>'N'", MainCon)
         If Reader.Read = True Then
+            Reader.Close()
             Return True
         Else
+            Reader.Close()
             Return False
         End If
     End Function
@@ -327,8 +340,10 @@ Partial Module conset
         Dim Reader As SqlDataReader
         Reader = SKDATA("select * from SecurityMast where controlcode='" & Replace(Trim(ControlCode), "'", "''") & "' and Oper_Code=" & Val(Oper_Code) & " and isnull(Access,'')='Y' and isnull(active,'')<>'N'", MainCon)
         If Reader.Read = True Then
+            Reader.Close()
             Return True
         Else
+            Reader.Close()
             Return False
         End If
     End Function
