@@ -61,6 +61,7 @@ Partial Module conset
         If Oconn.State Then Oconn.Close()
         Oconn.ConnectionString = "provider=sqloledb;server=" & server & ";database=" & STRDATA.Database & ";uid=sa;password=" & pass
         Oconn.Open()
+        Try
 
         If Rs.State Then Rs.Close()
         Rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
@@ -99,6 +100,10 @@ Partial Module conset
 
 
         Return LitStr
+        Finally
+            If Rs.State Then Rs.Close()
+            If Oconn.State Then Oconn.Close()
+        End Try
     End Function
 
     ''' <summary>
@@ -118,6 +123,7 @@ Partial Module conset
         If Oconn.State Then Oconn.Close()
         Oconn.ConnectionString = "provider=sqloledb;server=" & StrServer & ";database=" & STRDataBase & ";uid=sa;password=" & pass
         Oconn.Open()
+        Try
 
         Rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
         Rs.CursorType = ADODB.CursorTypeEnum.adOpenStatic
@@ -149,6 +155,10 @@ Partial Module conset
         If Len(LitStr) > 1 Then LitStr = Mid(LitStr, 1, Len(LitStr) - 1)
 
         Return LitStr
+        Finally
+            If Rs.State Then Rs.Close()
+            If Oconn.State Then Oconn.Close()
+        End Try
     End Function
 
 End Module
