@@ -66,17 +66,21 @@ Boot:
             End If
             BootYN = True
         End If
+        Dim YearFr As String = Nothing
+        Dim YearTo As String = Nothing
         FileOpen(1, SKCurDir & "\year.txt", OpenMode.Input, OpenAccess.Read, OpenShare.Default, Len(1))
         li = 0
         Do While Not EOF(1)
             li = li + 1
             ap = LineInput(1)
-            ' CDate throws on a malformed date. This is before On Error, so such an error goes to
-            ' the caller and does not trigger the restore at the end.
-            If li = 1 Then FrDate = CDate(Mid(Trim(ap), 13))
-            If li = 2 Then ToDate = CDate(Mid(Trim(ap), 13))
+            If li = 1 Then YearFr = Mid(Trim(ap), 13)
+            If li = 2 Then YearTo = Mid(Trim(ap), 13)
         Loop
         FileClose(1)
+        ' CDate throws on a malformed date. This is before On Error, so such an error goes to
+        ' the caller and does not trigger the restore at the end.
+        If YearFr IsNot Nothing Then FrDate = CDate(YearFr)
+        If YearTo IsNot Nothing Then ToDate = CDate(YearTo)
 
         ''SPECIAL NODE FOR ANY ON ERROR GOTO ERR
         On Error GoTo err
@@ -284,8 +288,7 @@ Boot:
                 MastStr = "data source=" & Trim(server) & ";initial catalog=Master;integrated security=SSPI;persist security info=true;workstation id=" & Trim(server) & IIf(Val(SqlTimeOut) > 0, ";Connect Timeout=" & Val(SqlTimeOut), "")
                 MainCon = New SqlClient.SqlConnection("data source=" & Trim(server) & ";initial catalog=" & MAINDB & ";integrated security=SSPI;persist security info=true;password=;workstation id=" & Trim(server) & IIf(Val(SqlTimeOut) > 0, ";Connect Timeout=" & Val(SqlTimeOut), ""))
             Else
-                ' This block has no case for "4", so PortNo "4" falls to the port branch and is
-                ' used as port 4.
+                ' In this block "4" uses integrated security, as in the block above.
                 If Trim(PortNo) = "1" Then
                     MainStr = "Data Source=" & Trim(server) & ";Initial Catalog=" & MAINDB & ";Persist Security Info=False;User ID=sa" & IIf(Val(SqlTimeOut) > 0, ";Connect Timeout=" & Val(SqlTimeOut), "")
                     HeadMainStr = "Data Source==!=" & Trim(server) & ";Initial Catalog=" & MAINDB & ";Persist Security Info=False;User ID=sa" & IIf(Val(SqlTimeOut) > 0, ";Connect Timeout=" & Val(SqlTimeOut), "")
@@ -302,6 +305,11 @@ Boot:
                     HeadMainStr = "server==!=" & Trim(server) & ";uid=sa;database=" & MAINDB & IIf(Val(SqlTimeOut) > 0, ";Connect Timeout=" & Val(SqlTimeOut), "")
                     MastStr = "server=" & Trim(server) & ";uid=sa;database=Master" & IIf(Val(SqlTimeOut) > 0, ";Connect Timeout=" & Val(SqlTimeOut), "")
                     MainCon = New SqlClient.SqlConnection("server=" & Trim(server) & ";uid=sa;database=" & MAINDB & IIf(Val(SqlTimeOut) > 0, ";Connect Timeout=" & Val(SqlTimeOut), ""))
+                ElseIf Trim(PortNo) = "4" Then
+                    MainStr = "Server=" & Trim(server) & ";Database=" & MAINDB & ";integrated security=True"
+                    HeadMainStr = "Server==!=" & Trim(server) & ";Database=" & MAINDB & ";integrated security=True"
+                    MastStr = "Server=" & Trim(server) & ";Database=Master;integrated security=True"
+                    MainCon = New SqlClient.SqlConnection("Server=" & Trim(server) & ";Database=" & MAINDB & ";integrated security=True")
                 Else
                     MainStr = "Network Library=DBMSSOCN;Data Source=" & Trim(server) & "," & PortNo & ";Initial Catalog=" & MAINDB & ";User ID=sa" & IIf(Val(SqlTimeOut) > 0, ";Connect Timeout=" & Val(SqlTimeOut), "")
                     HeadMainStr = "Network Library=DBMSSOCN;Data Source==!=" & Trim(server) & "," & PortNo & ";Initial Catalog=" & MAINDB & ";User ID=sa" & IIf(Val(SqlTimeOut) > 0, ";Connect Timeout=" & Val(SqlTimeOut), "")
@@ -345,6 +353,12 @@ Boot:
                     HeadTranStr = "server==!=" & Trim(server) & ";uid=sa;database=" & TRANDB & IIf(Val(SqlTimeOut) > 0, ";Connect Timeout=" & Val(SqlTimeOut), "")
                     TranCon = New SqlClient.SqlConnection("server=" & Trim(server) & ";uid=sa;database=" & TRANDB & IIf(Val(SqlTimeOut) > 0, ";Connect Timeout=" & Val(SqlTimeOut), ""))
                     RepTranCon = New SqlClient.SqlConnection("server=" & Trim(server) & ";uid=sa;database=" & RepTranDB & IIf(Val(SqlTimeOut) > 0, ";Connect Timeout=" & Val(SqlTimeOut), ""))
+                ElseIf Trim(PortNo) = "4" Then
+                    TranStr = "Server=" & Trim(server) & ";Database=" & TRANDB & ";integrated security=True"
+                    RepTranStr = "Server=" & Trim(server) & ";Database=" & RepTranDB & ";integrated security=True"
+                    HeadTranStr = "Server==!=" & Trim(server) & ";Database=" & TRANDB & ";integrated security=True"
+                    TranCon = New SqlClient.SqlConnection("Server=" & Trim(server) & ";Database=" & TRANDB & ";integrated security=True")
+                    RepTranCon = New SqlClient.SqlConnection("Server=" & Trim(server) & ";Database=" & RepTranDB & ";integrated security=True")
 
                 Else
                     TranStr = "Network Library=DBMSSOCN;Data Source=" & Trim(server) & "," & PortNo & ";Initial Catalog=" & TRANDB & ";User ID=sa" & IIf(Val(SqlTimeOut) > 0, ";Connect Timeout=" & Val(SqlTimeOut), "")
@@ -380,6 +394,10 @@ Boot:
                     BackStr = "server=" & Trim(server) & ";uid=sa;database=" & BACKDB & IIf(Val(SqlTimeOut) > 0, ";Connect Timeout=" & Val(SqlTimeOut), "")
                     HeadBackStr = "server==!=" & Trim(server) & ";uid=sa;database=" & BACKDB & IIf(Val(SqlTimeOut) > 0, ";Connect Timeout=" & Val(SqlTimeOut), "")
                     BackCon = New SqlClient.SqlConnection("server=" & Trim(server) & ";uid=sa;database=" & BACKDB & IIf(Val(SqlTimeOut) > 0, ";Connect Timeout=" & Val(SqlTimeOut), ""))
+                ElseIf Trim(PortNo) = "4" Then
+                    BackStr = "Server=" & Trim(server) & ";Database=" & BACKDB & ";integrated security=True"
+                    HeadBackStr = "Server==!=" & Trim(server) & ";Database=" & BACKDB & ";integrated security=True"
+                    BackCon = New SqlClient.SqlConnection("Server=" & Trim(server) & ";Database=" & BACKDB & ";integrated security=True")
 
                 Else
                     BackStr = "Network Library=DBMSSOCN;Data Source=" & Trim(server) & "," & PortNo & ";Initial Catalog=" & BACKDB & ";User ID=sa" & IIf(Val(SqlTimeOut) > 0, ";Connect Timeout=" & Val(SqlTimeOut), "")
