@@ -90,6 +90,7 @@ Partial Public Class frmCustomerForm
 
             ' LSet pads each label to 100 characters before the backtick, so "CASH" becomes CASH,
             ' 96 spaces, then "`1".
+            .Items.Clear()
             .Items.Add(LSet("0", 100) & "`" & 0)
             .Items.Add(LSet("CASH", 100) & "`" & 1)
             .Items.Add(LSet("CREDIT", 100) & "`" & 2)
@@ -153,6 +154,7 @@ Partial Public Class frmCustomerForm
             StrColumn = StrColumn & "de='Y'"
             ' Any failure from here jumps to L0 and is told apart from success only by
             ' Err.Description.
+            TRANS = Nothing
             On Error GoTo L0
             ' An open reader on the shared connection would block ExecuteNonQuery, so it is closed
             ' before the transaction starts.
@@ -168,7 +170,7 @@ Partial Public Class frmCustomerForm
 L0:
             If Trim(Err.Description) <> "" Then
                 MsgBox(Err.Description)
-                TRANS.Rollback()
+                If TRANS IsNot Nothing Then TRANS.Rollback()
                 Exit Sub
             Else
                 TRANS.Commit()
