@@ -109,7 +109,7 @@ Partial Public Class frmCustomerForm
             .Items(.Items.Count - 1).SubItems.Add(3).Text = UCase(Trim(CboBloodGroup.Text))
             .Items(.Items.Count - 1).SubItems.Add(4).Text = UCase(Trim(CboOccupation.Text))
             If Trim(DtpWeddingDate.Text) <> "-  -" Then
-                If SKDate(DtpWeddingDate.Text) = True Then .Items(.Items.Count - 1).SubItems.Add(5).Text = chkdate.ToString("dd/MMM/yyyy")
+                If SKDate(DtpWeddingDate.Text) = True Then .Items(.Items.Count - 1).SubItems.Add(5).Text = chkdate.ToString("dd/MMM/yyyy") Else .Items(.Items.Count - 1).SubItems.Add(5).Text = ""
             Else
                 .Items(.Items.Count - 1).SubItems.Add(5).Text = ""
             End If
