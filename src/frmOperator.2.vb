@@ -97,7 +97,9 @@ Partial Public Class frmOperator
             If MainForm.StrSql.Connection.State Then MainForm.StrSql.Connection.Close()
             MainForm.StrSql.Connection.Open()
             MainForm.RSS = MainForm.StrSql.ExecuteReader
-            If MainForm.RSS.Read Then
+            Dim found As Boolean = MainForm.RSS.Read
+            MainForm.RSS.Close()
+            If found Then
                 MsgBox("Password is Too Weak")
                 Me.TxtOper_Pass.Text = ""
                 Me.TxtOper_Pass.Focus()
@@ -106,6 +108,10 @@ Partial Public Class frmOperator
 
             DtpBirthDate.Focus()
         Else
+            If e.KeyCode = Keys.Back Then
+                If Len(b) > 0 Then b = b.Substring(0, b.Length - 1)
+                Exit Sub
+            End If
             If e.KeyCode > 47 And e.KeyCode < 58 Then 'this for numbers
                 a = CStr(e.KeyCode + 138 + 48)
             Else
@@ -140,6 +146,7 @@ Partial Public Class frmOperator
 
     Private Sub TxtUser_Pass_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtUser_Pass.Enter
         BackColorSk(sender, 1)
+        b = "" : TxtUser_Pass.Text = ""
     End Sub
 
     Private Sub TxtUser_Pass_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtUser_Pass.KeyDown
@@ -150,6 +157,8 @@ Partial Public Class frmOperator
             b = Nothing
 
 
+        ElseIf e.KeyCode = Keys.Back Then
+            If Len(b) > 0 Then b = b.Substring(0, b.Length - 1)
         Else
             If e.KeyCode > 47 And e.KeyCode < 58 Then 'this for numbers
                 a = CStr(e.KeyCode + 138 + 48)
