@@ -253,6 +253,7 @@ Partial Public Class frmOperator
         da = New SqlClient.SqlDataAdapter("Select * from branch Order by BranchCode", MyConnect)
         cb = New SqlClient.SqlCommandBuilder(da)
         da.Fill(DtBranchTemp)
+        MyConnect.Close()
         R = 0
         While R <= DtBranchTemp.Rows.Count - 1
             ' Each nonzero branch code adds a "BRn=''," set clause, e.g. branches 1 and 3 give
@@ -349,11 +350,13 @@ Errhand:
             ' to Commit.
             If Trim(Err.Description) <> "" Then
                 MsgBox(Err.Description)
-                DaConnect.Rollback()
+                If Not DaConnect Is Nothing Then DaConnect.Rollback()
+                If Not DaCon Is Nothing Then DaCon.Close()
                 Exit Sub
             End If
 done:
             DaConnect.Commit()
+            DaCon.Close()
             MsgBox("Saved", MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "S.Solsatro")
         End If
     End Sub
@@ -424,6 +427,7 @@ done:
         Dim ds1 As New DataSet
         ' The table name carries Node_Id, and the same name is used to read it back below.
         da.Fill(ds1, "SKOPRREP" & Node_Id)
+        MyConnect.Close()
         With Msf
             ' Clearing the source first makes the grid rebuild its columns from the new table.
             .DataSource = Nothing
