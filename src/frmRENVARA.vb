@@ -197,6 +197,7 @@ Public Class frmRENVARA
         End If
         Exit Sub
 ee:
+        If e.KeyCode = Keys.Enter Then MsgBox(Err.Description)
     End Sub
     Private Sub txtpassword_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtpassword.Leave
         txtpassword.BackColor = Color.White
@@ -361,7 +362,7 @@ ee:
             End If
         End If
         If KeyAscii = 13 Then
-            If Not IsNothing(Trim(cbouser.Text)) Then
+            If Trim(cbouser.Text) <> "" Then
                 txtpassword.Text = Nothing
                 txtpassword.Focus()
             Else
@@ -558,6 +559,7 @@ ee:
     Private Sub cmdyearselect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdyearselect.Click
         Dim YearList As ListView
         YearList = LSTYEAR
+        If LSTYEAR.SelectedItems.Count = 0 Then Exit Sub
         FrDate = Trim(LSTYEAR.SelectedItems(0).SubItems(1).Text)
         ToDate = Trim(LSTYEAR.SelectedItems(0).SubItems(2).Text)
         Dim LIN As String, LNFROM As Double, SETUPFILE As String
@@ -640,6 +642,7 @@ ee:
     End Sub
 
     Private Sub cmdlogin_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles cmdlogin.KeyDown
+        If e.KeyCode <> Keys.F1 Then Exit Sub
         cmdlogin_Click(cmdlogin, e)
         If Val(UserCode) = 0 Then
             Exit Sub
@@ -735,15 +738,20 @@ aa:
                     If RSs.IsClosed = False Then RSs.Close()
                 End If
                 Err.Description = ""
+                If Mysql IsNot Nothing Then Mysql.Close()
+                If MySqlT IsNot Nothing Then MySqlT.Close()
+                On Error GoTo -1
                 GoTo NB
             Else
-                TRANS.Rollback()
-                If RSs.IsClosed = False Then RSs.Close()
+                If lnjo4 = 1 Then TRANS.Rollback()
+                If RSs IsNot Nothing AndAlso RSs.IsClosed = False Then RSs.Close()
                 Err.Description = ""
             End If
         End If
 
-        If RSs.IsClosed = False Then RSs.Close()
+        If Mysql IsNot Nothing Then Mysql.Close()
+        If MySqlT IsNot Nothing Then MySqlT.Close()
+        If RSs IsNot Nothing AndAlso RSs.IsClosed = False Then RSs.Close()
     End Sub
 
     Private Sub ScanSubItems(ByVal menuItem As System.Windows.Forms.MenuItem)
@@ -867,6 +875,7 @@ ScanMenuItemError:
         End If
         Exit Sub
 ee:
+        If e.KeyCode = Keys.Enter Then MsgBox(Err.Description)
     End Sub
 
     Private Sub txtpassword1_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtpassword1.Leave
@@ -915,6 +924,7 @@ ee:
 
 
     Private Sub cmdexit_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles cmdexit.KeyDown
+        If e.KeyCode <> Keys.F2 Then Exit Sub
         cmdlogin_Click(cmdlogin, e)
 
         If Val(UserCode) = 0 Then
