@@ -108,9 +108,8 @@ Partial Public Class frmSalary
 
         Mycmd = New SqlCommand(comp, conset.MainCon)
         Mycmd.Parameters.AddWithValue("@yearcontrol", Trim(yearcontrol))
-        ' The date is sent as text in "dd/MMM/yyyy", so the month name follows the current
-        ' culture.
-        Mycmd.Parameters.AddWithValue("@fromdate", FromDate.ToString("dd/MMM/yyyy"))
+        ' The date is sent as a Date value, so it does not depend on the current culture.
+        Mycmd.Parameters.AddWithValue("@fromdate", FromDate)
         ' Calling Open on a connection that is already open throws, so it is closed first.
         If Not Mycmd.Connection.State = ConnectionState.Closed Then
             Mycmd.Connection.Close()
@@ -453,6 +452,7 @@ Partial Public Class frmSalary
                     comp = tmp(0) & Space(2) & tmp(1) & Space(2) & tmp(2)
                     PrintLine(1, comp)
                 Loop
+                rsout.Close()
             End If
             ' The balance is CrBal plus Credit and keeps its sign. For example, -1200 plus 500
             ' prints "Debit Bal" -700.00. A zero balance prints nothing.
@@ -468,6 +468,7 @@ Partial Public Class frmSalary
                 PrintLine(1, comp)
             End If
         End If
+        orig_Dset.Close()
         PrintLine(1, " ")
         PrintLine(1, " ")
         PrintLine(1, ".")
