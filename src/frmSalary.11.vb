@@ -111,8 +111,8 @@ Partial Public Class frmSalary
 
         izcmd = New SqlCommand(xopername, conset.MainCon)
         izcmd.Parameters.AddWithValue("@yearcontrol", Trim(yearcontrol))
-        ' fromdate is sent as "dd/MMM/yyyy" text, which the server converts.
-        izcmd.Parameters.AddWithValue("@fromdate", xfromdate.ToString("dd/MMM/yyyy"))
+        ' fromdate is sent as a Date value, so it does not depend on the current culture.
+        izcmd.Parameters.AddWithValue("@fromdate", xfromdate)
 
         ' MainCon is closed if open, then opened again, so the reader below always starts on a
         ' freshly opened connection.
@@ -389,14 +389,15 @@ Partial Public Class frmSalary
             End If
 
             ' Outstanding bills print only when CREDIT is nonzero. The query reads its keys from
-            ' the current SalaryTran row before ds is replaced, and it runs on TranCon while this
-            ' reader still holds MainCon. Single quotes in text keys are doubled, and RDate is
-            ' compared as "dd/MMM/yyyy" text.
+            ' the current SalaryTran row, closes that reader, and then runs on TranCon. Single
+            ' quotes in text keys are doubled, and RDate is compared as "dd/MMM/yyyy" text.
             If Val(Trim(ds("credit") & "")) <> 0 Then
                 PrintLine(1, "")
-                ds = conset.SKDATA("Select * from Outstanding where isnull(de,'')<>'Y' and Refno=" & Val(Trim(ds("refno") & "")) & " and recissno=" & Val(Trim(ds("recissno") & "")) &
+                xopername = "Select * from Outstanding where isnull(de,'')<>'Y' and Refno=" & Val(Trim(ds("refno") & "")) & " and recissno=" & Val(Trim(ds("recissno") & "")) &
             " and branch=" & Val(Trim(ds("branch") & "")) & " and cashcountercode='" & Replace(Trim(ds("cashcountercode") & ""), "'", "''") & "' and node_id='" & Replace(Trim(ds("node_id") & ""), "'", "''") & "'" &
-            " and yearcontrol='" & Replace(Trim(ds("yearcontrol") & ""), "'", "''") & "' and RDate='" & Format(ds("RDate"), "dd/MMM/yyyy") & "'", conset.TranCon)
+            " and yearcontrol='" & Replace(Trim(ds("yearcontrol") & ""), "'", "''") & "' and RDate='" & Format(ds("RDate"), "dd/MMM/yyyy") & "'"
+                ds.Close()
+                ds = conset.SKDATA(xopername, conset.TranCon)
                 While ds.Read = True
                     xopername = Format(ds("Billdate"), "dd/MMM/yy") : strArray(0) = LSet(xopername, 10)
                     xopername = IIf(ds("Amount") & "" = "", "", ds("Amount"))
