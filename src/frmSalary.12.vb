@@ -380,7 +380,7 @@ Partial Public Class frmSalary
                 ' InStr gives 5, so Mid starts at 6 and Val reads 12. With no backtick, InStr
                 ' gives 0 and the whole text goes to Val. A text that starts with letters then
                 ' gives 0, and comparing 0 with Nothing counts as invalid.
-                If Val(Trim(Mid(CboCashAc.Text, InStr(Trim(CboCashAc.Text), "`") + 1))) = Nothing Then
+                If Val(Trim(Mid(Trim(CboCashAc.Text), InStr(Trim(CboCashAc.Text), "`") + 1))) = Nothing Then
                     MsgBox("Invalid A/C")
                     ' Leaving here keeps SAVE from running when the code is zero or can't be read
                     ' as a number.
