@@ -217,6 +217,8 @@ Partial Public Class frmSalary
                 End If
                 R = R + 1
             Loop
+            MainForm.RSS.Close()
+            MainForm.StrSql.Connection.Close()
             ' The list was already cleared, so an unknown code leaves it empty as well as showing
             ' this message.
             If R = 0 Then MsgBox("Party Name Invalid")
