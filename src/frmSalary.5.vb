@@ -62,16 +62,15 @@ Partial Public Class frmSalary
         End If
         If AddMsgAns = vbYes Then
             CmdSave.Enabled = False
-            ' From here until the transaction starts, a runtime error jumps to ERR1, which offers
-            ' to retry from L5.
+            ' From here a runtime error jumps to ERR1, which offers to retry from L5.
             On Error GoTo ERR1
 
 
             Dim BcontrolCmd As New SqlCommand("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
 
 L5:              'Control Table Record Lock Condition
-            ' i counts lock polls. It stays 0 until the transaction opens, and ERR1 reads it to
-            ' decide whether there is anything to roll back.
+            ' i counts lock polls. ERR1 checks whether TRANS is still open to decide whether
+            ' there is anything to roll back.
             i = 0
 
             Dim creditcode, salarycode As Double
@@ -82,26 +81,27 @@ L5:              'Control Table Record Lock Condition
             If Rst.Read Then
                 If Not IsDBNull(Rst.Item("paramlong")) Then cashcode = Rst.Item("ParamLong")
             End If
-            If Val(cashcode) = 0 Then MsgBox("Please Fill ParamControl Set CASH Account Code", MsgBoxStyle.ApplicationModal) : Exit Sub
+            If Val(cashcode) = 0 Then MsgBox("Please Fill ParamControl Set CASH Account Code", MsgBoxStyle.ApplicationModal) : CmdSave.Enabled = True : Exit Sub
 
             ' Amt holds an account code here, not an amount. It is the CASHCODE parameter by
             ' default, or the code picked in CboCashAc.
             Amt = cashcode
             If Trim(CboCashAc.Text) <> "" Then
-                If Val(Trim(Mid(CboCashAc.Text, InStr(Trim(CboCashAc.Text), "`") + 1))) = 0 Then
+                If Val(Trim(Mid(Trim(CboCashAc.Text), InStr(Trim(CboCashAc.Text), "`") + 1))) = 0 Then
                     MsgBox("Invalid A/C", MsgBoxStyle.ApplicationModal)
+                    CmdSave.Enabled = True
                     Exit Sub
                 End If
-                Amt = Val(Trim(Mid(CboCashAc.Text, InStr(Trim(CboCashAc.Text), "`") + 1)))
+                Amt = Val(Trim(Mid(Trim(CboCashAc.Text), InStr(Trim(CboCashAc.Text), "`") + 1)))
             End If
-            If Val(Amt) = 0 Then MsgBox("Please Fill ParamControl Set CASH Account Code", MsgBoxStyle.ApplicationModal) : Exit Sub
+            If Val(Amt) = 0 Then MsgBox("Please Fill ParamControl Set CASH Account Code", MsgBoxStyle.ApplicationModal) : CmdSave.Enabled = True : Exit Sub
             Rst = SKDATA("select * from paramcontrol where paramcode='CREDITCODE'", MainCon)
 
 
             If Rst.Read Then
                 If Not IsDBNull(Rst.Item("paramlong")) Then creditcode = Rst.Item("ParamLong")
             End If
-            If Val(creditcode) = 0 Then MsgBox("Please Fill ParamControl Set CREDIT Account Code", MsgBoxStyle.ApplicationModal) : Exit Sub
+            If Val(creditcode) = 0 Then MsgBox("Please Fill ParamControl Set CREDIT Account Code", MsgBoxStyle.ApplicationModal) : CmdSave.Enabled = True : Exit Sub
 
             salarycode = 0
 
@@ -109,7 +109,7 @@ L5:              'Control Table Record Lock Condition
             If Rst.Read Then
                 If Not IsDBNull(Rst.Item("paramlong")) Then salarycode = Rst.Item("ParamLong")
             End If
-            If Val(salarycode) = 0 Then MsgBox("Please Fill ParamControl Set SALARYCODE Account Code", MsgBoxStyle.ApplicationModal) : Exit Sub
+            If Val(salarycode) = 0 Then MsgBox("Please Fill ParamControl Set SALARYCODE Account Code", MsgBoxStyle.ApplicationModal) : CmdSave.Enabled = True : Exit Sub
 
             ' A BControl row whose Lok is not 'Y' means no other save holds the numbers. Up to
             ' 1000 empty reads are tried before asking the user. Yes restarts at L5, which also
@@ -132,22 +132,23 @@ L5:              'Control Table Record Lock Condition
                             GoTo L5
                         Else
                             MsgBox("Sorry this Record Not Save", MsgBoxStyle.ApplicationModal)
+                            CmdSave.Enabled = True
                             Exit Sub
                         End If
                     End If
                 End If
             Loop
 
-            ' From here i = 1 tells ERR1 that TRANS is open.
+            ' From here TRANS is open, and ERR1 rolls it back.
             TRANS = TranCon.BeginTransaction
             i = 1
-            'exit from the error handle if lock error raise
-            On Error GoTo 0
-            ' State is nonzero unless the connection is closed, so MainCon is closed and reopened
-            ' before BControl is read again for the numbers.
-            If BcontrolCmd.Connection.State Then BcontrolCmd.Connection.Close()
-            BcontrolCmd = New SqlCommand("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
-            BcontrolCmd.Connection.Open()
+            'errors after the transaction opens also go to the error handler
+            On Error GoTo ERR1
+            ' State is nonzero unless the connection is closed, so MainCon is closed and reopened,
+            ' and BControl is read again for the numbers inside TRANS.
+            If MainCon.State Then MainCon.Close()
+            BcontrolCmd = New SqlCommand("Select * from " & TRANDB & ".Dbo.BControl with (updlock)", TranCon, TRANS)
+            MainCon.Open()
 
             BcontrolCmd.ExecuteNonQuery()
             MainForm.RSS = BcontrolCmd.ExecuteReader
@@ -322,7 +323,7 @@ L5:              'Control Table Record Lock Condition
             ' When no project is picked, Val("") gives 0.
             StrInsert = StrInsert & Val(Trim(Mid(cboProject.Text, InStr(Trim(cboProject.Text), "`") + 1))) & ""
 
-            BcontrolCmd.CommandText = "insert into SalaryTran(" & StrColumn & ") values (" & StrInsert & ")"
+            BcontrolCmd.CommandText = "insert into " & MainCon.Database & "..SalaryTran(" & StrColumn & ") values (" & StrInsert & ")"
             BcontrolCmd.ExecuteNonQuery()
             '****************************************************
             'Insert for Collection
@@ -715,18 +716,19 @@ L5:              'Control Table Record Lock Condition
             GoTo L4
 ERR1:
             ' Yes rolls back when the transaction was open and retries the whole save from L5. No
-            ' rolls back and leaves.
+            ' rolls back in the same way and leaves.
             If Trim(Err.Description) <> "" Then
                 If MsgBox(Err.Description & "Are You Continue", MsgBoxStyle.YesNo) = vbYes Then
                     Err.Description = ""
-                    If i = 1 Then
+                    If TRANS IsNot Nothing AndAlso TRANS.Connection IsNot Nothing Then
                         TRANS.Rollback()
                     End If
                     Err.Description = ""
                     GoTo L5
                 Else
                     Err.Description = ""
-                    TRANS.Rollback()
+                    If TRANS IsNot Nothing AndAlso TRANS.Connection IsNot Nothing Then TRANS.Rollback()
+                    CmdSave.Enabled = True
                     Exit Sub
                 End If
             End If
