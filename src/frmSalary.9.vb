@@ -16,6 +16,7 @@ Partial Public Class frmSalary
                 ' Appending "" turns a null into an empty string, so Val gives 0.
                 TotDays = Val(Rsndays("nodays") & "")
             End If
+            Rsndays.Close()
 
             ' Zero days, as when no row is read on the first run, falls back to a 30-day month.
             If Val(TotDays) = 0 Then
@@ -61,15 +62,18 @@ Partial Public Class frmSalary
                 ' File number 1 is opened for output, so each D press overwrites the previous
                 ' record.
                 FileOpen(1, SKCurDir & "\SupSalPrint.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
+                Try
                 PrintLine(1, "RefNo" & Space(7) & ":" & Val(.Item("RefNo", .CurrentRow.Index).Value)) 'heading
                 PrintLine(1, "CusCode" & Space(4) & ":" & Val(.Item("CusCode", .CurrentRow.Index).Value)) 'heading
                 PrintLine(1, "Oper_Code" & Space(4) & ":" & Val(Trim(.Item("Oper_Code", .CurrentRow.Index).Value))) 'heading
                 PrintLine(1, "YearControl" & Space(1) & ":" & Trim(.Item("YearControl", .CurrentRow.Index).Value)) 'heading
                 PrintLine(1, "BillDate" & Space(4) & ":" & Format(.Item("FromDate", .CurrentRow.Index).Value, "dd/MMM/yyyy")) 'heading
                 PrintLine(1, "TranDate" & Space(4) & ":" & Format(.Item("RDate", .CurrentRow.Index).Value, "dd/MMM/yyyy")) 'heading
-                ' The file is closed before the prompt so its contents are complete on disk before
-                ' SalPrint can run.
-                FileClose(1)
+                Finally
+                    ' The file is closed before the prompt so its contents are complete on disk before
+                    ' SalPrint can run.
+                    FileClose(1)
+                End Try
                 ' MsgReturn is preset to "No", so printing runs only when the dialog sets it to
                 ' "Yes".
                 MsgReturn = "No"
