@@ -15,7 +15,7 @@ Partial Public Class frmSalaryMaster
                 ' Takes the text after the first backtick, or the whole text when there is none,
                 ' and reads its leading number. For example, "Night`3" gives 3 and passes, while
                 ' "Night" gives 0 and is rejected.
-                If Val(Trim(Mid(CboShift.Text, InStr(Trim(CboShift.Text), "`") + 1))) = 0 Then
+                If Val(Trim(Mid(Trim(CboShift.Text), InStr(Trim(CboShift.Text), "`") + 1))) = 0 Then
                     MsgBox("Invalid Shifts")
                     Exit Sub
                 End If
