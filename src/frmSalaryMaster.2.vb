@@ -167,6 +167,7 @@ Partial Public Class frmSalaryMaster
                 If Trim(Temp) <> "" Then LI.Items.Add(Trim(Temp))
                 R = R + 1
             Loop
+            MainForm.RSS.Close()
             ' Zero rows means no customer has that code. The list stays cleared and the user is
             ' warned.
             If R = 0 Then
