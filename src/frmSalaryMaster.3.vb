@@ -48,6 +48,7 @@ Partial Public Class frmSalaryMaster
                         X1 = "" : X1 = IIf(MainForm.RSS("TinNo") & "" = "", "", MainForm.RSS("TinNo")) : If Trim(X1) <> "" Then .Items.Add(Trim(X1))
                         R = R + 1
                     End While
+                    MainForm.RSS.Close()
                     ' R counts matched rows. Zero means no customer has this code, so Save is
                     ' never reached.
                     If R = 0 Then
