@@ -27,6 +27,7 @@ Partial Public Class frmSalaryMaster
         CmdGrid = New SqlClient.SqlDataAdapter("select (select OperName from Operator where Oper_Code=S.Oper_Code) StaffName,* from SalaryMaster S where isnull(de,'')<>'Y' Order By StaffName ", SqlConn)
         ds = New DataSet()
         CmdGrid.Fill(ds, "SalaryMaster" & Node_Id)
+        SqlConn.Close()
 
         ' This edits the grid's header style object in place. Setting mystyle to Nothing
         ' afterwards only drops the local reference and does not undo the changes.
@@ -289,7 +290,7 @@ Partial Public Class frmSalaryMaster
                             End If
 
                         Else
-                            CmbParty.Text = ""
+                            If CmbParty.Items.Count > 0 Then CmbParty.Text = CmbParty.Items(0)
                             ' Appending "" makes a DBNull column show as an empty box instead of
                             ' raising an error.
                             TxtBasic.Text = Trim(MainForm.RSS("Basic") & "")
