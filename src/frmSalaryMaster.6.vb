@@ -64,7 +64,12 @@ Partial Public Class frmSalaryMaster
         MainForm.StrSql.Connection.Open()
         MainForm.StrSql.ExecuteNonQuery()
         MainForm.RSS = MainForm.StrSql.ExecuteReader
-        If Not MainForm.RSS.Read Then cboStaff.Focus() : Exit Sub
+        If Not MainForm.RSS.Read Then
+            For Each txt As Control In New Control() {TxtBasic, TxtBank, TxtPF, TxtESI, TxtEmployerESI, TxtEmployerPF, TxtDA, TxtHRA, TxtBCL, TxtBEL, TxtBML, TxtBSL, TxtConveyance, TxtOthDeductions, TxtOthers, TxtTotal, TxtBalance}
+                txt.Text = ""
+            Next
+            cboStaff.Focus() : Exit Sub
+        End If
 
         ' The party is cleared here and filled again from the salary row's CusCode further down,
         ' so the salary record's party replaces the one taken from Operator.
@@ -349,6 +354,7 @@ Partial Public Class frmSalaryMaster
         ElseIf e.KeyCode = Keys.Delete Then
             ' The delete is a soft delete. The row stays with De='Y', and the employee loader
             ' skips it from then on.
+            If DataGrid.CurrentCell Is Nothing Then Exit Sub
             If SKCREATE("Update SalaryMaster set De='Y' where Rno=" & Val(DataGrid.Item("Rno", DataGrid.CurrentCell.RowIndex).Value & "") & "", MainCon) Then
                 MsgBox("Delete Sucees")
             Else
