@@ -214,11 +214,15 @@ Partial Public Class frmSalaryMaster
             SqlStr = SqlStr & "  order by BranchName,Department,Designation,MF,StaffName "
         End If
         SqlCon.ConnectionString = BackStr
-        SqlCon.Open()
-        SqlDA = New SqlDataAdapter(SqlStr, SqlCon)
-        SqlDA.SelectCommand.Parameters.AddWithValue("@RepDate", Trim(RepDate))
-        DS = New DataSet
-        SqlDA.Fill(DS, "SKSALREP" & Node_Id)
+        Try
+            SqlCon.Open()
+            SqlDA = New SqlDataAdapter(SqlStr, SqlCon)
+            SqlDA.SelectCommand.Parameters.AddWithValue("@RepDate", Trim(RepDate))
+            DS = New DataSet
+            SqlDA.Fill(DS, "SKSALREP" & Node_Id)
+        Finally
+            SqlCon.Dispose()
+        End Try
         ' These indices follow the column order of the first SELECT, shifted by one for the grid's
         ' fixed column 0. Columns 10 to 12 hide UpDated, UpTime and Oper_Code, so reordering that
         ' SELECT breaks these settings.
