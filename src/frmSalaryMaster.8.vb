@@ -34,7 +34,6 @@ Partial Public Class frmSalaryMaster
         Loop
         StrFrom = Trim(MsgReturn)
         A = 0
-        On Error GoTo 0
         Dim Sqlca As New SqlConnection(MainStr)
         Sqlca.Open()
         Dim TRAN As SqlTransaction
@@ -47,6 +46,7 @@ Partial Public Class frmSalaryMaster
         TRAN = Sqlca.BeginTransaction
         CMD.Transaction = TRAN
         With Msf
+            On Error GoTo ERRGET
             Dim i As Integer, J As Integer
             Dim SK As SqlDataReader
             Dim StrSql As String
@@ -166,7 +166,7 @@ Partial Public Class frmSalaryMaster
             Next
 
 
-0:
+ERRGET:
             ' Any recorded error rolls back every employee's changes. Otherwise all of them commit
             ' at once.
             If Not Trim(Err.Description) = "" Then
@@ -177,5 +177,6 @@ Partial Public Class frmSalaryMaster
                 MsgBox("Salary Master SAVED ", MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "J.Doe")
             End If
         End With
+        Sqlca.Close()
     End Sub
 End Class
