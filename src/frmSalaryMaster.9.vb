@@ -76,7 +76,7 @@ Partial Public Class frmSalaryMaster
                         StrColumn &= "BankAmt," : StrInsert &= Format(Val(VBANKAMT), "0.0") & ","
                         StrColumn &= "DA," : StrInsert &= Format(Val(DRSAL("DA") & ""), "0.00") & ","
                         StrColumn &= "HRA," : StrInsert &= Format(Val(DRSAL("HRA") & ""), "0.00") & ","
-                        StrColumn &= "PFDEDUCT," : StrInsert &= Format(Val(DRSAL("PFDEDUCT")), "0.00") & ","
+                        StrColumn &= "PFDEDUCT," : StrInsert &= Format(Val(DRSAL("PFDEDUCT") & ""), "0.00") & ","
                         StrColumn &= "ESIDEDUCT," : StrInsert &= Format(Val(DRSAL("ESIDEDUCT") & ""), "0.00") & ","
                         StrColumn &= "OTHERDUDUCT," : StrInsert &= Format(Val(DRSAL("OTHERDUDUCT") & ""), "0.00") & ","
                         StrColumn &= "PF," : StrInsert &= Format(Val(DRSAL("PF") & ""), "0.00") & ","
@@ -119,7 +119,12 @@ Partial Public Class frmSalaryMaster
 ERRGET:
             ' A non-empty error text rolls back every row written in this run. Otherwise all rows
             ' are committed together.
-            If Trim(Err.Description) <> "" Then MsgBox(Err.Description) : TR.Rollback() Else TR.Commit() : MsgBox("Salary Master SAVED ", MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "R.Prakash")
+            If Trim(Err.Description) <> "" Then
+                MsgBox(Err.Description) : If TR IsNot Nothing Then TR.Rollback()
+            Else
+                TR.Commit() : MsgBox("Salary Master SAVED ", MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "R.Prakash")
+            End If
+            If CONN IsNot Nothing Then CONN.Close()
     End Sub
 #End Region
 
@@ -166,7 +171,7 @@ ERRGET:
             StrSql = StrSql & "  order by StaffName,Oper_Code,FromDate,UpDated,UpTime"
             Con.ConnectionString = MainStr : Con.Open()
             Dim Da As SqlDataAdapter, Ds As DataSet
-            Da = New SqlDataAdapter(StrSql, Con) : Ds = New DataSet : Da.Fill(Ds, "SKSALREP1" & Node_Id)
+            Da = New SqlDataAdapter(StrSql, Con) : Ds = New DataSet : Da.Fill(Ds, "SKSALREP1" & Node_Id) : Con.Close()
             With MsfSalView
                 .Width = 996 : .Height = 550
                 .Visible = True
