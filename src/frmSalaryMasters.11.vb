@@ -127,6 +127,7 @@ Partial Public Class FrmSalaryMasters
             Grid(Grid.Row, 5) = Trim(RsTmp.Item("CrDr") & "")
             Grid(Grid.Row, 6) = "SAL." & Format(DtpToDate.Value, "MMM") & "'" & Format(DtpToDate.Value, "yyyy")
         Loop
+        RsTmp.Close()
         Grid.Refresh()
 
         Style = Nothing
