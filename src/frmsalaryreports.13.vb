@@ -1132,6 +1132,17 @@ Line3:
             If TotalRecord = 0 Then
                 e.HasMorePages = False
             End If
+            pn.Dispose()
+            If Not aFont Is Nothing Then aFont.Dispose()
+            If Not aFont1 Is Nothing Then aFont1.Dispose()
+            If Not aFont2 Is Nothing Then aFont2.Dispose()
+            If Not aFont3 Is Nothing Then aFont3.Dispose()
+            If Not aFont4 Is Nothing Then aFont4.Dispose()
+            If Not aFont5 Is Nothing Then aFont5.Dispose()
+            If Not aFont6 Is Nothing Then aFont6.Dispose()
+            If Not aFont7 Is Nothing Then aFont7.Dispose()
+            If Not aFont8 Is Nothing Then aFont8.Dispose()
+            If Not aFont9 Is Nothing Then aFont9.Dispose()
         End With
     End Sub
 End Class
