@@ -18,7 +18,7 @@ Partial Friend Class reportform
         Dim j As Integer = 0
         X1 = Val(SKPARAMCONTROL("GREETINGSDATETOP", "ParamLong"))
         Y1 = Val(SKPARAMCONTROL("GREETINGSDATELEFT", "ParamLong"))
-        SKPrintDialog.ShowDialog()
+        If SKPrintDialog.ShowDialog() <> DialogResult.OK Then Exit Sub
         PrintName = SKPrintDialog.PrinterSettings.PrinterName
         SKPrint1.PrinterSettings.PrinterName = PrintName
         SKPrint1.PrinterSettings.Copies = 1
@@ -37,7 +37,7 @@ Partial Friend Class reportform
     Private Sub GreetingsPrint()
         Dim j As Integer = 0
 
-        SKPrintDialog.ShowDialog()
+        If SKPrintDialog.ShowDialog() <> DialogResult.OK Then Exit Sub
         PrintName = SKPrintDialog.PrinterSettings.PrinterName
         SKPrint.PrinterSettings.PrinterName = PrintName
         SKPrint.PrinterSettings.Copies = 1
@@ -60,6 +60,7 @@ Partial Friend Class reportform
                     Call SKPrint.Print()
                     Greetings = False
                 End If
+                MainForm.RSS.Close()
             End If
         Next
 
@@ -142,6 +143,9 @@ Partial Friend Class reportform
                             db.Send(mail)
                         Catch ex As Exception
                             MsgBox(ex.ToString)
+                        Finally
+                            mail.Dispose()
+                            db.Dispose()
                         End Try
                     End If
                 End If
