@@ -135,7 +135,7 @@ Partial Class reportform
             With LstSticker
                 I = 0
                 For Row = Currow To (LstSticker.Items.Count - 1)
-                    If I >= Val(TxtNoLinesPrintPerPageH.Text) Then
+                    If I > 0 AndAlso I >= Val(TxtNoLinesPrintPerPageH.Text) Then
                         For BlankLine As Integer = I To Val(TxtNoLinesPerPageH.Text)
                             Tmpdes = ""
                             e.Graphics.DrawString(Tmpdes, printFont, System.Drawing.Brushes.Black, 0 + Val(TxtLeft.Text), (I * TmpFont) + Val(TxtTop.Text))
@@ -162,7 +162,7 @@ Partial Class reportform
         End If
     End Sub
     Private Sub PassBookPrint()
-        SKPrintDialog.ShowDialog()
+        If SKPrintDialog.ShowDialog() <> DialogResult.OK Then Exit Sub
         SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
         ' The copy count is forced to 1 whatever was chosen in the dialog.
         SKPrint.PrinterSettings.Copies = 1
@@ -201,7 +201,7 @@ Partial Class reportform
             e.Graphics.DrawString(Trim(Tmp), TxtFont1.Font, System.Drawing.Brushes.Red, Y1 + 100, (n * 30 + X1))
             n = n + 1
             Tmp = UCase(Trim(LstAll.Items(Row).SubItems(1).Text))
-            If Trim(Tmp) <> " then" Then
+            If Trim(Tmp) <> "" Then
                 Tmp = "NAME : " & Tmp
                 e.Graphics.DrawString(Tmp, TxtFont1.Font, System.Drawing.Brushes.Blue, Y1 + 0, (n * 30 + X1))
                 n = n + 1
