@@ -51,6 +51,7 @@ Partial Public Class FrmSalaryReportsQ
         Dim Ds As New DataSet
         ' The table name must match the one read back when binding below.
         Adp.Fill(Ds, "SKSALARYSReport" & Node_Id)
+        MyCon.Dispose()
         With MsfReport
             .Visible = True
             ' Clearing the data source first makes the grid rebuild its columns from the new
