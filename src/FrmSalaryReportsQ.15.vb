@@ -127,7 +127,11 @@ Partial Public Class FrmSalaryReportsQ
 
             MsfBetaAbstruct.SaveExcel(fname, "BETALIST", FileFlags.IncludeFixedCells)
             Dim xlApp As [Object]
-            xlApp = CreateObject("Excel.Application")
+            Try
+                xlApp = CreateObject("Excel.Application")
+            Catch
+                xlApp = Nothing
+            End Try
             If xlApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
