@@ -35,6 +35,7 @@ Partial Public Class FrmSalaryReportsQ
             Dim DaBata As New SqlClient.SqlDataAdapter(SSQL, ConBataSlip)
             Dim DsBata As New DataSet
             DaBata.Fill(DsBata, "SKBETASLIP" & Node_Id)
+            ConBataSlip.Dispose()
             With MsfBata
                 .Visible = True
                 .DataSource = Nothing
