@@ -383,6 +383,13 @@ Public Class SalaryTests
                                Click(F.Button1)
                                F.Msf.Row = Enumerable.Range(1, F.Msf.Rows.Count - 1).First(Function(I) Val(F.Msf.Item(I, 15)) = 1601)
                                Dim Row = String.Join(",", Enumerable.Range(6, 9).Select(Function(C) F.Msf.Item(F.Msf.Row, C) & ""))
+                               ' The printed columns (23-39) label and total each department and the whole sheet: NET PAY here.
+                               Dim G = F.Msf, Last = G.Rows.Count - 1, R0 = G.Row
+                               Dim Net = Function(A As Integer, B As Integer) Enumerable.Range(A, B - A).Where(Function(I) Val(G.Item(I, 15)) <> 0).Sum(Function(I) Val(G.Item(I, 38)))
+                               Dim SH = Enumerable.Range(1, R0).Last(Function(I) G.Item(I, 20) & "" = "SH"), ST = Enumerable.Range(R0, Last - R0).First(Function(I) G.Item(I, 20) & "" = "ST")
+                               Assert.Equal({G.Item(SH, 3) & "", "TOTAL", "GRAND TOTAL"}, {G.Item(SH, 24) & "", UCase(G.Item(ST, 24) & ""), G.Item(Last, 24) & ""})
+                               Assert.Equal(Net(SH, ST), Val(G.Item(ST, 38)))
+                               Assert.Equal(Net(1, Last), Val(G.Item(Last, 38)))
                                Press(F.Msf, Keys.Space)
                                F.Msf.Row = Enumerable.Range(1, F.Msf.Rows.Count - 1).First(Function(I) Val(F.Msf.Item(I, 15)) = 1602)
                                Press(F.Msf, Keys.Space)
