@@ -43,7 +43,11 @@ Partial Public Class FrmSalaryS
         StrSql = StrSql & " group by Branch Order by Branch,Sno,Name"
         Dim AdaTmp As New SqlDataAdapter(StrSql, Cn)
         Dim DsTmp = New DataSet
-        AdaTmp.Fill(DsTmp, "SKSALARYSReport" & Node_Id)
+        Try
+            AdaTmp.Fill(DsTmp, "SKSALARYSReport" & Node_Id)
+        Finally
+            Cn.Dispose()
+        End Try
         With MsfReport
             .Visible = True
             .DataSource = Nothing
