@@ -504,6 +504,8 @@ Public Class SalaryTests
         Staff(1901, "STATA STAFF", 15000) : Month(1901)
         Sql("Main", "UPDATE StaffAttndDetailss SET Dayss=30, ExDw=0, ExNW=0 WHERE Oper_Code=1901")   ' 24 present + 4 off of 30 days: 2 days' leave
         Staff(1902, "STATB STAFF", 9000)
+        Staff(1903, "BANKC STAFF", 9000)   ' paid last month by bank in branch 2
+        Sql("Main", "INSERT INTO StaffESIPF (Oper_Code, FrDate, ToDate, Branch, Bank, CusCode) VALUES (1903,'" & Month1.ToString("yyyy-MM-dd") & "','" & Month1.AddMonths(1).AddDays(-1).ToString("yyyy-MM-dd") & "',2,700,1903)")
         Dim Ps = IO.Path.Combine(IO.Path.GetTempPath(), "slip1901.ps"), Xls = IO.Path.Combine(IO.Path.GetTempPath(), "protax1901.xls")
         IO.File.Delete(Xls)
         Dim Seen = AsCompany("SRR34", Function()
@@ -534,8 +536,12 @@ Public Class SalaryTests
                               Ui.Answers.Enqueue("Yes")
                               Click(F.CmdView) : Shown.Add(Names("Name"))
                               Ui.Dialogs.Enqueue(Answer("445566")) : Ui.Dialogs.Enqueue(AddressOf Ok)   ' cheque number and date
+                              Dim Branch = F.CboBranch.SelectedIndex : F.CboBranch.SelectedIndex = -1   ' every branch
                               Click(F.cmdBank)
                               Shown.Add(CStr(Enumerable.Range(0, F.MsfReport1.Rows.Count).Any(Function(I) (F.MsfReport1.Item(I, 1) & "").Contains("Cheque bearing No. 445566"))))
+                              Dim Totals = Enumerable.Range(0, F.MsfReport1.Rows.Count).Where(Function(I) F.MsfReport1.Item(I, 4) & "" = "TOTAL").Select(Function(I) Val(F.MsfReport1.Item(I, 5) & "")).ToList()
+                              Shown.Add(CStr(Totals.Count > 1 AndAlso Enumerable.Range(0, F.MsfReport1.Rows.Count).Any(Function(I) F.MsfReport1.Item(I, 1) & "" = "for Rs. " & Format(Totals.Sum(), "0.00"))))   ' the letter's amount: all branches' totals
+                              F.CboBranch.SelectedIndex = Branch
                               For Each B In {F.CmdPFSummary, F.cmdMaster, F.CmdConsultant}
                                   Click(B) : Shown.Add(CStr(F.MsfReport.Rows.Count > 1))
                               Next
@@ -554,7 +560,7 @@ Public Class SalaryTests
                               F.Close()
                               Return Shown
                           End Function)
-        Assert.Equal({"STATA STAFF=15000", "400,-200", "True", "STATA STAFF", "STATA STAFF", "STATA STAFF", "STATA STAFF", "True", "True", "True", "True", "True", "STATA STAFF", "-600=-600.00"}, Seen)   ' the slip: the pay less the fine 200 and jewel 400; the bank takes the pay
+        Assert.Equal({"STATA STAFF=15000", "400,-200", "True", "STATA STAFF", "STATA STAFF", "STATA STAFF", "STATA STAFF", "True", "True", "True", "True", "True", "True", "STATA STAFF", "-600=-600.00"}, Seen)   ' the slip: the pay less the fine 200 and jewel 400; the bank takes the pay
         Assert.Equal({"No Record Found Are You Find First", "Do You Want UpDate", "UpDate Records Count =1", "PERFOMANCE   [YES]     ESI PF  [NO]     SUMMARY [CANCEL]"}, Ui.Messages)
         Assert.StartsWith("%!PS", IO.File.ReadAllText(Ps))
         Assert.True(IO.File.Exists(Xls)) : IO.File.Delete(Xls)
