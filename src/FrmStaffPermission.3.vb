@@ -105,6 +105,7 @@ Partial Public Class FrmStaffPermission
             Dim MasterDs As New DataSet
             ' The table name here must match the one looked up when binding below.
             MasterDa.Fill(MasterDs, "AttndTrans" & Node_Id)
+            MainConset.Close()
             With DataGrid
                 .DataSource = Nothing
                 .DataSource = MasterDs.Tables("AttndTrans" & Node_Id)
@@ -232,6 +233,7 @@ Partial Public Class FrmStaffPermission
     End Sub
 
     Private Sub cmdFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdFile.Click
+        SKOpenFileDialog.FileName = ""
         SKOpenFileDialog.ShowDialog()
         ' Dir returns an empty string for a missing file. A cancelled dialog or a vanished file
         ' falls back to the default picture.
