@@ -144,6 +144,7 @@ Partial Public Class FrmStaffPermission
             drS = SKDATA("select getdate() Dates from Code", MainCon)
             ' The format has no seconds, so the picker value is set to the minute.
             If drS.Read = True Then DtpDate.Value = Format(drS("Dates"), "dd/MMM/yyyy hh:mm tt")
+            drS.Close()
         End If
     End Sub
     Private Sub cboPost_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboPost.Enter
