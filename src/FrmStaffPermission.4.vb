@@ -172,6 +172,7 @@ Partial Public Class FrmStaffPermission
                 If RS.Read Then
                     DtpDate.Value = Format(RS.Item("Dates"), "dd/MMM/yyyy hh:mm tt")
                 End If
+                RS.Close()
             End If
 
 

@@ -105,6 +105,7 @@ Partial Public Class FrmStaffPermission
             If Rs.Read Then
                 Me.DtpDate.Value = Format(Rs.Item("Dates"), "dd/MMM/yyyy hh:mm tt")
             End If
+            Rs.Close()
         End If
     End Sub
 
