@@ -181,6 +181,8 @@ Public Class AttendanceTests
     <Fact>
     Public Sub PermissionSaveViewPrintExcelAndSoftDelete()
         Staff()
+        ' An operator without the SK2 rights, whose password is 9876.
+        If CInt(Scalar("select count(*) from Operator where Oper_Code=903")) = 0 Then Scalar("insert into Operator (Oper_Code,OperName,OperPass,Active) values (903,'ATTN CLERK',N'" & ChrW(243) & ChrW(242) & ChrW(241) & ChrW(240) & "','Y')")
         Dim Printed As New List(Of String), Xls As String = Nothing
         Ui.Run(Sub()
                    Click(Forms.MainForm.MnuPermissionLeave)
@@ -188,6 +190,10 @@ Public Class AttendanceTests
                    Ui.Messages.Clear()
                    Press(F.TxtOper_Pass, Keys.OemPeriod) : Press(F.TxtOper_Pass, Keys.Enter)
                    Assert.Equal({"Invalid Password"}, Ui.Messages)
+                   Login(F.TxtOper_Pass, "9876")
+                   Enter(F.CmdAdd) : Click(F.CmdAdd)
+                   Assert.Equal({"Invalid Password", "Access Denied"}, Ui.Messages)
+                   Assert.False(F.PanelSavMast.Enabled)
                    Login(F.TxtOper_Pass)
                    Ui.Messages.Clear()
                    For Each Who In {"", "ATTN ANAND`901", "ATTN BALU`902"}
