@@ -521,6 +521,8 @@ Public Class PaymentTests
                        G.Row = Row(G, "Remarks", "JEWEL ADVANCE") : Press(G, Keys.B)
                        Pick(F.CboFind, "HEAD OFFICE") : Answer("Yes") : Press(F.CboFind, Keys.Enter)
                        G.Row = Row(G, "Remarks", "JEWEL ADVANCE") : Answer("Yes", "Yes") : Press(G, Keys.T)
+                       G.Row = Row(G, "Remarks", "JEWEL ADVANCE") : Press(G, Keys.B)
+                       Pick(F.CboFind, "HEAD OFFICE") : F.CboFind.Text = "  " & F.CboFind.Text : Answer("Yes") : Press(F.CboFind, Keys.Enter)
                    Finally
                        conset.compcode = "KPAYR"
                    End Try
@@ -531,6 +533,7 @@ Public Class PaymentTests
         Assert.Equal("1000,0,200,800/300", Summary)
         Assert.Equal("OUTSTANDINGREPORT", Out(0)) : Assert.NotEqual("", Out(1))
         Assert.Equal({"InValid File", "Allow Branch Edit in With Out Summary Option", "Confirm Branch UpDate", "UpDate Success", "Confirm UpDate"}, Ui.Messages.Take(5))
+        Assert.Equal({"Confirm Branch UpDate", "UpDate Success"}, Ui.Messages.Skip(Ui.Messages.Count - 2))
         Assert.Equal("PB,Y", Sql(conset.TRANDB, "select Flag+','+Edi from OutStanding where CusCode=671"))
     End Sub
 
