@@ -49,8 +49,11 @@ Partial Public Class FrmStaffShifts
         BackColorSk(sender, 0)
 
         ' The password is looked up only while StrPass is True. Otherwise leaving the box only
-        ' resets its colour.
+        ' resets its colour. Keys typed since the last lookup are first put in the box as their
+        ' built string, as Enter does.
         If StrPass = True Then
+            If StrPassword <> "" Then TxtOper_Pass.Text = StrPassword
+            StrPassword = Nothing
             MainForm.StrSql = New SqlCommand("SELECT * FROM operator WHERE operpass=@OperPass", MainCon)
             MainForm.StrSql.Parameters.AddWithValue("@OperPass", Trim(TxtOper_Pass.Text))
             ' MainCon is shared, so it is closed first; Open would fail on a connection that is
@@ -65,7 +68,9 @@ Partial Public Class FrmStaffShifts
                 PanelSavMast.Enabled = True
                 lblUserName.Text = MainForm.RSS("OperName")
                 lblUserCode.Text = MainForm.RSS("Oper_Code")
+                MainForm.RSS.Close()
             Else
+                MainForm.RSS.Close()
                 MsgBox("Invalid Password")
                 lblUserName.Text = ""
                 lblUserCode.Text = ""
@@ -82,7 +87,7 @@ Partial Public Class FrmStaffShifts
     Private Sub LstAdd_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles LstAdd.KeyDown
         With LstAdd
             ' KeyCode 46 is Keys.Delete.
-            If e.KeyCode = 46 And (.Items.Count > 0) Then
+            If e.KeyCode = 46 And (.SelectedItems.Count > 0) Then
                 .SelectedItems(0).Remove()
                 ' The remaining items are renumbered 1..n. Removing item 2 of 4 leaves the labels
                 ' 1, 2, 3.
@@ -151,6 +156,7 @@ Partial Public Class FrmStaffShifts
         Dim SqlDataAdapter As New SqlDataAdapter(Sqlstr, SqlConnection)
         Dim DataSet As New DataSet
         SqlDataAdapter.Fill(DataSet, "AttndTrans" & Node_Id)
+        SqlConnection.Close()
 
         With DataGrid
             ' The grid is unbound before the new table is bound, so the column settings below
