@@ -255,6 +255,7 @@ SaveErr:    If Trim(Err.Description) <> "" Then
             MyConn = New SqlConnection : MyConn.ConnectionString = MainStr : MyConn.Open()
             DaAdpt = New SqlDataAdapter(DisStrQry, MyConn)
             DaSet = New DataSet : DaAdpt.Fill(DaSet, "StaffS" & Node_Id)
+            MyConn.Close()
             With MsfStaff
                 ' Clearing DataSource first forces the grid to rebind to the new table.
                 .DataSource = Nothing : .DataSource = DaSet.Tables("StaffS" & Node_Id) : .Refresh()
@@ -347,6 +348,7 @@ SaveErr:    If Trim(Err.Description) <> "" Then
                     If myreader.Read Then
                         DtpDate.Value = Format(myreader("Dates"), "dd/MMM/yyyy hh:mm tt")
                     End If
+                    myreader.Close()
                 End If
                 DtpDate.Focus()
             Else
