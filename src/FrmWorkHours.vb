@@ -133,6 +133,7 @@ Public Class FrmWorkHours
                 PanelSavMast.Enabled = True
                 lblUserName.Text = MainForm.RSS("OperName")
                 lblUserCode.Text = MainForm.RSS("Oper_Code")
+                MainForm.RSS.Close()
 
                 If SKAccess("SK2", Val(lblUserCode.Text)) = True Then
                 Else
@@ -143,6 +144,7 @@ Public Class FrmWorkHours
                 cboStaff.Focus()
                 Exit Sub
             Else
+                MainForm.RSS.Close()
                 MsgBox("Invalid Password")
                 lblUserName.Text = ""
                 lblUserCode.Text = ""
@@ -156,6 +158,8 @@ Public Class FrmWorkHours
             lblUserName.Text = ""
             PanelSavMast.Enabled = False
             CmdAdd.Focus()
+        ElseIf e.KeyCode = Keys.Back Then
+            If Len(b) > 0 Then b = Mid(b, 1, Len(b) - 1)
         Else
             ' Digit keys get an extra 48 added on top of the common offset before conversion to a
             ' character.
@@ -169,9 +173,11 @@ Public Class FrmWorkHours
     End Sub
     Private Sub TxtOper_Pass_Leave(sender As Object, e As System.EventArgs) Handles TxtOper_Pass.Leave
         BackColorSk(sender, 0)
-        ' This is the same lookup as in the Enter key handler. It uses whatever is in the box at
-        ' this point.
+        ' This is the same lookup as in the Enter key handler. Keys typed since the last lookup are
+        ' first put in the box as their built string, as Enter does.
         If StrPass = True Then
+            If b <> "" Then TxtOper_Pass.Text = b
+            b = Nothing
             MainForm.StrSql = New SqlCommand("SELECT * FROM operator WHERE operpass=@operpass", MainCon)
             MainForm.StrSql.Parameters.AddWithValue("@operpass", Trim(TxtOper_Pass.Text))
             If MainForm.StrSql.Connection.State Then MainForm.StrSql.Connection.Close()
@@ -182,7 +188,9 @@ Public Class FrmWorkHours
                 PanelSavMast.Enabled = True
                 lblUserName.Text = MainForm.RSS("OperName")
                 lblUserCode.Text = MainForm.RSS("Oper_Code")
+                MainForm.RSS.Close()
             Else
+                MainForm.RSS.Close()
                 MsgBox("Invalid Password")
                 lblUserName.Text = ""
                 lblUserCode.Text = ""
@@ -454,42 +462,45 @@ SaveErr:
         ' Sno orders each company's block. 1 is the opening balance, 2 the single entries, 3 the
         ' current-period subtotal, 4 the total to date and 5 the grand total. Rows marked de='Y'
         ' or adjt='Y' are left out of every part.
-        QrStr = "Select 2 Sno,Remarks,O.OperName,S.Oper_Code,CONVERT(VARCHAR(20), StartTime, 100) StartTime,CONVERT(VARCHAR(20), EndTime, 100) EndTime,Hrs,CompanyName,S.Rno From WorkHours S inner join Operator O on O.Oper_Code=S.Oper_Code "
+        QrStr = "Select 2 Sno,Remarks,O.OperName,S.Oper_Code,CONVERT(VARCHAR(20), StartTime, 100) StartTime,CONVERT(VARCHAR(20), EndTime, 100) EndTime,Hrs,CompanyName,S.Rno,StartTime SortTime,0 GTotal From WorkHours S inner join Operator O on O.Oper_Code=S.Oper_Code "
         ' The report range uses the date part of the same pickers that hold an entry's start and
         ' end times.
         QrStr = QrStr & " where isnull(S.De,'')<>'Y' and Adate Between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "'  and isnull(adjt,'')<>'Y'"
         If ChkOpening.Checked = True Then
             QrStr = QrStr & " union all"
             ' Opening is the per-company sum of all entries dated before the from date.
-            QrStr = QrStr & " Select 1 Sno,'OPENING BALANCE' Remarks,Null OperName,Null Oper_Code,Null ,Null ,sum(Hrs) Hrs,CompanyName,0 Rno From WorkHours S inner join Operator O on O.Oper_Code=S.Oper_Code "
+            QrStr = QrStr & " Select 1 Sno,'OPENING BALANCE' Remarks,Null OperName,Null Oper_Code,Null ,Null ,sum(Hrs) Hrs,CompanyName,0 Rno,Null,0 From WorkHours S inner join Operator O on O.Oper_Code=S.Oper_Code "
             QrStr = QrStr & " where isnull(S.De,'')<>'Y' and Adate <'" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and isnull(adjt,'')<>'Y' group by companyname "
         End If
         QrStr = QrStr & " union all "
-        QrStr = QrStr & " Select 3 Sno,'CURRENT PERIOD' Remarks,Null OperName,Null Oper_Code,Null ,Null ,sum(Hrs) Hrs,CompanyName,0 Rno From WorkHours S inner join Operator O on O.Oper_Code=S.Oper_Code "
+        QrStr = QrStr & " Select 3 Sno,'CURRENT PERIOD' Remarks,Null OperName,Null Oper_Code,Null ,Null ,sum(Hrs) Hrs,CompanyName,0 Rno,Null,0 From WorkHours S inner join Operator O on O.Oper_Code=S.Oper_Code "
         QrStr = QrStr & " where isnull(S.De,'')<>'Y' and Adate Between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "'  and isnull(adjt,'')<>'Y' group by companyname "
         If ChkOpening.Checked = True Then
             QrStr = QrStr & " union all "
-            QrStr = QrStr & " Select 4 Sno,'TOTAL' Remarks,Null OperName,Null Oper_Code,Null ,Null ,sum(Hrs) Hrs,CompanyName,0 Rno From WorkHours S inner join Operator O on O.Oper_Code=S.Oper_Code "
+            QrStr = QrStr & " Select 4 Sno,'TOTAL' Remarks,Null OperName,Null Oper_Code,Null ,Null ,sum(Hrs) Hrs,CompanyName,0 Rno,Null,0 From WorkHours S inner join Operator O on O.Oper_Code=S.Oper_Code "
             ' With Opening checked, the per-company total and the grand total cover everything up
             ' to the to date. Without it, the grand total covers the period only.
             QrStr = QrStr & " where isnull(S.De,'')<>'Y' and Adate <='" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "'  and isnull(adjt,'')<>'Y' group by companyname "
             QrStr = QrStr & " union all "
-            ' The grand total gets CompanyName 'X', so it sorts among companies by that text.
-            QrStr = QrStr & " Select 5 Sno,'GRAND TOTAL' Remarks,Null OperName,Null Oper_Code,Null ,Null ,sum(Hrs) Hrs,'X' CompanyName,0 Rno From WorkHours S inner join Operator O on O.Oper_Code=S.Oper_Code "
+            ' The grand total gets CompanyName 'X' and GTotal 1, which sorts it after every company.
+            QrStr = QrStr & " Select 5 Sno,'GRAND TOTAL' Remarks,Null OperName,Null Oper_Code,Null ,Null ,sum(Hrs) Hrs,'X' CompanyName,0 Rno,Null,1 From WorkHours S inner join Operator O on O.Oper_Code=S.Oper_Code "
             QrStr = QrStr & " where isnull(S.De,'')<>'Y' and Adate <='" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "'  and isnull(adjt,'')<>'Y' "
         Else
             QrStr = QrStr & " union all "
-            QrStr = QrStr & " Select 5 Sno,'GRAND TOTAL' Remarks,Null OperName,Null Oper_Code,Null ,Null ,sum(Hrs) Hrs,'X' CompanyName,0 Rno From WorkHours S inner join Operator O on O.Oper_Code=S.Oper_Code "
+            QrStr = QrStr & " Select 5 Sno,'GRAND TOTAL' Remarks,Null OperName,Null Oper_Code,Null ,Null ,sum(Hrs) Hrs,'X' CompanyName,0 Rno,Null,1 From WorkHours S inner join Operator O on O.Oper_Code=S.Oper_Code "
             QrStr = QrStr & " where isnull(S.De,'')<>'Y' and Adate Between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "'  and isnull(adjt,'')<>'Y' "
         End If
 
         ' Sorting by company first keeps each company's opening, entries and subtotals together,
-        ' ordered by Sno.
-        QrStr = QrStr & "  Order By CompanyName,Sno,StartTime "
+        ' ordered by Sno, and the entries by their start time.
+        QrStr = QrStr & "  Order By GTotal,CompanyName,Sno,SortTime "
 
         Dim CIt As New SqlDataAdapter(QrStr, Cnn)
         Dim DSt As New DataSet
         CIt.Fill(DSt, "WorkHours" & Node_Id)
+        Cnn.Close()
+        ' The two sort columns are dropped, so the grid and its export keep their columns.
+        DSt.Tables("WorkHours" & Node_Id).Columns.Remove("SortTime") : DSt.Tables("WorkHours" & Node_Id).Columns.Remove("GTotal")
 
         With Msf
             .Visible = True
