@@ -268,7 +268,13 @@ Public Class AttendanceTests
         Ui.Run(Sub()
                    Click(Forms.MainForm.MnuWorkHours)
                    Dim F = Forms.FrmWorkHours
+                   Press(F.TxtOper_Pass, Keys.D9) : Press(F.TxtOper_Pass, Keys.Back)
                    Login(F.TxtOper_Pass)
+                   Assert.Equal("ADMIN", F.lblUserName.Text)
+                   Enter(F.TxtOper_Pass)
+                   For Each D In "1234" : Press(F.TxtOper_Pass, Keys.D0 + Val(D)) : Next
+                   TypeInto(F.TxtOper_Pass, "1234") : Enter(F.cboStaff)
+                   Assert.Equal("ADMIN", F.lblUserName.Text)
                    Ui.Messages.Clear()
                    For Each Job In {"ATTN ANAND`901|9:00|11:20", "ATTN BALU`902|14:00|16:00", "ATTN ANAND`901|12:00|12:00"}
                        Dim P = Job.Split("|"c)
@@ -283,10 +289,12 @@ Public Class AttendanceTests
                    Next
                    Ui.Answers.Clear()
                    Assert.Equal({"Do You Want Add Record", "SAVED ", "Do You Want Add Record", "SAVED ", "Invalid Time"}, Ui.Messages)
+                   Scalar("insert into WorkHours (Oper_Code,Adate,StartTime,EndTime,Hrs,CompanyName,Remarks,De) values (902,'" & Today.ToString("yyyy-MM-dd") & "','" & Today.ToString("yyyy-MM-dd") & " 10:00','" & Today.ToString("yyyy-MM-dd") & " 11:00',1,'ZEN WORKS','ZEN CALL','N')")
                    Click(F.CmdView)
                    Dim Rows = Enumerable.Range(1, F.Msf.Rows.Count - 1).Select(Function(R) F.Msf(R, "Remarks") & "=" & F.Msf(R, "Hrs")).ToList()
-                   Assert.Equal({"BUILD 14:00=2.00", "BUILD 9:00=2.50", "CURRENT PERIOD=4.50"}, Rows.Take(3))
-                   F.Msf.Row = 2 : Press(F.Msf, Keys.A)
+                   Assert.Equal({"BUILD 9:00=2.50", "BUILD 14:00=2.00", "CURRENT PERIOD=4.50"}, Rows.Take(3))
+                   Assert.Equal("GRAND TOTAL=5.50", Rows.Last())
+                   F.Msf.Row = 1 : Press(F.Msf, Keys.A)
                    F.Msf.Row = 1 : Press(F.Msf, Keys.Delete)
                    Ui.Dialogs.Enqueue(Sub(D) D.Controls.OfType(Of Button).First(Function(B) B.Text = "OK").PerformClick())
                    AddHandler F.Msf.PrintParameters.PrintDocument.PrintPage, Sub(S, E) Pages += 1
