@@ -229,7 +229,11 @@ Public Class AttendanceTests
                    Click(Forms.MainForm.MnuStaffShifts)
                    Dim F = Forms.FrmStaffShifts
                    Login(F.TxtOper_Pass)
+                   Scalar("update Customer set Add1='MAIN ROAD' where CusCode=901")
                    TypeInto(F.cboStaff, "ATTN ANAND`901") : TypeInto(F.CboShift, "SHIFT-2`2") : TypeInto(F.TxtRemarks, "DAY")
+                   Press(F.LstAdd, Keys.Delete)
+                   Assert.Equal(1, F.LstAdd.Items.Count)
+                   Scalar("update Customer set Add1=Null where CusCode=901")
                    Press(F.TxtRemarks, Keys.Enter)   ' before Add
                    Assert.Equal("No Record Save", Ui.Messages.Last())
                    Click(F.CmdAdd)
