@@ -351,6 +351,9 @@ Public Class AttendanceTests
         Ui.Run(Sub()
                    Click(Forms.MainForm.MnuWorkScheduleTransaction)
                    Dim F = Forms.FrmWorkScheduleTran
+                   Click(F.CmdView)
+                   Press(F.DataGrid, Keys.Enter)
+                   Assert.True(F.DataGrid.Visible)
                    Ui.Messages.Clear()
                    For Each Work In {"ATTN FIX PUMP|ATTN ANAND", "ATTN PAINT GATE|ATTN BALU", "|"}
                        Click(F.CmdAdd)
