@@ -166,6 +166,7 @@ Partial Public Class FrmStaffShifts
                 RSal = SKDATA("select getdate() Dates from Code", MainCon)
                 ' The date comes from the server, not the local clock. The format drops seconds.
                 If RSal.Read Then DtpDate.Value = Format(RSal.Item("Dates"), "dd/MMM/yyyy hh:mm tt")
+                RSal.Close()
             End If
             cboPost.Focus()
         End If

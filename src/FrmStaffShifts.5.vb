@@ -144,6 +144,7 @@ Partial Public Class FrmStaffShifts
             ' The date comes from the server clock rather than the local one.
             RSD = SKDATA("select getdate() Dates from Code", MainCon)
             If RSD.Read = True Then DtpDate.Value = Format(RSD.Item("Dates"), "dd/MMM/yyyy hh:mm tt")
+            RSD.Close()
         End If
     End Sub
 

@@ -138,6 +138,7 @@ Partial Public Class FrmStaffShifts
             If SS.Read = True Then
                 DtpDate.Value = Format(SS("Dates"), "dd/MMM/yyyy hh:mm tt")
             End If
+            SS.Close()
         End If
 
 
