@@ -103,7 +103,7 @@ L1:
 ERR1:
         If Trim(Err.Description) <> "" Then
             If MsgBox(Err.Description & " Are You Retry ", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                GoTo L1
+                Resume L1
             Else
                 Exit Function
             End If
