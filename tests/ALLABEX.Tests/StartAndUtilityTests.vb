@@ -124,6 +124,14 @@ Public Class StartAndUtilityTests
                End Sub)
         Dim FirstYear = If(Today.Month > 3, Today.Year, Today.Year - 1)
         Assert.Equal({"From Date  :01/Apr/" & FirstYear, "To Date    :31/Mar/" & (FirstYear + 1), "Setup file :"}, File.ReadAllLines(YearFile))
+        ' A bad date in the year file fails that start, but leaves the file closed for the next one.
+        Dim Good = File.ReadAllText(YearFile)
+        Ui.Run(Sub()
+                   File.WriteAllText(YearFile, Good.Replace("From Date  :01/Apr/", "From Date  :R8/Apr/"))
+                   Assert.ThrowsAny(Of Exception)(Sub() conset.consett(False))
+                   File.WriteAllText(YearFile, Good)
+                   conset.consett(False)
+               End Sub)
     End Sub
 
     <Fact>
@@ -134,6 +142,7 @@ Public Class StartAndUtilityTests
                    Assert.Equal("25", Val(conset.SKPARAMCONTROL("R8LIMIT", "ParamLong")).ToString())
                    Assert.Equal("R8 TEXT", conset.SKPARAMCONTROL("R8LIMIT", "PARAMTEXT"))
                    Assert.Equal("", conset.SKPARAMCONTROL("R8MISSING", "PARAMTEXT"))
+                   Assert.Equal(1, New SqlCommand("select count(*) from ParamControl where ParamCode='R8LIMIT'", conset.MainCon).ExecuteScalar())
                    Assert.True(conset.SKCREATE("select Oper_Code,OperName into R8Scratch from Operator where Oper_Code in (83,84)", conset.MainCon))
                    Assert.Equal("Oper_Code,OperName", conset.FetchCol("R8Scratch", "", conset.MainCon, 1))
                    Assert.Equal("O.Oper_Code,O.OperName", conset.FetchCol("R8Scratch", "O", conset.MainCon, 0))
@@ -142,6 +151,7 @@ Public Class StartAndUtilityTests
                    Combo = conset.FillComboBox1(New ComboBox, "select OperName Name,Oper_Code Code from R8Scratch order by OperName", conset.MainCon, "", 1)
                    Assert.Equal({"R8AUDITOR`84", "R8CASHIER`83"}, Combo.Items.Cast(Of String))
                    Assert.True(conset.GetRecord("select * from R8Scratch where Oper_Code=84", conset.MainCon))
+                   Assert.Equal(2, New SqlCommand("select count(*) from R8Scratch", conset.MainCon).ExecuteScalar())
                    conset.SKCLEAR("R8Scratch", conset.MainCon)
                    Assert.False(conset.GetRecord("select * from sysobjects where name='R8Scratch'", conset.MainCon))
                    Assert.False(conset.SKCREATE("insert into R8Scratch (Oper_Code) values (1)", conset.MainCon))
@@ -156,6 +166,12 @@ Public Class StartAndUtilityTests
                    Assert.False(conset.SKAccess("SK7", 83))
                    Assert.True(conset.SKVisible("SK7", 83))
                    Assert.False(conset.SKVisible("SK7", 84))
+                   ' A retried query that fails again asks again.
+                   Ui.Messages.Clear() : Ui.Answers.Enqueue("Yes")
+                   conset.SKPARAMCONTROL("R8LIMIT", "R8NOCOLUMN")
+                   Ui.Answers.Enqueue("Yes")
+                   Assert.Null(conset.SKDATA("select R8NoColumn from Operator", conset.MainCon))
+                   Assert.Equal(4, Ui.Messages.Count)
                End Sub)
     End Sub
 
