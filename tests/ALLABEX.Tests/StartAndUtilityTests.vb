@@ -202,6 +202,9 @@ Public Class StartAndUtilityTests
                        Click(F.cmdyearselect)
                    End Sub
         Ui.Run(Sub()
+                   Dim F = LoginScreen()
+                   Click(Forms.MainForm.MnuYearSelect)
+                   Click(F.cmdyearselect)
                    Pick(Prior)
                    Assert.Equal({"Year Selection Success"}, Ui.Messages)
                    Assert.Equal("KPAYR" & Years(Prior), conset.TRANDB)
@@ -236,6 +239,8 @@ Public Class StartAndUtilityTests
                                    Press(F.txtpassword, Keys.Enter)
                                    Assert.Equal({"Sorry Invalid Password"}, Ui.Messages)
                                    TypeKeys(F.txtpassword, "1234")
+                                   Press(F.cmdlogin, Keys.Tab) : Press(F.cmdexit, Keys.Tab)
+                                   Assert.True(F.panellogin.Visible)
                                    Press(F.txtpassword, Keys.Enter)
                                    Assert.Equal(1, Ui.Messages.Count)
                                    Assert.False(F.panellogin.Visible)
@@ -783,6 +788,8 @@ Public Class StartAndUtilityTests
                                    Click(M.MnuPrevious)
                                    Assert.True(Forms.FrmDepartMent.Visible)
                                    Forms.FrmDepartMent.Close()
+                                   M.DataProduct.CurrentCell = Nothing
+                                   Press(M.DataProduct, Keys.Enter)
                                    Dim Row = M.DataProduct.Rows.Cast(Of DataGridViewRow).Single(Function(R) CStr(R.Cells("ViewName").Value) = "MnuOperatorLogRelease")
                                    M.DataProduct.CurrentCell = Row.Cells(0)
                                    Press(M.DataProduct, Keys.Enter)
