@@ -13,9 +13,9 @@ Partial Public Class frmOperator
             Dim G As SqlDataReader
             If Not Trim(TxtShName.Text) = "" Then
                 If EntMode = 1 Then
-                    G = SKDATA("Select * from Customer where isnull(Oper_ShName,'')='" & Trim(TxtShName.Text) & "' and isnull(de,'')<>'Y'", MainCon)
+                    G = SKDATA("Select * from Customer where isnull(Oper_ShName,'')='" & Replace(Trim(TxtShName.Text), "'", "''") & "' and isnull(de,'')<>'Y'", MainCon)
                 Else
-                    G = SKDATA("Select * from Customer where isnull(Oper_ShName,'')='" & Trim(TxtShName.Text) & "' and isnull(de,'')<>'Y' and CusCode<>" & CusCode, MainCon)
+                    G = SKDATA("Select * from Customer where isnull(Oper_ShName,'')='" & Replace(Trim(TxtShName.Text), "'", "''") & "' and isnull(de,'')<>'Y' and CusCode<>" & CusCode, MainCon)
                 End If
                 If G.Read Then
                     MsgBox("This ShortName Already Exist")
@@ -29,9 +29,9 @@ Partial Public Class frmOperator
             Dim AttnCodeCheck As SqlDataReader
             If Not Trim(TxtAttnCode.Text) = "" Then
                 If EntMode = 1 Then
-                    AttnCodeCheck = SKDATA("Select * from Operator where isnull(AttnCode,'')='" & Trim(TxtAttnCode.Text) & "' and isnull(de,'')<>'Y'", MainCon)
+                    AttnCodeCheck = SKDATA("Select * from Operator where isnull(AttnCode,'')='" & Replace(Trim(TxtAttnCode.Text), "'", "''") & "' and isnull(de,'')<>'Y'", MainCon)
                 Else
-                    AttnCodeCheck = SKDATA("Select * from Operator where isnull(AttnCode,'')='" & Trim(TxtAttnCode.Text) & "' and isnull(de,'')<>'Y' and Oper_Code<>" & Val(TxtOper_Code.Text), MainCon)
+                    AttnCodeCheck = SKDATA("Select * from Operator where isnull(AttnCode,'')='" & Replace(Trim(TxtAttnCode.Text), "'", "''") & "' and isnull(de,'')<>'Y' and Oper_Code<>" & Val(TxtOper_Code.Text), MainCon)
                 End If
                 If AttnCodeCheck.Read Then
                     MsgBox("This AttnCode Already Exist")
@@ -45,24 +45,24 @@ Partial Public Class frmOperator
 
             If EntMode = 1 Then
 
-                StrColumn = "OperName," : StrInsert = "'" & UCase(Trim(TxtOper_Name.Text)) & "',"
+                StrColumn = "OperName," : StrInsert = "'" & Replace(UCase(Trim(TxtOper_Name.Text)), "'", "''") & "',"
                 StrColumn = StrColumn & "OperPass," : StrInsert = StrInsert & "N'" & Trim(TxtOper_Pass.Text) & "',"
                 StrColumn = StrColumn & "OperLevel," : StrInsert = StrInsert & "'" & Mid(Trim(CboSuperUser.Text), 1, 1) & "',"
                 StrColumn = StrColumn & "Active," : StrInsert = StrInsert & "'" & Mid(Trim(CboActive.Text), 1, 1) & "',"
-                StrColumn = StrColumn & "Qualy," : StrInsert = StrInsert & "'" & UCase(Trim(TxtQualify.Text)) & "',"
+                StrColumn = StrColumn & "Qualy," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(TxtQualify.Text)), "'", "''") & "',"
                 StrColumn = StrColumn & "Jdate," : StrInsert = StrInsert & "'" & Format(DtpJoinDate.Value, "dd/MMM/yyyy") & "',"
                 StrColumn = StrColumn & "Branch," : StrInsert = StrInsert & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & ","
                 StrColumn = StrColumn & "DepartmentCode," : StrInsert = StrInsert & Val(Trim(Mid(CboDepartment.Text, InStr(Trim(CboDepartment.Text), "`") + 1))) & ","
                 StrColumn = StrColumn & "DesignationCode," : StrInsert = StrInsert & Val(Trim(Mid(CboDesignation.Text, InStr(Trim(CboDesignation.Text), "`") + 1))) & ","
-                StrColumn = StrColumn & "UANNo," : StrInsert = StrInsert & "'" & Trim(TxtUANNo.Text) & "',"
-                StrColumn = StrColumn & "EPFNo," : StrInsert = StrInsert & "'" & Trim(TxtEPFNo.Text) & "',"
+                StrColumn = StrColumn & "UANNo," : StrInsert = StrInsert & "'" & Replace(Trim(TxtUANNo.Text), "'", "''") & "',"
+                StrColumn = StrColumn & "EPFNo," : StrInsert = StrInsert & "'" & Replace(Trim(TxtEPFNo.Text), "'", "''") & "',"
                 StrColumn = StrColumn & "EPFJDate,"
                 If DtpEPFJoinDate.Checked = True Then
                     StrInsert = StrInsert & "'" & Format(DtpEPFJoinDate.Value, "dd/MMM/yyyy") & "',"
                 Else
                     StrInsert = StrInsert & "" & "Null" & ","
                 End If
-                StrColumn = StrColumn & "ESINo," : StrInsert = StrInsert & "'" & Trim(TxtESINo.Text) & "',"
+                StrColumn = StrColumn & "ESINo," : StrInsert = StrInsert & "'" & Replace(Trim(TxtESINo.Text), "'", "''") & "',"
                 If UCase(Trim(Mid(Trim(CboRetd.Text), 1, 1))) = "Y" Then
                     StrColumn = StrColumn & "Retd," : StrInsert = StrInsert & "'" & "Y" & "',"
                     StrColumn = StrColumn & "RDate," : StrInsert = StrInsert & "'" & Format(DtpRetdDate.Value, "dd/MMM/yyyy") & "',"
@@ -76,9 +76,9 @@ Partial Public Class frmOperator
                 StrColumn = StrColumn & "edi," : StrInsert = StrInsert & "'" & "N" & "',"
                 StrColumn = StrColumn & "de," : StrInsert = StrInsert & "'" & "N" & "',"
 
-                StrColumn = StrColumn & "sof," : StrInsert = StrInsert & "'" & UCase(Trim(TxtSo.Text)) & "',"
-                StrColumn = StrColumn & "Oper_ShName," : StrInsert = StrInsert & "'" & UCase(Trim(TxtShName.Text)) & "',"
-                StrColumn = StrColumn & "AttnCode," : StrInsert = StrInsert & "'" & UCase(Trim(TxtAttnCode.Text)) & "',"
+                StrColumn = StrColumn & "sof," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(TxtSo.Text)), "'", "''") & "',"
+                StrColumn = StrColumn & "Oper_ShName," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(TxtShName.Text)), "'", "''") & "',"
+                StrColumn = StrColumn & "AttnCode," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(TxtAttnCode.Text)), "'", "''") & "',"
                 StrColumn = StrColumn & "LunchHrs," : StrInsert = StrInsert & Val(Trim(TxtLunchHrs.Text)) & ","
                 StrColumn = StrColumn & "WeekOff," : StrInsert = StrInsert & Val(Trim(Mid(cboWeekOff.Text, InStr(Trim(cboWeekOff.Text), "`") + 1))) & ","
                 StrColumn = StrColumn & "FInTime,"
@@ -106,28 +106,28 @@ Partial Public Class frmOperator
                     StrInsert = StrInsert & "Null,"
                 End If
 
-                StrColumn = StrColumn & "Nationality," : StrInsert = StrInsert & "'" & UCase(Trim(CboNationality.Text)) & "',"
-                StrColumn = StrColumn & "BloodGroup," : StrInsert = StrInsert & "'" & UCase(Trim(CboBloodGroup.Text)) & "',"
-                StrColumn = StrColumn & "TechnicalQualification," : StrInsert = StrInsert & "'" & Trim(TxtTechnicalQualification.Text) & "',"
-                StrColumn = StrColumn & "LanguageKnown," : StrInsert = StrInsert & "'" & UCase(Trim(TxtLanguageKnown.Text)) & "',"
-                StrColumn = StrColumn & "WorkingExperience," : StrInsert = StrInsert & "'" & UCase(Trim(TxtWorkingExperience.Text)) & "',"
-                StrColumn = StrColumn & "ReferenceDetails," : StrInsert = StrInsert & "'" & Trim(TxtReference.Text) & "',"
-                StrColumn = StrColumn & "IDProof," : StrInsert = StrInsert & "'" & UCase(Trim(TxtIDProof.Text)) & "',"
+                StrColumn = StrColumn & "Nationality," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(CboNationality.Text)), "'", "''") & "',"
+                StrColumn = StrColumn & "BloodGroup," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(CboBloodGroup.Text)), "'", "''") & "',"
+                StrColumn = StrColumn & "TechnicalQualification," : StrInsert = StrInsert & "'" & Replace(Trim(TxtTechnicalQualification.Text), "'", "''") & "',"
+                StrColumn = StrColumn & "LanguageKnown," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(TxtLanguageKnown.Text)), "'", "''") & "',"
+                StrColumn = StrColumn & "WorkingExperience," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(TxtWorkingExperience.Text)), "'", "''") & "',"
+                StrColumn = StrColumn & "ReferenceDetails," : StrInsert = StrInsert & "'" & Replace(Trim(TxtReference.Text), "'", "''") & "',"
+                StrColumn = StrColumn & "IDProof," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(TxtIDProof.Text)), "'", "''") & "',"
                 StrColumn = StrColumn & "Gender," : StrInsert = StrInsert & "'" & UCase(Trim(cboGender.Text)) & "',"
 
-                StrColumn = StrColumn & "cof," : StrInsert = StrInsert & "'" & UCase(Trim(TxtCo.Text)) & "',"
-                StrColumn = StrColumn & "doorno," : StrInsert = StrInsert & "'" & UCase(Trim(TxtDoorNo.Text)) & "',"
-                StrColumn = StrColumn & "add1," : StrInsert = StrInsert & "'" & UCase(Trim(TxtAddress1.Text)) & "',"
-                StrColumn = StrColumn & "add2," : StrInsert = StrInsert & "'" & UCase(Trim(TxtAddress2.Text)) & "',"
-                StrColumn = StrColumn & "add3," : StrInsert = StrInsert & "'" & UCase(Trim(TxtAddress3.Text)) & "',"
-                StrColumn = StrColumn & "area," : StrInsert = StrInsert & "'" & UCase(Trim(CboArea.Text)) & "',"
-                StrColumn = StrColumn & "city," : StrInsert = StrInsert & "'" & UCase(Trim(CboCity.Text)) & "',"
-                StrColumn = StrColumn & "pincode," : StrInsert = StrInsert & "'" & UCase(Trim(TxtPincode.Text)) & "',"
+                StrColumn = StrColumn & "cof," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(TxtCo.Text)), "'", "''") & "',"
+                StrColumn = StrColumn & "doorno," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(TxtDoorNo.Text)), "'", "''") & "',"
+                StrColumn = StrColumn & "add1," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(TxtAddress1.Text)), "'", "''") & "',"
+                StrColumn = StrColumn & "add2," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(TxtAddress2.Text)), "'", "''") & "',"
+                StrColumn = StrColumn & "add3," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(TxtAddress3.Text)), "'", "''") & "',"
+                StrColumn = StrColumn & "area," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(CboArea.Text)), "'", "''") & "',"
+                StrColumn = StrColumn & "city," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(CboCity.Text)), "'", "''") & "',"
+                StrColumn = StrColumn & "pincode," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(TxtPincode.Text)), "'", "''") & "',"
                 StrColumn = StrColumn & "CommPer," : StrInsert = StrInsert & Val(Trim(TxtCommPer.Text)) & ","
-                StrColumn = StrColumn & "phone," : StrInsert = StrInsert & "'" & UCase(Trim(TxtPhone.Text)) & "',"
-                StrColumn = StrColumn & "cell," : StrInsert = StrInsert & "'" & UCase(Trim(TxtCellNo.Text)) & "',"
-                StrColumn = StrColumn & "email," : StrInsert = StrInsert & "'" & Trim(TxtEmail.Text) & "',"
-                StrColumn = StrColumn & "Introducer," : StrInsert = StrInsert & "'" & UCase(Trim(TxtIntroducer.Text)) & "',"
+                StrColumn = StrColumn & "phone," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(TxtPhone.Text)), "'", "''") & "',"
+                StrColumn = StrColumn & "cell," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(TxtCellNo.Text)), "'", "''") & "',"
+                StrColumn = StrColumn & "email," : StrInsert = StrInsert & "'" & Replace(Trim(TxtEmail.Text), "'", "''") & "',"
+                StrColumn = StrColumn & "Introducer," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(TxtIntroducer.Text)), "'", "''") & "',"
                 StrColumn = StrColumn & "Bdate," : StrInsert = StrInsert & "'" & Format(DtpBirthDate.Value, "dd/MMM/yyyy") & "',"
 
                 On Error GoTo 1
@@ -211,24 +211,24 @@ TakeMaxCode:
                 StrColumn = StrColumn & "Oper_Code" : StrInsert = StrInsert & Val(TxtOper_Code.Text) & ""
                 MainForm.StrSqlT.CommandText = "insert into OperDepartment" & "(" & StrColumn & ") values (" & StrInsert & ")" : MainForm.StrSqlT.ExecuteNonQuery()
 
-                StrColumn = "cusname," : StrInsert = "'" & UCase(Trim(TxtOper_Name.Text)) & "',"
-                StrColumn = StrColumn & "sof," : StrInsert = StrInsert & "'" & UCase(Trim(TxtSo.Text)) & "',"
-                StrColumn = StrColumn & "Oper_ShName," : StrInsert = StrInsert & "'" & UCase(Trim(TxtShName.Text)) & "',"
-                StrColumn = StrColumn & "AttnCode," : StrInsert = StrInsert & "'" & UCase(Trim(TxtAttnCode.Text)) & "',"
+                StrColumn = "cusname," : StrInsert = "'" & Replace(UCase(Trim(TxtOper_Name.Text)), "'", "''") & "',"
+                StrColumn = StrColumn & "sof," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(TxtSo.Text)), "'", "''") & "',"
+                StrColumn = StrColumn & "Oper_ShName," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(TxtShName.Text)), "'", "''") & "',"
+                StrColumn = StrColumn & "AttnCode," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(TxtAttnCode.Text)), "'", "''") & "',"
 
                 StrColumn = StrColumn & "Gender," : StrInsert = StrInsert & "'" & UCase(Trim(cboGender.Text)) & "',"
-                StrColumn = StrColumn & "cof," : StrInsert = StrInsert & "'" & UCase(Trim(TxtCo.Text)) & "',"
-                StrColumn = StrColumn & "doorno," : StrInsert = StrInsert & "'" & UCase(Trim(TxtDoorNo.Text)) & "',"
-                StrColumn = StrColumn & "add1," : StrInsert = StrInsert & "'" & UCase(Trim(TxtAddress1.Text)) & "',"
-                StrColumn = StrColumn & "add2," : StrInsert = StrInsert & "'" & UCase(Trim(TxtAddress2.Text)) & "',"
-                StrColumn = StrColumn & "add3," : StrInsert = StrInsert & "'" & UCase(Trim(TxtAddress3.Text)) & "',"
-                StrColumn = StrColumn & "area," : StrInsert = StrInsert & "'" & UCase(Trim(CboArea.Text)) & "',"
-                StrColumn = StrColumn & "city," : StrInsert = StrInsert & "'" & UCase(Trim(CboCity.Text)) & "',"
-                StrColumn = StrColumn & "pincode," : StrInsert = StrInsert & "'" & UCase(Trim(TxtPincode.Text)) & "',"
-                StrColumn = StrColumn & "phone," : StrInsert = StrInsert & "'" & UCase(Trim(TxtPhone.Text)) & "',"
-                StrColumn = StrColumn & "cell," : StrInsert = StrInsert & "'" & UCase(Trim(TxtCellNo.Text)) & "',"
-                StrColumn = StrColumn & "email," : StrInsert = StrInsert & "'" & Trim(TxtEmail.Text) & "',"
-                StrColumn = StrColumn & "AadharNo," : StrInsert = StrInsert & "'" & Trim(TxtAadharNo.Text) & "',"
+                StrColumn = StrColumn & "cof," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(TxtCo.Text)), "'", "''") & "',"
+                StrColumn = StrColumn & "doorno," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(TxtDoorNo.Text)), "'", "''") & "',"
+                StrColumn = StrColumn & "add1," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(TxtAddress1.Text)), "'", "''") & "',"
+                StrColumn = StrColumn & "add2," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(TxtAddress2.Text)), "'", "''") & "',"
+                StrColumn = StrColumn & "add3," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(TxtAddress3.Text)), "'", "''") & "',"
+                StrColumn = StrColumn & "area," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(CboArea.Text)), "'", "''") & "',"
+                StrColumn = StrColumn & "city," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(CboCity.Text)), "'", "''") & "',"
+                StrColumn = StrColumn & "pincode," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(TxtPincode.Text)), "'", "''") & "',"
+                StrColumn = StrColumn & "phone," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(TxtPhone.Text)), "'", "''") & "',"
+                StrColumn = StrColumn & "cell," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(TxtCellNo.Text)), "'", "''") & "',"
+                StrColumn = StrColumn & "email," : StrInsert = StrInsert & "'" & Replace(Trim(TxtEmail.Text), "'", "''") & "',"
+                StrColumn = StrColumn & "AadharNo," : StrInsert = StrInsert & "'" & Replace(Trim(TxtAadharNo.Text), "'", "''") & "',"
                 StrColumn = StrColumn & "category," : StrInsert = StrInsert & "'" & "STAFF" & "',"
 
 
@@ -239,17 +239,17 @@ TakeMaxCode:
                 StrColumn = StrColumn & "de," : StrInsert = StrInsert & "'" & "N" & "',"
 
                 StrColumn = StrColumn & "AgentCode," : StrInsert = StrInsert & Val(Mid(CboAgent.Text, InStr(Trim(CboAgent.Text), "`") + 1)) & ","
-                StrColumn = StrColumn & "BankName," : StrInsert = StrInsert & "'" & UCase(Trim(CboBank.Text)) & "',"
-                StrColumn = StrColumn & "BankBranchName," : StrInsert = StrInsert & "'" & UCase(Trim(CboBankBranch.Text)) & "',"
-                StrColumn = StrColumn & "IFSCCode," : StrInsert = StrInsert & "'" & UCase(Trim(TxtIFSCCode.Text)) & "',"
-                StrColumn = StrColumn & "BankAcNo," : StrInsert = StrInsert & "'" & UCase(Trim(TxtBankAcNo.Text)) & "',"
+                StrColumn = StrColumn & "BankName," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(CboBank.Text)), "'", "''") & "',"
+                StrColumn = StrColumn & "BankBranchName," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(CboBankBranch.Text)), "'", "''") & "',"
+                StrColumn = StrColumn & "IFSCCode," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(TxtIFSCCode.Text)), "'", "''") & "',"
+                StrColumn = StrColumn & "BankAcNo," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(TxtBankAcNo.Text)), "'", "''") & "',"
 
                 StrColumn = StrColumn & "Cuscode" : StrInsert = StrInsert & CusCode
                 MainForm.StrSqlT.CommandText = "insert into Customer" & "(" & StrColumn & ") values (" & StrInsert & ")" : MainForm.StrSqlT.ExecuteNonQuery()
 
 1:              If Not Trim(Err.Description) = "" Then
                     MsgBox(Err.Description)
-                    MAINS.Rollback()
+                    If MAINS IsNot Nothing AndAlso MAINS.Connection IsNot Nothing Then MAINS.Rollback()
                 Else
                     MAINS.Commit()
                     MsgBox("Saved", MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "S.Solsatro")
@@ -266,6 +266,7 @@ TakeMaxCode:
                     Else : CUSBrStr = CUSBrStr & "BR" & Val(CUSDTable.Rows(R).Item("BranchCode") & "") & "='',"
                     End If
                 Next R
+                CUSCONBr.Close()
                 If Val(CusCode) = 0 Then
                     If Not MainForm.RSS.IsClosed Then MainForm.RSS.Close()
                     MainForm.StrSql = New SqlCommand("Select * from code", HeadMainCon)
@@ -279,25 +280,26 @@ TakeMaxCode:
                     MainForm.RSS = MainForm.StrSql.ExecuteReader
                     If Not MainForm.RSS.IsClosed Then MainForm.RSS.Close()
                     MAINS = HeadMainCon.BeginTransaction
+                    On Error GoTo 2
                     MainForm.StrSqlT.Transaction = MAINS
-                    StrColumn = "cusname," : StrInsert = "'" & UCase(Trim(TxtOper_Name.Text)) & "',"
-                    StrColumn = StrColumn & "sof," : StrInsert = StrInsert & "'" & UCase(Trim(TxtSo.Text)) & "',"
-                    StrColumn = StrColumn & "Oper_ShName," : StrInsert = StrInsert & "'" & UCase(Trim(TxtShName.Text)) & "',"
-                    StrColumn = StrColumn & "AttnCode," : StrInsert = StrInsert & "'" & UCase(Trim(TxtAttnCode.Text)) & "',"
+                    StrColumn = "cusname," : StrInsert = "'" & Replace(UCase(Trim(TxtOper_Name.Text)), "'", "''") & "',"
+                    StrColumn = StrColumn & "sof," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(TxtSo.Text)), "'", "''") & "',"
+                    StrColumn = StrColumn & "Oper_ShName," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(TxtShName.Text)), "'", "''") & "',"
+                    StrColumn = StrColumn & "AttnCode," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(TxtAttnCode.Text)), "'", "''") & "',"
 
                     StrColumn = StrColumn & "Gender," : StrInsert = StrInsert & "'" & UCase(Trim(cboGender.Text)) & "',"
-                    StrColumn = StrColumn & "cof," : StrInsert = StrInsert & "'" & UCase(Trim(TxtCo.Text)) & "',"
-                    StrColumn = StrColumn & "doorno," : StrInsert = StrInsert & "'" & UCase(Trim(TxtDoorNo.Text)) & "',"
-                    StrColumn = StrColumn & "add1," : StrInsert = StrInsert & "'" & UCase(Trim(TxtAddress1.Text)) & "',"
-                    StrColumn = StrColumn & "add2," : StrInsert = StrInsert & "'" & UCase(Trim(TxtAddress2.Text)) & "',"
-                    StrColumn = StrColumn & "add3," : StrInsert = StrInsert & "'" & UCase(Trim(TxtAddress3.Text)) & "',"
-                    StrColumn = StrColumn & "area," : StrInsert = StrInsert & "'" & UCase(Trim(CboArea.Text)) & "',"
-                    StrColumn = StrColumn & "city," : StrInsert = StrInsert & "'" & UCase(Trim(CboCity.Text)) & "',"
-                    StrColumn = StrColumn & "pincode," : StrInsert = StrInsert & "'" & UCase(Trim(TxtPincode.Text)) & "',"
-                    StrColumn = StrColumn & "phone," : StrInsert = StrInsert & "'" & UCase(Trim(TxtPhone.Text)) & "',"
-                    StrColumn = StrColumn & "cell," : StrInsert = StrInsert & "'" & UCase(Trim(TxtCellNo.Text)) & "',"
-                    StrColumn = StrColumn & "email," : StrInsert = StrInsert & "'" & Trim(TxtEmail.Text) & "',"
-                    StrColumn = StrColumn & "AadharNo," : StrInsert = StrInsert & "'" & Trim(TxtAadharNo.Text) & "',"
+                    StrColumn = StrColumn & "cof," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(TxtCo.Text)), "'", "''") & "',"
+                    StrColumn = StrColumn & "doorno," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(TxtDoorNo.Text)), "'", "''") & "',"
+                    StrColumn = StrColumn & "add1," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(TxtAddress1.Text)), "'", "''") & "',"
+                    StrColumn = StrColumn & "add2," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(TxtAddress2.Text)), "'", "''") & "',"
+                    StrColumn = StrColumn & "add3," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(TxtAddress3.Text)), "'", "''") & "',"
+                    StrColumn = StrColumn & "area," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(CboArea.Text)), "'", "''") & "',"
+                    StrColumn = StrColumn & "city," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(CboCity.Text)), "'", "''") & "',"
+                    StrColumn = StrColumn & "pincode," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(TxtPincode.Text)), "'", "''") & "',"
+                    StrColumn = StrColumn & "phone," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(TxtPhone.Text)), "'", "''") & "',"
+                    StrColumn = StrColumn & "cell," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(TxtCellNo.Text)), "'", "''") & "',"
+                    StrColumn = StrColumn & "email," : StrInsert = StrInsert & "'" & Replace(Trim(TxtEmail.Text), "'", "''") & "',"
+                    StrColumn = StrColumn & "AadharNo," : StrInsert = StrInsert & "'" & Replace(Trim(TxtAadharNo.Text), "'", "''") & "',"
                     StrColumn = StrColumn & "category," : StrInsert = StrInsert & "'" & "STAFF" & "',"
 
 
@@ -308,39 +310,39 @@ TakeMaxCode:
                     StrColumn = StrColumn & "de," : StrInsert = StrInsert & "'" & "N" & "',"
 
                     StrColumn = StrColumn & "AgentCode," : StrInsert = StrInsert & Val(Mid(CboAgent.Text, InStr(Trim(CboAgent.Text), "`") + 1)) & ","
-                    StrColumn = StrColumn & "BankName," : StrInsert = StrInsert & "'" & UCase(Trim(CboBank.Text)) & "',"
-                    StrColumn = StrColumn & "BankBranchName," : StrInsert = StrInsert & "'" & UCase(Trim(CboBankBranch.Text)) & "',"
-                    StrColumn = StrColumn & "IFSCCode," : StrInsert = StrInsert & "'" & UCase(Trim(TxtIFSCCode.Text)) & "',"
-                    StrColumn = StrColumn & "BankAcNo," : StrInsert = StrInsert & "'" & UCase(Trim(TxtBankAcNo.Text)) & "',"
+                    StrColumn = StrColumn & "BankName," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(CboBank.Text)), "'", "''") & "',"
+                    StrColumn = StrColumn & "BankBranchName," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(CboBankBranch.Text)), "'", "''") & "',"
+                    StrColumn = StrColumn & "IFSCCode," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(TxtIFSCCode.Text)), "'", "''") & "',"
+                    StrColumn = StrColumn & "BankAcNo," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(TxtBankAcNo.Text)), "'", "''") & "',"
 
                     StrColumn = StrColumn & "Cuscode" : StrInsert = StrInsert & CusCode
                     MainForm.StrSqlT.CommandText = "insert into Customer" & "(" & StrColumn & ") values (" & StrInsert & ")" : MainForm.StrSqlT.ExecuteNonQuery()
                     MainForm.StrSqlT.CommandText = "Update Code set cuscode=cuscode+1" : MainForm.StrSqlT.ExecuteNonQuery()
                 Else
-                    StrColumn = "cusname='" & UCase(Trim(TxtOper_Name.Text)) & "',"
-                    StrColumn = StrColumn & "sof='" & UCase(Trim(TxtSo.Text)) & "',"
-                    StrColumn = StrColumn & "Oper_ShName=" : StrColumn = StrColumn & "'" & UCase(Trim(TxtShName.Text)) & "',"
-                    StrColumn = StrColumn & "AttnCode=" : StrColumn = StrColumn & "'" & UCase(Trim(TxtAttnCode.Text)) & "',"
+                    StrColumn = "cusname='" & Replace(UCase(Trim(TxtOper_Name.Text)), "'", "''") & "',"
+                    StrColumn = StrColumn & "sof='" & Replace(UCase(Trim(TxtSo.Text)), "'", "''") & "',"
+                    StrColumn = StrColumn & "Oper_ShName=" : StrColumn = StrColumn & "'" & Replace(UCase(Trim(TxtShName.Text)), "'", "''") & "',"
+                    StrColumn = StrColumn & "AttnCode=" : StrColumn = StrColumn & "'" & Replace(UCase(Trim(TxtAttnCode.Text)), "'", "''") & "',"
                     StrColumn = StrColumn & "Gender=" : StrColumn = StrColumn & "'" & UCase(Trim(cboGender.Text)) & "',"
-                    StrColumn = StrColumn & "cof='" & UCase(Trim(TxtCo.Text)) & "',"
-                    StrColumn = StrColumn & "doorno='" & UCase(Trim(TxtDoorNo.Text)) & "',"
-                    StrColumn = StrColumn & "add1='" & UCase(Trim(TxtAddress1.Text)) & "',"
-                    StrColumn = StrColumn & "add2='" & UCase(Trim(TxtAddress2.Text)) & "',"
-                    StrColumn = StrColumn & "add3='" & UCase(Trim(TxtAddress3.Text)) & "',"
-                    StrColumn = StrColumn & "area='" & UCase(Trim(CboArea.Text)) & "',"
-                    StrColumn = StrColumn & "city='" & UCase(Trim(CboCity.Text)) & "',"
-                    StrColumn = StrColumn & "pincode='" & UCase(Trim(TxtPincode.Text)) & "',"
-                    StrColumn = StrColumn & "phone='" & UCase(Trim(TxtPhone.Text)) & "',"
-                    StrColumn = StrColumn & "cell='" & UCase(Trim(TxtCellNo.Text)) & "',"
-                    StrColumn = StrColumn & "email='" & Trim(TxtEmail.Text) & "',"
-                    StrColumn = StrColumn & "AadharNo='" & Trim(TxtAadharNo.Text) & "',"
+                    StrColumn = StrColumn & "cof='" & Replace(UCase(Trim(TxtCo.Text)), "'", "''") & "',"
+                    StrColumn = StrColumn & "doorno='" & Replace(UCase(Trim(TxtDoorNo.Text)), "'", "''") & "',"
+                    StrColumn = StrColumn & "add1='" & Replace(UCase(Trim(TxtAddress1.Text)), "'", "''") & "',"
+                    StrColumn = StrColumn & "add2='" & Replace(UCase(Trim(TxtAddress2.Text)), "'", "''") & "',"
+                    StrColumn = StrColumn & "add3='" & Replace(UCase(Trim(TxtAddress3.Text)), "'", "''") & "',"
+                    StrColumn = StrColumn & "area='" & Replace(UCase(Trim(CboArea.Text)), "'", "''") & "',"
+                    StrColumn = StrColumn & "city='" & Replace(UCase(Trim(CboCity.Text)), "'", "''") & "',"
+                    StrColumn = StrColumn & "pincode='" & Replace(UCase(Trim(TxtPincode.Text)), "'", "''") & "',"
+                    StrColumn = StrColumn & "phone='" & Replace(UCase(Trim(TxtPhone.Text)), "'", "''") & "',"
+                    StrColumn = StrColumn & "cell='" & Replace(UCase(Trim(TxtCellNo.Text)), "'", "''") & "',"
+                    StrColumn = StrColumn & "email='" & Replace(Trim(TxtEmail.Text), "'", "''") & "',"
+                    StrColumn = StrColumn & "AadharNo='" & Replace(Trim(TxtAadharNo.Text), "'", "''") & "',"
                     StrColumn = StrColumn & "category='" & "STAFF" & "',"
 
                     StrColumn = StrColumn & "AgentCode=" & Val(Mid(CboAgent.Text, InStr(Trim(CboAgent.Text), "`") + 1)) & ","
-                    StrColumn = StrColumn & "BankName='" & UCase(Trim(CboBank.Text)) & "',"
-                    StrColumn = StrColumn & "BankBranchName='" & UCase(Trim(CboBankBranch.Text)) & "',"
-                    StrColumn = StrColumn & "IFSCCode='" & UCase(Trim(TxtIFSCCode.Text)) & "',"
-                    StrColumn = StrColumn & "BankAcNo='" & UCase(Trim(TxtBankAcNo.Text)) & "',"
+                    StrColumn = StrColumn & "BankName='" & Replace(UCase(Trim(CboBank.Text)), "'", "''") & "',"
+                    StrColumn = StrColumn & "BankBranchName='" & Replace(UCase(Trim(CboBankBranch.Text)), "'", "''") & "',"
+                    StrColumn = StrColumn & "IFSCCode='" & Replace(UCase(Trim(TxtIFSCCode.Text)), "'", "''") & "',"
+                    StrColumn = StrColumn & "BankAcNo='" & Replace(UCase(Trim(TxtBankAcNo.Text)), "'", "''") & "',"
 
                     StrColumn = StrColumn & "Edidated='" & Now.ToString("dd/MMM/yyyy") & "',"
                     StrColumn = StrColumn & "Edistaff=" & Val(Trim(frmRENVARA.lblusercode.Text)) & ","
@@ -355,28 +357,29 @@ TakeMaxCode:
                     MainForm.RSS = MainForm.StrSql.ExecuteReader
                     If Not MainForm.RSS.IsClosed Then MainForm.RSS.Close()
                     MAINS = HeadMainCon.BeginTransaction
+                    On Error GoTo 2
                     MainForm.StrSqlT.Transaction = MAINS
                     MainForm.StrSqlT.CommandText = "update Customer set " & StrColumn & " where cuscode=" & CusCode : MainForm.StrSqlT.ExecuteNonQuery()
                 End If
                 EndDate = ""
-                StrColumn = "OperName=" : StrColumn = StrColumn & "'" & UCase(Trim(TxtOper_Name.Text)) & "',"
+                StrColumn = "OperName=" : StrColumn = StrColumn & "'" & Replace(UCase(Trim(TxtOper_Name.Text)), "'", "''") & "',"
                 StrColumn = StrColumn & "OperPass=" : StrColumn = StrColumn & "N'" & Trim(TxtOper_Pass.Text) & "',"
                 StrColumn = StrColumn & "OperLevel=" : StrColumn = StrColumn & "'" & Mid(Trim(CboSuperUser.Text), 1, 1) & "',"
                 StrColumn = StrColumn & "Active=" : StrColumn = StrColumn & "'" & Mid(Trim(CboActive.Text), 1, 1) & "',"
-                StrColumn = StrColumn & "Qualy=" : StrColumn = StrColumn & "'" & UCase(Trim(TxtQualify.Text)) & "',"
+                StrColumn = StrColumn & "Qualy=" : StrColumn = StrColumn & "'" & Replace(UCase(Trim(TxtQualify.Text)), "'", "''") & "',"
                 StrColumn = StrColumn & "Jdate=" : StrColumn = StrColumn & "'" & Format(DtpJoinDate.Value, "dd/MMM/yyyy") & "',"
                 StrColumn = StrColumn & "Branch=" : StrColumn = StrColumn & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & ","
                 StrColumn = StrColumn & "DepartmentCode=" : StrColumn = StrColumn & Val(Trim(Mid(CboDepartment.Text, InStr(Trim(CboDepartment.Text), "`") + 1))) & ","
                 StrColumn = StrColumn & "DesignationCode=" : StrColumn = StrColumn & Val(Trim(Mid(CboDesignation.Text, InStr(Trim(CboDesignation.Text), "`") + 1))) & ","
-                StrColumn = StrColumn & "UANNo='" & Trim(TxtUANNo.Text) & "',"
-                StrColumn = StrColumn & "EPFNo='" & Trim(TxtEPFNo.Text) & "',"
+                StrColumn = StrColumn & "UANNo='" & Replace(Trim(TxtUANNo.Text), "'", "''") & "',"
+                StrColumn = StrColumn & "EPFNo='" & Replace(Trim(TxtEPFNo.Text), "'", "''") & "',"
                 StrColumn = StrColumn & "EPFJDate="
                 If DtpEPFJoinDate.Checked = True Then
                     StrColumn = StrColumn & "'" & Format(DtpEPFJoinDate.Value, "dd/MMM/yyyy") & "',"
                 Else
                     StrColumn = StrColumn & "Null,"
                 End If
-                StrColumn = StrColumn & "ESINo='" & Trim(TxtESINo.Text) & "',"
+                StrColumn = StrColumn & "ESINo='" & Replace(Trim(TxtESINo.Text), "'", "''") & "',"
                 If UCase(Trim(Mid(Trim(CboRetd.Text), 1, 1))) = "Y" Then
                     StrColumn = StrColumn & "Retd=" : StrColumn = StrColumn & "'" & "Y" & "',"
                     StrColumn = StrColumn & "RDate=" : StrColumn = StrColumn & "'" & Format(DtpRetdDate.Value, "dd/MMM/yyyy") & "',"
@@ -388,9 +391,9 @@ TakeMaxCode:
                 StrColumn = StrColumn & "updated=" : StrColumn = StrColumn & "'" & Now.ToString("dd/MMM/yyyy") & "',"
                 StrColumn = StrColumn & "uptime=" : StrColumn = StrColumn & "'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',"
 
-                StrColumn = StrColumn & "sof=" : StrColumn = StrColumn & "'" & UCase(Trim(TxtSo.Text)) & "',"
-                StrColumn = StrColumn & "Oper_ShName=" : StrColumn = StrColumn & "'" & UCase(Trim(TxtShName.Text)) & "',"
-                StrColumn = StrColumn & "AttnCode=" : StrColumn = StrColumn & "'" & UCase(Trim(TxtAttnCode.Text)) & "',"
+                StrColumn = StrColumn & "sof=" : StrColumn = StrColumn & "'" & Replace(UCase(Trim(TxtSo.Text)), "'", "''") & "',"
+                StrColumn = StrColumn & "Oper_ShName=" : StrColumn = StrColumn & "'" & Replace(UCase(Trim(TxtShName.Text)), "'", "''") & "',"
+                StrColumn = StrColumn & "AttnCode=" : StrColumn = StrColumn & "'" & Replace(UCase(Trim(TxtAttnCode.Text)), "'", "''") & "',"
 
                 StrColumn = StrColumn & "LunchHrs=" : StrColumn = StrColumn & Val(Trim(TxtLunchHrs.Text)) & ","
                 StrColumn = StrColumn & "WeekOff=" : StrColumn = StrColumn & Val(Trim(Mid(cboWeekOff.Text, InStr(Trim(cboWeekOff.Text), "`") + 1))) & ","
@@ -418,27 +421,27 @@ TakeMaxCode:
                 Else
                     StrColumn = StrColumn & "Null,"
                 End If
-                StrColumn = StrColumn & "Nationality='" & UCase(Trim(CboNationality.Text)) & "',"
-                StrColumn = StrColumn & "BloodGroup='" & UCase(Trim(CboBloodGroup.Text)) & "',"
-                StrColumn = StrColumn & "TechnicalQualification='" & Trim(TxtTechnicalQualification.Text) & "',"
-                StrColumn = StrColumn & "LanguageKnown='" & UCase(Trim(TxtLanguageKnown.Text)) & "',"
-                StrColumn = StrColumn & "WorkingExperience='" & UCase(Trim(TxtWorkingExperience.Text)) & "',"
-                StrColumn = StrColumn & "ReferenceDetails='" & Trim(TxtReference.Text) & "',"
-                StrColumn = StrColumn & "IDProof='" & UCase(Trim(TxtIDProof.Text)) & "',"
+                StrColumn = StrColumn & "Nationality='" & Replace(UCase(Trim(CboNationality.Text)), "'", "''") & "',"
+                StrColumn = StrColumn & "BloodGroup='" & Replace(UCase(Trim(CboBloodGroup.Text)), "'", "''") & "',"
+                StrColumn = StrColumn & "TechnicalQualification='" & Replace(Trim(TxtTechnicalQualification.Text), "'", "''") & "',"
+                StrColumn = StrColumn & "LanguageKnown='" & Replace(UCase(Trim(TxtLanguageKnown.Text)), "'", "''") & "',"
+                StrColumn = StrColumn & "WorkingExperience='" & Replace(UCase(Trim(TxtWorkingExperience.Text)), "'", "''") & "',"
+                StrColumn = StrColumn & "ReferenceDetails='" & Replace(Trim(TxtReference.Text), "'", "''") & "',"
+                StrColumn = StrColumn & "IDProof='" & Replace(UCase(Trim(TxtIDProof.Text)), "'", "''") & "',"
                 StrColumn = StrColumn & "Gender=" : StrColumn = StrColumn & "'" & UCase(Trim(cboGender.Text)) & "',"
-                StrColumn = StrColumn & "cof=" : StrColumn = StrColumn & "'" & UCase(Trim(TxtCo.Text)) & "',"
-                StrColumn = StrColumn & "doorno=" : StrColumn = StrColumn & "'" & UCase(Trim(TxtDoorNo.Text)) & "',"
-                StrColumn = StrColumn & "add1=" : StrColumn = StrColumn & "'" & UCase(Trim(TxtAddress1.Text)) & "',"
-                StrColumn = StrColumn & "add2=" : StrColumn = StrColumn & "'" & UCase(Trim(TxtAddress2.Text)) & "',"
-                StrColumn = StrColumn & "add3=" : StrColumn = StrColumn & "'" & UCase(Trim(TxtAddress3.Text)) & "',"
-                StrColumn = StrColumn & "area=" : StrColumn = StrColumn & "'" & UCase(Trim(CboArea.Text)) & "',"
-                StrColumn = StrColumn & "city=" : StrColumn = StrColumn & "'" & UCase(Trim(CboCity.Text)) & "',"
-                StrColumn = StrColumn & "pincode=" : StrColumn = StrColumn & "'" & UCase(Trim(TxtPincode.Text)) & "',"
+                StrColumn = StrColumn & "cof=" : StrColumn = StrColumn & "'" & Replace(UCase(Trim(TxtCo.Text)), "'", "''") & "',"
+                StrColumn = StrColumn & "doorno=" : StrColumn = StrColumn & "'" & Replace(UCase(Trim(TxtDoorNo.Text)), "'", "''") & "',"
+                StrColumn = StrColumn & "add1=" : StrColumn = StrColumn & "'" & Replace(UCase(Trim(TxtAddress1.Text)), "'", "''") & "',"
+                StrColumn = StrColumn & "add2=" : StrColumn = StrColumn & "'" & Replace(UCase(Trim(TxtAddress2.Text)), "'", "''") & "',"
+                StrColumn = StrColumn & "add3=" : StrColumn = StrColumn & "'" & Replace(UCase(Trim(TxtAddress3.Text)), "'", "''") & "',"
+                StrColumn = StrColumn & "area=" : StrColumn = StrColumn & "'" & Replace(UCase(Trim(CboArea.Text)), "'", "''") & "',"
+                StrColumn = StrColumn & "city=" : StrColumn = StrColumn & "'" & Replace(UCase(Trim(CboCity.Text)), "'", "''") & "',"
+                StrColumn = StrColumn & "pincode=" : StrColumn = StrColumn & "'" & Replace(UCase(Trim(TxtPincode.Text)), "'", "''") & "',"
                 StrColumn = StrColumn & "CommPer=" : StrColumn = StrColumn & Val(Trim(TxtCommPer.Text)) & ","
-                StrColumn = StrColumn & "phone=" : StrColumn = StrColumn & "'" & UCase(Trim(TxtPhone.Text)) & "',"
-                StrColumn = StrColumn & "cell=" : StrColumn = StrColumn & "'" & UCase(Trim(TxtCellNo.Text)) & "',"
-                StrColumn = StrColumn & "email=" : StrColumn = StrColumn & "'" & Trim(TxtEmail.Text) & "',"
-                StrColumn = StrColumn & "Introducer=" : StrColumn = StrColumn & "'" & UCase(Trim(TxtIntroducer.Text)) & "',"
+                StrColumn = StrColumn & "phone=" : StrColumn = StrColumn & "'" & Replace(UCase(Trim(TxtPhone.Text)), "'", "''") & "',"
+                StrColumn = StrColumn & "cell=" : StrColumn = StrColumn & "'" & Replace(UCase(Trim(TxtCellNo.Text)), "'", "''") & "',"
+                StrColumn = StrColumn & "email=" : StrColumn = StrColumn & "'" & Replace(Trim(TxtEmail.Text), "'", "''") & "',"
+                StrColumn = StrColumn & "Introducer=" : StrColumn = StrColumn & "'" & Replace(UCase(Trim(TxtIntroducer.Text)), "'", "''") & "',"
                 StrColumn = StrColumn & "Bdate=" : StrColumn = StrColumn & "'" & Format(DtpBirthDate.Value, "dd/MMM/yyyy") & "',"
                 StrColumn = StrColumn & "Edidated=" : StrColumn = StrColumn & "'" & Now.ToString("dd/MMM/yyyy") & "',"
                 StrColumn = StrColumn & "editime=" : StrColumn = StrColumn & "'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',"
@@ -484,7 +487,7 @@ TakeMaxCode:
                     If Trim(EndDateCheck!Enddate & "") = "" Then
                     Else : EndDate = Format(EndDateCheck!Enddate, "dd/MMM/yyyy")
                     End If
-                Else : MsgBox("No Record Found") : Exit Sub
+                Else : EndDateCheck.Close() : MAINS.Rollback() : MsgBox("No Record Found") : Exit Sub
                 End If
                 If Not EndDateCheck.IsClosed Then EndDateCheck.Close()
                 MainForm.StrSql = New SqlCommand("Select * from code", HeadMainCon)
