@@ -226,6 +226,7 @@ L0:
                     If CboDepartment.Items.Count > 0 Then CboDepartment.Text = CboDepartment.Items(0)
                     If CboDesignation.Items.Count > 0 Then CboDesignation.Text = CboDesignation.Items(0)
                 End If
+                RsEmp.Close()
             End If
             TxtShName.Focus()
         ElseIf e.KeyCode = Keys.F1 Then
@@ -273,6 +274,7 @@ L0:
                 If CboDepartment.Items.Count > 0 Then CboDepartment.Text = CboDepartment.Items(0)
                 If CboDesignation.Items.Count > 0 Then CboDesignation.Text = CboDesignation.Items(0)
             End If
+            RsEmp.Close()
         End If
     End Sub
 
