@@ -110,6 +110,7 @@ Partial Friend Class reportform
                         Peoplecurrline = Peoplecurrline + 1
                     Next
                 Loop
+                MainForm.RSS.Close()
 TSS:
             Next
             ' A lone left label at the end gets a blank right column, because the file output
@@ -124,7 +125,7 @@ TSS:
 
             If MsgBox("Do You Want Lazer Print ", MsgBoxStyle.DefaultButton2 + MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 Printcounter = True
-                SKPrintDialog.ShowDialog()
+                If SKPrintDialog.ShowDialog() <> DialogResult.OK Then GoTo PrintEnd
                 PrintName = SKPrintDialog.PrinterSettings.PrinterName
                 SKPrint.PrinterSettings.PrinterName = PrintName
                 SKPrint.PrinterSettings.Copies = 1
@@ -140,9 +141,9 @@ TSS:
             Pagerow = 0
             For Rollno = 0 To LstSticker.Items.Count - 1
                 ' After TxtNoLinesPrintPerPageH rows, blank lines fill the rest of the page. The
-                ' loop is inclusive: printing 60 of 66 writes 7 blank lines.
+                ' page then holds TxtNoLinesPerPageH lines: printing 60 of 66 writes 6 blank lines.
                 If Pagerow >= Val(TxtNoLinesPrintPerPageH.Text) Then
-                    For No = Pagerow To Val(TxtNoLinesPerPageH.Text)
+                    For No = Pagerow To Val(TxtNoLinesPerPageH.Text) - 1
                         PrintLine(1, "")
                     Next
                     Pagerow = 0
