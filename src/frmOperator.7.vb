@@ -92,7 +92,7 @@ Partial Public Class frmOperator
     Private Sub CboNationality_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles CboNationality.KeyPress
         ' Upper-cases each character as it is typed. Control keys such as Backspace come through
         ' unchanged.
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
 
     Private Sub CboNationality_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboNationality.Leave
@@ -117,7 +117,7 @@ Partial Public Class frmOperator
     End Sub
 
     Private Sub CboBloodGroup_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles CboBloodGroup.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
 
     Private Sub CboBloodGroup_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboBloodGroup.Leave
@@ -174,7 +174,7 @@ Partial Public Class frmOperator
     End Sub
 
     Private Sub TxtWorkingExperience_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtWorkingExperience.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
 
     Private Sub TxtWorkingExperience_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtWorkingExperience.Leave
@@ -220,7 +220,7 @@ Partial Public Class frmOperator
     End Sub
 
     Private Sub TxtLanguageKnown_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtLanguageKnown.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
 
     Private Sub TxtLanguageKnown_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtLanguageKnown.Leave
@@ -245,7 +245,7 @@ Partial Public Class frmOperator
     End Sub
 
     Private Sub TxtIDProof_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtIDProof.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
 
     Private Sub TxtIDProof_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtIDProof.Leave
