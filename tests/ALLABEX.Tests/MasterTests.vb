@@ -227,9 +227,14 @@ Public Class MasterTests
                        TypeInto(F.CboCity, "ERODE")
                        TypeInto(F.TxtAadharNo, "4321" & Staff.Split("`"c)(1))
                        TypeInto(F.TxtBankAcNo, "SB" & Staff.Split("`"c)(1))
+                       TypeInto(F.TxtAddress1, "ST MARY'S ROAD")
                        For Each Box In {F.CboBranch, F.CboDepartment, F.CboDesignation}
                            Box.SelectedIndex = 0
                        Next
+                       For Each K In {Keys.D1, Keys.D2, Keys.D3, Keys.D4, Keys.D5, Keys.Back}   ' 1234 with a typo put right
+                           Press(F.TxtOper_Pass, K)
+                       Next
+                       Press(F.TxtOper_Pass, Keys.Enter)
                        Password(F.TxtOper_Pass, "1234")
                        Password(F.TxtOper_Pass, Staff.Split("`"c)(1))
                        If Staff.StartsWith("STAFF SAGE") Then
@@ -257,7 +262,8 @@ Public Class MasterTests
                    Password(F.TxtUser_Pass, "1234")
                    F.Close()
                End Sub)
-        Assert.Equal({"Saved", "Password is Too Weak", "Sorry Invalid Password/User ", "Saved", "Password is Too Weak", "Sorry Invalid Password/User ", "Saved", "Already Picture Set Are You Replace", "Edit Sucess"}, Shown())
+        Assert.Equal({"Saved", "Password is Too Weak", "Password is Too Weak", "Sorry Invalid Password/User ", "Saved", "Password is Too Weak", "Password is Too Weak", "Sorry Invalid Password/User ", "Saved", "Already Picture Set Are You Replace", "Edit Sucess"}, Shown())
+        Assert.Equal("ST MARY'S ROAD|ST MARY'S ROAD", Scalar("KPAYRMAIN", "select o.add1+'|'+c.add1 from Operator o join Customer c on c.CusCode=o.CusCode where o.OperName='STAFF SORREL'"))
         Assert.Equal("SALEM|45|STAFF SORREL|Y", Scalar("KPAYRMAIN", "select o.City+'|'+cast(cast(o.LunchHrs as int) as varchar)+'|'+c.CusName+'|'+d.De from Operator o join Customer c on c.CusCode=o.CusCode join OperDepartment d on d.Oper_Code=o.Oper_Code where o.OperName='STAFF SORREL' order by d.De desc"))
         For Each Staff In {"STAFF SAGE", "STAFF SORREL"}
             Assert.True(IO.File.Exists(IO.Path.Combine(Program.Folder, "Pictures", "Staff", CStr(Scalar("KPAYRMAIN", "select Pictpath from Operator where OperName='" & Staff & "'")))))
