@@ -442,6 +442,9 @@ Public Class StartAndUtilityTests
                    Click(R.CmdStickerPrint)
                    Assert.Equal(Chr(18) & LSet("Mr/Mrs.R8 BETA", 40) & Space(6) & LSet("Mr/Mrs.R8 ALPHA", 40), File.ReadAllLines(AddressFile)(0))
                    Assert.Equal(Chr(18) & LSet("R8 MAIN ST", 40) & Space(6) & LSet("R8D1, R8 ADD1", 40), File.ReadAllLines(AddressFile)(1))
+                   Ui.Answers.Enqueue("Yes")
+                   Click(R.CmdStickerPrint)   ' laser stickers, print dialog cancelled: nothing printed
+                   Press(R.LstAll, Keys.G)    ' greetings, print dialog cancelled: nothing printed
                    Ui.Answers.Enqueue("Yes") : PressOk()
                    Click(R.CmdStickerPrint)
                    PressOk()
