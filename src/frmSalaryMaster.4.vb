@@ -25,6 +25,7 @@ Partial Public Class frmSalaryMaster
         ' no second shift row is inserted.
         Dim Rs As SqlDataReader = conset.SKDATA("Select * from StaffShifts where isnull(de,'')<>'Y' and Oper_Code=" & Val(Trim(Mid(cboStaff.Text, InStr(Trim(cboStaff.Text), "`") + 1))) & " and RDate='" & Format(DtpSalaryFrDate.Value, "dd/MMM/yyyy") & "'", MainCon)
         If Rs.Read Then OverwriteStr = True
+        Rs.Close()
         If EntMode = 1 Then SaveKeyStroke = MsgBox("Do You Want Add Record", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Contoso Question?")
         If EntMode = 2 Then SaveKeyStroke = MsgBox("Do You Want Edit Record", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Contoso Question?")
         ' MsgBox returns 6 for Yes. Any other answer leaves without saving.
@@ -182,7 +183,7 @@ SalesErr:
         ' Rollback happens only when the error carries a description.
         If Trim(Err.Description) <> "" Then
             MsgBox(Err.Description, MsgBoxStyle.OkOnly, Me.Text)
-            Trans.Rollback()
+            If Trans IsNot Nothing Then Trans.Rollback()
         End If
         GoTo last
 okk:
@@ -193,6 +194,7 @@ okk:
         ' Resets the form for the next entry.
         CmdAdd_Click(CmdAdd, SKClick)
 last:
+        If Sqlcon1 IsNot Nothing Then Sqlcon1.Dispose()
 
     End Sub
 
@@ -246,6 +248,8 @@ last:
             lblUserName.Text = ""
             PanelSavMast.Enabled = False
             CmdAdd.Focus()
+        ElseIf e.KeyCode = Keys.Back Then
+            If Len(PassStr) > 0 Then PassStr = PassStr.Substring(0, Len(PassStr) - 1)
         Else
             Dim strh As String
             If e.KeyCode > 47 And e.KeyCode < 58 Then
@@ -253,8 +257,8 @@ last:
             Else
                 strh = e.KeyCode + 138
             End If
-            ' Each key other than Enter and Escape adds one mapped character. Digit keys (48–57)
-            ' get an extra 48 before the mapping.
+            ' Each key other than Enter, Escape and Backspace adds one mapped character. Digit keys
+            ' (48–57) get an extra 48 before the mapping.
             If Val(strh) > 255 Then PassStr = PassStr & ChrW(CInt(strh)) Else PassStr = PassStr & Chr(CInt(strh))
 
         End If
