@@ -10,7 +10,7 @@ Partial Public Class frmSalary
 
     ''' <summary>
     ''' Enter looks up the operator by the built-up string in b, not by what the box showed. Escape
-    ''' signs out, and any other key appends to b.
+    ''' signs out, Backspace drops the last character of b, and any other key appends to b.
     ''' </summary>
     Private Sub TxtOper_Pass_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtOper_Pass.KeyDown
         StrPass = True
@@ -57,6 +57,8 @@ Partial Public Class frmSalary
             lblUserName.Text = ""
             PanelSavMast.Enabled = False
             CmdAdd.Focus()
+        ElseIf e.KeyCode = Windows.Forms.Keys.Back Then
+            If Len(b) > 0 Then b = b.Substring(0, Len(b) - 1)
         Else
             Dim M As String
             ' Key codes 48 to 57 get an extra 48 on top of the common 138 offset before being
