@@ -89,6 +89,7 @@ Public Class SalaryTests
                                Ui.Messages.Clear()
                                LogIn(F.TxtOper_Pass, True)
                                Press(F.TxtOper_Pass, Keys.D9) : Press(F.TxtOper_Pass, Keys.Escape)   ' typed, then cleared with Escape
+                               Press(F.TxtOper_Pass, Keys.D9) : Press(F.TxtOper_Pass, Keys.Back)     ' a typo taken back with Backspace
                                LogIn(F.TxtOper_Pass)
                                Assert.Equal("ADMIN", F.lblUserName.Text)
                                Click(F.CmdAdd)
@@ -136,7 +137,9 @@ Public Class SalaryTests
                    Ui.Messages.Clear()
                    LogIn(F.TxtOper_Pass, True)
                    Press(F.TxtOper_Pass, Keys.D9) : Press(F.TxtOper_Pass, Keys.Escape)   ' typed, then cleared with Escape
+                   Press(F.TxtOper_Pass, Keys.D9) : Press(F.TxtOper_Pass, Keys.Back)     ' a typo taken back with Backspace
                    LogIn(F.TxtOper_Pass)
+                   Assert.Equal("ADMIN", F.lblUserName.Text)
                    For Each Code In {1201, 1202}
                        Click(F.CmdAdd)
                        Pick(F.cboStaff, Code)
