@@ -140,6 +140,8 @@ Public Class SalaryTests
                    Press(F.TxtOper_Pass, Keys.D9) : Press(F.TxtOper_Pass, Keys.Back)     ' a typo taken back with Backspace
                    LogIn(F.TxtOper_Pass)
                    Assert.Equal("ADMIN", F.lblUserName.Text)
+                   Pick(F.cboStaff, 1202) : Pick(F.cboStaff, 1201)   ' one with a salary row, then one without
+                   Assert.Equal("", F.TxtBasic.Text)
                    For Each Code In {1201, 1202}
                        Click(F.CmdAdd)
                        Pick(F.cboStaff, Code)
