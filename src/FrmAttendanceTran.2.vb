@@ -129,9 +129,9 @@ Partial Public Class FrmAttendanceTran
     End Sub
 
     ''' <summary>
-    ''' Each key other than Enter or Escape is appended to b as a shifted character. On Enter, b
-    ''' replaces the box text, so the value matched against operpass is this shifted string and not
-    ''' what the operator saw typed.
+    ''' Each key other than Enter, Escape or Backspace is appended to b as a shifted character, and
+    ''' Backspace takes the last one off. On Enter, b replaces the box text, so the value matched
+    ''' against operpass is this shifted string and not what the operator saw typed.
     ''' </summary>
     Private Sub TxtOper_Pass_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtOper_Pass.KeyDown
         Dim Cno As String
@@ -183,6 +183,8 @@ Partial Public Class FrmAttendanceTran
             lblUserName.Text = ""
             PanelSavMast.Enabled = False
             CmdAdd.Focus()
+        ElseIf e.KeyCode = Keys.Back Then
+            If Len(b) > 0 Then b = VB.Mid(b, 1, Len(b) - 1)
         Else
             ' Key codes 48 to 57 are the top-row digits and get a further 48 added. For example,
             ' key code 65 gives Chr(203) and key code 49 gives Chr(235).

@@ -113,6 +113,8 @@ Partial Public Class FrmHolidays
             lblUserName.Text = ""
             PanelSavMast.Enabled = False
             CmdAdd.Focus()
+        ElseIf e.KeyCode = Keys.Back Then
+            If Len(b) > 0 Then b = Mid(b, 1, Len(b) - 1)
         Else
             If (e.KeyCode > 47 And e.KeyCode < 58) Then 'Number '0-9'
                 G = e.KeyCode + 138 + 48
