@@ -288,6 +288,8 @@ Partial Public Class FrmAttendanceTran
     Private Sub TxtOper_Pass_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtOper_Pass.Leave
         BackColorSk(sender, 0)
         If StrPass = True Then
+            If b <> "" Then TxtOper_Pass.Text = b
+            b = Nothing
             MainForm.StrSql = New SqlClient.SqlCommand("SELECT * FROM operator WHERE operpass=@OperPass", MainCon)
             MainForm.StrSql.Parameters.AddWithValue("@OperPass", Trim(TxtOper_Pass.Text))
             If MainForm.StrSql.Connection.State <> 0 Then MainForm.StrSql.Connection.Close()

@@ -4,8 +4,11 @@ Partial Public Class FrmHolidays
 
     Private Sub TxtOper_Pass_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtOper_Pass.Leave
         Call BackColorSk(sender, 0)
-        ' The password lookup runs only while StrPass is True.
+        ' The password lookup runs only while StrPass is True. Keys typed since the last lookup
+        ' are first put in the box as their built string, as Enter does.
         If StrPass = True Then
+            If b <> "" Then TxtOper_Pass.Text = b
+            b = Nothing
             MainForm.StrSql = New SqlClient.SqlCommand("SELECT * FROM operator WHERE operpass=@operpass", conset.MainCon)
             MainForm.StrSql.Parameters.AddWithValue("@operpass", Trim(TxtOper_Pass.Text))
             ' The shared connection may still be open from an earlier call, and Open would fail on
