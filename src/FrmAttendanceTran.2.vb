@@ -154,6 +154,7 @@ Partial Public Class FrmAttendanceTran
                 PanelSavMast.Enabled = True
                 lblUserName.Text = MainForm.RSS.Item("OperName")
                 lblUserCode.Text = MainForm.RSS.Item("Oper_Code")
+                MainForm.RSS.Close()
 
                 If SKAccess("SK2", Val(lblUserCode.Text)) = True Then
 
@@ -170,6 +171,7 @@ Partial Public Class FrmAttendanceTran
                 CboBranch1.Focus()
 
             Else
+                MainForm.RSS.Close()
                 MsgBox("Invalid Password")
                 lblUserName.Text = ""
                 lblUserCode.Text = ""
@@ -302,7 +304,9 @@ Partial Public Class FrmAttendanceTran
                 PanelSavMast.Enabled = True
                 lblUserName.Text = MainForm.RSS.Item("OperName")
                 lblUserCode.Text = MainForm.RSS.Item("Oper_Code")
+                MainForm.RSS.Close()
             Else
+                MainForm.RSS.Close()
                 MsgBox("Invalid Password")
                 lblUserName.Text = ""
                 lblUserCode.Text = ""

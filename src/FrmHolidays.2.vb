@@ -88,6 +88,7 @@ Partial Public Class FrmHolidays
                 PanelSavMast.Enabled = True
                 lblUserName.Text = MainForm.RSS("OperName")
                 lblUserCode.Text = MainForm.RSS("Oper_Code")
+                MainForm.RSS.Close()
                 If SKAccess("SK2", Val(lblUserCode.Text)) = True Then
 
                 Else
@@ -100,6 +101,7 @@ Partial Public Class FrmHolidays
                 End If
                 CboBranch1.Focus()
             Else
+                MainForm.RSS.Close()
                 MsgBox("Invalid Password")
                 lblUserName.Text = ""
                 lblUserCode.Text = ""

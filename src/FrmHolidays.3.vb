@@ -23,7 +23,9 @@ Partial Public Class FrmHolidays
                 PanelSavMast.Enabled = True
                 lblUserName.Text = MainForm.RSS!OperName
                 lblUserCode.Text = MainForm.RSS!Oper_Code
+                MainForm.RSS.Close()
             Else
+                MainForm.RSS.Close()
                 MsgBox("Invalid Password")
                 lblUserName.Text = ""
                 lblUserCode.Text = ""
