@@ -262,6 +262,7 @@ Partial Public Class FrmAttendanceTran
     End Sub
 
     Private Sub cmdFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdFile.Click
+        SKOpenFileDialog.FileName = ""
         SKOpenFileDialog.ShowDialog()
         ' Dir returns an empty string for a missing file, so a cancelled or stale choice falls
         ' back to lantalor.jpg.

@@ -238,6 +238,7 @@ Partial Public Class FrmHolidays
     End Sub
 
     Private Sub cmdFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdFile.Click
+        SKOpenFileDialog.FileName = ""
         SKOpenFileDialog.ShowDialog()
         ' A blank name or a path that no longer exists falls back to the default lantalor.jpg.
         If Trim(SKOpenFileDialog.FileName) = "" Or Dir(SKOpenFileDialog.FileName) = "" Then
