@@ -137,14 +137,25 @@ Public Class AttendanceTests
     <Fact>
     Public Sub HolidaysSaveViewPrintExcelAndSoftDelete()
         Dim Printed As New List(Of String), Xls As String = Nothing, Since = Now
+        If CInt(Scalar("select count(*) from Operator where Oper_Code=903")) = 0 Then Scalar("insert into Operator (Oper_Code,OperName,OperPass,Active) values (903,'ATTN CLERK',N'" & ChrW(243) & ChrW(242) & ChrW(241) & ChrW(240) & "','Y')")   ' no SK2 rights, password 9876
         Ui.Run(Sub()
                    Click(Forms.MainForm.MnuHolidays)
                    Dim F = Forms.FrmHolidays
                    Ui.Messages.Clear()
                    Login(F.TxtOper_Pass, "9999")
                    Assert.Equal({"Invalid Password"}, Ui.Messages)
+                   Login(F.TxtOper_Pass, "9876")   ' operator 903, without the SK2 rights: on Enter, then on leaving the box
+                   For Each D In "9876" : Press(F.TxtOper_Pass, Keys.D0 + Val(D)) : Next
+                   Enter(F.CmdAdd)
+                   Assert.Equal({"Invalid Password", "Access Denied", "Access Denied"}, Ui.Messages)
+                   Assert.False(F.PanelSavMast.Enabled)
+                   Press(F.TxtOper_Pass, Keys.D9) : Press(F.TxtOper_Pass, Keys.Back)   ' a typo taken back with Backspace
                    Login(F.TxtOper_Pass)
                    Assert.True(F.PanelSavMast.Enabled)
+                   Enter(F.TxtOper_Pass)   ' the password again, the box left without Enter
+                   For Each D In "1234" : Press(F.TxtOper_Pass, Keys.D0 + Val(D)) : Next
+                   TypeInto(F.TxtOper_Pass, "1234") : Enter(F.CmdAdd)
+                   Assert.Equal("ADMIN", F.lblUserName.Text)
                    TypeInto(F.CboType, "PONGAL") : TypeInto(F.TxtDays, "1") : TypeInto(F.TxtRemarks, "FESTIVAL PONGAL")
                    Press(F.TxtRemarks, Keys.Enter)
                    Assert.Equal("No Record Save", Ui.Messages.Last())
@@ -438,6 +449,7 @@ Public Class AttendanceTests
     <Fact>
     Public Sub AttendanceEntryViewPrintExcelFlipAndDeleteWithAReason()
         Staff()
+        If CInt(Scalar("select count(*) from Operator where Oper_Code=903")) = 0 Then Scalar("insert into Operator (Oper_Code,OperName,OperPass,Active) values (903,'ATTN CLERK',N'" & ChrW(243) & ChrW(242) & ChrW(241) & ChrW(240) & "','Y')")   ' no SK2 rights, password 9876
         Dim D = Format(Today, "dd/MMM/yyyy"), Printed As New List(Of String), Xls As String = Nothing
         Using Con = Program.Connect("KPAYRMAIN")
             Call New SqlCommand("insert into StaffAttnd (Oper_Code,DesignationCode,InOut,AInOut,Shifts,ADate,ATime,Remarks,AutoManual,De) values " &
@@ -450,7 +462,18 @@ Public Class AttendanceTests
                    Ui.Messages.Clear()
                    Press(F.TxtOper_Pass, Keys.OemPeriod) : Press(F.TxtOper_Pass, Keys.Enter)
                    Assert.Equal({"Invalid Password"}, Ui.Messages)
+                   Login(F.TxtOper_Pass, "9876")   ' operator 903, without the SK2 rights: on Enter, then on leaving the box
+                   For Each D In "9876" : Press(F.TxtOper_Pass, Keys.D0 + Val(D)) : Next
+                   Enter(F.CmdAdd)
+                   Assert.Equal({"Invalid Password", "Access Denied", "Access Denied"}, Ui.Messages)
+                   Assert.False(F.PanelSavMast.Enabled)
+                   Press(F.TxtOper_Pass, Keys.D9) : Press(F.TxtOper_Pass, Keys.Back)   ' a typo taken back with Backspace
                    Login(F.TxtOper_Pass)
+                   Assert.True(F.PanelSavMast.Enabled)
+                   Enter(F.TxtOper_Pass)   ' the password again, the box left without Enter
+                   For Each D In "1234" : Press(F.TxtOper_Pass, Keys.D0 + Val(D)) : Next
+                   TypeInto(F.TxtOper_Pass, "1234") : Enter(F.CmdAdd)
+                   Assert.Equal("ADMIN", F.lblUserName.Text)
                    F.DtpFrDate.Value = Today : F.DtpToDate.Value = Today : TypeInto(F.cboDepartment, "ATTN DEPT`91")
                    Click(F.CmdView)
                    Dim Rows = Enumerable.Range(1, F.DataGrid.Rows.Count - 1).Where(Function(R) CStr(F.DataGrid(R, "Details")).Contains("ATTN V")).ToList()
