@@ -128,6 +128,8 @@ Partial Public Class FrmStaffPermission
             lblUserName.Text = ""
             PanelSavMast.Enabled = False
             CmdAdd.Focus()
+        ElseIf e.KeyCode = Keys.Back Then
+            If Len(b) > 0 Then b = Mid(b, 1, Len(b) - 1)
         Else
             Dim v As String
             If e.KeyCode >= Keys.D0 And e.KeyCode <= Keys.D9 Then
