@@ -10,6 +10,8 @@ Partial Public Class FrmStaffPermission
     Private Sub TxtOper_Pass_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtOper_Pass.Leave
         BackColorSk(sender, 0)
         If StrPass = True Then
+            If b <> "" Then TxtOper_Pass.Text = b
+            b = Nothing
             MainForm.StrSql = New SqlCommand("SELECT * FROM operator WHERE operpass=@OperPass", MainCon)
             MainForm.StrSql.Parameters.AddWithValue("@OperPass", Trim(TxtOper_Pass.Text))
             ' Opening an already-open connection throws, so a shared connection left open is
