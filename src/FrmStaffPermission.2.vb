@@ -58,6 +58,7 @@ Partial Public Class FrmStaffPermission
         If Dr.Read Then
             Me.DtpDate.Value = Format(Dr.Item("Dates"), "dd/MMM/yyyy hh:mm tt")
         End If
+        Dr.Close()
         cboStaff = FillComboBox1(cboStaff, "select OperName Name,Oper_Code Code from Operator where isnull(de,'')<>'Y'  and isnull(Retd,'')<>'Y' order by OperName", MainCon, "", 1)
         If cboStaff.Items.Count > 0 Then cboStaff.Text = cboStaff.Items(0)
     End Sub
@@ -90,6 +91,7 @@ Partial Public Class FrmStaffPermission
                 PanelSavMast.Enabled = True
                 lblUserName.Text = MainForm.RSS("OperName")
                 lblUserCode.Text = MainForm.RSS("Oper_Code")
+                MainForm.RSS.Close()
 
                 If SKAccess("SK2", Val(lblUserCode.Text)) = True Then
                 Else
@@ -115,6 +117,7 @@ Partial Public Class FrmStaffPermission
                 End If
                 CboBranch1.Focus()
             Else
+                MainForm.RSS.Close()
                 MsgBox("Invalid Password")
                 lblUserName.Text = ""
                 lblUserCode.Text = ""
@@ -159,6 +162,7 @@ Partial Public Class FrmStaffPermission
         If Dr.Read Then
             DtpRecDate.Value = Format(Dr.Item("RDate"), "dd/MMM/yyyy")
         End If
+        Dr.Close()
         emp()
     End Sub
 

@@ -26,7 +26,9 @@ Partial Public Class FrmStaffPermission
                 PanelSavMast.Enabled = True
                 lblUserName.Text = MainForm.RSS("OperName")
                 lblUserCode.Text = MainForm.RSS("Oper_Code")
+                MainForm.RSS.Close()
             Else
+                MainForm.RSS.Close()
                 MsgBox("Invalid Password")
                 lblUserName.Text = ""
                 lblUserCode.Text = ""
