@@ -347,6 +347,7 @@ SaveErr:
                     If dRSplt.Read Then
                         DtpDate.Value = Format(dRSplt!Dates, "dd/MMM/yyyy hh:mm tt")
                     End If
+                    dRSplt.Close()
 
                 End If
                 DtpDate.Focus()
