@@ -201,7 +201,7 @@ SaveError:
                         ' A filled out time finishes the row, and the cursor moves to the in time
                         ' of the next row.
                         MsfBulk.Item(MsfBulk.Row, 4) = DtpOutTime.Text
-                        MsfBulk.Row = MsfBulk.Row + 1
+                        If MsfBulk.Row < MsfBulk.Rows.Count - 1 Then MsfBulk.Row = MsfBulk.Row + 1
                         MsfBulk.Col = 3
                         MsfBulk.Focus()
                         DtpInTime.Focus()
