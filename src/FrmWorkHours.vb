@@ -115,7 +115,7 @@ Public Class FrmWorkHours
     Private Sub TxtOper_Pass_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtOper_Pass.KeyDown
         Dim ch As String
         ' Any key sets StrPass, so the Leave handler will look up the password again. Only Escape
-        ' clears it, and leaving after Escape skips the lookup.
+        ' and a refused operator clear it, and leaving after either skips the lookup.
         StrPass = True
         If e.KeyCode = Keys.Enter Then
             ' The text box is overwritten with b, the string built from the key codes below. The
@@ -137,9 +137,25 @@ Public Class FrmWorkHours
 
                 If SKAccess("SK2", Val(lblUserCode.Text)) = True Then
                 Else
+                    MsgBox("Access Denied")
+                    StrPass = False
+                    TxtOper_Pass.Text = ""
+                    lblUserName.Text = ""
+                    lblUserCode.Text = ""
+                    PanelSavMast.Enabled = False
+                    TxtOper_Pass.Focus()
+                    Exit Sub
                 End If
                 If SKVisible("SK2", Val(lblUserCode.Text)) = True Then
                 Else
+                    MsgBox("Access Denied")
+                    StrPass = False
+                    TxtOper_Pass.Text = ""
+                    lblUserName.Text = ""
+                    lblUserCode.Text = ""
+                    PanelSavMast.Enabled = False
+                    TxtOper_Pass.Focus()
+                    Exit Sub
                 End If
                 cboStaff.Focus()
                 Exit Sub
