@@ -294,6 +294,7 @@ Partial Public Class FrmStaffShifts
     End Sub
 
     Private Sub cmdFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdFile.Click
+        SKOpenFileDialog.FileName = ""
         SKOpenFileDialog.ShowDialog()
         ' An empty or missing file name falls back to the default lantalor.jpg.
         If Trim(SKOpenFileDialog.FileName) = "" Or Dir(SKOpenFileDialog.FileName) = "" Then
