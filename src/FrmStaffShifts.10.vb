@@ -14,7 +14,7 @@ Partial Public Class FrmStaffShifts
         Else
             ' Limits staff to department postings in the chosen branch that have no EndDate and
             ' are not marked deleted.
-            Sel = Sel & " and Oper_Code in(Select Oper_Code from OperDepartMent where Branch in(" & Val(Trim(Mid(CboBranch1.Text, InStr(Trim(CboBranch1.Text), "`") + 1))) & ")  and isnull(EndDate,'')='' and isnull(De,'')<>'Y' )  "
+            Sel = Sel & " and Oper_Code in(Select Oper_Code from OperDepartMent where Branch in(" & Val(Trim(Mid(Trim(CboBranch1.Text), InStr(Trim(CboBranch1.Text), "`") + 1))) & ")  and isnull(EndDate,'')='' and isnull(De,'')<>'Y' )  "
         End If
         If Val(Trim(Mid(CboDepart.Text, InStr(Trim(CboDepart.Text), "`") + 1))) > 0 Then Sel = Sel & " and DepartmentCode=" & Val(Trim(Mid(CboDepart.Text, InStr(Trim(CboDepart.Text), "`") + 1)))
 

@@ -297,7 +297,7 @@ SaveErr:    If Trim(Err.Description) <> "" Then
         If e.KeyCode = Keys.Enter Then
             ' An empty or ALL branch lists every non-deleted operator. Otherwise it lists only
             ' operators with a non-deleted department entry at that branch that has no EndDate.
-            If Trim(CboBranch1.Text) = "" Or Trim(CboBranch1.Text) = "ALL" Then : cboStaff = FillComboBox1(cboStaff, "select OperName Name,Oper_Code Code from Operator where isnull(de,'')<>'Y' order by OperName", MainCon, "", 1) : Else : cboStaff = FillComboBox1(cboStaff, "select OperName Name,Oper_Code Code from Operator where isnull(de,'')<>'Y' and Oper_Code in(Select Oper_Code from OperDepartMent where Branch in(" & Val(Trim(Mid(CboBranch1.Text, InStr(Trim(CboBranch1.Text), "`") + 1))) & ")  and isnull(EndDate,'')='' and isnull(De,'')<>'Y' )  order by OperName", MainCon, "", 1) : End If
+            If Trim(CboBranch1.Text) = "" Or Trim(CboBranch1.Text) = "ALL" Then : cboStaff = FillComboBox1(cboStaff, "select OperName Name,Oper_Code Code from Operator where isnull(de,'')<>'Y' order by OperName", MainCon, "", 1) : Else : cboStaff = FillComboBox1(cboStaff, "select OperName Name,Oper_Code Code from Operator where isnull(de,'')<>'Y' and Oper_Code in(Select Oper_Code from OperDepartMent where Branch in(" & Val(Trim(Mid(Trim(CboBranch1.Text), InStr(Trim(CboBranch1.Text), "`") + 1))) & ")  and isnull(EndDate,'')='' and isnull(De,'')<>'Y' )  order by OperName", MainCon, "", 1) : End If
             cboStaff.Focus()
         ElseIf e.KeyCode = Keys.F1 Then
             CboBranch1 = FillComboBox1(CboBranch1, "select Branch Name,Branchcode Code from Branch where isnull(active,'')<>'N' order by Name", MainCon, "ALL", 1)

@@ -286,7 +286,7 @@ SaveFailed:
             ' A blank or "ALL" branch lists all non-deleted, non-retired staff. Any other branch
             ' keeps only staff with a current, non-deleted department assignment (no EndDate) in
             ' that branch.
-            If Trim(CboBranch1.Text) = "" Or Trim(CboBranch1.Text) = "ALL" Then CboStaff1 = FillComboBox1(CboStaff1, "select OperName Name,Oper_Code Code from Operator where isnull(de,'')<>'Y' and isnull(Retd,'')<>'Y' " & Str & " order by OperName", MainCon, "", 1) Else CboStaff1 = FillComboBox1(CboStaff1, "select OperName Name,Oper_Code Code from Operator where isnull(de,'')<>'Y'  and isnull(Retd,'')<>'Y'  " & Str & " and Oper_Code in(Select Oper_Code from OperDepartMent where Branch in(" & Val(Trim(Mid(CboBranch1.Text, InStr(Trim(CboBranch1.Text), "`") + 1))) & ")  and isnull(EndDate,'')='' and isnull(De,'')<>'Y' )  order by OperName", MainCon, "", 1)
+            If Trim(CboBranch1.Text) = "" Or Trim(CboBranch1.Text) = "ALL" Then CboStaff1 = FillComboBox1(CboStaff1, "select OperName Name,Oper_Code Code from Operator where isnull(de,'')<>'Y' and isnull(Retd,'')<>'Y' " & Str & " order by OperName", MainCon, "", 1) Else CboStaff1 = FillComboBox1(CboStaff1, "select OperName Name,Oper_Code Code from Operator where isnull(de,'')<>'Y'  and isnull(Retd,'')<>'Y'  " & Str & " and Oper_Code in(Select Oper_Code from OperDepartMent where Branch in(" & Val(Trim(Mid(Trim(CboBranch1.Text), InStr(Trim(CboBranch1.Text), "`") + 1))) & ")  and isnull(EndDate,'')='' and isnull(De,'')<>'Y' )  order by OperName", MainCon, "", 1)
             ' Selects the first listed staff member so the combo is never left blank when the list
             ' has entries.
             If CboStaff1.Items.Count > 0 Then CboStaff1.Text = CboStaff1.Items(0)
