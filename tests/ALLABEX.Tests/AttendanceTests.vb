@@ -205,7 +205,13 @@ Public Class AttendanceTests
                    Enter(F.CmdAdd) : Click(F.CmdAdd)
                    Assert.Equal({"Invalid Password", "Access Denied"}, Ui.Messages)
                    Assert.False(F.PanelSavMast.Enabled)
+                   Press(F.TxtOper_Pass, Keys.D9) : Press(F.TxtOper_Pass, Keys.Back)
                    Login(F.TxtOper_Pass)
+                   Assert.Equal("ADMIN", F.lblUserName.Text)
+                   Enter(F.TxtOper_Pass)
+                   For Each D In "1234" : Press(F.TxtOper_Pass, Keys.D0 + Val(D)) : Next
+                   TypeInto(F.TxtOper_Pass, "1234") : Enter(F.cboStaff)
+                   Assert.Equal("ADMIN", F.lblUserName.Text)
                    Ui.Messages.Clear()
                    For Each Who In {"", "ATTN ANAND`901", "ATTN BALU`902"}
                        Click(F.CmdAdd)
