@@ -242,6 +242,8 @@ Public Class AttendanceTests
     <Fact>
     Public Sub ShiftsSaveOneThenManyAfterThePasswordViewAndSoftDelete()
         Staff()
+        ' An operator without the SK2 rights, whose password is 9876.
+        If CInt(Scalar("select count(*) from Operator where Oper_Code=903")) = 0 Then Scalar("insert into Operator (Oper_Code,OperName,OperPass,Active) values (903,'ATTN CLERK',N'" & ChrW(243) & ChrW(242) & ChrW(241) & ChrW(240) & "','Y')")
         Ui.Run(Sub()
                    Click(Forms.MainForm.MnuStaffShifts)
                    Dim F = Forms.FrmStaffShifts
@@ -253,6 +255,10 @@ Public Class AttendanceTests
                    Scalar("update Customer set Add1=Null where CusCode=901")
                    Press(F.TxtRemarks, Keys.Enter)   ' before Add
                    Assert.Equal("No Record Save", Ui.Messages.Last())
+                   Login(F.TxtOper_Pass, "9876")
+                   Enter(F.CmdAdd) : Click(F.CmdAdd)
+                   Assert.Equal("Access Denied", Ui.Messages.Last()) : Assert.False(F.PanelSavMast.Enabled)
+                   Login(F.TxtOper_Pass)
                    Click(F.CmdAdd)
                    TypeInto(F.cboStaff, "ATTN ANAND`901") : TypeInto(F.CboShift, "SHIFT-2`2") : TypeInto(F.TxtRemarks, "DAY")
                    Ui.Answers.Enqueue("Yes")
@@ -285,10 +291,15 @@ Public Class AttendanceTests
     <Fact>
     Public Sub WorkHoursSaveViewAdjustSoftDeletePrintAndExcel()
         Staff()
+        ' An operator without the SK2 rights, whose password is 9876.
+        If CInt(Scalar("select count(*) from Operator where Oper_Code=903")) = 0 Then Scalar("insert into Operator (Oper_Code,OperName,OperPass,Active) values (903,'ATTN CLERK',N'" & ChrW(243) & ChrW(242) & ChrW(241) & ChrW(240) & "','Y')")
         Dim Pages = 0, Xls As String = Nothing
         Ui.Run(Sub()
                    Click(Forms.MainForm.MnuWorkHours)
                    Dim F = Forms.FrmWorkHours
+                   Login(F.TxtOper_Pass, "9876")
+                   Enter(F.CmdAdd) : Click(F.CmdAdd)
+                   Assert.Equal("Access Denied", Ui.Messages.LastOrDefault()) : Assert.False(F.PanelSavMast.Enabled)
                    Press(F.TxtOper_Pass, Keys.D9) : Press(F.TxtOper_Pass, Keys.Back)
                    Login(F.TxtOper_Pass)
                    Assert.Equal("ADMIN", F.lblUserName.Text)
