@@ -175,6 +175,8 @@ Partial Public Class FrmDriverMaster
             TxtUser_Pass.Text = strv
             ENT()
             strv = Nothing
+        ElseIf e.KeyCode = Keys.Back Then
+            If Len(strv) > 0 Then strv = strv.Substring(0, Len(strv) - 1)
         ElseIf e.KeyCode > 47 And e.KeyCode < 58 Then
             pas = e.KeyCode + 138 + 48
             strv = strv & Chr(CInt(pas))

@@ -301,11 +301,13 @@ ENDOFF:
     End Sub
 
     ''' <summary>
-    ''' Keys are gathered in b (coded as frmOperator does) and Enter checks them as the authoriser's password.
+    ''' Keys are gathered in b (coded as frmOperator does, Backspace taking off the last) and Enter checks them as the authoriser's password.
     ''' </summary>
     Private Sub TxtUser_Pass_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtUser_Pass.KeyDown
         If e.KeyCode = Keys.Enter Then
             TxtUser_Pass.Text = b : b = Nothing : ENT()
+        ElseIf e.KeyCode = Keys.Back Then
+            If Len(b) > 0 Then b = b.Substring(0, Len(b) - 1)
         ElseIf e.KeyCode > 47 And e.KeyCode < 58 Then
             b = b + Chr(e.KeyCode + 138 + 48)
         Else

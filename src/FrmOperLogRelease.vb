@@ -120,6 +120,8 @@ Public Class FrmOperLogRelease
             TxtOper_Pass.Text = ""
             lblUserCode.Text = ""
             lblUserName.Text = ""
+        ElseIf e.KeyCode = Keys.Back Then
+            If Len(b) > 0 Then b = b.Substring(0, Len(b) - 1)
         Else
             If e.KeyCode > 47 And e.KeyCode < 58 Then
                 Sk = e.KeyCode + 138 + 48

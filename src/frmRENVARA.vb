@@ -186,6 +186,8 @@ Public Class frmRENVARA
                 If Val(strwidth) <> 0 And Val(strheight) <> 0 Then changeRes(strwidth, strheight)
                 End
             End If
+        ElseIf e.KeyCode = Keys.Back Then
+            If Len(b) > 0 Then b = b.Substring(0, Len(b) - 1)
         Else
             If e.KeyValue > 47 And e.KeyValue < 58 Then
                 msts = (e.KeyValue + 138) + 48
@@ -864,6 +866,8 @@ ScanMenuItemError:
         ElseIf (e.KeyCode = Keys.Escape) Then
             txtpassword1.Text = ""
             cmdlogin.Focus()
+        ElseIf e.KeyCode = Keys.Back Then
+            If Len(b) > 0 Then b = b.Substring(0, Len(b) - 1)
         Else
             If e.KeyValue > 47 And e.KeyValue < 58 Then
                 msts = (e.KeyValue + 138) + 48
