@@ -135,6 +135,8 @@ Public Class FrmOperLogRelease
     Private Sub TxtOper_Pass_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtOper_Pass.Leave
         Call BackColorSk(CType(sender, Object), 0)
         If StrPass = True Then
+            If b <> "" Then TxtOper_Pass.Text = b
+            b = Nothing
             MainForm.StrSql = New SqlClient.SqlCommand("SELECT * FROM operator WHERE operpass=@OperPass  and isnull(OperLevel,'')='Y' ", MainCon)
             MainForm.StrSql.Parameters.AddWithValue("@OperPass", Trim(TxtOper_Pass.Text))
             If MainForm.StrSql.Connection.State Then
