@@ -234,25 +234,25 @@ Partial Public Class FrmAcMaster
     Private Sub TxtName_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtName.KeyPress
         ' Forces typed letters to upper case. Control keys such as Backspace pass through, since
         ' UCase leaves them unchanged.
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
     Private Sub TxtCo_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtCo.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
     Private Sub TxtDoorNo_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtDoorNo.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
     Private Sub TxtAddress1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtAddress1.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
     Private Sub TxtAddress2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtAddress2.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
     Private Sub TxtAddress3_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtAddress3.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
     Private Sub TxtPincode_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtPincode.KeyPress
-        ' Pincode goes through the same character round trip but is not upper-cased.
+        ' Unlike the other boxes, the pincode is not upper-cased.
         e.KeyChar = Chr(Asc(e.KeyChar))
     End Sub
 

@@ -418,25 +418,25 @@ ERR1:
     Private Sub TxtSo_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtSo.KeyPress
         ' Letters are upper-cased as typed, matching the UCase applied to these fields when they
         ' are saved.
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
     Private Sub TxtName_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtName.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
     Private Sub TxtCo_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtCo.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
     Private Sub TxtDoorNo_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtDoorNo.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
     Private Sub TxtAddress1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtAddress1.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
     Private Sub TxtAddress2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtAddress2.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
     Private Sub TxtAddress3_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtAddress3.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
     Private Sub TxtPincode_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtPincode.KeyPress
         e.KeyChar = Chr(Asc(e.KeyChar))
