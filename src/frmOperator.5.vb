@@ -90,6 +90,7 @@ Partial Public Class frmOperator
     End Sub
 
     Private Sub cmdFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdFile.Click
+        SKOpenFileDialog.FileName = ""
         SKOpenFileDialog.ShowDialog()
         If Trim(SKOpenFileDialog.FileName) = "" Or Dir(SKOpenFileDialog.FileName) = "" Then
             PhotoPicture.Load(SKCurDir & "\sksun.jpg")
