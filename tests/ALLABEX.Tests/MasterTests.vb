@@ -345,6 +345,7 @@ Public Class MasterTests
                        Ui.Answers.Enqueue("Yes")
                        Press(F.TxtUser_Pass, Keys.D9) : F.CboBranch.Focus()   ' a stray key, then elsewhere: SAVE asks the password afresh
                        Click(F.lblSave) : Assert.Same(F.TxtUser_Pass, F.ActiveControl)
+                       Press(F.TxtUser_Pass, Keys.D9) : Press(F.TxtUser_Pass, Keys.Back)   ' a typo put right with Backspace
                        Password(F.TxtUser_Pass, "1234")
                    Next
                    F.Close()
@@ -396,6 +397,7 @@ Public Class MasterTests
                    Assert.Equal({New Drawing.Size(320, 240), New Drawing.Size(320, 240)}, {F.PhotoPicture.Image.Size, F.PhotoPictureJewels.Image.Size})
                    TypeInto(F.TxtLMV, "LMV RENEWED")
                    Ui.Answers.Enqueue("Yes")
+                   Press(F.TxtUser_Pass, Keys.D9) : Press(F.TxtUser_Pass, Keys.Back)   ' a typo put right with Backspace
                    Password(F.TxtUser_Pass, "1234")
                    F.Close()
                    conset.VFrmDriverMaster = False

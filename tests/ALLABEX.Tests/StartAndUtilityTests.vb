@@ -238,7 +238,7 @@ Public Class StartAndUtilityTests
                                    TypeKeys(F.txtpassword, "9999")
                                    Press(F.txtpassword, Keys.Enter)
                                    Assert.Equal({"Sorry Invalid Password"}, Ui.Messages)
-                                   TypeKeys(F.txtpassword, "1234")
+                                   TypeKeys(F.txtpassword, "19") : Press(F.txtpassword, Keys.Back) : TypeKeys(F.txtpassword, "234")   ' a typo put right with Backspace
                                    Press(F.cmdlogin, Keys.Tab) : Press(F.cmdexit, Keys.Tab)
                                    Assert.True(F.panellogin.Visible)
                                    Press(F.txtpassword, Keys.Enter)
@@ -265,7 +265,7 @@ Public Class StartAndUtilityTests
                                    For Each Old In {"13", "12"}
                                        TypeKeys(F.txtpassword, Old)
                                        F.txtpassword1.Focus()
-                                       TypeKeys(F.txtpassword1, "56")
+                                       TypeKeys(F.txtpassword1, "59") : Press(F.txtpassword1, Keys.Back) : TypeKeys(F.txtpassword1, "6")
                                        Press(F.txtpassword1, Keys.Enter)
                                    Next
                                    Assert.Equal({"Sorry Invalid Password", "Sucessfully Change Your Password"}, Ui.Messages)
@@ -580,6 +580,7 @@ Public Class StartAndUtilityTests
                        Press(F.CboOperator, Keys.Enter)
                        F.TxtOper_Pass.Focus()
                        If Attempt.Item2 = "1234" Then TypeKeys(F.TxtOper_Pass, "5") : Press(F.TxtOper_Pass, Keys.Escape)
+                       TypeKeys(F.TxtOper_Pass, "9") : Press(F.TxtOper_Pass, Keys.Back)   ' a typo put right with Backspace
                        TypeKeys(F.TxtOper_Pass, Attempt.Item2)
                        Press(F.TxtOper_Pass, Keys.Enter)
                    Next
