@@ -585,6 +585,9 @@ Public Class StartAndUtilityTests
                        Press(F.TxtOper_Pass, Keys.Enter)
                    Next
                    Assert.Equal({"Invalid Password", "Log Released", "This User [ R8FREE ] Not Exist in Log"}, Ui.Messages)
+                   Press(F.TxtOper_Pass, Keys.Escape) : Enter(F.TxtOper_Pass)
+                   TypeKeys(F.TxtOper_Pass, "1234") : TypeInto(F.TxtOper_Pass, "1234") : Enter(F.CmdExit)   ' left without Enter
+                   Assert.Equal("ADMIN", F.lblUserName.Text)
                    Click(F.CmdExit)
                End Sub)
         Assert.Equal("", Sql("KPAYRMAIN", "select isnull(Lok,'') from Operator where Oper_Code=87"))
