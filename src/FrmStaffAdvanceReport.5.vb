@@ -41,7 +41,12 @@ Partial Public Class FrmStaffAdvanceReport
             MsfReport.SaveExcel(strExcelFilePath, "OUTSTANDINGREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             ' Excel is reached late-bound through its COM ProgID, so no Excel reference is needed
             ' at build time.
-            Dim ExcelApp As Object = CreateObject("Excel.Application", "")
+            Dim ExcelApp As Object
+            Try
+                ExcelApp = CreateObject("Excel.Application", "")
+            Catch
+                ExcelApp = Nothing
+            End Try
             If ExcelApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. " & "This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
