@@ -146,6 +146,7 @@ Partial Class reportform
                         Currow = Row
                         I = 0
                         e.HasMorePages = True
+                        printFont.Dispose()
                         Exit Sub
                     End If
                     ' LSet pads or cuts each column to a fixed width, so the two columns line up
@@ -160,6 +161,7 @@ Partial Class reportform
                 e.HasMorePages = False
             End With
         End If
+        printFont.Dispose()
     End Sub
     Private Sub PassBookPrint()
         If SKPrintDialog.ShowDialog() <> DialogResult.OK Then Exit Sub
