@@ -606,7 +606,7 @@ L4:
                             Err.Description = ""
                             If i = 1 Then TRANS.Rollback()
                             Err.Description = ""
-                            GoTo L3
+                            Resume L3
                         Else
                             Err.Description = ""
                             If i = 1 Then TRANS.Rollback()
