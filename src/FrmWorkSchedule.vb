@@ -418,9 +418,8 @@ L3:
 
 
 ' L1 polls BControl until it finds a row whose Lok is not 'Y'. Another save sets Lok='Y' while it
-' holds the counters, so this loop is the only thing that keeps two screens from taking the same
-' number. LokCount is never reset, so once it reaches 1000, every further busy read asks the user
-' again.
+' holds the counters, so this loop waits for it. LokCount is never reset, so once it reaches 1000,
+' every further busy read asks the user again.
 L1:                 STM = ConSet.SKDATA("Select * from BControl where isnull(Lok,'')<>'Y'", TranCon)
                     If STM.Read = True Then
 
@@ -459,12 +458,16 @@ L2:
                     ' an error before this point leaves no transaction to undo.
                     i = 1
                     If Mstrsqlm.Connection.State <> 0 Then Mstrsqlm.Connection.Close()
-                    ' The counters are read from the TRANDB copy of BControl over MainCon. This
-                    ' read is not part of TRANS.
+                    ' The BControl row is locked inside TRANS before the counters are read, and
+                    ' the counters are read as part of TRANS, so a second save waits here until
+                    ' the first commits.
                     Mstrsqlm = New SqlCommand("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
                     Mstrsqlm.Connection.Open()
                     Mstrsqlm.ExecuteNonQuery()
-                    MainForm.RSS = Mstrsqlm.ExecuteReader
+                    Dim lockCmd As New SqlCommand("Update Bcontrol set Lok='Y'", TranCon, TRANS)
+                    lockCmd.ExecuteNonQuery()
+                    lockCmd.CommandText = "Select * from BControl"
+                    MainForm.RSS = lockCmd.ExecuteReader
                     RN = 0
                     RF = 0
                     RY = ""
