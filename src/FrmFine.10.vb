@@ -14,7 +14,7 @@ Partial Public Class FrmFine
 
             'UpDATE Branch 
 
-            If Val(Trim(Mid(CboFind.Text, InStr(Trim(CboFind.Text), "`") + 1))) = 0 Then MsgBox("Invalid Branch Name") : Exit Sub
+            If Val(Trim(Mid(Trim(CboFind.Text), InStr(Trim(CboFind.Text), "`") + 1))) = 0 Then MsgBox("Invalid Branch Name") : Exit Sub
             ' A blank or non-numeric user code gives Val 0, which stops the update before anything
             ' is written, so every edit carries a nonzero EdiStaff.
             If Val(Trim(frmRENVARA.lblusercode.Text)) = 0 Then MsgBox("Invalid User") : Exit Sub
@@ -30,7 +30,7 @@ Partial Public Class FrmFine
                 ' Branch, so the row is found only while it still holds the old branch. EdiTime is
                 ' not zero-padded: 9:05:03 is stored as "9:5:3".
                 SqlFine = "Update Collection " & _
-                " set Branch=" & Val(Trim(Mid(CboFind.Text, InStr(Trim(CboFind.Text), "`") + 1))) & ",Transfered='',DelReason='" & Trim(Rvalue) & "',Edi='Y',EdiStaff=" & Val(Trim(frmRENVARA.lblusercode.Text)) & _
+                " set Branch=" & Val(Trim(Mid(Trim(CboFind.Text), InStr(Trim(CboFind.Text), "`") + 1))) & ",Transfered='',DelReason='" & Trim(Rvalue) & "',Edi='Y',EdiStaff=" & Val(Trim(frmRENVARA.lblusercode.Text)) & _
                 ",EdiTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where refno=" & Val(MsfReport.Item(MsfReport.Row, "RefNo")) & _
                 " and RecIssNo=" & Val(MsfReport.Item(MsfReport.Row, "RecIssNo")) & " and Branch=" & Val(MsfReport.Item(MsfReport.Row, "Branch")) & _
                 " and YearControl='" & Replace(Trim(MsfReport.Item(MsfReport.Row, "YearControl")), "'", "''") & "' and RDate='" & Format(MsfReport.Item(MsfReport.Row, "RDate"), "dd/MMM/yyyy") & _
@@ -39,7 +39,7 @@ Partial Public Class FrmFine
                 ' only when both succeed; otherwise the message is "Fail".
                 If SKCREATE(SqlFine, TranCon) Then
                     SqlFine = "Update FineTrans" & _
-                    " set Branch=" & Val(Trim(Mid(CboFind.Text, InStr(Trim(CboFind.Text), "`") + 1))) & ",Transfered='',DelReason='" & Trim(Rvalue) & "',Edi='Y',EdiStaff=" & Val(Trim(frmRENVARA.lblusercode.Text)) & _
+                    " set Branch=" & Val(Trim(Mid(Trim(CboFind.Text), InStr(Trim(CboFind.Text), "`") + 1))) & ",Transfered='',DelReason='" & Trim(Rvalue) & "',Edi='Y',EdiStaff=" & Val(Trim(frmRENVARA.lblusercode.Text)) & _
                     ",EdiTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where refno=" & Val(MsfReport.Item(MsfReport.Row, "RefNo")) & _
                     " and RecIssNo=" & Val(MsfReport.Item(MsfReport.Row, "RecIssNo")) & " and Branch=" & Val(MsfReport.Item(MsfReport.Row, "Branch")) & _
                     " and YearControl='" & Replace(Trim(MsfReport.Item(MsfReport.Row, "YearControl")), "'", "''") & "' and RDate='" & Format(MsfReport.Item(MsfReport.Row, "RDate"), "dd/MMM/yyyy") & _

@@ -17,7 +17,7 @@ Partial Public Class FrmIncentive
                 ' The branch code is the number after the first backtick, so "North`12" gives 12.
                 ' Text without a backtick is read whole, and any result of 0 stops the move before
                 ' anything is written.
-                If Val(Trim(Mid(CboFind.Text, InStr(Trim(CboFind.Text), "`") + 1))) = 0 Then
+                If Val(Trim(Mid(Trim(CboFind.Text), InStr(Trim(CboFind.Text), "`") + 1))) = 0 Then
                     MsgBox("Invalid Branch Name", MsgBoxStyle.OkOnly)
                     Exit Sub
                 End If
@@ -39,7 +39,7 @@ Partial Public Class FrmIncentive
                     Dim Msg As String = "Branch Change : " & Val(MsfReport.Item(MsfReport.Row, "Branch"))
                     '---Collection Table Upadte
                     If SKCREATE("Update Collection " & _
-                                " set Branch=" & Val(Trim(Mid(CboFind.Text, InStr(Trim(CboFind.Text), "`") + 1))) & _
+                                " set Branch=" & Val(Trim(Mid(Trim(CboFind.Text), InStr(Trim(CboFind.Text), "`") + 1))) & _
                                 ",Transfered='',DelReason='" & Trim(Msg) & "',Edi='Y'" & _
                                 ",EdiStaff=" & Val(Trim(frmRenvaRa.lblusercode.Text)) & _
                                 ",EdiTime='" & DateAndTime.Now.Hour & ":" & DateAndTime.Now.Minute & ":" & DateAndTime.Now.Second & "'" & _
@@ -53,7 +53,7 @@ Partial Public Class FrmIncentive
                                 , TranCon) Then
                         '--Incentive Table
                         If SKCREATE("Update StaffCommission " & _
-                                    " set Branch=" & Val(Trim(Mid(CboFind.Text, InStr(Trim(CboFind.Text), "`") + 1))) & _
+                                    " set Branch=" & Val(Trim(Mid(Trim(CboFind.Text), InStr(Trim(CboFind.Text), "`") + 1))) & _
                                     ",Transfered='',DelReason='" & Trim(Msg) & "',Edi='Y'" & _
                                     ",EdiStaff=" & Val(Trim(frmRenvaRa.lblusercode.Text)) & _
                                     ",EdiTime='" & DateAndTime.Now.Hour & ":" & DateAndTime.Now.Minute & ":" & DateAndTime.Now.Second & "'" & _

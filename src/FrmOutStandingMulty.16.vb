@@ -15,7 +15,7 @@ Partial Public Class FrmOutStandingMulty
             PanelFind.Visible = False
             ' The branch code is the number after the backtick, e.g. "North`12" gives 12. With no
             ' backtick the whole text is read, so "North" gives 0 and is rejected.
-            If Val(Trim(Mid(CboFind.Text, InStr(Trim(CboFind.Text), "`") + 1))) = 0 Then MsgBox("Invalid Branch Name") : Exit Sub
+            If Val(Trim(Mid(Trim(CboFind.Text), InStr(Trim(CboFind.Text), "`") + 1))) = 0 Then MsgBox("Invalid Branch Name") : Exit Sub
             If Val(Trim(frmRENVARA.lblusercode.Text)) = 0 Then MsgBox("Invalid User") : Exit Sub
             Dim UpDown As String = ""
             Dim K As Boolean = False
@@ -28,7 +28,7 @@ Partial Public Class FrmOutStandingMulty
                 ' the selected entry moves. RDate must keep the dd/MMM/yyyy form the key
                 ' comparison expects.
                 Dim strsql As String = "Update Collection  set Branch=" & _
-                Val(Trim(Mid(CboFind.Text, InStr(Trim(CboFind.Text), "`") + 1))) & _
+                Val(Trim(Mid(Trim(CboFind.Text), InStr(Trim(CboFind.Text), "`") + 1))) & _
                 ",Transfered=''" & _
                 ",DelReason='" & Trim(Delreason) & "'" & _
                 ",Edi='Y'" & _
@@ -47,7 +47,7 @@ Partial Public Class FrmOutStandingMulty
                     ' update, so both tables stay on one branch. Change the two statements
                     ' together.
                     Dim strsql1 As String = "Update OutStanding set Branch=" & _
-                    Val(Trim(Mid(CboFind.Text, InStr(Trim(CboFind.Text), "`") + 1))) & _
+                    Val(Trim(Mid(Trim(CboFind.Text), InStr(Trim(CboFind.Text), "`") + 1))) & _
                     ",Transfered=''" & _
                     ",DelReason='" & Trim(Delreason) & "'" & _
                     ",Edi='Y'" & _
