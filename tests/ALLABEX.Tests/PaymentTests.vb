@@ -209,6 +209,8 @@ Public Class PaymentTests
                        C(F, "ChkSummary").Checked = False : Click(C(F, "cmdSummary"))
                        Grid.Row = Row(Grid, "Remarks", "LEDGER LINE") : Press(Grid, Keys.B)
                        Pick(C(F, "CboFind"), "HEAD OFFICE") : Answer("Yes") : Press(C(F, "CboFind"), Keys.Enter)
+                       Grid.Row = Row(Grid, "Remarks", "LEDGER LINE") : Press(Grid, Keys.B)
+                       Pick(C(F, "CboFind"), "HEAD OFFICE") : C(F, "CboFind").Text = "  " & C(F, "CboFind").Text : Answer("Yes") : Press(C(F, "CboFind"), Keys.Enter)
                        Grid.Row = Row(Grid, "Remarks", "LEDGER LINE") : Answer("Yes", "Yes") : Press(Grid, Keys.T)
                    Finally
                        conset.compcode = "KPAYR"
@@ -217,7 +219,7 @@ Public Class PaymentTests
                End Sub)
         Assert.Equal(Name & "/60/GRAND TOTAL", Shown)
         Assert.Equal(Doc, Out(0)) : Assert.NotEqual("", Out(1))
-        Assert.Equal({"Allow Branch Edit in With Out Summary Option", "Confirm Branch UpDate", "UpDate Success", "Confirm UpDate"}, Ui.Messages.Skip(Ui.Messages.Count - 6).Take(4))
+        Assert.Equal({"Allow Branch Edit in With Out Summary Option", "Confirm Branch UpDate", "UpDate Success", "Confirm Branch UpDate", "UpDate Success", "Confirm UpDate"}, Ui.Messages.Skip(Ui.Messages.Count - 8).Take(6))
         Assert.Equal("1,PB,Y,Type Change :", Rows(Kind, Code, "Branch,Flag,Edi,DelReason").Substring(0, 20))
     End Sub
     ' The generator reads the savings (chit) company's databases that the code names for SRRM0; they are made here.
@@ -464,6 +466,8 @@ Public Class PaymentTests
                    Try
                        G.Row = R : Press(G, Keys.B)
                        Pick(F.CboFind, "HEAD OFFICE") : Answer("Yes") : Press(F.CboFind, Keys.Enter)
+                       G.Row = Row(G, "Remarks", "SCHOOL FEES") : Press(G, Keys.B)
+                       Pick(F.CboFind, "HEAD OFFICE") : F.CboFind.Text = "  " & F.CboFind.Text : Answer("Yes") : Press(F.CboFind, Keys.Enter)
                        G.Row = Row(G, "Remarks", "SCHOOL FEES") : Answer("Yes", "No") : Press(G, Keys.T)
                    Finally
                        conset.compcode = "KPAYR"
@@ -475,7 +479,7 @@ Public Class PaymentTests
         Assert.Equal("I,250.00", Outstanding(660, "De='Y' and DelReason='GIVEN TO WRONG STAFF'").Substring(0, 8))
         Assert.Equal("ADV PRAKASH/400/400", Shown)
         Assert.Equal("OUTSTANDINGREPORT", Out(0)) : Assert.NotEqual("", Out(1))
-        Assert.Equal({"Confirm Branch UpDate", "UpDate Success", "Confirm UpDate"}, Ui.Messages.Skip(Ui.Messages.Count - 5).Take(3))
+        Assert.Equal({"Confirm Branch UpDate", "UpDate Success", "Confirm Branch UpDate", "UpDate Success", "Confirm UpDate"}, Ui.Messages.Skip(Ui.Messages.Count - 7).Take(5))
         Assert.Equal("Y,", Sql(conset.TRANDB, "select isnull(Edi,'')+','+isnull(Flag,'') from OutStanding where CusCode=661"))
     End Sub
     ' Staff advance rows as the advance form leaves them: Rows are "RecIss,Amount,days ago,Flag,Remarks".
