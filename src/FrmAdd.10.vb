@@ -136,4 +136,10 @@ Partial Public Class FrmAdd
 
     End Sub
 
+    Private Sub TxtToAmt_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtToAmt.Leave
+
+        BackColorSk(sender, 0)
+
+    End Sub
+
 End Class

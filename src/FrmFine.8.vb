@@ -138,4 +138,8 @@ Partial Public Class FrmFine
     Private Sub TxtToAmt_Layout(ByVal sender As Object, ByVal e As System.Windows.Forms.LayoutEventArgs) Handles TxtToAmt.Layout
         BackColorSk(sender, 0)
     End Sub
+
+    Private Sub TxtToAmt_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtToAmt.Leave
+        BackColorSk(sender, 0)
+    End Sub
 End Class

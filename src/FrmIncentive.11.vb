@@ -173,4 +173,8 @@ Partial Public Class FrmIncentive
         BackColorSk(sender, 0)
     End Sub
 
+    Private Sub TxtToAmt_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtToAmt.Leave
+        BackColorSk(sender, 0)
+    End Sub
+
 End Class

@@ -353,4 +353,10 @@ Partial Public Class FrmOutStandingMulty
         Call BackColorSk(sender, 0)
 
     End Sub
+
+    Private Sub TxtToAmt_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtToAmt.Leave
+
+        Call BackColorSk(sender, 0)
+
+    End Sub
 End Class
