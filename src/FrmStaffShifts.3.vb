@@ -69,6 +69,15 @@ Partial Public Class FrmStaffShifts
                 lblUserName.Text = MainForm.RSS("OperName")
                 lblUserCode.Text = MainForm.RSS("Oper_Code")
                 MainForm.RSS.Close()
+                If SKAccess("SK2", Val(lblUserCode.Text)) = False Or SKVisible("SK2", Val(lblUserCode.Text)) = False Then
+                    MsgBox("Access Denied")
+                    StrPass = False
+                    TxtOper_Pass.Text = ""
+                    lblUserName.Text = ""
+                    lblUserCode.Text = ""
+                    PanelSavMast.Enabled = False
+                    TxtOper_Pass.Focus()
+                End If
             Else
                 MainForm.RSS.Close()
                 MsgBox("Invalid Password")
