@@ -205,6 +205,10 @@ Public Class AttendanceTests
                    Enter(F.CmdAdd) : Click(F.CmdAdd)
                    Assert.Equal({"Invalid Password", "Access Denied"}, Ui.Messages)
                    Assert.False(F.PanelSavMast.Enabled)
+                   For Each D In "9876" : Press(F.TxtOper_Pass, Keys.D0 + Val(D)) : Next   ' again, the box left without Enter
+                   Enter(F.CmdAdd)
+                   Assert.Equal({"Invalid Password", "Access Denied", "Access Denied"}, Ui.Messages)
+                   Assert.False(F.PanelSavMast.Enabled)
                    Press(F.TxtOper_Pass, Keys.D9) : Press(F.TxtOper_Pass, Keys.Back)
                    Login(F.TxtOper_Pass)
                    Assert.Equal("ADMIN", F.lblUserName.Text)
@@ -258,6 +262,9 @@ Public Class AttendanceTests
                    Login(F.TxtOper_Pass, "9876")
                    Enter(F.CmdAdd) : Click(F.CmdAdd)
                    Assert.Equal("Access Denied", Ui.Messages.Last()) : Assert.False(F.PanelSavMast.Enabled)
+                   For Each D In "9876" : Press(F.TxtOper_Pass, Keys.D0 + Val(D)) : Next   ' again, the box left without Enter
+                   Enter(F.CmdAdd)
+                   Assert.Equal(2, Ui.Messages.Where(Function(M) M = "Access Denied").Count()) : Assert.False(F.PanelSavMast.Enabled)
                    Login(F.TxtOper_Pass)
                    Click(F.CmdAdd)
                    TypeInto(F.cboStaff, "ATTN ANAND`901") : TypeInto(F.CboShift, "SHIFT-2`2") : TypeInto(F.TxtRemarks, "DAY")
@@ -300,6 +307,9 @@ Public Class AttendanceTests
                    Login(F.TxtOper_Pass, "9876")
                    Enter(F.CmdAdd) : Click(F.CmdAdd)
                    Assert.Equal("Access Denied", Ui.Messages.LastOrDefault()) : Assert.False(F.PanelSavMast.Enabled)
+                   For Each D In "9876" : Press(F.TxtOper_Pass, Keys.D0 + Val(D)) : Next   ' again, the box left without Enter
+                   Enter(F.CmdAdd)
+                   Assert.Equal(2, Ui.Messages.Where(Function(M) M = "Access Denied").Count()) : Assert.False(F.PanelSavMast.Enabled)
                    Press(F.TxtOper_Pass, Keys.D9) : Press(F.TxtOper_Pass, Keys.Back)
                    Login(F.TxtOper_Pass)
                    Assert.Equal("ADMIN", F.lblUserName.Text)
