@@ -620,6 +620,9 @@ L4:
                         TRANS.Commit()
                         MsgBox("WORK ID : " & RN, MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "S.Solsatro")
 
+                        ' The entry is already committed, so a failure writing Print.txt is passed over
+                        ' and FileClose still runs.
+                        On Error Resume Next
                         ' OpenMode.Output replaces Print.txt on every save, so the file holds only
                         ' the latest entry. File number 1 is fixed.
                         FileOpen(1, SKCurDir & "\Print.txt", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
