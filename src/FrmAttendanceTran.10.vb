@@ -53,6 +53,7 @@ Partial Public Class FrmAttendanceTran
                 If MsgBox("New Format", vbYesNo + vbQuestion, "S.Solsatro") = vbYes Then
                     ch = True
                 End If
+                SKOpenFileDialog.FileName = ""
                 SKOpenFileDialog.ShowDialog()
                 Dim FilePath1 As String = SKOpenFileDialog.FileName
 
