@@ -194,12 +194,14 @@ Partial Public Class frmSalary
         SKTimer.Enabled = False
     End Sub
     ''' <summary>
-    ''' Re-runs the operator lookup on leaving the box with the current box text, but only after a
-    ''' key was pressed in it.
+    ''' Re-runs the operator lookup on leaving the box, but only after a key was pressed in it. Keys
+    ''' typed since the last lookup are first put in the box as their built string, as Enter does.
     ''' </summary>
     Private Sub TxtOper_Pass_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtOper_Pass.Leave
         Call BackColorSk(sender, 0)
         If StrPass = True Then
+            If b <> "" Then TxtOper_Pass.Text = b
+            b = Nothing
             MainForm.StrSql = New SqlCommand("SELECT * FROM operator WHERE operpass=@operpass", MainCon)
             MainForm.StrSql.Parameters.AddWithValue("@operpass", Trim(TxtOper_Pass.Text))
             If MainForm.StrSql.Connection.State <> ConnectionState.Closed Then
@@ -212,7 +214,9 @@ Partial Public Class frmSalary
                 PanelSavMast.Enabled = True
                 lblUserName.Text = MainForm.RSS.Item("OperName")
                 lblUserCode.Text = MainForm.RSS.Item("Oper_Code")
+                MainForm.RSS.Close()
             Else
+                MainForm.RSS.Close()
                 MsgBox("Invalid Password")
                 lblUserName.Text = ""
                 lblUserCode.Text = ""

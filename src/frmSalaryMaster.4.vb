@@ -329,6 +329,8 @@ last:
     Private Sub TxtOper_Pass_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtOper_Pass.Leave
         BackColorSk(sender, 0)
         If StrPass = True Then
+            If PassStr <> "" Then TxtOper_Pass.Text = PassStr
+            PassStr = Nothing
             MainForm.StrSql = New SqlCommand("SELECT * FROM " & "operator" & " WHERE " & "operpass=@pass", MainCon)
             MainForm.StrSql.Parameters.AddWithValue("@pass", Trim(TxtOper_Pass.Text))
             If MainForm.StrSql.Connection.State Then MainForm.StrSql.Connection.Close()
@@ -340,7 +342,9 @@ last:
                 PanelSavMast.Enabled = True
                 lblUserName.Text = MainForm.RSS("OperName")
                 lblUserCode.Text = MainForm.RSS("Oper_Code")
+                MainForm.RSS.Close()
             Else
+                MainForm.RSS.Close()
                 MsgBox("Invalid Password", MsgBoxStyle.OkOnly)
                 lblUserName.Text = ""
                 lblUserCode.Text = ""
