@@ -37,9 +37,25 @@ Partial Public Class frmSalary
                 lblUserCode.Text = MainForm.RSS.Item("Oper_Code")
                 If SKAccess("SK2", Val(lblUserCode.Text)) = True Then
                 Else
+                    MsgBox("Access Denied")
+                    StrPass = False
+                    TxtOper_Pass.Text = ""
+                    lblUserName.Text = ""
+                    lblUserCode.Text = ""
+                    PanelSavMast.Enabled = False
+                    TxtOper_Pass.Focus()
+                    Exit Sub
                 End If
                 If SKVisible("SK2", Val(lblUserCode.Text)) = True Then
                 Else
+                    MsgBox("Access Denied")
+                    StrPass = False
+                    TxtOper_Pass.Text = ""
+                    lblUserName.Text = ""
+                    lblUserCode.Text = ""
+                    PanelSavMast.Enabled = False
+                    TxtOper_Pass.Focus()
+                    Exit Sub
                 End If
                 cboProject.Focus()
             Else
@@ -215,6 +231,15 @@ Partial Public Class frmSalary
                 lblUserName.Text = MainForm.RSS.Item("OperName")
                 lblUserCode.Text = MainForm.RSS.Item("Oper_Code")
                 MainForm.RSS.Close()
+                If SKAccess("SK2", Val(lblUserCode.Text)) = False Or SKVisible("SK2", Val(lblUserCode.Text)) = False Then
+                    MsgBox("Access Denied")
+                    StrPass = False
+                    TxtOper_Pass.Text = ""
+                    lblUserName.Text = ""
+                    lblUserCode.Text = ""
+                    PanelSavMast.Enabled = False
+                    TxtOper_Pass.Focus()
+                End If
             Else
                 MainForm.RSS.Close()
                 MsgBox("Invalid Password")

@@ -225,9 +225,27 @@ last:
                 conset.upstaff = Val(lblUserCode.Text)
                 If conset.SKAccess("SK2", Val(lblUserCode.Text)) Then
                 Else
+                    MsgBox("Access Denied", MsgBoxStyle.OkOnly)
+                    StrPass = False
+                    TxtOper_Pass.Text = ""
+                    lblUserName.Text = ""
+                    lblUserCode.Text = ""
+                    conset.upstaff = Val(lblUserCode.Text)
+                    PanelSavMast.Enabled = False
+                    TxtOper_Pass.Focus()
+                    Exit Sub
                 End If
                 If conset.SKVisible("SK2", Val(lblUserCode.Text)) Then
                 Else
+                    MsgBox("Access Denied", MsgBoxStyle.OkOnly)
+                    StrPass = False
+                    TxtOper_Pass.Text = ""
+                    lblUserName.Text = ""
+                    lblUserCode.Text = ""
+                    conset.upstaff = Val(lblUserCode.Text)
+                    PanelSavMast.Enabled = False
+                    TxtOper_Pass.Focus()
+                    Exit Sub
 
                 End If
                 cboStaff.Focus()
@@ -343,6 +361,15 @@ last:
                 lblUserName.Text = MainForm.RSS("OperName")
                 lblUserCode.Text = MainForm.RSS("Oper_Code")
                 MainForm.RSS.Close()
+                If conset.SKAccess("SK2", Val(lblUserCode.Text)) = False Or conset.SKVisible("SK2", Val(lblUserCode.Text)) = False Then
+                    MsgBox("Access Denied", MsgBoxStyle.OkOnly)
+                    StrPass = False
+                    TxtOper_Pass.Text = ""
+                    lblUserName.Text = ""
+                    lblUserCode.Text = ""
+                    PanelSavMast.Enabled = False
+                    TxtOper_Pass.Focus()
+                End If
             Else
                 MainForm.RSS.Close()
                 MsgBox("Invalid Password", MsgBoxStyle.OkOnly)
