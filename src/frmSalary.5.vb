@@ -724,7 +724,7 @@ ERR1:
                         TRANS.Rollback()
                     End If
                     Err.Description = ""
-                    GoTo L5
+                    Resume L5
                 Else
                     Err.Description = ""
                     If TRANS IsNot Nothing AndAlso TRANS.Connection IsNot Nothing Then TRANS.Rollback()
