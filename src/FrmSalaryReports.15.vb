@@ -52,6 +52,7 @@ Partial Public Class FrmSalaryReports
             Da = New SqlDataAdapter(Selstr, con)
             DS = New DataSet
             Da.Fill(DS, "SKBETASLIP" & Node_Id)
+            con.Dispose()
             With MsfBata
                 .Visible = True
                 .DataSource = Nothing
