@@ -68,8 +68,8 @@ Partial Public Class FrmSalaryMasters
         Dim cmd As SqlDataAdapter = New SqlDataAdapter(strsql, CntCnt)
         ' Both dates are compared by equality, so only records saved for exactly this from/to
         ' range are returned.
-        cmd.SelectCommand.Parameters.AddWithValue("@FrDate", Format(DtpFrDate.Value, "dd/MMM/yyyy"))
-        cmd.SelectCommand.Parameters.AddWithValue("@ToDate", Format(DtpToDate.Value, "dd/MMM/yyyy"))
+        cmd.SelectCommand.Parameters.AddWithValue("@FrDate", DtpFrDate.Value.Date)
+        cmd.SelectCommand.Parameters.AddWithValue("@ToDate", DtpToDate.Value.Date)
         Dim ds As DataSet = New DataSet
         ' The table name carries Node_Id, and the grid reads it back under the same name.
         Try

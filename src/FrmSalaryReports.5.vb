@@ -69,8 +69,8 @@ Partial Public Class FrmSalaryReports
 
         Dim da As New SqlDataAdapter(qur, cn)
         ' Only the date part is sent, so any time of day on the pickers is ignored.
-        da.SelectCommand.Parameters.AddWithValue("@FrDate", Format(DtpFrDate.Value, "dd/MMM/yyyy"))
-        da.SelectCommand.Parameters.AddWithValue("@ToDate", Format(DtpToDate.Value, "dd/MMM/yyyy"))
+        da.SelectCommand.Parameters.AddWithValue("@FrDate", DtpFrDate.Value.Date)
+        da.SelectCommand.Parameters.AddWithValue("@ToDate", DtpToDate.Value.Date)
         Dim ds As New DataSet
         da.Fill(ds, "SKSALARYSReport" & Node_Id)
         With MsfReport

@@ -116,8 +116,8 @@ Partial Public Class FrmSalaryReportsQ
         SqlSalarysDataAdapter1 = New SqlClient.SqlDataAdapter(SqlStr, SqlSalarysConnection1)
         ' FrDate and ToDate must equal the stored period exactly. A picked range that only
         ' overlaps a saved period returns no rows.
-        SqlSalarysDataAdapter1.SelectCommand.Parameters.AddWithValue("@FrDate", Format(DtpFrDate.Value, "dd/MMM/yyyy"))
-        SqlSalarysDataAdapter1.SelectCommand.Parameters.AddWithValue("@ToDate", Format(DtpToDate.Value, "dd/MMM/yyyy"))
+        SqlSalarysDataAdapter1.SelectCommand.Parameters.AddWithValue("@FrDate", DtpFrDate.Value.Date)
+        SqlSalarysDataAdapter1.SelectCommand.Parameters.AddWithValue("@ToDate", DtpToDate.Value.Date)
         SqlSalarysDataAdapter1.SelectCommand.Parameters.AddWithValue("@DA", Val(TxtDA.Text))
         ' Both filter parameters are always supplied. When their clause was not appended above,
         ' the query just leaves them unused.

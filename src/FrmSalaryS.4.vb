@@ -70,8 +70,8 @@ Partial Public Class FrmSalaryS
         End If
 
         RptDapt = New SqlDataAdapter(RptSelCmd, TSqlCon)
-        RptDapt.SelectCommand.Parameters.AddWithValue("@FrDate", Format(DtpFrDate.Value, "dd/MMM/yyyy"))
-        RptDapt.SelectCommand.Parameters.AddWithValue("@ToDate", Format(DtpToDate.Value, "dd/MMM/yyyy"))
+        RptDapt.SelectCommand.Parameters.AddWithValue("@FrDate", DtpFrDate.Value.Date)
+        RptDapt.SelectCommand.Parameters.AddWithValue("@ToDate", DtpToDate.Value.Date)
         RptDSet = New DataSet
         RptDapt.Fill(RptDSet, "SKSALARYSReport" & Node_Id)
         TSqlCon.Dispose()
