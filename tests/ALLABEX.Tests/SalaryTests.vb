@@ -92,6 +92,10 @@ Public Class SalaryTests
                                Press(F.TxtOper_Pass, Keys.D9) : Press(F.TxtOper_Pass, Keys.Back)     ' a typo taken back with Backspace
                                LogIn(F.TxtOper_Pass)
                                Assert.Equal("ADMIN", F.lblUserName.Text)
+                               Enter(F.TxtOper_Pass)
+                               For Each K In {Keys.D1, Keys.D2, Keys.D3, Keys.D4} : Press(F.TxtOper_Pass, K) : Next
+                               TypeInto(F.TxtOper_Pass, "1234") : Enter(F.CmdAdd)          ' left without Enter
+                               Assert.Equal("ADMIN", F.lblUserName.Text)
                                Click(F.CmdAdd)
                                F.DtpSalaryFrDate.Value = Month1
                                Press(F.DtpSalaryFrDate, Keys.Enter)     ' to the month's end
@@ -139,6 +143,10 @@ Public Class SalaryTests
                    Press(F.TxtOper_Pass, Keys.D9) : Press(F.TxtOper_Pass, Keys.Escape)   ' typed, then cleared with Escape
                    Press(F.TxtOper_Pass, Keys.D9) : Press(F.TxtOper_Pass, Keys.Back)     ' a typo taken back with Backspace
                    LogIn(F.TxtOper_Pass)
+                   Assert.Equal("ADMIN", F.lblUserName.Text)
+                   Enter(F.TxtOper_Pass)
+                   For Each K In {Keys.D1, Keys.D2, Keys.D3, Keys.D4} : Press(F.TxtOper_Pass, K) : Next
+                   TypeInto(F.TxtOper_Pass, "1234") : Enter(F.cboStaff)          ' left without Enter
                    Assert.Equal("ADMIN", F.lblUserName.Text)
                    Pick(F.cboStaff, 1202) : Pick(F.cboStaff, 1201)   ' one with a salary row, then one without
                    Assert.Equal("", F.TxtBasic.Text)
