@@ -83,6 +83,7 @@ Public Class SalaryTests
         Staff(1101, "PAYA STAFF", 10000)
         Staff(1102, "PAYB STAFF", 8000)
         Sql("Tran", "INSERT INTO OutStanding (CusCode, AgainstCusCode, RDate, BillNo, Amount, RecIss, RecIssNo, ProjectCode, De) VALUES (1101, 2, '" & Today.AddDays(-10).ToString("yyyy-MM-dd") & "', 'ADV1101', 500, 'I', 1, 8, 'N')")
+        Sql("Main", "INSERT INTO Operator (Oper_Code, OperName, OperPass, Active) VALUES (1109, 'PAYC CLERK', N'" & ChrW(239) & ChrW(240) & ChrW(241) & ChrW(242) & "', 'Y')")   ' no SK2 rights; password 5678
         Dim Saved = AsCompany("SALRY", Function()
                                Click(Forms.MainForm.MnuSalaryReport)    ' a company code not listed: frmSalary
                                Dim F = Forms.frmSalary
@@ -90,6 +91,10 @@ Public Class SalaryTests
                                LogIn(F.TxtOper_Pass, True)
                                Press(F.TxtOper_Pass, Keys.D9) : Press(F.TxtOper_Pass, Keys.Escape)   ' typed, then cleared with Escape
                                Press(F.TxtOper_Pass, Keys.D9) : Press(F.TxtOper_Pass, Keys.Back)     ' a typo taken back with Backspace
+                               For Each K In {Keys.D5, Keys.D6, Keys.D7, Keys.D8, Keys.Enter} : Press(F.TxtOper_Pass, K) : Next   ' refused
+                               Click(F.CmdAdd) : Assert.False(F.PanelSavMast.Enabled)
+                               For Each K In {Keys.D5, Keys.D6, Keys.D7, Keys.D8} : Press(F.TxtOper_Pass, K) : Next
+                               TypeInto(F.TxtOper_Pass, "5678") : Enter(F.CmdAdd) : Assert.False(F.PanelSavMast.Enabled)   ' left without Enter: refused
                                LogIn(F.TxtOper_Pass)
                                Assert.Equal("ADMIN", F.lblUserName.Text)
                                Enter(F.TxtOper_Pass)
@@ -122,7 +127,7 @@ Public Class SalaryTests
                                F.Close()
                                Return Net
                            End Function)
-        Assert.Equal({"Invalid Password", "Do You Want Add Record", "ReceiptNo : " & CInt(Sql("Main", "SELECT RecIssNo FROM SalaryTran WHERE Oper_Code=1101")), "Do You Want Print", "Do You Want Network Printer", "Do You Want Network Printer", "Confirm Delete"}, Ui.Messages)
+        Assert.Equal({"Invalid Password", "Access Denied", "Access Denied", "Do You Want Add Record", "ReceiptNo : " & CInt(Sql("Main", "SELECT RecIssNo FROM SalaryTran WHERE Oper_Code=1101")), "Do You Want Print", "Do You Want Network Printer", "Do You Want Network Printer", "Confirm Delete"}, Ui.Messages)
         Assert.Equal(CDec(Saved), CDec(Sql("Main", "SELECT NetAmt FROM SalaryTran WHERE Oper_Code=1101")))
         Assert.Equal(500D, CDec(Sql("Main", "SELECT Credit FROM SalaryTran WHERE Oper_Code=1101")))
         Assert.Equal("Y", Sql("Main", "SELECT De FROM SalaryTran WHERE Oper_Code=1101"))
@@ -135,6 +140,7 @@ Public Class SalaryTests
     Public Sub SalaryMasterSavesANewRowRetiringTheOldAndSoftDeletesFromTheView()
         Staff(1201, "MASA STAFF", 0, False)
         Staff(1202, "MASB STAFF", 7000)
+        Sql("Main", "INSERT INTO Operator (Oper_Code, OperName, OperPass, Active) VALUES (1209, 'MASD CLERK', N'" & ChrW(240) & ChrW(241) & ChrW(242) & ChrW(243) & "', 'Y')")   ' no SK2 rights; password 6789
         Ui.Run(Sub()
                    Click(Forms.MainForm.MnuSalaryMaster)
                    Dim F = Forms.frmSalaryMaster
@@ -142,6 +148,10 @@ Public Class SalaryTests
                    LogIn(F.TxtOper_Pass, True)
                    Press(F.TxtOper_Pass, Keys.D9) : Press(F.TxtOper_Pass, Keys.Escape)   ' typed, then cleared with Escape
                    Press(F.TxtOper_Pass, Keys.D9) : Press(F.TxtOper_Pass, Keys.Back)     ' a typo taken back with Backspace
+                   For Each K In {Keys.D6, Keys.D7, Keys.D8, Keys.D9, Keys.Enter} : Press(F.TxtOper_Pass, K) : Next   ' refused
+                   Click(F.CmdAdd) : Assert.False(F.PanelSavMast.Enabled)
+                   For Each K In {Keys.D6, Keys.D7, Keys.D8, Keys.D9} : Press(F.TxtOper_Pass, K) : Next
+                   TypeInto(F.TxtOper_Pass, "6789") : Enter(F.CmdAdd) : Assert.False(F.PanelSavMast.Enabled)   ' left without Enter: refused
                    LogIn(F.TxtOper_Pass)
                    Assert.Equal("ADMIN", F.lblUserName.Text)
                    Enter(F.TxtOper_Pass)
@@ -168,7 +178,7 @@ Public Class SalaryTests
                    Press(F.DataGrid, Keys.Delete)
                    F.Close()
                End Sub)
-        Assert.Equal({"Invalid Password", "Do You Want Add Record", "Salary Master SAVED ", "Do You Want Add Record", "Salary Master SAVED ", "Delete Sucees"}, Ui.Messages)
+        Assert.Equal({"Invalid Password", "Access Denied", "Access Denied", "Do You Want Add Record", "Salary Master SAVED ", "Do You Want Add Record", "Salary Master SAVED ", "Delete Sucees"}, Ui.Messages)
         Assert.Equal(12020D, CDec(Sql("Main", "SELECT Basic FROM SalaryMaster WHERE Oper_Code=1202 AND De='N'")))
         Assert.Equal(13170D, CDec(Sql("Main", "SELECT NetAmt FROM SalaryMaster WHERE Oper_Code=1202 AND De='N'")))   ' 12020+600+HRA 500+PF 300+ESI 100-250-100
         Assert.Equal(7000D, CDec(Sql("Main", "SELECT Basic FROM SalaryMaster WHERE Oper_Code=1202 AND De='Y'")))
