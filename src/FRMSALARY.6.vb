@@ -37,24 +37,12 @@ Partial Public Class frmSalary
                 lblUserCode.Text = MainForm.RSS.Item("Oper_Code")
                 If SKAccess("SK2", Val(lblUserCode.Text)) = True Then
                 Else
-                    MsgBox("Access Denied")
-                    StrPass = False
-                    TxtOper_Pass.Text = ""
-                    lblUserName.Text = ""
-                    lblUserCode.Text = ""
-                    PanelSavMast.Enabled = False
-                    TxtOper_Pass.Focus()
+                    AccessDenied()
                     Exit Sub
                 End If
                 If SKVisible("SK2", Val(lblUserCode.Text)) = True Then
                 Else
-                    MsgBox("Access Denied")
-                    StrPass = False
-                    TxtOper_Pass.Text = ""
-                    lblUserName.Text = ""
-                    lblUserCode.Text = ""
-                    PanelSavMast.Enabled = False
-                    TxtOper_Pass.Focus()
+                    AccessDenied()
                     Exit Sub
                 End If
                 cboProject.Focus()
@@ -210,6 +198,20 @@ Partial Public Class frmSalary
         SKTimer.Enabled = False
     End Sub
     ''' <summary>
+    ''' Refuses an operator without the SK2 rights: the password is asked for again and the entry
+    ''' panel stays shut.
+    ''' </summary>
+    Private Sub AccessDenied()
+        MsgBox("Access Denied")
+        StrPass = False
+        TxtOper_Pass.Text = ""
+        lblUserName.Text = ""
+        lblUserCode.Text = ""
+        PanelSavMast.Enabled = False
+        TxtOper_Pass.Focus()
+    End Sub
+
+    ''' <summary>
     ''' Re-runs the operator lookup on leaving the box, but only after a key was pressed in it. Keys
     ''' typed since the last lookup are first put in the box as their built string, as Enter does.
     ''' </summary>
@@ -232,13 +234,7 @@ Partial Public Class frmSalary
                 lblUserCode.Text = MainForm.RSS.Item("Oper_Code")
                 MainForm.RSS.Close()
                 If SKAccess("SK2", Val(lblUserCode.Text)) = False Or SKVisible("SK2", Val(lblUserCode.Text)) = False Then
-                    MsgBox("Access Denied")
-                    StrPass = False
-                    TxtOper_Pass.Text = ""
-                    lblUserName.Text = ""
-                    lblUserCode.Text = ""
-                    PanelSavMast.Enabled = False
-                    TxtOper_Pass.Focus()
+                    AccessDenied()
                 End If
             Else
                 MainForm.RSS.Close()

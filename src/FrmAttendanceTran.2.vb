@@ -159,26 +159,14 @@ Partial Public Class FrmAttendanceTran
                 If SKAccess("SK2", Val(lblUserCode.Text)) = True Then
 
                 Else
-                    MsgBox("Access Denied")
-                    StrPass = False
-                    TxtOper_Pass.Text = ""
-                    lblUserName.Text = ""
-                    lblUserCode.Text = ""
-                    PanelSavMast.Enabled = False
-                    TxtOper_Pass.Focus()
+                    AccessDenied()
                     Exit Sub
                 End If
 
                 If SKVisible("SK2", Val(lblUserCode.Text)) = True Then
 
                 Else
-                    MsgBox("Access Denied")
-                    StrPass = False
-                    TxtOper_Pass.Text = ""
-                    lblUserName.Text = ""
-                    lblUserCode.Text = ""
-                    PanelSavMast.Enabled = False
-                    TxtOper_Pass.Focus()
+                    AccessDenied()
                     Exit Sub
                 End If
 
@@ -301,6 +289,20 @@ Partial Public Class FrmAttendanceTran
         SKTimer.Enabled = False
     End Sub
 
+    ''' <summary>
+    ''' Refuses an operator without the SK2 rights: the password is asked for again and the entry
+    ''' panel stays shut.
+    ''' </summary>
+    Private Sub AccessDenied()
+        MsgBox("Access Denied")
+        StrPass = False
+        TxtOper_Pass.Text = ""
+        lblUserName.Text = ""
+        lblUserCode.Text = ""
+        PanelSavMast.Enabled = False
+        TxtOper_Pass.Focus()
+    End Sub
+
     Private Sub TxtOper_Pass_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtOper_Pass.Leave
         BackColorSk(sender, 0)
         If StrPass = True Then
@@ -320,13 +322,7 @@ Partial Public Class FrmAttendanceTran
                 lblUserCode.Text = MainForm.RSS.Item("Oper_Code")
                 MainForm.RSS.Close()
                 If SKAccess("SK2", Val(lblUserCode.Text)) = False Or SKVisible("SK2", Val(lblUserCode.Text)) = False Then
-                    MsgBox("Access Denied")
-                    StrPass = False
-                    TxtOper_Pass.Text = ""
-                    lblUserName.Text = ""
-                    lblUserCode.Text = ""
-                    PanelSavMast.Enabled = False
-                    TxtOper_Pass.Focus()
+                    AccessDenied()
                 End If
             Else
                 MainForm.RSS.Close()

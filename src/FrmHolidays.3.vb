@@ -2,6 +2,20 @@ Imports System.Data.SqlClient
 Partial Public Class FrmHolidays
     Inherits System.Windows.Forms.Form
 
+    ''' <summary>
+    ''' Refuses an operator without the SK2 rights: the password is asked for again and the entry
+    ''' panel stays shut.
+    ''' </summary>
+    Private Sub AccessDenied()
+        MsgBox("Access Denied")
+        StrPass = False
+        TxtOper_Pass.Text = ""
+        lblUserName.Text = ""
+        lblUserCode.Text = ""
+        PanelSavMast.Enabled = False
+        TxtOper_Pass.Focus()
+    End Sub
+
     Private Sub TxtOper_Pass_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtOper_Pass.Leave
         Call BackColorSk(sender, 0)
         ' The password lookup runs only while StrPass is True. Keys typed since the last lookup
@@ -25,13 +39,7 @@ Partial Public Class FrmHolidays
                 lblUserCode.Text = MainForm.RSS!Oper_Code
                 MainForm.RSS.Close()
                 If SKAccess("SK2", Val(lblUserCode.Text)) = False Or SKVisible("SK2", Val(lblUserCode.Text)) = False Then
-                    MsgBox("Access Denied")
-                    StrPass = False
-                    TxtOper_Pass.Text = ""
-                    lblUserName.Text = ""
-                    lblUserCode.Text = ""
-                    PanelSavMast.Enabled = False
-                    TxtOper_Pass.Focus()
+                    AccessDenied()
                 End If
             Else
                 MainForm.RSS.Close()

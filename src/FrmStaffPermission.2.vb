@@ -95,24 +95,12 @@ Partial Public Class FrmStaffPermission
 
                 If SKAccess("SK2", Val(lblUserCode.Text)) = True Then
                 Else
-                    MsgBox("Access Denied")
-                    StrPass = False
-                    TxtOper_Pass.Text = ""
-                    lblUserName.Text = ""
-                    lblUserCode.Text = ""
-                    PanelSavMast.Enabled = False
-                    TxtOper_Pass.Focus()
+                    AccessDenied()
                     Exit Sub
                 End If
                 If SKVisible("SK2", Val(lblUserCode.Text)) = True Then
                 Else
-                    MsgBox("Access Denied")
-                    StrPass = False
-                    TxtOper_Pass.Text = ""
-                    lblUserName.Text = ""
-                    lblUserCode.Text = ""
-                    PanelSavMast.Enabled = False
-                    TxtOper_Pass.Focus()
+                    AccessDenied()
                     Exit Sub
                 End If
                 CboBranch1.Focus()

@@ -7,6 +7,20 @@ Imports Microsoft.VisualBasic.Compatibility.VB6
 Partial Public Class FrmStaffPermission
     Inherits System.Windows.Forms.Form
 
+    ''' <summary>
+    ''' Refuses an operator without the SK2 rights: the password is asked for again and the entry
+    ''' panel stays shut.
+    ''' </summary>
+    Private Sub AccessDenied()
+        MsgBox("Access Denied")
+        StrPass = False
+        TxtOper_Pass.Text = ""
+        lblUserName.Text = ""
+        lblUserCode.Text = ""
+        PanelSavMast.Enabled = False
+        TxtOper_Pass.Focus()
+    End Sub
+
     Private Sub TxtOper_Pass_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtOper_Pass.Leave
         BackColorSk(sender, 0)
         If StrPass = True Then
@@ -28,13 +42,7 @@ Partial Public Class FrmStaffPermission
                 lblUserCode.Text = MainForm.RSS("Oper_Code")
                 MainForm.RSS.Close()
                 If SKAccess("SK2", Val(lblUserCode.Text)) = False Or SKVisible("SK2", Val(lblUserCode.Text)) = False Then
-                    MsgBox("Access Denied")
-                    StrPass = False
-                    TxtOper_Pass.Text = ""
-                    lblUserName.Text = ""
-                    lblUserCode.Text = ""
-                    PanelSavMast.Enabled = False
-                    TxtOper_Pass.Focus()
+                    AccessDenied()
                 End If
             Else
                 MainForm.RSS.Close()

@@ -102,25 +102,13 @@ Partial Public Class FrmStaffShifts
                 If conset.SKAccess("SK2", Val(lblUserCode.Text)) Then
 
                 Else
-                    MsgBox("Access Denied")
-                    StrPass = False
-                    TxtOper_Pass.Text = ""
-                    lblUserName.Text = ""
-                    lblUserCode.Text = ""
-                    PanelSavMast.Enabled = False
-                    TxtOper_Pass.Focus()
+                    AccessDenied()
                     Exit Sub
                 End If
                 If conset.SKVisible("SK2", Val(lblUserCode.Text)) Then
 
                 Else
-                    MsgBox("Access Denied")
-                    StrPass = False
-                    TxtOper_Pass.Text = ""
-                    lblUserName.Text = ""
-                    lblUserCode.Text = ""
-                    PanelSavMast.Enabled = False
-                    TxtOper_Pass.Focus()
+                    AccessDenied()
                     Exit Sub
                 End If
                 CboBranch1.Focus()

@@ -137,24 +137,12 @@ Public Class FrmWorkHours
 
                 If SKAccess("SK2", Val(lblUserCode.Text)) = True Then
                 Else
-                    MsgBox("Access Denied")
-                    StrPass = False
-                    TxtOper_Pass.Text = ""
-                    lblUserName.Text = ""
-                    lblUserCode.Text = ""
-                    PanelSavMast.Enabled = False
-                    TxtOper_Pass.Focus()
+                    AccessDenied()
                     Exit Sub
                 End If
                 If SKVisible("SK2", Val(lblUserCode.Text)) = True Then
                 Else
-                    MsgBox("Access Denied")
-                    StrPass = False
-                    TxtOper_Pass.Text = ""
-                    lblUserName.Text = ""
-                    lblUserCode.Text = ""
-                    PanelSavMast.Enabled = False
-                    TxtOper_Pass.Focus()
+                    AccessDenied()
                     Exit Sub
                 End If
                 cboStaff.Focus()
@@ -187,6 +175,20 @@ Public Class FrmWorkHours
             If Val(ch) > 255 Then b = b + ChrW(ch) Else b = b + Chr(ch)
         End If
     End Sub
+    ''' <summary>
+    ''' Refuses an operator without the SK2 rights: the password is asked for again and the entry
+    ''' panel stays shut.
+    ''' </summary>
+    Private Sub AccessDenied()
+        MsgBox("Access Denied")
+        StrPass = False
+        TxtOper_Pass.Text = ""
+        lblUserName.Text = ""
+        lblUserCode.Text = ""
+        PanelSavMast.Enabled = False
+        TxtOper_Pass.Focus()
+    End Sub
+
     Private Sub TxtOper_Pass_Leave(sender As Object, e As System.EventArgs) Handles TxtOper_Pass.Leave
         BackColorSk(sender, 0)
         ' This is the same lookup as in the Enter key handler. Keys typed since the last lookup are
@@ -206,13 +208,7 @@ Public Class FrmWorkHours
                 lblUserCode.Text = MainForm.RSS("Oper_Code")
                 MainForm.RSS.Close()
                 If SKAccess("SK2", Val(lblUserCode.Text)) = False Or SKVisible("SK2", Val(lblUserCode.Text)) = False Then
-                    MsgBox("Access Denied")
-                    StrPass = False
-                    TxtOper_Pass.Text = ""
-                    lblUserName.Text = ""
-                    lblUserCode.Text = ""
-                    PanelSavMast.Enabled = False
-                    TxtOper_Pass.Focus()
+                    AccessDenied()
                 End If
             Else
                 MainForm.RSS.Close()

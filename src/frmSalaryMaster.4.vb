@@ -225,26 +225,14 @@ last:
                 conset.upstaff = Val(lblUserCode.Text)
                 If conset.SKAccess("SK2", Val(lblUserCode.Text)) Then
                 Else
-                    MsgBox("Access Denied", MsgBoxStyle.OkOnly)
-                    StrPass = False
-                    TxtOper_Pass.Text = ""
-                    lblUserName.Text = ""
-                    lblUserCode.Text = ""
+                    AccessDenied()
                     conset.upstaff = Val(lblUserCode.Text)
-                    PanelSavMast.Enabled = False
-                    TxtOper_Pass.Focus()
                     Exit Sub
                 End If
                 If conset.SKVisible("SK2", Val(lblUserCode.Text)) Then
                 Else
-                    MsgBox("Access Denied", MsgBoxStyle.OkOnly)
-                    StrPass = False
-                    TxtOper_Pass.Text = ""
-                    lblUserName.Text = ""
-                    lblUserCode.Text = ""
+                    AccessDenied()
                     conset.upstaff = Val(lblUserCode.Text)
-                    PanelSavMast.Enabled = False
-                    TxtOper_Pass.Focus()
                     Exit Sub
 
                 End If
@@ -341,6 +329,20 @@ last:
         SKTimer.Enabled = False
     End Sub
     ''' <summary>
+    ''' Refuses an operator without the SK2 rights: the password is asked for again and the entry
+    ''' panel stays shut.
+    ''' </summary>
+    Private Sub AccessDenied()
+        MsgBox("Access Denied", MsgBoxStyle.OkOnly)
+        StrPass = False
+        TxtOper_Pass.Text = ""
+        lblUserName.Text = ""
+        lblUserCode.Text = ""
+        PanelSavMast.Enabled = False
+        TxtOper_Pass.Focus()
+    End Sub
+
+    ''' <summary>
     ''' Unlike the Enter path, this check does not set conset.upstaff, so Save keeps the operator
     ''' from the last Enter check.
     ''' </summary>
@@ -362,13 +364,7 @@ last:
                 lblUserCode.Text = MainForm.RSS("Oper_Code")
                 MainForm.RSS.Close()
                 If conset.SKAccess("SK2", Val(lblUserCode.Text)) = False Or conset.SKVisible("SK2", Val(lblUserCode.Text)) = False Then
-                    MsgBox("Access Denied", MsgBoxStyle.OkOnly)
-                    StrPass = False
-                    TxtOper_Pass.Text = ""
-                    lblUserName.Text = ""
-                    lblUserCode.Text = ""
-                    PanelSavMast.Enabled = False
-                    TxtOper_Pass.Focus()
+                    AccessDenied()
                 End If
             Else
                 MainForm.RSS.Close()
