@@ -57,17 +57,17 @@ Partial Public Class FrmAttendance
             Else
 
                 ' This seed matches no department, so the first data row always gets a heading.
-                Dim Str_Code As String : Str_Code = "xxxxxxxxxxxxxxxxxxxxxxxx"
+                Dim OldDepartment As String : OldDepartment = "xxxxxxxxxxxxxxxxxxxxxxxx"
                 For J = 1 To MsfAttnd.Rows.Count - 1
                     ' Only the last MsfAttnd row is kept out of the heading test; it is copied and
                     ' painted cyan below.
-                    If UCase(Trim(Str_Code)) <> UCase(Trim(MsfAttnd.Item(J, 1))) And J > 0 And J < MsfAttnd.Rows.Count - 1 Then
+                    If UCase(Trim(OldDepartment)) <> UCase(Trim(MsfAttnd.Item(J, 1))) And J > 0 And J < MsfAttnd.Rows.Count - 1 Then
                         .Rows.Count = .Rows.Count + 1
-                        .Row = .Rows.Count - 1 : Str_Code = UCase(Trim(MsfAttnd.Item(J, 1)))
+                        .Row = .Rows.Count - 1 : OldDepartment = UCase(Trim(MsfAttnd.Item(J, 1)))
                         ' With row merging on, the same text in every column merges into one
                         ' full-width department band.
                         For I = 1 To .Cols.Count - 1
-                            .Item(.Row, I) = Str_Code
+                            .Item(.Row, I) = OldDepartment
                             .SetCellStyle(.Row, I, Styl_Late)
                         Next
                         .AllowMerging = C1.Win.C1FlexGrid.AllowMergingEnum.Free
@@ -101,16 +101,16 @@ Partial Public Class FrmAttendance
                 .AllowMerging = C1.Win.C1FlexGrid.AllowMergingEnum.Free
                 .Rows(.Row).AllowMerging = True
                 .Rows(.Row).TextAlign = C1.Win.C1FlexGrid.TextAlignEnum.CenterCenter
-                Dim STR_Deb As String
-                STR_Deb = "xxxxxxxxxxxxxxxxxxxxxxxxxxxxxxx"
+                Dim OldStatus As String
+                OldStatus = "xxxxxxxxxxxxxxxxxxxxxxxxxxxxxxx"
                 ' Row 0 of C1FlexGrid1 is its header and is skipped.
                 For J = 1 To C1FlexGrid1.Rows.Count - 1
                     ' & binds tighter than <>, so the key is columns 5, 6 and 7 joined together. A
                     ' change inserts an empty spacer row, and the grouping holds only if the
                     ' absent rows come sorted by those columns.
-                    If UCase(Trim(STR_Deb)) <> UCase(Trim(C1FlexGrid1.Item(J, 5))) & UCase(Trim(C1FlexGrid1.Item(J, 6))) & UCase(Trim(C1FlexGrid1.Item(J, 7))) Then
+                    If UCase(Trim(OldStatus)) <> UCase(Trim(C1FlexGrid1.Item(J, 5))) & UCase(Trim(C1FlexGrid1.Item(J, 6))) & UCase(Trim(C1FlexGrid1.Item(J, 7))) Then
                         .Rows.Count = .Rows.Count + 1
-                        STR_Deb = UCase(Trim(C1FlexGrid1.Item(J, 5))) & UCase(Trim(C1FlexGrid1.Item(J, 6))) & UCase(Trim(C1FlexGrid1.Item(J, 7)))
+                        OldStatus = UCase(Trim(C1FlexGrid1.Item(J, 5))) & UCase(Trim(C1FlexGrid1.Item(J, 6))) & UCase(Trim(C1FlexGrid1.Item(J, 7)))
                     End If
                     .Rows.Count = .Rows.Count + 1
                     .Row = .Rows.Count - 1

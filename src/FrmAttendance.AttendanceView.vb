@@ -8,7 +8,7 @@ Partial Public Class FrmAttendance
         Dim Sty1, Sty, Sty2 As C1.Win.C1FlexGrid.CellStyle
         Dim ColID As Integer
         Dim MyDR As SqlDataReader
-        Dim Opername, Oldopername As String
+        Dim Opername, OldDepartment As String
         With MsfAttnd
             If UCase(Trim(conset.compcode)) = "ANNAI" Or UCase(Trim(conset.compcode)) = "ANNA0" Or UCase(Trim(conset.compcode)) = "KOVIL" Or UCase(Trim(conset.compcode)) = "HOANN" Then
                 ' For these company codes the employee code comes from column 0 of the selected
@@ -167,7 +167,7 @@ Partial Public Class FrmAttendance
             Opername = ""
             ' This placeholder can never equal a real department name. It makes the first record
             ' add a department header even when Department is blank.
-            Oldopername = "xxxxxxxxxxxxxxxxxxxxxxx"
+            OldDepartment = "xxxxxxxxxxxxxxxxxxxxxxx"
             ' SKDATA is given the finished SQL text, and the loop reads the returned rows in query
             ' order. The grid layout depends entirely on that order.
             MyDR = conset.SKDATA(StrStr, conset.MainCon)
@@ -178,13 +178,13 @@ Partial Public Class FrmAttendance
                 ' records. This relies on the ORDER BY grouping by Branch and Department. The same
                 ' department under two branches gets two headers. Names that differ only in case
                 ' or surrounding spaces share one header.
-                If UCase(Trim(Oldopername)) <> UCase(Trim((MyDR("Department") & ""))) Then
+                If UCase(Trim(OldDepartment)) <> UCase(Trim((MyDR("Department") & ""))) Then
 
 
                     .Rows.Count = .Rows.Count + 1
                     .Row = .Rows.Count - 1
                     .Item(.Row, 2) = MyDR("Department") & ""
-                    Oldopername = UCase(MyDR("Department") & "")
+                    OldDepartment = UCase(MyDR("Department") & "")
 
                     Sty1 = Nothing
                     Sty1 = C1FlexGrid1.Styles.Add("blues")

@@ -87,9 +87,9 @@ Partial Public Class FrmAttendance
             DtpTmpDate.Value = DateAdd(DateInterval.Day, 1, DtpTmpDate.Value)
         Loop
 
-        Dim StrTime As String
+        Dim StrSaveView As String
         Dim StrFnl As String
-        StrTime = "0"
+        StrSaveView = "0"
         StrFnl = ""
 
         conset.SKCLEAR("SKTime" & Trim(Node_Id), MainCon)
@@ -392,15 +392,15 @@ Partial Public Class FrmAttendance
                                                                 If UCase(Trim(compcode)) = "SRR09" Or UCase(Trim(compcode)) = "SRR99" Or UCase(Trim(compcode)) = "SRR13" Or UCase(Trim(compcode)) = "SRR14" Or UCase(Trim(compcode)) = "SRR18" Or UCase(Trim(compcode)) = "SRR15" Or UCase(Trim(compcode)) = "SRR16" Or UCase(Trim(compcode)) = "SRR17" Or UCase(Trim(compcode)) = "SRR19" Or UCase(Trim(compcode)) = "SRR20" Then
                                                                     StrStr = "Select BranchCode,(Select Top 1 AttnCode from Operator where Oper_Code=D.MCode) AttndCode,(Select Top 1 DepartmentCode from Operator where Oper_Code=D.MCode) DepartmentCode,Department,(Select Top 1 OperName from Operator where Oper_Code=D.MCode) StaffName,Designation, 0 Rno,Mcode,ADate,FITime,FOTime,SITime,SOTime,Coun,isnull(Extra,0)*10 Extra,AMLate,PMLate,NILate,LuLate Lunch from AttndChk" & Trim(Node_Id) & " D where MCode in(" & Trim(strmcode) & ") and (isnull(AMLate,0)<>0 or isnull(PMLate,0)<>0 or isnull(NILate,0)<>0 or isnull(LuLate,0)<>0) "
                                                                     StrStr = StrStr & " Order by Department,StaffName "
-                                                                    StrTime = "Select BranchCode,(Select Top 1 AttnCode from Operator where Oper_Code=D.MCode) AttndCode,(Select Top 1 DepartmentCode from Operator where Oper_Code=D.MCode) DepartmentCode,Department,(Select Top 1 OperName from Operator where Oper_Code=D.MCode) StaffName,Designation, 0 Rno,Mcode,ADate,FITime,FOTime,SITime,SOTime,Coun,isnull(Extra,0)*10 Extra,AMLate,PMLate,NILate,LuLate Lunch into " & BACKDB & ".Dbo.SKAttndVi" & Trim(Node_Id) & " from AttndChk" & Trim(Node_Id) & " D where MCode in(" & Trim(strmcode) & ") and (isnull(AMLate,0)<>0 or isnull(PMLate,0)<>0 or isnull(NILate,0)<>0 or isnull(LuLate,0)<>0) "
-                                                                    StrTime = StrTime & " Order by Department,StaffName "
+                                                                    StrSaveView = "Select BranchCode,(Select Top 1 AttnCode from Operator where Oper_Code=D.MCode) AttndCode,(Select Top 1 DepartmentCode from Operator where Oper_Code=D.MCode) DepartmentCode,Department,(Select Top 1 OperName from Operator where Oper_Code=D.MCode) StaffName,Designation, 0 Rno,Mcode,ADate,FITime,FOTime,SITime,SOTime,Coun,isnull(Extra,0)*10 Extra,AMLate,PMLate,NILate,LuLate Lunch into " & BACKDB & ".Dbo.SKAttndVi" & Trim(Node_Id) & " from AttndChk" & Trim(Node_Id) & " D where MCode in(" & Trim(strmcode) & ") and (isnull(AMLate,0)<>0 or isnull(PMLate,0)<>0 or isnull(NILate,0)<>0 or isnull(LuLate,0)<>0) "
+                                                                    StrSaveView = StrSaveView & " Order by Department,StaffName "
                                                                 ElseIf UCase(Trim(compcode)) = "SRR34" Or UCase(Trim(compcode)) = "SRRM0" Or UCase(Trim(compcode)) = "SRRD2" Or UCase(Trim(compcode)) = "SRR50" Or UCase(Trim(compcode)) = "SRRA2" Or UCase(Trim(compcode)) = "SRR76" Or UCase(Trim(compcode)) = "SRR55" Or UCase(Trim(compcode)) = "SRR74" Or UCase(Trim(compcode)) = "SRR54" Or UCase(Trim(compcode)) = "KPAYR" Then
                                                                     StrStr = "Select BranchCode,(Select Top 1 AttnCode from Operator where Oper_Code=D.MCode) AttndCode,(Select Top 1 DepartmentCode from Operator where Oper_Code=D.MCode) DepartmentCode,Department,(Select Top 1 OperName from Operator where Oper_Code=D.MCode) StaffName,Designation, 0 Rno,Mcode,ADate,FITime,FOTime,SITime,SOTime,Coun,isnull(Extra,0)*10 Extra,AMLate,PMLate,NILate,LuLate Lunch "
 
-                                                                    StrTime = "Select BranchCode,(Select Top 1 AttnCode from Operator where Oper_Code=D.MCode) AttndCode,(Select Top 1 DepartmentCode from Operator where Oper_Code=D.MCode) DepartmentCode,Department,(Select Top 1 OperName from Operator where Oper_Code=D.MCode) StaffName,Designation, 0 Rno,Mcode,ADate,FITime,FOTime,SITime,SOTime,Coun,isnull(Extra,0)*10 Extra,AMLate,PMLate,NILate,LuLate Lunch "
-                                                                    StrTime = StrTime & ",(select (Case when Types='NATIONAL HOLIDAY' then 1 else 0 end) from Holidays where isnull(de,'')<>'Y' and RDate=D.ADate Group By RDate,Types) NH,(select (Case when Types<>'NATIONAL HOLIDAY' then 1 else 0 end) from Holidays where isnull(de,'')<>'Y' and RDate=D.ADate Group By RDate,Types) FH,(select 1 from operator where weekoff=isnull((select DATEPART(w,D.ADate) as W_Off),0) and Oper_Code=D.MCode) WO "
+                                                                    StrSaveView = "Select BranchCode,(Select Top 1 AttnCode from Operator where Oper_Code=D.MCode) AttndCode,(Select Top 1 DepartmentCode from Operator where Oper_Code=D.MCode) DepartmentCode,Department,(Select Top 1 OperName from Operator where Oper_Code=D.MCode) StaffName,Designation, 0 Rno,Mcode,ADate,FITime,FOTime,SITime,SOTime,Coun,isnull(Extra,0)*10 Extra,AMLate,PMLate,NILate,LuLate Lunch "
+                                                                    StrSaveView = StrSaveView & ",(select (Case when Types='NATIONAL HOLIDAY' then 1 else 0 end) from Holidays where isnull(de,'')<>'Y' and RDate=D.ADate Group By RDate,Types) NH,(select (Case when Types<>'NATIONAL HOLIDAY' then 1 else 0 end) from Holidays where isnull(de,'')<>'Y' and RDate=D.ADate Group By RDate,Types) FH,(select 1 from operator where weekoff=isnull((select DATEPART(w,D.ADate) as W_Off),0) and Oper_Code=D.MCode) WO "
                                                                     StrStr = StrStr & " from AttndChk" & Trim(Node_Id) & " D where MCode in(" & Trim(strmcode) & ") "
-                                                                    StrTime = StrTime & " into " & BACKDB & ".Dbo.SKAttndVi" & Trim(Node_Id) & " from AttndChk" & Trim(Node_Id) & " D where MCode in(" & Trim(strmcode) & ") "
+                                                                    StrSaveView = StrSaveView & " into " & BACKDB & ".Dbo.SKAttndVi" & Trim(Node_Id) & " from AttndChk" & Trim(Node_Id) & " D where MCode in(" & Trim(strmcode) & ") "
 
                                                                     If Spl = "SPL" Then
                                                                         StrStr = StrStr & " and (ISNULL(FITime,'')<>'' or ISNULL(FOTime,'')<>'' or ISNULL(SITime,'')<>'' or ISNULL(SOTime,'')<>'') "
@@ -408,16 +408,16 @@ Partial Public Class FrmAttendance
                                                                         StrStr = StrStr & " and (isnull(AMLate,0)<>0 or isnull(PMLate,0)<>0  or isnull(NILate,0)<>0 or isnull(LuLate,0)<>0)"
                                                                     End If
                                                                     StrStr = StrStr & " Order by Department,StaffName "
-                                                                    StrTime = StrTime & " Order by Department,StaffName "
+                                                                    StrSaveView = StrSaveView & " Order by Department,StaffName "
                                                                 Else
                                                                     StrStr = "Select BranchCode,(Select Top 1 AttnCode from Operator where Oper_Code=D.MCode) AttndCode,(Select Top 1 DepartmentCode from Operator where Oper_Code=D.MCode) DepartmentCode,Department,(Select Top 1 OperName from Operator where Oper_Code=D.MCode) StaffName,Designation,0 Rno,Mcode,ADate,FITime,FOTime,SITime,SOTime,Coun,Extra,AMLate,PMLate,NILate,LuLate Lunch from AttndChk" & Trim(Node_Id) & " D where MCode in(" & Trim(strmcode) & ")  and isnull(Extra,0)<>0 "
-                                                                    StrTime = "Select BranchCode,0 Rno,Mcode,ADate,FITime,FOTime,SITime,SOTime,Coun,Extra,AMLate,PMLate,NILate,LuLate Lunch into " & BACKDB & ".Dbo.SKAttndVi" & Trim(Node_Id) & " from AttndChk" & Trim(Node_Id) & " D where MCode in(" & Trim(strmcode) & ")  and isnull(Extra,0)<>0 "
+                                                                    StrSaveView = "Select BranchCode,0 Rno,Mcode,ADate,FITime,FOTime,SITime,SOTime,Coun,Extra,AMLate,PMLate,NILate,LuLate Lunch into " & BACKDB & ".Dbo.SKAttndVi" & Trim(Node_Id) & " from AttndChk" & Trim(Node_Id) & " D where MCode in(" & Trim(strmcode) & ")  and isnull(Extra,0)<>0 "
                                                                     StrStr = StrStr & " union all Select BranchCode,Null AttndCode,Null DepartmentCode,Null Department,Null StaffName,Null Designation,1 Rno,Mcode,Null ADate,Null FITime,Null FOTime,Null SITime,Null SOTime,sum(Coun) Coun,sum(Extra) Extra,sum(AMLate) AMLate,sum(PMLate) PMLate,sum(NILate) NILate,sum(LuLate) Lunch from AttndChk" & Trim(Node_Id) & " D  where MCode in(" & Trim(strmcode) & ")  and isnull(Extra,0)<>0  group by mcode,BranchCode "
-                                                                    StrTime = StrTime & " union all Select BranchCode,1 Rno,Mcode,Null ADate,Null FITime,Null FOTime,Null SITime,Null SOTime,sum(Coun) Coun,sum(Extra) Extra,sum(AMLate) AMLate,sum(PMLate) PMLate,sum(NILate) NILate,sum(LuLate) Lunch from AttndChk" & Trim(Node_Id) & " D  where MCode in(" & Trim(strmcode) & ")  and isnull(Extra,0)<>0  group by mcode,BranchCode "
+                                                                    StrSaveView = StrSaveView & " union all Select BranchCode,1 Rno,Mcode,Null ADate,Null FITime,Null FOTime,Null SITime,Null SOTime,sum(Coun) Coun,sum(Extra) Extra,sum(AMLate) AMLate,sum(PMLate) PMLate,sum(NILate) NILate,sum(LuLate) Lunch from AttndChk" & Trim(Node_Id) & " D  where MCode in(" & Trim(strmcode) & ")  and isnull(Extra,0)<>0  group by mcode,BranchCode "
                                                                     StrStr = StrStr & " Order by mcode,rno "
-                                                                    StrTime = StrTime & " Order by mcode,rno "
+                                                                    StrSaveView = StrSaveView & " Order by mcode,rno "
                                                                 End If
-                                                                If conset.SKCREATE(StrTime, MainCon) = False Then
+                                                                If conset.SKCREATE(StrSaveView, MainCon) = False Then
                                                                     MsgBox("Create Error. Kindly ReTry")
                                                                     Exit Sub
                                                                 Else
@@ -431,8 +431,8 @@ Partial Public Class FrmAttendance
                                                                     Dim Rno As Integer
                                                                     Dim WagesTot As Double
                                                                     Dim WagesInc As Double
-                                                                    Dim DepartmentCode As String
-                                                                    Dim DepartCode As Double
+                                                                    Dim LastDepartment As String
+                                                                    Dim LastMCode As Double
                                                                     Dim CountIncTot As Double
                                                                     Dim Incentive As Double
                                                                     Dim ADatess As Date
@@ -442,24 +442,24 @@ Partial Public Class FrmAttendance
                                                                     WagesTot = 0
                                                                     WagesInc = 0
                                                                     CountIncTot = 0
-                                                                    DepartCode = 9999999.5555555
-                                                                    DepartmentCode = "xxxxxxxxxx"
+                                                                    LastMCode = 9999999.5555555
+                                                                    LastDepartment = "xxxxxxxxxx"
                                                                     While DOrd.Read
                                                                         If UCase(Trim(compcode)) = "SRR34" Or UCase(Trim(compcode)) = "SRRM0" Or UCase(Trim(compcode)) = "SRRD2" Or UCase(Trim(compcode)) = "SRR50" Or UCase(Trim(compcode)) = "SRRA2" Or UCase(Trim(compcode)) = "SRR76" Or UCase(Trim(compcode)) = "SRR55" Or UCase(Trim(compcode)) = "SRR74" Or UCase(Trim(compcode)) = "SRR54" Or UCase(Trim(compcode)) = "KPAYR" Then
-                                                                            If Trim(DepartmentCode) <> Trim(DOrd("Department") & "") Or Val(DepartCode) <> Val(DOrd("Mcode")) Then
+                                                                            If Trim(LastDepartment) <> Trim(DOrd("Department") & "") Or Val(LastMCode) <> Val(DOrd("Mcode")) Then
                                                                                 If Val(WagesInc) <> 0 Then
                                                                                     C1fle(C1fle.Row, 14) = Val(WagesInc)
                                                                                     C1fle(C1fle.Row, 17) = Val(WagesInc)
                                                                                     WagesInc = 0
-                                                                                    DepartCode = Val(DOrd("Mcode"))
+                                                                                    LastMCode = Val(DOrd("Mcode"))
                                                                                 End If
 
-                                                                                If Trim(DepartmentCode) <> Trim(DOrd("Department") & "") Then
+                                                                                If Trim(LastDepartment) <> Trim(DOrd("Department") & "") Then
                                                                                     If Val(CountIncTot) <> 0 Then
                                                                                         C1fle(C1fle.Row, 15) = Val(CountIncTot)
                                                                                         CountIncTot = 0
                                                                                     End If
-                                                                                    DepartmentCode = Trim(DOrd("Department") & "")
+                                                                                    LastDepartment = Trim(DOrd("Department") & "")
                                                                                 End If
                                                                             End If
                                                                         End If

@@ -677,7 +677,7 @@ Partial Public Class FrmAttendance
         End If
 
         With C1FlexGrid1
-            Dim OrgStr As String
+            Dim OldDepartment As String
             Dim Rn As Integer
             Dim Def_Ext_Days As Double
             Dim Act_Work_Days As Double
@@ -686,14 +686,14 @@ Partial Public Class FrmAttendance
             Dim Style As C1.Win.C1FlexGrid.CellStyle
             R = 0
             rsAlIas = SKDATA(StrStr, MainCon)
-            OrgStr = "xxxxxxxxxxxxxxxxxxxxxxx"
+            OldDepartment = "xxxxxxxxxxxxxxxxxxxxxxx"
             While (rsAlIas.Read)
-                If Not (UCase(Trim(OrgStr)) = UCase(Trim(rsAlIas.Item("Department") & ""))) Then
+                If Not (UCase(Trim(OldDepartment)) = UCase(Trim(rsAlIas.Item("Department") & ""))) Then
 
                     .Rows.Count += 1
                     .Row = .Rows.Count - 1
                     .Item(.Row, 2) = rsAlIas.Item("Department") & ""
-                    OrgStr = UCase(rsAlIas.Item("Department") & "")
+                    OldDepartment = UCase(rsAlIas.Item("Department") & "")
                     Style = Nothing
                     Style = C1FlexGrid1.Styles.Add("blue")
                     Style.BackColor = System.Drawing.Color.LightGreen

@@ -2,7 +2,7 @@ Partial Public Class FrmAttendance
     Inherits System.Windows.Forms.Form
 
     Private Sub WorkDaysOld()
-        Dim mdbpath As String
+        Dim StrRestrict As String
         With C1FlexGrid1
             .Visible = True
             MsfAttnd.Visible = False
@@ -29,14 +29,14 @@ Partial Public Class FrmAttendance
                 SKCREATE("Insert into SKAttnd" & Node_Id & " values ('" & Format(DtpTmpDate.Value, "dd/MMM/yyyy") & "')", MainCon)
                 DtpTmpDate.Value = DateAdd(DateInterval.Day, 1, DtpTmpDate.Value)
             Loop
-            mdbpath = SKPARAMCONTROL("ATTENDANCERESTRICTCODE", "ParamText")
+            StrRestrict = SKPARAMCONTROL("ATTENDANCERESTRICTCODE", "ParamText")
             ' WeekOff counts the listed dates whose weekday equals the staff's MWeek_Off, and
             ' datepart(weekday) follows the server's DATEFIRST setting. NoDays is inclusive, so 1
             ' to 31 March gives 30 + 1 = 31.
             StrStr = "Select (Select count(*) from Skattnd" & Node_Id & " where datepart(weekday,TmpAdate)=m.mweek_off and isnull(TmpADate,'')<>'') WeekOff," & _
                     "datediff(" & Chr(34) & "D" & Chr(34) & ",'" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "','" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "')+1 as NoDays, [M].[Mcode],[M].[MName],Count([ADate]) as [Nos] from [MATTD] as M " & _
                     " left join (select Adate,MCode from [Attnd] where Adate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and ainout='I' " & IIf(Trim(strmcode) = "", "", " and mcode in(" & strmcode & ")") & " group by MCode,Adate) As A on A.Mcode=M.Mcode where " & _
-                     IIf(Trim(mdbpath) = "", " 1=1 ", " M.Mcode not in(" & Trim(mdbpath) & ") ") & IIf(Trim(strmcode) = "", "", " and m.mcode in(" & strmcode & ")") & " group by MWeek_Off,M.Mcode,MName "
+                     IIf(Trim(StrRestrict) = "", " 1=1 ", " M.Mcode not in(" & Trim(StrRestrict) & ") ") & IIf(Trim(strmcode) = "", "", " and m.mcode in(" & strmcode & ")") & " group by MWeek_Off,M.Mcode,MName "
 
             If RadioCode.Checked = True Then
                 ' Casting gives numeric order, 2 before 10, and needs every Mcode to be numeric.
@@ -73,7 +73,7 @@ Partial Public Class FrmAttendance
 
     End Sub
     Private Sub InOutReport()
-        Dim MdbPath As String
+        Dim StrRestrict As String
         With C1FlexGrid1
             .Visible = True
             MsfAttnd.Visible = False
@@ -106,7 +106,7 @@ Partial Public Class FrmAttendance
             ' The name SKAttnd plus Node_Id is a table in WorkDaysOld and a view here, so SKCLEAR
             ' runs first in both.
             SKCREATE("Create View SKAttnd" & Node_Id & " as " & StrStr, MainCon)
-            MdbPath = SKPARAMCONTROL("ATTENDANCERESTRICTCODE", "ParamText")
+            StrRestrict = SKPARAMCONTROL("ATTENDANCERESTRICTCODE", "ParamText")
 
             ' Max over each column folds the four parts into one row per date and staff. Punches I
             ' 09:00, O 13:00, I 14:00, O 18:00 show as 09:00, 13:00, 14:00, 18:00. A single 'I'

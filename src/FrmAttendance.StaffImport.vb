@@ -18,7 +18,7 @@ Partial Public Class FrmAttendance
         ' A blank path stops here, before any connection is opened or the target is emptied, so
         ' Mattd keeps its current rows.
         If Trim(StrStr) = "" Then MsgBox("Please Set ATTENDANCEMDB in ParamControl") : Exit Sub
-        Dim strmat As String = (Trim(StrStr))
+        Dim MdbPath As String = (Trim(StrStr))
         StrStr = ""
         ' The password may be blank; it is still written into the connection string as an empty
         ' value.
@@ -30,7 +30,7 @@ Partial Public Class FrmAttendance
         If Con.State Then
             Con.Close()
         End If
-        Con.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & strmat & ";Jet OLEDB:Database Password=" & StrPass & ";"
+        Con.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & MdbPath & ";Jet OLEDB:Database Password=" & StrPass & ";"
         Con.Open()
         Try
         Dt1 = New DataTable

@@ -17,8 +17,8 @@ Partial Public Class FrmAttendance
         Dim B As CellStyle
         Dim BK As CellStyle
         Dim dR As SqlDataReader
-        Dim tmpdept As String
-        Dim tmpdesg As String
+        Dim StrTmpDate As String
+        Dim StrDName As String
         With C1FlexGrid1
             .Visible = True
             MsfAttnd.Visible = False
@@ -68,11 +68,11 @@ Partial Public Class FrmAttendance
                 StrStr = StrStr & " Order By TmpDate,Dname,MName"
             End If
             dR = SKDATA(StrStr, MainCon)
-            tmpdept = ""
-            tmpdesg = ""
+            StrTmpDate = ""
+            StrDName = ""
             Do While dR.Read
                 If dR("TmpDate") IsNot DBNull.Value Then StrStr = Format(dR("Tmpdate"), "dd/MMM/yyyy")
-                If Trim(StrStr) <> Trim(tmpdept) Then
+                If Trim(StrStr) <> Trim(StrTmpDate) Then
                     .Rows.Count = .Rows.Count + 1
                     .Row = .Rows.Count - 1
                     If dR("TmpDate") IsNot DBNull.Value Then .Item(.Row, 1) = Format(dR("Tmpdate"), "dd/MMM/yyyy")
@@ -82,10 +82,10 @@ Partial Public Class FrmAttendance
                     BK.BackColor = System.Drawing.Color.Blue
                     BK.ForeColor = System.Drawing.Color.White
                     C1FlexGrid1.SetCellStyle(.Rows.Count - 1, 1, BK)
-                    tmpdept = Trim(StrStr)
+                    StrTmpDate = Trim(StrStr)
                 End If
                 If dR("DName") IsNot DBNull.Value Then StrStr = Trim(dR("DName"))
-                If Trim(StrStr) <> Trim(tmpdesg) Then
+                If Trim(StrStr) <> Trim(StrDName) Then
                     .Rows.Count = .Rows.Count + 1
                     .Row = .Rows.Count - 1
                     If dR("DName") IsNot DBNull.Value Then .Item(.Row, 1) = Trim(dR("DName"))
@@ -94,7 +94,7 @@ Partial Public Class FrmAttendance
                     B = C1FlexGrid1.Styles.Add("LightGreen")
                     B.BackColor = System.Drawing.Color.LightGreen
                     C1FlexGrid1.SetCellStyle(.Rows.Count - 1, 1, B)
-                    tmpdesg = Trim(StrStr)
+                    StrDName = Trim(StrStr)
                 End If
                 .Rows.Count = .Rows.Count + 1
                 .Row = .Rows.Count - 1
@@ -114,8 +114,8 @@ Partial Public Class FrmAttendance
         Dim B As CellStyle
         Dim BK As CellStyle
         Dim dR As SqlDataReader
-        Dim tmpdept As String
-        Dim tmpdesg As String
+        Dim StrTmpDate As String
+        Dim StrDName As String
         With C1FlexGrid1
             .Visible = True
             MsfAttnd.Visible = False
@@ -164,14 +164,14 @@ Partial Public Class FrmAttendance
                 StrStr = StrStr & " Order By TmpDate,Dname,MName"
             End If
             dR = SKDATA(StrStr, MainCon)
-            tmpdept = ""
-            tmpdesg = ""
+            StrTmpDate = ""
+            StrDName = ""
             R = 0
             LblResult.Text = ""
             LblResult.Refresh()
             Do While dR.Read
                 If dR("TmpDate") IsNot DBNull.Value Then StrStr = Format(dR("Tmpdate"), "dd/MMM/yyyy")
-                If Trim(StrStr) <> Trim(tmpdept) Then
+                If Trim(StrStr) <> Trim(StrTmpDate) Then
                     .Rows.Count = .Rows.Count + 1
                     .Row = .Rows.Count - 1
                     If dR("TmpDate") IsNot DBNull.Value Then .Item(.Row, 1) = Format(dR("Tmpdate"), "dd/MMM/yyyy")
@@ -181,10 +181,10 @@ Partial Public Class FrmAttendance
                     BK.BackColor = System.Drawing.Color.Blue
                     BK.ForeColor = System.Drawing.Color.White
                     C1FlexGrid1.SetCellStyle(.Rows.Count - 1, 1, BK)
-                    tmpdept = Trim(StrStr)
+                    StrTmpDate = Trim(StrStr)
                 End If
                 If dR("DName") IsNot DBNull.Value Then StrStr = Trim(dR("DName"))
-                If Trim(StrStr) <> Trim(tmpdesg) Then
+                If Trim(StrStr) <> Trim(StrDName) Then
                     .Rows.Count = .Rows.Count + 1
                     .Row = .Rows.Count - 1
                     If dR("DName") IsNot DBNull.Value Then .Item(.Row, 1) = Trim(dR("DName"))
@@ -193,7 +193,7 @@ Partial Public Class FrmAttendance
                     B = C1FlexGrid1.Styles.Add("LightGreen")
                     B.BackColor = System.Drawing.Color.LightGreen
                     C1FlexGrid1.SetCellStyle(.Rows.Count - 1, 1, B)
-                    tmpdesg = Trim(StrStr)
+                    StrDName = Trim(StrStr)
                 End If
                 .Rows.Count = .Rows.Count + 1
                 .Row = .Rows.Count - 1
