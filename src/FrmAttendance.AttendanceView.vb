@@ -13,9 +13,9 @@ Partial Public Class FrmAttendance
             If UCase(Trim(conset.compcode)) = "ANNAI" Or UCase(Trim(conset.compcode)) = "ANNA0" Or UCase(Trim(conset.compcode)) = "KOVIL" Or UCase(Trim(conset.compcode)) = "HOANN" Then
                 ' For these company codes the employee code comes from column 0 of the selected
                 ' row, otherwise from column 14. Val turns a blank or non-numeric cell into 0.
-                strmcode = Val(CStr(C1FlexGrid1(C1FlexGrid1.Row, 0) & ""))
+                strmcode = Val(C1FlexGrid1(C1FlexGrid1.Row, 0) & "")
             Else
-                strmcode = Val(CStr(C1FlexGrid1(C1FlexGrid1.Row, 14) & ""))
+                strmcode = Val(C1FlexGrid1(C1FlexGrid1.Row, 14) & "")
             End If
 
             ' MsfAttnd replaces C1FlexGrid1 on screen. The selected row of C1FlexGrid1 must
@@ -232,7 +232,7 @@ Partial Public Class FrmAttendance
                     If Not MyDR("Mcode") Is DBNull.Value Then .Item(.Row, 3) = Val(Trim(CStr(MyDR("Mcode"))))
                     ' When there is no first out time and no second in time, the only punch is
                     ' shown in column 7, the second InTime column, rather than column 5.
-                    If Trim(CStr(MyDR("FOTime") & "")) = "" And Trim(CStr(MyDR("SItime") & "")) = "" Then
+                    If Trim(MyDR("FOTime") & "") = "" And Trim(MyDR("SItime") & "") = "" Then
                         ' "hh:mm tt" gives 12-hour time with AM/PM. For example, 14:05 shows as
                         ' "02:05 PM".
                         If Not MyDR("FItime") Is DBNull.Value Then .Item(.Row, 7) = Format(MyDR("FItime"), "hh:mm tt")
