@@ -28,7 +28,7 @@ Partial Public Class FrmAttendance
 
         ' The connection is reused across clicks. It must be closed before ConnectionString is
         ' changed, or the assignment fails.
-        If Con.State <> 0 Then Con.Close()
+        If Con.State <> ConnectionState.Closed Then Con.Close()
 
         Con.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + DbName + ";Jet OLEDB:Database Password=" + Dbpassword + ";"
         Con.Open()
@@ -202,14 +202,14 @@ Partial Public Class FrmAttendance
 
         End While
 
-        If Con.State <> 0 Then Con.Close()
+        If Con.State <> ConnectionState.Closed Then Con.Close()
         ' R was reset before the Attnd loop, so this count covers attendance rows only, not Desg
         ' or Dept.
         MsgBox(R & " Records Transfered")
         Exit Sub
 
         Finally
-            If Con.State <> 0 Then Con.Close()
+            If Con.State <> ConnectionState.Closed Then Con.Close()
         End Try
     End Sub
 

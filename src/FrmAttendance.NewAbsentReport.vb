@@ -609,7 +609,7 @@ Partial Public Class FrmAttendance
                LblResult.Refresh()
             Loop
             RecSetAttnd.Close()
-            If Con.State <> 0 Then
+            If Con.State <> ConnectionState.Closed Then
                Con.Close()
             End If
 
