@@ -112,21 +112,21 @@ Partial Public Class FrmAttendanceTran
 
     Private Sub CboStaff1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboStaff1.KeyDown
         If e.KeyCode = Keys.F1 Then
-            Dim tmp As String
-            tmp = ""
+            Dim DeptFilter As String
+            DeptFilter = ""
             ' The code after the backtick in the combo text is parsed with Val, for example
             ' "Sales`4" gives 4. Text without a backtick is parsed whole, and a plain name gives
             ' 0, so no department filter is added.
             If Val(Trim(Mid(cboDepartment.Text, InStr(Trim(cboDepartment.Text), "`") + 1))) > 0 Then
-                tmp = " and DepartmentCode=" & Val(Trim(Mid(cboDepartment.Text, InStr(Trim(cboDepartment.Text), "`") + 1)))
+                DeptFilter = " and DepartmentCode=" & Val(Trim(Mid(cboDepartment.Text, InStr(Trim(cboDepartment.Text), "`") + 1)))
             End If
 
             If Trim(CboBranch1.Text) = "" Or Trim(CboBranch1.Text) = "ALL" Then
 
                 ' Unlike cboStaff, this list also leaves out retired operators.
-                CboStaff1 = FillComboBox1(CboStaff1, "select OperName Name,Oper_Code Code from Operator where isnull(de,'')<>'Y' and isnull(Retd,'')<>'Y' " & tmp & " order by OperName", MainCon, "", 1)
+                CboStaff1 = FillComboBox1(CboStaff1, "select OperName Name,Oper_Code Code from Operator where isnull(de,'')<>'Y' and isnull(Retd,'')<>'Y' " & DeptFilter & " order by OperName", MainCon, "", 1)
             Else
-                CboStaff1 = FillComboBox1(CboStaff1, "select OperName Name,Oper_Code Code from Operator where isnull(de,'')<>'Y'  and isnull(Retd,'')<>'Y'  " & tmp & " and Oper_Code in(Select Oper_Code from OperDepartMent where Branch in(" & Val(Trim(Mid(CboBranch1.Text, InStr(Trim(CboBranch1.Text), "`") + 1))) & ")  and isnull(EndDate,'')='' and isnull(De,'')<>'Y' )  order by OperName", MainCon, "", 1)
+                CboStaff1 = FillComboBox1(CboStaff1, "select OperName Name,Oper_Code Code from Operator where isnull(de,'')<>'Y'  and isnull(Retd,'')<>'Y'  " & DeptFilter & " and Oper_Code in(Select Oper_Code from OperDepartMent where Branch in(" & Val(Trim(Mid(CboBranch1.Text, InStr(Trim(CboBranch1.Text), "`") + 1))) & ")  and isnull(EndDate,'')='' and isnull(De,'')<>'Y' )  order by OperName", MainCon, "", 1)
             End If
             If CboStaff1.Items.Count > 0 Then CboStaff1.Text = CboStaff1.Items(0)
 

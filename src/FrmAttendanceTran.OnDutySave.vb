@@ -3,10 +3,10 @@ Partial Public Class FrmAttendanceTran
     Inherits System.Windows.Forms.Form
 
     Private Sub SaveOn()
-        Dim MovCode As String
-        Dim MovName As String
+        Dim PunchColumns As String
+        Dim PunchValues As String
         Dim Ans As String = ""
-        Dim BB As Boolean
+        Dim AllStaff As Boolean
         Dim M1 As String
         Dim M2 As String
 
@@ -37,10 +37,10 @@ Partial Public Class FrmAttendanceTran
         Dim Msg1 As String
         Msg1 = "All Staff OnDuty UpDate"
 
-        BB = False
+        AllStaff = False
         Dim Rez = MsgBox(Msg1, MsgBoxStyle.Critical + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "S.Solsatro")
         If Rez = vbYes Then
-            BB = True
+            AllStaff = True
         End If
         Dim CNT As Integer = 0
         If Val(Conset.upstaff) = 0 Then
@@ -72,7 +72,7 @@ Partial Public Class FrmAttendanceTran
             TR = CN.BeginTransaction
             CM.Transaction = TR
 
-            If BB = True Then
+            If AllStaff = True Then
                 CboStaffOn.Text = CboStaffOn.Items(2)
                 CboStaffOn_SelectedIndexChanged(CboStaffOn, Conset.SKClick)
                 With CboStaffOn
@@ -105,24 +105,24 @@ Partial Public Class FrmAttendanceTran
                         StrInsert = StrInsert & "'O',"
                         StrColumn = StrColumn & "de" & ","
                         StrInsert = StrInsert & "'N',"
-                        MovCode = StrColumn
-                        MovName = StrInsert
+                        PunchColumns = StrColumn
+                        PunchValues = StrInsert
 
                         If DtpFInTime.Checked = True And DtpSInTime.Checked = True And DtpFOutTime.Checked = True _
                        And DtpSOutTime.Checked = True Then
 
                         End If
                         If DtpFInTime.Checked = True Then
-                            MovCode = MovCode & "INOUT" & ","
-                            MovName = MovName & "'I',"
-                            MovCode = MovCode & "AInOut" & ","
-                            MovName = MovName & "'I',"
-                            MovCode = MovCode & "ATime"
-                            MovName = MovName & "'" & Format(DtpOnDate.Value, "dd/MMM/yyyy") & " " & Format(DtpFInTime.Value, "hh:mm tt") & "'"
+                            PunchColumns = PunchColumns & "INOUT" & ","
+                            PunchValues = PunchValues & "'I',"
+                            PunchColumns = PunchColumns & "AInOut" & ","
+                            PunchValues = PunchValues & "'I',"
+                            PunchColumns = PunchColumns & "ATime"
+                            PunchValues = PunchValues & "'" & Format(DtpOnDate.Value, "dd/MMM/yyyy") & " " & Format(DtpFInTime.Value, "hh:mm tt") & "'"
                             If WeekOff = True And ChkWeekOff.Checked = True Then
                                 GoTo NEXT6
                             End If
-                            CM.CommandText = "insert into StaffAttnd(" + MovCode + ") values (" + MovName + ")"
+                            CM.CommandText = "insert into StaffAttnd(" + PunchColumns + ") values (" + PunchValues + ")"
                             CM.ExecuteNonQuery()
                             If UCase(Trim(Conset.compcode)) = "SRR09" Or UCase(Trim(Conset.compcode)) = "SRR99" Or UCase(Trim(Conset.compcode)) = "SRR13" Or UCase(Trim(Conset.compcode)) = "SRR14" Or UCase(Trim(Conset.compcode)) = "SRR15" Or UCase(Trim(Conset.compcode)) = "SRR16" Or UCase(Trim(Conset.compcode)) = "SRR17" Or UCase(Trim(Conset.compcode)) = "SRR18" Or UCase(Trim(Conset.compcode)) = "SRR19" Or UCase(Trim(Conset.compcode)) = "SRR20" Then
                                 Mnt = ""
@@ -184,20 +184,20 @@ Partial Public Class FrmAttendanceTran
                             End If
                         End If
 NEXT6:
-                        MovCode = StrColumn
-                        MovName = StrInsert
+                        PunchColumns = StrColumn
+                        PunchValues = StrInsert
                         If DtpFOutTime.Checked = True Then
-                            MovCode = MovCode & "INOUT" & ","
-                            MovName = MovName & "'O',"
-                            MovCode = MovCode & "AInOut" & ","
-                            MovName = MovName & "'O',"
-                            MovCode = MovCode & "ATime"
-                            MovName = MovName & "'" & Format(DtpOnDate.Value, "dd/MMM/yyyy") & " " & Format(DtpFOutTime.Value, "hh:mm tt") & "'"
+                            PunchColumns = PunchColumns & "INOUT" & ","
+                            PunchValues = PunchValues & "'O',"
+                            PunchColumns = PunchColumns & "AInOut" & ","
+                            PunchValues = PunchValues & "'O',"
+                            PunchColumns = PunchColumns & "ATime"
+                            PunchValues = PunchValues & "'" & Format(DtpOnDate.Value, "dd/MMM/yyyy") & " " & Format(DtpFOutTime.Value, "hh:mm tt") & "'"
                             If WeekOff = True And ChkWeekOff.Checked = True Then
                                 GoTo NEXT7
                             End If
 
-                            CM.CommandText = "insert into StaffAttnd(" + MovCode + ") values (" + MovName + ")"
+                            CM.CommandText = "insert into StaffAttnd(" + PunchColumns + ") values (" + PunchValues + ")"
                             CM.ExecuteNonQuery()
                             If UCase(Trim(Conset.compcode)) = "SRR09" Or UCase(Trim(Conset.compcode)) = "SRR99" Or UCase(Trim(Conset.compcode)) = "SRR13" Or UCase(Trim(Conset.compcode)) = "SRR14" Or UCase(Trim(Conset.compcode)) = "SRR15" Or UCase(Trim(Conset.compcode)) = "SRR16" Or UCase(Trim(Conset.compcode)) = "SRR17" Or UCase(Trim(Conset.compcode)) = "SRR18" Or UCase(Trim(Conset.compcode)) = "SRR19" Or UCase(Trim(Conset.compcode)) = "SRR20" Then
                                 X = ""
@@ -259,21 +259,21 @@ NEXT6:
                             End If
                         End If
 NEXT7:
-                        MovCode = StrColumn
-                        MovName = StrInsert
+                        PunchColumns = StrColumn
+                        PunchValues = StrInsert
                         If DtpSInTime.Checked = True Then
-                            MovCode = MovCode & "INOUT" & ","
-                            MovName = MovName & "'I',"
-                            MovCode = MovCode & "AInOut" & ","
-                            MovName = MovName & "'I',"
-                            MovCode = MovCode & "ATime"
-                            MovName = MovName & "'" & Format(DtpOnDate.Value, "dd/MMM/yyyy") & " " & Format(DtpSInTime.Value, "hh:mm tt") & "'"
+                            PunchColumns = PunchColumns & "INOUT" & ","
+                            PunchValues = PunchValues & "'I',"
+                            PunchColumns = PunchColumns & "AInOut" & ","
+                            PunchValues = PunchValues & "'I',"
+                            PunchColumns = PunchColumns & "ATime"
+                            PunchValues = PunchValues & "'" & Format(DtpOnDate.Value, "dd/MMM/yyyy") & " " & Format(DtpSInTime.Value, "hh:mm tt") & "'"
                             If WeekOff = True And ChkWeekOff.Checked = True Then
                                 GoTo NEXT8
                             End If
 
 
-                            CM.CommandText = "insert into StaffAttnd(" + MovCode + ") values (" + MovName + ")"
+                            CM.CommandText = "insert into StaffAttnd(" + PunchColumns + ") values (" + PunchValues + ")"
                             CM.ExecuteNonQuery()
                             If UCase(Trim(Conset.compcode)) = "SRR09" Or UCase(Trim(Conset.compcode)) = "SRR99" Or UCase(Trim(Conset.compcode)) = "SRR13" Or UCase(Trim(Conset.compcode)) = "SRR14" Or UCase(Trim(Conset.compcode)) = "SRR15" Or UCase(Trim(Conset.compcode)) = "SRR16" Or UCase(Trim(Conset.compcode)) = "SRR17" Or UCase(Trim(Conset.compcode)) = "SRR18" Or UCase(Trim(Conset.compcode)) = "SRR19" Or UCase(Trim(Conset.compcode)) = "SRR20" Then
                                 A20 = ""
@@ -335,21 +335,21 @@ NEXT7:
                             End If
                         End If
 NEXT8:
-                        MovCode = StrColumn
-                        MovName = StrInsert
+                        PunchColumns = StrColumn
+                        PunchValues = StrInsert
                         If DtpSOutTime.Checked = True Then
-                            MovCode = MovCode & "INOUT" & ","
-                            MovName = MovName & "'O',"
-                            MovCode = MovCode & "AInOut" & ","
-                            MovName = MovName & "'O',"
-                            MovCode = MovCode & "ATime"
-                            MovName = MovName & "'" & Format(DtpOnDate.Value, "dd/MMM/yyyy") & " " & Format(DtpSOutTime.Value, "hh:mm tt") & "'"
+                            PunchColumns = PunchColumns & "INOUT" & ","
+                            PunchValues = PunchValues & "'O',"
+                            PunchColumns = PunchColumns & "AInOut" & ","
+                            PunchValues = PunchValues & "'O',"
+                            PunchColumns = PunchColumns & "ATime"
+                            PunchValues = PunchValues & "'" & Format(DtpOnDate.Value, "dd/MMM/yyyy") & " " & Format(DtpSOutTime.Value, "hh:mm tt") & "'"
                             If WeekOff = True And ChkWeekOff.Checked = True Then
                                 GoTo NEXT9
                             End If
 
 
-                            CM.CommandText = "insert into StaffAttnd(" + MovCode + ") values (" + MovName + ")"
+                            CM.CommandText = "insert into StaffAttnd(" + PunchColumns + ") values (" + PunchValues + ")"
                             CM.ExecuteNonQuery()
                             If UCase(Trim(Conset.compcode)) = "SRR09" Or UCase(Trim(Conset.compcode)) = "SRR99" Or UCase(Trim(Conset.compcode)) = "SRR13" Or UCase(Trim(Conset.compcode)) = "SRR14" Or UCase(Trim(Conset.compcode)) = "SRR15" Or UCase(Trim(Conset.compcode)) = "SRR16" Or UCase(Trim(Conset.compcode)) = "SRR17" Or UCase(Trim(Conset.compcode)) = "SRR18" Or UCase(Trim(Conset.compcode)) = "SRR19" Or UCase(Trim(Conset.compcode)) = "SRR20" Then
                                 M1 = ""
@@ -440,21 +440,21 @@ NEXT9:
                 StrInsert = StrInsert & "'O',"
                 StrColumn = StrColumn & "de" & ","
                 StrInsert = StrInsert & "'N',"
-                MovCode = StrColumn
-                MovName = StrInsert
+                PunchColumns = StrColumn
+                PunchValues = StrInsert
 
                 If DtpFInTime.Checked = True And DtpSInTime.Checked = True And DtpFOutTime.Checked = True _
                And DtpSOutTime.Checked = True Then
 
                 End If
                 If DtpFInTime.Checked = True Then
-                    MovCode = MovCode & "INOUT" & ","
-                    MovName = MovName & "'I',"
-                    MovCode = MovCode & "AInOut" & ","
-                    MovName = MovName & "'I',"
-                    MovCode = MovCode & "ATime"
-                    MovName = MovName & "'" & Format(DtpOnDate.Value, "dd/MMM/yyyy") & " " & Format(DtpFInTime.Value, "hh:mm tt") & "'"
-                    CM.CommandText = "insert into StaffAttnd(" + MovCode + ") values (" + MovName + ")"
+                    PunchColumns = PunchColumns & "INOUT" & ","
+                    PunchValues = PunchValues & "'I',"
+                    PunchColumns = PunchColumns & "AInOut" & ","
+                    PunchValues = PunchValues & "'I',"
+                    PunchColumns = PunchColumns & "ATime"
+                    PunchValues = PunchValues & "'" & Format(DtpOnDate.Value, "dd/MMM/yyyy") & " " & Format(DtpFInTime.Value, "hh:mm tt") & "'"
+                    CM.CommandText = "insert into StaffAttnd(" + PunchColumns + ") values (" + PunchValues + ")"
                     CM.ExecuteNonQuery()
                     If UCase(Trim(Conset.compcode)) = "SRR09" Or UCase(Trim(Conset.compcode)) = "SRR99" Or UCase(Trim(Conset.compcode)) = "SRR13" Or UCase(Trim(Conset.compcode)) = "SRR14" Or UCase(Trim(Conset.compcode)) = "SRR15" Or UCase(Trim(Conset.compcode)) = "SRR16" Or UCase(Trim(Conset.compcode)) = "SRR17" Or UCase(Trim(Conset.compcode)) = "SRR18" Or UCase(Trim(Conset.compcode)) = "SRR19" Or UCase(Trim(Conset.compcode)) = "SRR20" Then
                         A30 = ""
@@ -515,16 +515,16 @@ NEXT9:
                         CM.ExecuteNonQuery()
                     End If
                 End If
-                MovCode = StrColumn
-                MovName = StrInsert
+                PunchColumns = StrColumn
+                PunchValues = StrInsert
                 If DtpFOutTime.Checked = True Then
-                    MovCode = MovCode & "INOUT" & ","
-                    MovName = MovName & "'O',"
-                    MovCode = MovCode & "AInOut" & ","
-                    MovName = MovName & "'O',"
-                    MovCode = MovCode & "ATime"
-                    MovName = MovName & "'" & Format(DtpOnDate.Value, "dd/MMM/yyyy") & " " & Format(DtpFOutTime.Value, "hh:mm tt") & "'"
-                    CM.CommandText = "insert into StaffAttnd(" + MovCode + ") values (" + MovName + ")"
+                    PunchColumns = PunchColumns & "INOUT" & ","
+                    PunchValues = PunchValues & "'O',"
+                    PunchColumns = PunchColumns & "AInOut" & ","
+                    PunchValues = PunchValues & "'O',"
+                    PunchColumns = PunchColumns & "ATime"
+                    PunchValues = PunchValues & "'" & Format(DtpOnDate.Value, "dd/MMM/yyyy") & " " & Format(DtpFOutTime.Value, "hh:mm tt") & "'"
+                    CM.CommandText = "insert into StaffAttnd(" + PunchColumns + ") values (" + PunchValues + ")"
                     CM.ExecuteNonQuery()
                     If UCase(Trim(Conset.compcode)) = "SRR09" Or UCase(Trim(Conset.compcode)) = "SRR99" Or UCase(Trim(Conset.compcode)) = "SRR13" Or UCase(Trim(Conset.compcode)) = "SRR14" Or UCase(Trim(Conset.compcode)) = "SRR15" Or UCase(Trim(Conset.compcode)) = "SRR16" Or UCase(Trim(Conset.compcode)) = "SRR17" Or UCase(Trim(Conset.compcode)) = "SRR18" Or UCase(Trim(Conset.compcode)) = "SRR19" Or UCase(Trim(Conset.compcode)) = "SRR20" Then
                         A40 = ""
@@ -585,16 +585,16 @@ NEXT9:
                         CM.ExecuteNonQuery()
                     End If
                 End If
-                MovCode = StrColumn
-                MovName = StrInsert
+                PunchColumns = StrColumn
+                PunchValues = StrInsert
                 If DtpSInTime.Checked = True Then
-                    MovCode = MovCode & "INOUT" & ","
-                    MovName = MovName & "'I',"
-                    MovCode = MovCode & "AInOut" & ","
-                    MovName = MovName & "'I',"
-                    MovCode = MovCode & "ATime"
-                    MovName = MovName & "'" & Format(DtpOnDate.Value, "dd/MMM/yyyy") & " " & Format(DtpSInTime.Value, "hh:mm tt") & "'"
-                    CM.CommandText = "insert into StaffAttnd(" + MovCode + ") values (" + MovName + ")"
+                    PunchColumns = PunchColumns & "INOUT" & ","
+                    PunchValues = PunchValues & "'I',"
+                    PunchColumns = PunchColumns & "AInOut" & ","
+                    PunchValues = PunchValues & "'I',"
+                    PunchColumns = PunchColumns & "ATime"
+                    PunchValues = PunchValues & "'" & Format(DtpOnDate.Value, "dd/MMM/yyyy") & " " & Format(DtpSInTime.Value, "hh:mm tt") & "'"
+                    CM.CommandText = "insert into StaffAttnd(" + PunchColumns + ") values (" + PunchValues + ")"
                     CM.ExecuteNonQuery()
                     If UCase(Trim(Conset.compcode)) = "SRR09" Or UCase(Trim(Conset.compcode)) = "SRR99" Or UCase(Trim(Conset.compcode)) = "SRR13" Or UCase(Trim(Conset.compcode)) = "SRR14" Or UCase(Trim(Conset.compcode)) = "SRR15" Or UCase(Trim(Conset.compcode)) = "SRR16" Or UCase(Trim(Conset.compcode)) = "SRR17" Or UCase(Trim(Conset.compcode)) = "SRR18" Or UCase(Trim(Conset.compcode)) = "SRR19" Or UCase(Trim(Conset.compcode)) = "SRR20" Then
                         A50 = ""
@@ -655,16 +655,16 @@ NEXT9:
                         CM.ExecuteNonQuery()
                     End If
                 End If
-                MovCode = StrColumn
-                MovName = StrInsert
+                PunchColumns = StrColumn
+                PunchValues = StrInsert
                 If DtpSOutTime.Checked = True Then
-                    MovCode = MovCode & "INOUT" & ","
-                    MovName = MovName & "'O',"
-                    MovCode = MovCode & "AInOut" & ","
-                    MovName = MovName & "'O',"
-                    MovCode = MovCode & "ATime"
-                    MovName = MovName & "'" & Format(DtpOnDate.Value, "dd/MMM/yyyy") & " " & Format(DtpSOutTime.Value, "hh:mm tt") & "'"
-                    CM.CommandText = "insert into StaffAttnd(" + MovCode + ") values (" + MovName + ")"
+                    PunchColumns = PunchColumns & "INOUT" & ","
+                    PunchValues = PunchValues & "'O',"
+                    PunchColumns = PunchColumns & "AInOut" & ","
+                    PunchValues = PunchValues & "'O',"
+                    PunchColumns = PunchColumns & "ATime"
+                    PunchValues = PunchValues & "'" & Format(DtpOnDate.Value, "dd/MMM/yyyy") & " " & Format(DtpSOutTime.Value, "hh:mm tt") & "'"
+                    CM.CommandText = "insert into StaffAttnd(" + PunchColumns + ") values (" + PunchValues + ")"
                     CM.ExecuteNonQuery()
                     If UCase(Trim(Conset.compcode)) = "SRR09" Or UCase(Trim(Conset.compcode)) = "SRR99" Or UCase(Trim(Conset.compcode)) = "SRR13" Or UCase(Trim(Conset.compcode)) = "SRR14" Or UCase(Trim(Conset.compcode)) = "SRR15" Or UCase(Trim(Conset.compcode)) = "SRR16" Or UCase(Trim(Conset.compcode)) = "SRR17" Or UCase(Trim(Conset.compcode)) = "SRR18" Or UCase(Trim(Conset.compcode)) = "SRR19" Or UCase(Trim(Conset.compcode)) = "SRR20" Then
                         A60 = ""

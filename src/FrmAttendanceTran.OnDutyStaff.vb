@@ -8,20 +8,20 @@ Partial Public Class FrmAttendanceTran
 
     Private Sub CboDepartment_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles cboDepartment.KeyDown
         If e.KeyCode = Keys.Enter Then
-            Dim Deptcode As String = ""
+            Dim DeptFilter As String = ""
             ' Combo text has the form Name`Code, and Val reads the number after the backtick. If
             ' there is no backtick, or the code is zero, no department filter is added and staff
             ' from every department are listed.
             If Val(Trim(Mid(cboDepartment.Text, InStr(Trim(cboDepartment.Text), "`") + 1))) > 0 Then
-                Deptcode = " and DepartmentCode=" & Val(Trim(Mid(cboDepartment.Text, InStr(Trim(cboDepartment.Text), "`") + 1)))
+                DeptFilter = " and DepartmentCode=" & Val(Trim(Mid(cboDepartment.Text, InStr(Trim(cboDepartment.Text), "`") + 1)))
             End If
             ' A blank branch or ALL means no branch filter is applied.
             If Trim(CboBranch1.Text) = "" Or Trim(CboBranch1.Text) = "ALL" Then
-                CboStaff1 = FillComboBox1(CboStaff1, "select OperName Name,Oper_Code Code from Operator where isnull(de,'')<>'Y' and isnull(Retd,'')<>'Y' " & Deptcode & " order by OperName", MainCon, "", 1)
+                CboStaff1 = FillComboBox1(CboStaff1, "select OperName Name,Oper_Code Code from Operator where isnull(de,'')<>'Y' and isnull(Retd,'')<>'Y' " & DeptFilter & " order by OperName", MainCon, "", 1)
             Else
                 ' This query keeps only staff whose branch assignment in OperDepartMent is still
                 ' open, meaning EndDate is empty, and is not marked deleted.
-                CboStaff1 = FillComboBox1(CboStaff1, "select OperName Name,Oper_Code Code from Operator where isnull(de,'')<>'Y'  and isnull(Retd,'')<>'Y'  " & Deptcode & " and Oper_Code in(Select Oper_Code from OperDepartMent where Branch in(" & Val(Trim(Mid(CboBranch1.Text, InStr(Trim(CboBranch1.Text), "`") + 1))) & ")  and isnull(EndDate,'')='' and isnull(De,'')<>'Y' )  order by OperName", MainCon, "", 1)
+                CboStaff1 = FillComboBox1(CboStaff1, "select OperName Name,Oper_Code Code from Operator where isnull(de,'')<>'Y'  and isnull(Retd,'')<>'Y'  " & DeptFilter & " and Oper_Code in(Select Oper_Code from OperDepartMent where Branch in(" & Val(Trim(Mid(CboBranch1.Text, InStr(Trim(CboBranch1.Text), "`") + 1))) & ")  and isnull(EndDate,'')='' and isnull(De,'')<>'Y' )  order by OperName", MainCon, "", 1)
             End If
             ' The first staff member is preselected so that Enter leads straight to a valid entry.
             If CboStaff1.Items.Count > 0 Then CboStaff1.Text = CboStaff1.Items.Item(0)

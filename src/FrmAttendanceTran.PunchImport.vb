@@ -253,14 +253,14 @@ Skip2:
             Dim rs As SqlDataReader = SKDATA("Select * from SKAttndTmp" & Trim(Node_Id) & " where isnull(Oper_Code,0)>0 Order by Oper_Code,InTime", MainCon)
             Dim OriOper As Double = 0.12345
             Dim InOut As String = ""
-            Dim Oldtime As String = ""
+            Dim PunchDate As String = ""
             Dim OldDate As String = "hhhhhhhhhhhhhhhhh"
             R = 0
             Do Until rs.Read = False
-                Oldtime = Format(rs!InTime, "dd/MMM/yyyy")
-                ' The In/Out run restarts when Oper_Code changes or the punch's date (Oldtime)
+                PunchDate = Format(rs!InTime, "dd/MMM/yyyy")
+                ' The In/Out run restarts when Oper_Code changes or the punch's date (PunchDate)
                 ' differs from the run's date (OldDate), so each staff's day starts with "I".
-                If Val(OriOper) <> Val(rs.Item("Oper_Code") & "") Or Trim(Oldtime) <> Trim(OldDate) Then
+                If Val(OriOper) <> Val(rs.Item("Oper_Code") & "") Or Trim(PunchDate) <> Trim(OldDate) Then
                     InOut = ""
                     OriOper = Val(rs.Item("Oper_Code") & "")
                     OldDate = Format(rs!InTime, "dd/MMM/yyyy")

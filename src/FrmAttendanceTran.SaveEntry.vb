@@ -5,7 +5,7 @@ Partial Public Class FrmAttendanceTran
 
     Private Sub Save()
         Dim AcMainCon As SqlConnection
-        Dim ColCode As String = ""
+        Dim Ans As String = ""
         upstaff = Val(lblUserCode.Text)
         DtpDate1.Value = Format(DtpDate.Value, "dd/MMM/yyyy")
         DtpChkDate.Value = Format(DateAdd(DateInterval.Day, -2, DtpRecDate.Value), "dd/MMM/yyyy")
@@ -39,11 +39,11 @@ Partial Public Class FrmAttendanceTran
             Exit Sub
         End If
 
-        If EntMode = 1 Then ColCode = MsgBox("Do You Want Add Record", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Lantalor Question?")
+        If EntMode = 1 Then Ans = MsgBox("Do You Want Add Record", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Lantalor Question?")
 
-        If EntMode = 2 Then ColCode = MsgBox("Do You Want Edit Record", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Lantalor Question?")
+        If EntMode = 2 Then Ans = MsgBox("Do You Want Edit Record", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Lantalor Question?")
 
-        If ColCode = vbYes Then
+        If Ans = vbYes Then
             StrColumn = "Oper_Code,"
             StrInsert = Val(Trim(Mid(cboStaff.Text, InStr(Trim(cboStaff.Text), "`") + 1))) & ","
 
