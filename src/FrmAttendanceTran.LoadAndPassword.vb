@@ -41,7 +41,6 @@ Partial Public Class FrmAttendanceTran
         KeyPreview = True
         SKTimer.Enabled = True
         Dim rs As SqlClient.SqlDataReader
-        Dim lst As ListView
         Dim ComF As ComboBox
         Dim CB As ComboBox
 
@@ -73,8 +72,7 @@ Partial Public Class FrmAttendanceTran
         If SKPARAMCONTROL("SCHEMESELECT", "PARAMTEXT") = "Y" Then
             SchemeSelect = True
         End If
-        lst = LstAdd
-        With lst
+        With LstAdd
             .Items.Clear()
         End With
 

@@ -34,11 +34,9 @@ Partial Public Class FrmAttendanceTran
         DtpChkDate.Value = Format(DateAdd(DateInterval.Day, -2, DtpRecDate.Value), "dd/MMM/yyyy")
         If DtpDate1.Value < DtpChkDate.Value Then
         End If
-        Dim Msg1 As String
-        Msg1 = "All Staff OnDuty UpDate"
 
         AllStaff = False
-        Dim Rez = MsgBox(Msg1, MsgBoxStyle.Critical + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "S.Solsatro")
+        Dim Rez = MsgBox("All Staff OnDuty UpDate", MsgBoxStyle.Critical + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "S.Solsatro")
         If Rez = vbYes Then
             AllStaff = True
         End If
