@@ -10,7 +10,7 @@ Partial Public Class FrmAttendanceTran
         MainForm.StrSql = New SqlClient.SqlCommand("select * from Operator where Oper_Code=" & Val(Trim(Mid(CboStaff1.Text, InStr(Trim(CboStaff1.Text), "`") + 1))), MainCon)
         ' State 0 is Closed. Any open state is closed and reopened so the shared connection starts
         ' each command from a known state.
-        If MainForm.StrSql.Connection.State <> 0 Then
+        If MainForm.StrSql.Connection.State <> ConnectionState.Closed Then
             MainForm.StrSql.Connection.Close()
         End If
         MainForm.StrSql.Connection.Open()
@@ -36,7 +36,7 @@ Partial Public Class FrmAttendanceTran
         End If
 
         MainForm.StrSql = New SqlClient.SqlCommand("select * from Customer where cuscode=(select top 1 Cuscode From Operator where Oper_Code=" & Val(Trim(Mid(CboStaff1.Text, InStr(Trim(CboStaff1.Text), "`") + 1))) & ") ", MainCon)
-        If MainForm.StrSql.Connection.State <> 0 Then
+        If MainForm.StrSql.Connection.State <> ConnectionState.Closed Then
             MainForm.StrSql.Connection.Close()
         End If
         MainForm.StrSql.Connection.Open()

@@ -228,7 +228,7 @@ Partial Public Class FrmAttendanceTran
         If MsfBulk.Col <> 4 Or MsfBulk.Col <> 3 Then
             ' Every key but Enter is marked handled, so grid cells are filled only through the
             ' time pickers.
-            If e.KeyChar = Chr(13) Then
+            If e.KeyChar = ControlChars.Cr Then
                 e.Handled = False
             Else
                 e.Handled = True
@@ -238,7 +238,7 @@ Partial Public Class FrmAttendanceTran
 
     Private Sub MsfBulk_KeyPressEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.KeyPressEditEventArgs) Handles MsfBulk.KeyPressEdit
         If MsfBulk.Col <> 4 Or MsfBulk.Col <> 3 Then
-            If e.KeyChar = Chr(13) Then
+            If e.KeyChar = ControlChars.Cr Then
                 e.Handled = False
             Else
                 e.Handled = True

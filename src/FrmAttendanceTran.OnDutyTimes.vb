@@ -137,8 +137,7 @@ Finish:
     End Sub
     Private Sub DtpOnDate_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DtpOnDate.KeyDown
         Dim RSS As SqlDataReader
-        ' 13 is the Enter key code.
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             RSS = SKDATA("Select * from Operator where Oper_Code=" & Val(Trim(Mid(CboStaffOn.Text, InStr(Trim(CboStaffOn.Text), "`") + 1))), MainCon)
             If RSS.Read Then
                 ' A null time unchecks its picker instead of marking the previous value as set.

@@ -218,11 +218,11 @@ Partial Public Class FrmAttendanceTran
         hCap = capCreateCaptureWindow("Take a Camera Shot", &H50000000, 0, 0, PhotoPicture1.Width, PhotoPicture1.Height, PhotoPicture1.Handle.ToInt32, 0)
         If (hCap <> 0) Then
             'coonect capture window a driver 
-            SendMessage(hCap, 1034, 0, 0)
+            SendMessage(hCap, WM_CAP_DRIVER_CONNECT, 0, 0)
             'set the preview rate 
-            SendMessage(hCap, 1076, &H42, 0)
+            SendMessage(hCap, WM_CAP_SET_PREVIEWRATE, &H42, 0)
             'enable preview 
-            SendMessage(hCap, 1074, True, 0)
+            SendMessage(hCap, WM_CAP_SET_PREVIEW, True, 0)
         End If
 
     End Sub
@@ -231,7 +231,7 @@ Partial Public Class FrmAttendanceTran
         Dim bOK As Integer
 
         'Disconnect capture driver 
-        bOK = SendMessage(hCap, 1035, 0, 0)
+        bOK = SendMessage(hCap, WM_CAP_DRIVER_DISCONNECT, 0, 0)
         'Destroy the capture window 
         SendMessage(hCap, &H10, 0, 0)
         PhotoPicture.Visible = True
@@ -245,11 +245,11 @@ Partial Public Class FrmAttendanceTran
         SKWebC1 = New SKWEBCAM
 
         'Freeze Screen 
-        SendMessage(hCap, 1074, 0, 0)
+        SendMessage(hCap, WM_CAP_SET_PREVIEW, 0, 0)
         'Save the image to a file 
-        SKWebC1.SKWeb(hCap, 1049, 0, SKCurDir & "\" & Node_Id & ".JPG")
+        SKWebC1.SKWeb(hCap, WM_CAP_FILE_SAVEDIB, 0, SKCurDir & "\" & Node_Id & ".JPG")
         'Turns video preivew back on 
-        SendMessage(hCap, 1074, True, 0)
+        SendMessage(hCap, WM_CAP_SET_PREVIEW, True, 0)
         ' The snapshot is stored as Node_Id.JPG in SKCurDir, so each node overwrites its own
         ' earlier photo. Windows file names ignore case, so the .jpg here finds the same file.
         PhotoPicture.Load(SKCurDir & "\" & Node_Id & ".jpg")
