@@ -217,7 +217,7 @@ Bye:
         ' Because Col cannot be both 3 and 4, this test holds for every column. Every key except
         ' Enter is swallowed, so times come only from the pickers.
         If Not MsfBulk.Col = 4 Or Not MsfBulk.Col = 3 Then
-            If e.KeyChar = Chr(13) Then
+            If e.KeyChar = ControlChars.Cr Then
                 e.Handled = False
             Else
                 e.Handled = True
@@ -227,7 +227,7 @@ Bye:
     End Sub
     Private Sub MsfBulk_KeyPressEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.KeyPressEditEventArgs) Handles MsfBulk.KeyPressEdit
         If Not MsfBulk.Col = 4 Or Not MsfBulk.Col = 3 Then
-            If e.KeyChar = Chr(13) Then
+            If e.KeyChar = ControlChars.Cr Then
                 e.Handled = False
             Else
                 e.Handled = True

@@ -242,11 +242,10 @@ Partial Public Class FrmHolidays
         ' EntMode 1 asks to add and EntMode 2 asks to edit. Any other mode leaves CuRs empty and
         ' ends at "No Record Save".
         If EntMode = 1 Then
-            ' The style 4 + 32 gives Yes/No buttons with a question icon.
-            CuRs = MsgBox("Do You Want Add Record", 4 + 32, "Lantalor Question?")
+            CuRs = MsgBox("Do You Want Add Record", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Lantalor Question?")
         End If
         If EntMode = 2 Then
-            CuRs = MsgBox("Do You Want Edit Record", 4 + 32, "Lantalor Question?")
+            CuRs = MsgBox("Do You Want Edit Record", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Lantalor Question?")
         End If
         If Val(CuRs) = vbYes Then
             ' Oper_Code is written as 0 for every holiday row.

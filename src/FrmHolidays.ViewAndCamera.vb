@@ -27,7 +27,7 @@ Partial Public Class FrmHolidays
             MainForm.StrSql.Parameters.AddWithValue("@operpass", Trim(TxtOper_Pass.Text))
             ' The shared connection may still be open from an earlier call, and Open would fail on
             ' an open connection.
-            If MainForm.StrSql.Connection.State <> 0 Then MainForm.StrSql.Connection.Close()
+            If MainForm.StrSql.Connection.State <> ConnectionState.Closed Then MainForm.StrSql.Connection.Close()
             MainForm.StrSql.Connection.Open()
             MainForm.StrSql.ExecuteNonQuery()
             MainForm.RSS = MainForm.StrSql.ExecuteReader()
@@ -165,7 +165,7 @@ Partial Public Class FrmHolidays
             End If
             ' The grid is written to disk before Excel starts so the file exists when
             ' Workbooks.Open runs. The sheet takes the type text as its name.
-            DataGrid.SaveExcel(oStr, Trim(CboType.Text), CType(1, C1.Win.C1FlexGrid.FileFlags))
+            DataGrid.SaveExcel(oStr, Trim(CboType.Text), C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             Dim App As Object
             Try
                 App = CreateObject("Excel.Application")
@@ -206,17 +206,17 @@ Partial Public Class FrmHolidays
         PhotoPicture1.Refresh()
         ' The capture window is a child of PhotoPicture1, sized to its pixel size. A zero
         ' handle means it was not created, so no messages are sent.
-        hCap = conset.capCreateCaptureWindow("Take a Camera Shot", 1342177280, 0, 0, PhotoPicture1.Width, PhotoPicture1.Height, PhotoPicture1.Handle.ToInt32, 0)
+        hCap = conset.capCreateCaptureWindow("Take a Camera Shot", WS_CHILD Or WS_VISIBLE, 0, 0, PhotoPicture1.Width, PhotoPicture1.Height, PhotoPicture1.Handle.ToInt32, 0)
         If hCap Then
-            Call conset.SendMessage(hCap, 1034, 0, 0)
-            Call conset.SendMessage(hCap, 1076, 66, 0)
-            Call conset.SendMessage(hCap, 1074, -1, 0)
+            Call conset.SendMessage(hCap, WM_CAP_DRIVER_CONNECT, 0, 0)
+            Call conset.SendMessage(hCap, WM_CAP_SET_PREVIEWRATE, 66, 0)
+            Call conset.SendMessage(hCap, WM_CAP_SET_PREVIEW, -1, 0)
         End If
     End Sub
 
     Private Sub cmdCloseCamara_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCloseCamara.Click
         Dim X As Integer
-        X = conset.SendMessage(hCap, 1035, 0, 0)
+        X = conset.SendMessage(hCap, WM_CAP_DRIVER_DISCONNECT, 0, 0)
         'Destroy the capture window 
         Call conset.SendMessage(hCap, &H10, 0, 0)
         PhotoPicture.Visible = True
@@ -230,13 +230,13 @@ Partial Public Class FrmHolidays
         y = New SKWEBCAMARA.SKWEBCAM
         ' The message sent with 0 here is sent with -1 again after the save, matching the -1 sent
         ' when the camera was opened.
-        Call conset.SendMessage(hCap, 1074, 0, 0)
+        Call conset.SendMessage(hCap, WM_CAP_SET_PREVIEW, 0, 0)
 
         ' Each node writes its own Node_Id file in SKCurDir. The .JPG and .jpg spellings name the
         ' same file on Windows.
-        y.SKWeb(hCap, 1049, 0, conset.SKCurDir & "\" & conset.Node_Id & ".JPG")
+        y.SKWeb(hCap, WM_CAP_SAVEDIB, 0, conset.SKCurDir & "\" & conset.Node_Id & ".JPG")
 
-        Call conset.SendMessage(hCap, 1074, -1, 0)
+        Call conset.SendMessage(hCap, WM_CAP_SET_PREVIEW, -1, 0)
         PhotoPicture.Load(conset.SKCurDir & "\" & conset.Node_Id & ".jpg")
         Call Me.cmdCloseCamara_Click(Me.cmdCloseCamara, e)
     End Sub
