@@ -279,20 +279,20 @@ Bye:
     Private Sub CboDepartment_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles _
     cboDepartment.KeyDown
         If e.KeyCode = Keys.Enter Then
-            Dim B As String
-            B = ""
+            Dim DepartmentStr As String
+            DepartmentStr = ""
             ' A department code of 0, or no backtick, means no department filter.
             If Val(Trim(Mid(cboDepartment.Text, InStr(Trim(cboDepartment.Text), "`") + 1))) > 0 Then
-                B = " and DepartmentCode=" & Val(Trim(Mid(cboDepartment.Text, InStr(Trim(cboDepartment.Text), "`") + 1)))
+                DepartmentStr = " and DepartmentCode=" & Val(Trim(Mid(cboDepartment.Text, InStr(Trim(cboDepartment.Text), "`") + 1)))
             End If
             ' A blank or "ALL" branch lists all staff. Otherwise only staff with a current
             ' assignment (no EndDate, not deleted) in that branch are listed.
             If Trim(CboBranch1.Text) = "" Or Trim(CboBranch1.Text) = "ALL" Then
                 ' Deleted (de='Y') and retired staff are never listed.
-                CboStaff1 = FillComboBox1(CboStaff1, "select OperName Name,Oper_Code Code from Operator where isnull(de,'')<>'Y' and isnull(Retd,'')<>'Y' " & B & " order by OperName", MainCon, "", 1)
+                CboStaff1 = FillComboBox1(CboStaff1, "select OperName Name,Oper_Code Code from Operator where isnull(de,'')<>'Y' and isnull(Retd,'')<>'Y' " & DepartmentStr & " order by OperName", MainCon, "", 1)
             Else
                 CboStaff1 = FillComboBox1(CboStaff1, "select OperName Name,Oper_Code Code from Operator where isnull(de,'')<>'Y' " & _
-                    " and isnull(Retd,'')<>'Y'  " & B & " and Oper_Code in(Select Oper_Code from OperDepartMent where Branch in(" & _
+                    " and isnull(Retd,'')<>'Y'  " & DepartmentStr & " and Oper_Code in(Select Oper_Code from OperDepartMent where Branch in(" & _
                     Val(Trim(Mid(CboBranch1.Text, InStr(Trim(CboBranch1.Text), "`") + 1))) & ") " & _
                     " and isnull(EndDate,'')='' and isnull(De,'')<>'Y' ) " & _
                    " order by OperName", MainCon, "", 1)

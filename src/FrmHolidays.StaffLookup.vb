@@ -63,18 +63,18 @@ Partial Public Class FrmHolidays
                             If cboPost.Items.Count > 0 Then cboPost.Text = cboPost.Items.Item(0)
                         End If
                     End If
-                    Dim RSSlip3 As SqlClient.SqlDataReader
+                    Dim RSFix As SqlClient.SqlDataReader
                     ' A matching row means the staff member is on a fixed salary, so shift code 6
                     ' is preselected as the holiday type.
-                    RSSlip3 = SKDATA("select * from SalaryMaster where Cuscode=(select top 1 Cuscode From Operator where Oper_Code=" & Val(Trim(Mid(Me.cboStaff.Text, InStr(Trim(cboStaff.Text), "`") + 1))) & ") and isnull(de,'')<>'Y' and isnull(Active,'')<>'N' and isnull(Fixed,'')='Y' ", MainCon)
-                    If RSSlip3.Read = True Then
+                    RSFix = SKDATA("select * from SalaryMaster where Cuscode=(select top 1 Cuscode From Operator where Oper_Code=" & Val(Trim(Mid(Me.cboStaff.Text, InStr(Trim(cboStaff.Text), "`") + 1))) & ") and isnull(de,'')<>'Y' and isnull(Active,'')<>'N' and isnull(Fixed,'')='Y' ", MainCon)
+                    If RSFix.Read = True Then
                         ' The reader is closed in both branches before MainCon runs another
                         ' command.
-                        RSSlip3.Close()
+                        RSFix.Close()
                         CboType = conset.FillComboBox1(CboType, "Select ShiftName Name,ShiftCode Code from Shifts where shiftcode=6 Order by ShiftCode", MainCon, "", 1)
                         If CboType.Items.Count > 0 Then CboType.Text = CboType.Items.Item(0)
                     Else
-                        RSSlip3.Close()
+                        RSFix.Close()
                     End If
                     MainForm.StrSql = New SqlClient.SqlCommand("select * from Customer where cuscode=(select top 1 Cuscode From Operator where Oper_Code=" & Val(Trim(Mid(cboStaff.Text, InStr(Trim(cboStaff.Text), "`") + 1))) & ") ", MainCon)
                     If MainForm.StrSql.Connection.State Then MainForm.StrSql.Connection.Close()

@@ -12,7 +12,7 @@ Partial Public Class FrmHolidays
         PhotoPictureEmp.Load(SKCurDir & "\lantalor.jpg")
         PictPath = SKPARAMCONTROL("OPERPICTPATH", "PARAMTEXT")
         Dim LstAdd As ListView
-        Dim CmpName As String
+        Dim Addr As String
         MainForm.StrSql = New SqlClient.SqlCommand("select (select top 1 Department from Department where Departmentcode=M.DepartmentCode) Department,* from Operator M where Oper_Code=" & Val(Trim(Mid(cboStaff.Text, InStr(Trim(cboStaff.Text), "`") + 1))) & "", MainCon)
         ' MainCon is shared across the program. It is closed if it is still open, so that Open
         ' below does not throw on an already open connection.
@@ -56,20 +56,20 @@ Partial Public Class FrmHolidays
                 End If
             End If
         End If
-        Dim FrmSalary As SqlDataReader
+        Dim drS As SqlDataReader
         ' Only an employee with an active, non-deleted SalaryMaster row marked Fixed gets the type
         ' preselected to the shift with code 6.
-        FrmSalary = SKDATA("select * from SalaryMaster where Cuscode=(select top 1 Cuscode From Operator where Oper_Code=" & Val(Trim(Mid(cboStaff.Text, InStr(Trim(cboStaff.Text), "`") + 1))) & ") and isnull(de,'')<>'Y' and isnull(Active,'')<>'N' and isnull(Fixed,'')='Y' ", MainCon)
-        If FrmSalary.Read = True Then
+        drS = SKDATA("select * from SalaryMaster where Cuscode=(select top 1 Cuscode From Operator where Oper_Code=" & Val(Trim(Mid(cboStaff.Text, InStr(Trim(cboStaff.Text), "`") + 1))) & ") and isnull(de,'')<>'Y' and isnull(Active,'')<>'N' and isnull(Fixed,'')='Y' ", MainCon)
+        If drS.Read = True Then
             ' The reader is closed before FillComboBox1 is handed MainCon. Without multiple active
             ' result sets, an open reader on that connection makes the next command fail.
-            FrmSalary.Close()
+            drS.Close()
             CboType = FillComboBox1(CboType, "Select ShiftName Name,ShiftCode Code from Shifts where shiftcode=6 Order by ShiftCode", MainCon, "", 1)
             If CboType.Items.Count > 0 Then
                 CboType.Text = CboType.Items(0)
             End If
         Else
-            FrmSalary.Close()
+            drS.Close()
         End If
         MainForm.StrSql = New SqlClient.SqlCommand("select * from Customer where cuscode=(select top 1 Cuscode From Operator where Oper_Code=" & Val(Trim(Mid(cboStaff.Text, InStr(Trim(cboStaff.Text), "`") + 1))) & ") ", MainCon)
         If MainForm.StrSql.Connection.State Then MainForm.StrSql.Connection.Close()
@@ -87,67 +87,67 @@ Partial Public Class FrmHolidays
             ' cusname becomes the single 500-pixel column header.
             LstAdd.Clear()
             LstAdd.Columns.Add(IIf(MainForm.RSS.Item("cusname") & "" = "", "", MainForm.RSS.Item("cusname")), 500, HorizontalAlignment.Left)
-            CmpName = ""
-            CmpName = IIf(MainForm.RSS.Item("sof") & "" = "", "", MainForm.RSS.Item("sof"))
-            If Not Trim(CmpName) = "" Then
-                LstAdd.Items.Add(Trim(CmpName))
+            Addr = ""
+            Addr = IIf(MainForm.RSS.Item("sof") & "" = "", "", MainForm.RSS.Item("sof"))
+            If Not Trim(Addr) = "" Then
+                LstAdd.Items.Add(Trim(Addr))
             End If
-            CmpName = ""
-            CmpName = IIf(MainForm.RSS.Item("cof") & "" = "", "", MainForm.RSS.Item("cof"))
-            If Not Trim(CmpName) = "" Then
-                LstAdd.Items.Add(Trim(CmpName))
+            Addr = ""
+            Addr = IIf(MainForm.RSS.Item("cof") & "" = "", "", MainForm.RSS.Item("cof"))
+            If Not Trim(Addr) = "" Then
+                LstAdd.Items.Add(Trim(Addr))
             End If
-            CmpName = ""
-            CmpName = IIf(MainForm.RSS.Item("doorno") & "" = "", "", MainForm.RSS.Item("doorno"))
-            If Not Trim(CmpName) = "" Then
-                LstAdd.Items.Add(Trim(CmpName))
+            Addr = ""
+            Addr = IIf(MainForm.RSS.Item("doorno") & "" = "", "", MainForm.RSS.Item("doorno"))
+            If Not Trim(Addr) = "" Then
+                LstAdd.Items.Add(Trim(Addr))
             End If
-            CmpName = ""
-            CmpName = IIf(MainForm.RSS.Item("add1") & "" = "", "", MainForm.RSS.Item("add1"))
-            If Not Trim(CmpName) = "" Then
-                LstAdd.Items.Add(Trim(CmpName))
+            Addr = ""
+            Addr = IIf(MainForm.RSS.Item("add1") & "" = "", "", MainForm.RSS.Item("add1"))
+            If Not Trim(Addr) = "" Then
+                LstAdd.Items.Add(Trim(Addr))
             End If
-            CmpName = ""
-            CmpName = IIf(MainForm.RSS.Item("add2") & "" = "", "", MainForm.RSS.Item("add2"))
-            If Not Trim(CmpName) = "" Then
-                LstAdd.Items.Add(Trim(CmpName))
+            Addr = ""
+            Addr = IIf(MainForm.RSS.Item("add2") & "" = "", "", MainForm.RSS.Item("add2"))
+            If Not Trim(Addr) = "" Then
+                LstAdd.Items.Add(Trim(Addr))
             End If
-            CmpName = ""
-            CmpName = IIf(MainForm.RSS.Item("add3") & "" = "", "", MainForm.RSS.Item("add3"))
-            If Not Trim(CmpName) = "" Then
-                LstAdd.Items.Add(Trim(CmpName))
+            Addr = ""
+            Addr = IIf(MainForm.RSS.Item("add3") & "" = "", "", MainForm.RSS.Item("add3"))
+            If Not Trim(Addr) = "" Then
+                LstAdd.Items.Add(Trim(Addr))
             End If
-            CmpName = ""
-            CmpName = IIf(MainForm.RSS.Item("area") & "" = "", "", MainForm.RSS.Item("area"))
-            If Not Trim(CmpName) = "" Then
-                LstAdd.Items.Add(Trim(CmpName))
+            Addr = ""
+            Addr = IIf(MainForm.RSS.Item("area") & "" = "", "", MainForm.RSS.Item("area"))
+            If Not Trim(Addr) = "" Then
+                LstAdd.Items.Add(Trim(Addr))
             End If
-            CmpName = ""
+            Addr = ""
             ' City and pincode share one line. If both are empty, Trim drops the three joining
             ' spaces and the line is skipped.
-            CmpName = IIf(MainForm.RSS.Item("city") & "" = "", "", MainForm.RSS.Item("city")) & "   " & IIf(MainForm.RSS.Item("pincode") & "" = "", "", MainForm.RSS.Item("pincode"))
-            If Not Trim(CmpName) = "" Then
-                LstAdd.Items.Add(Trim(CmpName))
+            Addr = IIf(MainForm.RSS.Item("city") & "" = "", "", MainForm.RSS.Item("city")) & "   " & IIf(MainForm.RSS.Item("pincode") & "" = "", "", MainForm.RSS.Item("pincode"))
+            If Not Trim(Addr) = "" Then
+                LstAdd.Items.Add(Trim(Addr))
             End If
-            CmpName = ""
-            CmpName = IIf(MainForm.RSS.Item("phone") & "" = "", "", MainForm.RSS.Item("phone"))
-            If Not Trim(CmpName) = "" Then
-                LstAdd.Items.Add(Trim(CmpName))
+            Addr = ""
+            Addr = IIf(MainForm.RSS.Item("phone") & "" = "", "", MainForm.RSS.Item("phone"))
+            If Not Trim(Addr) = "" Then
+                LstAdd.Items.Add(Trim(Addr))
             End If
-            CmpName = ""
-            CmpName = IIf(MainForm.RSS.Item("cell") & "" = "", "", MainForm.RSS.Item("cell"))
-            If Not Trim(CmpName) = "" Then
-                LstAdd.Items.Add(Trim(CmpName))
+            Addr = ""
+            Addr = IIf(MainForm.RSS.Item("cell") & "" = "", "", MainForm.RSS.Item("cell"))
+            If Not Trim(Addr) = "" Then
+                LstAdd.Items.Add(Trim(Addr))
             End If
-            CmpName = ""
-            CmpName = IIf(MainForm.RSS.Item("PanNo") & "" = "", "", MainForm.RSS.Item("PanNo"))
-            If Not Trim(CmpName) = "" Then
-                LstAdd.Items.Add(Trim(CmpName))
+            Addr = ""
+            Addr = IIf(MainForm.RSS.Item("PanNo") & "" = "", "", MainForm.RSS.Item("PanNo"))
+            If Not Trim(Addr) = "" Then
+                LstAdd.Items.Add(Trim(Addr))
             End If
-            CmpName = ""
-            CmpName = IIf(MainForm.RSS.Item("TinNo") & "" = "", "", MainForm.RSS.Item("TinNo"))
-            If Not Trim(CmpName) = "" Then
-                LstAdd.Items.Add(Trim(CmpName))
+            Addr = ""
+            Addr = IIf(MainForm.RSS.Item("TinNo") & "" = "", "", MainForm.RSS.Item("TinNo"))
+            If Not Trim(Addr) = "" Then
+                LstAdd.Items.Add(Trim(Addr))
             End If
             R = R + 1
 
@@ -156,9 +156,9 @@ Partial Public Class FrmHolidays
         ' For company code SRR34 the holiday date keeps whatever the user set. Otherwise it is
         ' reset to the database server's current time.
         If Not UCase(Trim(compcode)) = "SRR34" Then
-            FrmSalary = SKDATA("select getdate() Dates from Code", MainCon)
-            If FrmSalary.Read = True Then
-                DtpDate.Value = Format(FrmSalary.Item("Dates"), "dd/MMM/yyyy hh:mm tt")
+            drS = SKDATA("select getdate() Dates from Code", MainCon)
+            If drS.Read = True Then
+                DtpDate.Value = Format(drS.Item("Dates"), "dd/MMM/yyyy hh:mm tt")
 
             End If
         End If
@@ -210,7 +210,7 @@ Partial Public Class FrmHolidays
         Dim Mdt, MDt1 As SqlDataReader
         Dim OleCmd As SqlClient.SqlCommand
         Dim SqlTran As SqlTransaction
-        Dim CuRs As String = ""
+        Dim Choice As String = ""
         upstaff = Val(lblUserCode.Text)
         DtpDate1.Value = Format(DtpDate.Value, "dd/MMM/yyyy")
         ' This is two days before DtpRecDate, with the time dropped. For example, 10 Mar gives 08
@@ -239,15 +239,15 @@ Partial Public Class FrmHolidays
             Exit Sub
         End If
 
-        ' EntMode 1 asks to add and EntMode 2 asks to edit. Any other mode leaves CuRs empty and
+        ' EntMode 1 asks to add and EntMode 2 asks to edit. Any other mode leaves Choice empty and
         ' ends at "No Record Save".
         If EntMode = 1 Then
-            CuRs = MsgBox("Do You Want Add Record", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Lantalor Question?")
+            Choice = MsgBox("Do You Want Add Record", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Lantalor Question?")
         End If
         If EntMode = 2 Then
-            CuRs = MsgBox("Do You Want Edit Record", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Lantalor Question?")
+            Choice = MsgBox("Do You Want Edit Record", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Lantalor Question?")
         End If
-        If Val(CuRs) = vbYes Then
+        If Val(Choice) = vbYes Then
             ' Oper_Code is written as 0 for every holiday row.
             StrColumn = "Oper_Code,"
             StrInsert = "0,"

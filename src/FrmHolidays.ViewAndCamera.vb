@@ -226,15 +226,15 @@ Partial Public Class FrmHolidays
     End Sub
 
     Private Sub cmdSnap_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSnap.Click
-        Dim y As SKWEBCAMARA.SKWEBCAM
-        y = New SKWEBCAMARA.SKWEBCAM
+        Dim WebCam As SKWEBCAMARA.SKWEBCAM
+        WebCam = New SKWEBCAMARA.SKWEBCAM
         ' The message sent with 0 here is sent with -1 again after the save, matching the -1 sent
         ' when the camera was opened.
         Call conset.SendMessage(hCap, WM_CAP_SET_PREVIEW, 0, 0)
 
         ' Each node writes its own Node_Id file in SKCurDir. The .JPG and .jpg spellings name the
         ' same file on Windows.
-        y.SKWeb(hCap, WM_CAP_SAVEDIB, 0, conset.SKCurDir & "\" & conset.Node_Id & ".JPG")
+        WebCam.SKWeb(hCap, WM_CAP_SAVEDIB, 0, conset.SKCurDir & "\" & conset.Node_Id & ".JPG")
 
         Call conset.SendMessage(hCap, WM_CAP_SET_PREVIEW, -1, 0)
         PhotoPicture.Load(conset.SKCurDir & "\" & conset.Node_Id & ".jpg")
