@@ -215,8 +215,7 @@ Partial Public Class FrmHolidays
     End Sub
 
     Private Sub cmdCloseCamara_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCloseCamara.Click
-        Dim X As Integer
-        X = conset.SendMessage(hCap, WM_CAP_DRIVER_DISCONNECT, 0, 0)
+        Call conset.SendMessage(hCap, WM_CAP_DRIVER_DISCONNECT, 0, 0)
         'Destroy the capture window 
         Call conset.SendMessage(hCap, &H10, 0, 0)
         PhotoPicture.Visible = True
