@@ -220,7 +220,7 @@ SaveError:
 
     Private Sub MsfBulk_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MsfBulk.KeyPress
         If Not (MsfBulk.Col = 4) Or Not (MsfBulk.Col = 3) Then
-            If e.KeyChar = Chr(13) Then
+            If e.KeyChar = ControlChars.Cr Then
                 e.Handled = False
             Else
                 e.Handled = True
@@ -230,7 +230,7 @@ SaveError:
 
     Private Sub MsfBulk_KeyPressEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.KeyPressEditEventArgs) Handles MsfBulk.KeyPressEdit
         If Not (MsfBulk.Col = 4) Or Not (MsfBulk.Col = 3) Then
-            If e.KeyChar = Chr(13) Then
+            If e.KeyChar = ControlChars.Cr Then
                 e.Handled = False
             Else
                 e.Handled = True
@@ -313,7 +313,7 @@ SaveError:
         BackColorSk(sender, 1)
     End Sub
     Private Sub TxtDays_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtDays.KeyDown
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             If Val(TxtDays.Text) = 0 Then
                 ' Zero days is kept only when the user answers Yes.
                 If MsgBox("Invalid Days Are You Allow", MsgBoxStyle.YesNo, "S.Solsatro") = MsgBoxResult.No Then Exit Sub

@@ -131,7 +131,7 @@ SaveErr:
 
 
     Private Sub DtpDate_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DtpDate.KeyDown
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             DtpDate1.Value = Format(DtpDate.Value, "dd/MMM/yyyy")
             DtpChkDate.Value = Format(DateAdd(DateInterval.Day, -2, DtpRecDate.Value), "dd/MMM/yyyy")
             If DtpDate1.Value < DtpChkDate.Value Then
@@ -185,7 +185,7 @@ SaveErr:
             If CboVehicle.Items.Count > 0 Then
                 CboVehicle.Text = CboVehicle.Items(0)
             End If
-        ElseIf e.KeyCode = 13 Then
+        ElseIf e.KeyCode = Keys.Enter Then
             Dim dRSplt As SqlClient.SqlDataReader
             Dim SplHrs As Double = 0
             Dim SQLQuery As String = ""
@@ -221,7 +221,7 @@ SaveErr:
     End Sub
 
     Private Sub TxtStartHrs_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtStartHrs.KeyDown
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             ' End hours are cleared each time start hours are confirmed, so a value left from an
             ' earlier vehicle is not carried over.
             TxtEndHrs.Text = ""
@@ -262,7 +262,7 @@ SaveErr:
     End Sub
 
     Private Sub TxtEndHrs_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtEndHrs.KeyDown
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             CboType.Focus()
         End If
     End Sub
@@ -288,7 +288,7 @@ SaveErr:
     End Sub
 
     Private Sub CboBranch1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboBranch1.KeyDown
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             ' A blank or "ALL" branch lists every staff member. Otherwise only staff with an open
             ' department assignment in that branch are listed, meaning EndDate is empty and the
             ' row is not deleted.
@@ -337,7 +337,7 @@ SaveErr:
     End Sub
 
     Private Sub CboInOut_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboInOut.KeyDown
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             If UCase(Trim(CboInOut.Text)) = "IN" Or UCase(Trim(CboInOut.Text)) = "OUT" Then
                 ' For every company code except this one, the entry date is set to the database
                 ' server's current date and time.

@@ -19,7 +19,7 @@ Partial Public Class FrmStaffPermission
             If CboStaff1.Items.Count > 0 Then
                 CboStaff1.Text = CboStaff1.Items(0)
             End If
-        ElseIf e.KeyCode = 13 Then
+        ElseIf e.KeyCode = Keys.Enter Then
             ' A staff code of 0 skips every lookup below but still moves focus to the date.
             If Val(Trim(Mid(CboStaff1.Text, InStr(Trim(CboStaff1.Text), "`") + 1))) <> 0 Then
                 MainForm.StrSql = New SqlClient.SqlCommand("select * from Operator where Oper_Code=" & Val(Trim(Mid(CboStaff1.Text, InStr(Trim(CboStaff1.Text), "`") + 1))), MainCon)
