@@ -11,7 +11,7 @@ Partial Public Class FrmStaffPermission
         Dim I, j As Integer
         If e.KeyCode = Keys.Escape Then
             With MsfBulk
-                Dim Qry As String = ""
+                Dim Choice As String = ""
                 conset.upstaff = Val(lblUserCode.Text)
                 DtpDate1.Value = Format(DtpDate.Value, "dd/MMM/yyyy")
                 DtpChkDate.Value = Format(DateAdd(DateInterval.Day, -2, DtpRecDate.Value), "dd/MMM/yyyy")
@@ -35,14 +35,14 @@ Partial Public Class FrmStaffPermission
                     CboType.Focus()
                     Exit Sub
                 End If
-                ' If EntMode is neither 1 nor 2, Qry stays empty and nothing is saved.
+                ' If EntMode is neither 1 nor 2, Choice stays empty and nothing is saved.
                 If EntMode = 1 Then
-                    Qry = MsgBox("Do You Want Add Record", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Lantalor Question?")
+                    Choice = MsgBox("Do You Want Add Record", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Lantalor Question?")
                 End If
                 If EntMode = 2 Then
-                    Qry = MsgBox("Do You Want Edit Record", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Lantalor Question?")
+                    Choice = MsgBox("Do You Want Edit Record", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Lantalor Question?")
                 End If
-                If Qry = vbYes Then
+                If Choice = vbYes Then
                     On Error GoTo SaveError
                     Dim TmpCon As SqlConnection
                     TmpCon = New SqlConnection(MainStr)

@@ -238,11 +238,11 @@ Partial Public Class FrmStaffPermission
         PhotoPicture1.Refresh()
     End Sub
     Private Sub cmdSnap_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSnap.Click
-        Dim Aa As New SKWEBCAMARA.SKWEBCAM
+        Dim WebCam As New SKWEBCAMARA.SKWEBCAM
         ' Preview is paused while the frame is saved, then resumed before the camera is
         ' disconnected.
         SendMessage(hCap, WM_CAP_SET_PREVIEW, 0, 0)
-        Aa.SKWeb(hCap, WM_CAP_SAVEDIB, 0, SKCurDir & "\" & Node_Id & ".JPG")
+        WebCam.SKWeb(hCap, WM_CAP_SAVEDIB, 0, SKCurDir & "\" & Node_Id & ".JPG")
         SendMessage(hCap, WM_CAP_SET_PREVIEW, -1, 0)
         ' The snapshot and a photo chosen from file share the path SKCurDir\Node_Id.jpg, so
         ' whichever was taken last is shown.

@@ -4,17 +4,17 @@ Partial Public Class FrmStaffPermission
 
     Private Sub CboStaff1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboStaff1.KeyDown
         If e.KeyCode = Keys.F1 Then
-            Dim StrEmp As String = ""
+            Dim DepartmentStr As String = ""
 
             ' Combo entries end in "`code", e.g. "Accounts `12" gives 12. Text without a backtick
             ' is read whole, so Val of a plain name gives 0 and no department filter is added.
-            If Val(Trim(Mid(cboDepartment.Text, InStr(Trim(cboDepartment.Text), "`") + 1))) > 0 Then StrEmp = " and DepartmentCode=" & Val(Trim(Mid(cboDepartment.Text, InStr(Trim(cboDepartment.Text), "`") + 1)))
+            If Val(Trim(Mid(cboDepartment.Text, InStr(Trim(cboDepartment.Text), "`") + 1))) > 0 Then DepartmentStr = " and DepartmentCode=" & Val(Trim(Mid(cboDepartment.Text, InStr(Trim(cboDepartment.Text), "`") + 1)))
             ' A blank or "ALL" branch means no branch filter; otherwise only staff with an open
             ' (no EndDate) posting at that branch are listed.
             If Trim(CboBranch1.Text) = "" Or Trim(CboBranch1.Text) = "ALL" Then
-                CboStaff1 = FillComboBox1(CboStaff1, "select OperName Name,Oper_Code Code from Operator where isnull(de,'')<>'Y' and isnull(Retd,'')<>'Y' " & StrEmp & " order by OperName", MainCon, "", 1)
+                CboStaff1 = FillComboBox1(CboStaff1, "select OperName Name,Oper_Code Code from Operator where isnull(de,'')<>'Y' and isnull(Retd,'')<>'Y' " & DepartmentStr & " order by OperName", MainCon, "", 1)
             Else
-                CboStaff1 = FillComboBox1(CboStaff1, "select OperName Name,Oper_Code Code from Operator where isnull(de,'')<>'Y'  and isnull(Retd,'')<>'Y'  " & StrEmp & " and Oper_Code in(Select Oper_Code from OperDepartMent where Branch in(" & Val(Trim(Mid(Trim(CboBranch1.Text), InStr(Trim(CboBranch1.Text), "`") + 1))) & ")  and isnull(EndDate,'')='' and isnull(De,'')<>'Y' )  order by OperName", MainCon, "", 1)
+                CboStaff1 = FillComboBox1(CboStaff1, "select OperName Name,Oper_Code Code from Operator where isnull(de,'')<>'Y'  and isnull(Retd,'')<>'Y'  " & DepartmentStr & " and Oper_Code in(Select Oper_Code from OperDepartMent where Branch in(" & Val(Trim(Mid(Trim(CboBranch1.Text), InStr(Trim(CboBranch1.Text), "`") + 1))) & ")  and isnull(EndDate,'')='' and isnull(De,'')<>'Y' )  order by OperName", MainCon, "", 1)
             End If
             If CboStaff1.Items.Count > 0 Then
                 CboStaff1.Text = CboStaff1.Items(0)
