@@ -188,11 +188,9 @@ SaveErr:
         ElseIf e.KeyCode = Keys.Enter Then
             Dim dRSplt As SqlClient.SqlDataReader
             Dim SplHrs As Double = 0
-            Dim SQLQuery As String = ""
             ' The start hours are the larger of the latest EndHrs in Production up to the entry
             ' date and the latest in StaffAttnd. For example, 1250 and 1300 give 1300.
-            SQLQuery = "select max(EndHrs) Hrs from Production where isnull(de,'')<>'Y' and machineCode =" & Val(Mid(CboVehicle.Text, InStr(CboVehicle.Text, "`") + 1)) & " and Rdate<='" & Format(DtpDate.Value, "dd/MMM/yyyy") & "' "
-            dRSplt = SKDATA(SQLQuery, TranCon)
+            dRSplt = SKDATA("select max(EndHrs) Hrs from Production where isnull(de,'')<>'Y' and machineCode =" & Val(Mid(CboVehicle.Text, InStr(CboVehicle.Text, "`") + 1)) & " and Rdate<='" & Format(DtpDate.Value, "dd/MMM/yyyy") & "' ", TranCon)
             If dRSplt.Read Then
                 ' MAX over no rows returns NULL. Appending "" turns it into an empty string, and
                 ' Val reads that as 0.
@@ -203,8 +201,7 @@ SaveErr:
             SplHrs = 0
             ' This reads StaffAttnd on MainCon, which is not the StaffAttnds table that Save
             ' writes to.
-            SQLQuery = "select max(EndHrs) Hrs from StaffAttnd where isnull(de,'')<>'Y' and subcode =" & Val(Mid(CboVehicle.Text, InStr(CboVehicle.Text, "`") + 1)) & " and Adate<='" & Format(DtpDate.Value, "dd/MMM/yyyy") & "' "
-            dRSplt = SKDATA(SQLQuery, MainCon)
+            dRSplt = SKDATA("select max(EndHrs) Hrs from StaffAttnd where isnull(de,'')<>'Y' and subcode =" & Val(Mid(CboVehicle.Text, InStr(CboVehicle.Text, "`") + 1)) & " and Adate<='" & Format(DtpDate.Value, "dd/MMM/yyyy") & "' ", MainCon)
             If dRSplt.Read Then
                 SplHrs = Val(dRSplt!Hrs & "")
             End If

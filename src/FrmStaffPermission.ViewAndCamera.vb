@@ -229,7 +229,7 @@ Partial Public Class FrmStaffPermission
 
 
     Private Sub cmdCloseCamara_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCloseCamara.Click
-        Dim bReturn As Int32 = SendMessage(hCap, WM_CAP_DRIVER_DISCONNECT, False, 0)
+        SendMessage(hCap, WM_CAP_DRIVER_DISCONNECT, False, 0)
         'Destroy the capture window 
         SendMessage(hCap, &H10, 0, 0)
         PhotoPicture.Visible = True
