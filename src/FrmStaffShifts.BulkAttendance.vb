@@ -217,7 +217,7 @@ SaveFailed:
     ''' </summary>
     Private Sub MsfBulk_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MsfBulk.KeyPress
         If Not MsfBulk.Col = 4 Or Not MsfBulk.Col = 3 Then
-            If e.KeyChar = Chr(13) Then
+            If e.KeyChar = ControlChars.Cr Then
                 e.Handled = False
             Else
                 e.Handled = True
@@ -227,7 +227,7 @@ SaveFailed:
 
     Private Sub MsfBulk_KeyPressEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.KeyPressEditEventArgs) Handles MsfBulk.KeyPressEdit
         If Not MsfBulk.Col = 4 Or Not MsfBulk.Col = 3 Then
-            If e.KeyChar = Chr(13) Then
+            If e.KeyChar = ControlChars.Cr Then
                 e.Handled = False
             Else
                 e.Handled = True

@@ -103,8 +103,7 @@ Partial Public Class FrmStaffShifts
 
     Private Sub LstAdd_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles LstAdd.KeyDown
         With LstAdd
-            ' KeyCode 46 is Keys.Delete.
-            If e.KeyCode = 46 And (.SelectedItems.Count > 0) Then
+            If e.KeyCode = Keys.Delete And (.SelectedItems.Count > 0) Then
                 .SelectedItems(0).Remove()
                 ' The remaining items are renumbered 1..n. Removing item 2 of 4 leaves the labels
                 ' 1, 2, 3.
@@ -275,18 +274,18 @@ Partial Public Class FrmStaffShifts
 
         ' The capture window is a child of PhotoPicture1. hCap is kept for the snap and close
         ' handlers.
-        hCap = capCreateCaptureWindow("Take a Camera Shot", &H50000000, 0, 0, PhotoPicture1.Width, PhotoPicture1.Height, PhotoPicture1.Handle.ToInt32, 0)
+        hCap = capCreateCaptureWindow("Take a Camera Shot", WS_CHILD Or WS_VISIBLE, 0, 0, PhotoPicture1.Width, PhotoPicture1.Height, PhotoPicture1.Handle.ToInt32, 0)
         ' A zero handle means no capture window exists, so no messages are sent.
         If hCap = 0 Then Exit Sub
 
         'sending back as False if  failed to connect
-        SendMessage(hCap, 1034, 0, 0)
-        SendMessage(hCap, 1076, 66, 0)
-        SendMessage(hCap, 1074, -1, 0)
+        SendMessage(hCap, WM_CAP_DRIVER_CONNECT, 0, 0)
+        SendMessage(hCap, WM_CAP_SET_PREVIEWRATE, 66, 0)
+        SendMessage(hCap, WM_CAP_SET_PREVIEW, -1, 0)
     End Sub
 
     Private Sub cmdCloseCamara_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCloseCamara.Click
-        SendMessage(hCap, 1035, 0, 0)
+        SendMessage(hCap, WM_CAP_DRIVER_DISCONNECT, 0, 0)
         'Destroy the capture window 
         SendMessage(hCap, &H10, 0, 0)
         PhotoPicture.Visible = True
@@ -298,9 +297,9 @@ Partial Public Class FrmStaffShifts
     Private Sub cmdSnap_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSnap.Click
         '(* Camera Snap Service and Disconnect the device   *) 
         Dim WebCam As New SKWEBCAMARA.SKWEBCAM
-        SendMessage(hCap, 1074, 0, 0)
-        WebCam.SKWeb(hCap, 1049, 0, SKCurDir & "\" & Node_Id & ".JPG")
-        SendMessage(hCap, 1074, -1, 0)
+        SendMessage(hCap, WM_CAP_SET_PREVIEW, 0, 0)
+        WebCam.SKWeb(hCap, WM_CAP_SAVEDIB, 0, SKCurDir & "\" & Node_Id & ".JPG")
+        SendMessage(hCap, WM_CAP_SET_PREVIEW, -1, 0)
         PhotoPicture.Load(SKCurDir & "\" & Node_Id & ".jpg")
         ' The live view is closed once the still has been loaded.
         cmdCloseCamara_Click(cmdCloseCamara, e)

@@ -21,9 +21,9 @@ Partial Public Class FrmStaffShifts
             ' A code of 0 skips every lookup, but Enter still moves on to the start date below.
             If Val(Trim(Mid(CboStaff1.Text, InStr(Trim(CboStaff1.Text), "`") + 1))) <> 0 Then
                 MainForm.StrSql = New SqlClient.SqlCommand("select * from Operator where Oper_Code=" & Val(Trim(Mid(CboStaff1.Text, InStr(Trim(CboStaff1.Text), "`") + 1))), MainCon)
-                ' A State other than 0 means the connection is not closed. It is closed first so
-                ' that Open does not fail on a connection that is already open.
-                If MainForm.StrSql.Connection.State <> 0 Then MainForm.StrSql.Connection.Close()
+                ' The connection is closed first so that Open does not fail on a connection that
+                ' is already open.
+                If MainForm.StrSql.Connection.State <> ConnectionState.Closed Then MainForm.StrSql.Connection.Close()
                 MainForm.StrSql.Connection.Open()
                 MainForm.StrSql.ExecuteNonQuery()
                 MainForm.RSS = MainForm.StrSql.ExecuteReader
@@ -45,7 +45,7 @@ Partial Public Class FrmStaffShifts
                         Tmp.Close()
                     End If
                     MainForm.StrSql = New SqlClient.SqlCommand("select * from Customer where cuscode=(select top 1 Cuscode From Operator where Oper_Code=" & Val(Trim(Mid(CboStaff1.Text, InStr(Trim(CboStaff1.Text), "`") + 1))) & ") ", MainCon)
-                    If MainForm.StrSql.Connection.State <> 0 Then MainForm.StrSql.Connection.Close()
+                    If MainForm.StrSql.Connection.State <> ConnectionState.Closed Then MainForm.StrSql.Connection.Close()
                     MainForm.StrSql.Connection.Open()
                     MainForm.StrSql.ExecuteNonQuery()
                     MainForm.RSS = MainForm.StrSql.ExecuteReader
