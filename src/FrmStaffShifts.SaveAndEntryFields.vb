@@ -179,7 +179,6 @@ SaveErr:    If Trim(Err.Description) <> "" Then
     Private Sub CboVehicle_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboVehicle.KeyDown
         Dim myreader1 As SqlDataReader
         Dim Mval As Double
-        Dim StrCmd As String
         ' F1 reloads the vehicle list from active SubProduct rows in the TRANS and LOADS
         ' categories and preselects the first item.
         If e.KeyCode = Keys.F1 Then
@@ -189,14 +188,12 @@ SaveErr:    If Trim(Err.Description) <> "" Then
             End If
         ElseIf e.KeyCode = Keys.Enter Then
             Mval = 0
-            StrCmd = "select max(EndHrs) Hrs from Production where isnull(de,'')<>'Y' and machineCode =" & Val(Mid(CboVehicle.Text, InStr(CboVehicle.Text, "`") + 1)) & " and Rdate<='" & Format(DtpDate.Value, "dd/MMM/yyyy") & "' "
-            myreader1 = SKDATA(StrCmd, TranCon)
+            myreader1 = SKDATA("select max(EndHrs) Hrs from Production where isnull(de,'')<>'Y' and machineCode =" & Val(Mid(CboVehicle.Text, InStr(CboVehicle.Text, "`") + 1)) & " and Rdate<='" & Format(DtpDate.Value, "dd/MMM/yyyy") & "' ", TranCon)
             If myreader1.Read Then Mval = Val(myreader1("Hrs") & "")
             myreader1.Close()
             TxtStartHrs.Text = Val(Mval)
             Mval = 0
-            StrCmd = "select max(EndHrs) Hrs from StaffAttnd where isnull(de,'')<>'Y' and subcode =" & Val(Mid(CboVehicle.Text, InStr(CboVehicle.Text, "`") + 1)) & " and Adate<='" & Format(DtpDate.Value, "dd/MMM/yyyy") & "' "
-            myreader1 = SKDATA(StrCmd, MainCon)
+            myreader1 = SKDATA("select max(EndHrs) Hrs from StaffAttnd where isnull(de,'')<>'Y' and subcode =" & Val(Mid(CboVehicle.Text, InStr(CboVehicle.Text, "`") + 1)) & " and Adate<='" & Format(DtpDate.Value, "dd/MMM/yyyy") & "' ", MainCon)
             If myreader1.Read Then Mval = Val(myreader1("Hrs") & "")
             myreader1.Close()
 

@@ -5,14 +5,12 @@ Partial Public Class FrmStaffShifts
 
     Private Sub cboStaff_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboStaff.SelectedIndexChanged
         Dim RSD As SqlDataReader
-        Dim I As Boolean
         Dim Txt As String
         Dim Lst As ListView
         ' The combo text is a name, a backtick, then the operator code, so "Name`27" gives 27. A
         ' zero code counts as no selection, and the handler stops before anything on the form
         ' changes.
-        I = Val(Trim(Mid(cboStaff.Text, InStr(Trim(cboStaff.Text), "`") + 1))) = 0
-        If I = True Then Exit Sub
+        If Val(Trim(Mid(cboStaff.Text, InStr(Trim(cboStaff.Text), "`") + 1))) = 0 Then Exit Sub
 
         ' The placeholder picture goes in first. If no operator row is found further down, the
         ' placeholder stays instead of the previous employee's photo.
@@ -24,18 +22,14 @@ Partial Public Class FrmStaffShifts
         MainForm.StrSql.Connection.Open()
         MainForm.StrSql.ExecuteNonQuery()
         MainForm.RSS = MainForm.StrSql.ExecuteReader
-        I = MainForm.RSS.Read
         ' With no operator row, the department, post, shift and address still show the previous
         ' selection.
-        If I = False Then Exit Sub
-        I = MainForm.RSS.Item("pictpath") IsNot DBNull.Value
-        If I = True Then
+        If MainForm.RSS.Read = False Then Exit Sub
+        If MainForm.RSS.Item("pictpath") IsNot DBNull.Value Then
             PictSavname = MainForm.RSS.Item("pictpath")
             ' Dir returns an empty string when the file is missing, and the placeholder is then
             ' used.
-            I = Dir(Trim(PictPath) & "\" & PictSavname) <> ""
-
-            If I = True Then
+            If Dir(Trim(PictPath) & "\" & PictSavname) <> "" Then
                 PhotoPictureEmp.Load(Trim(PictPath) & "\" & PictSavname)
             Else
                 PhotoPictureEmp.Load(SKCurDir & "\sksun.jpg")

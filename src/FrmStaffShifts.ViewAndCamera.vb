@@ -316,11 +316,8 @@ Partial Public Class FrmStaffShifts
         If Trim(SKOpenFileDialog.FileName) = "" Or Dir(SKOpenFileDialog.FileName) = "" Then
             PhotoPicture.Load(SKCurDir & "\" & "lantalor.jpg")
         Else
-            Dim FileNm As String
-
-            FileNm = SKOpenFileDialog.FileName
             ' The chosen file is copied to the same per-node path the webcam snap writes.
-            FileCopy(FileNm, SKCurDir & "\" & Node_Id & ".jpg")
+            FileCopy(SKOpenFileDialog.FileName, SKCurDir & "\" & Node_Id & ".jpg")
             PhotoPicture.Load(SKCurDir & "\" & Node_Id & ".jpg")
 
         End If
