@@ -31,7 +31,7 @@ StartSave:
             Dim TranRefNo As Double
             If MainForm.RSS.IsClosed = False Then MainForm.RSS.Close()
             MainForm.StrSqlT = New SqlCommand("select * from WorkTran", conset.TranCon)
-            If MainForm.StrSqlT.Connection.State <> 0 Then MainForm.StrSqlT.Connection.Close()
+            If MainForm.StrSqlT.Connection.State <> ConnectionState.Closed Then MainForm.StrSqlT.Connection.Close()
             MainForm.StrSqlT.Connection.Open()
             MainForm.StrSqlT.ExecuteNonQuery()
             Dim RickCnt As Integer = 0
@@ -68,7 +68,7 @@ B_Control:
             TRANS = conset.TranCon.BeginTransaction
             Firstsave = 1
 
-            If sql.Connection.State <> 0 Then sql.Connection.Close()
+            If sql.Connection.State <> ConnectionState.Closed Then sql.Connection.Close()
             ' The BControl row is locked inside TRANS before the counters are read, and the
             ' counters are read as part of TRANS, so a second save waits here until the first commits.
             sql = New SqlCommand("Select * from " & conset.TRANDB & ".Dbo.BControl", conset.MainCon)
