@@ -43,7 +43,7 @@ Partial Public Class FrmWorkScheduleTran
         If Pattern = 1 Then
             ' Pattern 1 sets a fixed highlight colour. Any other value restores the form's own
             ' BackColor.
-            Str.BackColor = System.Drawing.Color.FromArgb((CType(255, Integer)), (CType(224, Integer)), (CType(192, Integer)))
+            Str.BackColor = System.Drawing.Color.FromArgb(255, 224, 192)
         Else
             Str.BackColor = BackColor
         End If

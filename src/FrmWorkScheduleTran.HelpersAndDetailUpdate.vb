@@ -41,9 +41,7 @@ Partial Public Class FrmWorkScheduleTran
         If CMD.Connection.State <> ConnectionState.Closed Then CMD.Connection.Close()
         CMD.Connection.Open()
         CMD.ExecuteNonQuery()
-        Dim DR As SqlClient.SqlDataReader
-        DR = CMD.ExecuteReader
-        Return DR
+        Return CMD.ExecuteReader
     End Function
     ''' <summary>
     ''' Runs a statement that returns no rows. It returns True on success. On error, Yes runs the
@@ -180,9 +178,8 @@ L1:
             ' Rows with de = 'Y' are excluded. Rows come in TranDate, Rno order, so the editors
             ' end up holding the last matching row. R holds the number of rows read.
             Panel3.Visible = True
-            Dim str = "select GetDate() as GDate,* from WorkDetails where isnull(de,'')<>'Y' and TranID=" & Val(DataGridTran.Item("TranId", DataGridTran.CurrentRow.Index).Value) & " and RefNo=" & Val(DataGridTran.Item("RefNo", DataGridTran.CurrentRow.Index).Value) & " and YearControl ='" & Replace(Trim(DataGridTran.Item("Yearcontrol", DataGridTran.CurrentRow.Index).Value), "'", "''") & "' and Branch=" & Val(DataGridTran.Item("Branch", DataGridTran.CurrentRow.Index).Value) & " order by TranDate,Rno "
             Dim DR As SqlClient.SqlDataReader
-            DR = SKDATA(str, ALLABEX.conset.TranCon)
+            DR = SKDATA("select GetDate() as GDate,* from WorkDetails where isnull(de,'')<>'Y' and TranID=" & Val(DataGridTran.Item("TranId", DataGridTran.CurrentRow.Index).Value) & " and RefNo=" & Val(DataGridTran.Item("RefNo", DataGridTran.CurrentRow.Index).Value) & " and YearControl ='" & Replace(Trim(DataGridTran.Item("Yearcontrol", DataGridTran.CurrentRow.Index).Value), "'", "''") & "' and Branch=" & Val(DataGridTran.Item("Branch", DataGridTran.CurrentRow.Index).Value) & " order by TranDate,Rno ", ALLABEX.conset.TranCon)
             R = 0
             Do While DR.Read
                 ' The transaction date editor gets the server's current date from GetDate(), not
@@ -236,12 +233,10 @@ L1:
         MainForm.RSS = SKDATA("select * from WorkDetails order by TranDate,TranID ", conset.TranCon)
         MainForm.RSS.Close()
 
-        Dim strPo As String
         ' YearControl is passed as the parameter @YearControl. The numeric keys go through Val, so
         ' non-numeric cell text becomes 0.
-        strPo = " select * from WorkDetails where isnull(de,'')<>'Y' and   TranID=" & Val(DataGridTran.Item("TranId", DataGridTran.CurrentRow.Index).Value) & " and RefNo=" & Val(DataGridTran.Item("RefNo", DataGridTran.CurrentRow.Index).Value) & " and YearControl =@YearControl and Branch=" & Val(DataGridTran.Item("Branch", DataGridTran.CurrentRow.Index).Value) & " order by TranDate,Rno "
         Dim PoDa As SqlClient.SqlDataAdapter
-        PoDa = New SqlClient.SqlDataAdapter(strPo, ALLABEX.conset.TranCon)
+        PoDa = New SqlClient.SqlDataAdapter(" select * from WorkDetails where isnull(de,'')<>'Y' and   TranID=" & Val(DataGridTran.Item("TranId", DataGridTran.CurrentRow.Index).Value) & " and RefNo=" & Val(DataGridTran.Item("RefNo", DataGridTran.CurrentRow.Index).Value) & " and YearControl =@YearControl and Branch=" & Val(DataGridTran.Item("Branch", DataGridTran.CurrentRow.Index).Value) & " order by TranDate,Rno ", ALLABEX.conset.TranCon)
         PoDa.SelectCommand.Parameters.AddWithValue("@YearControl", Trim(DataGridTran.Item("Yearcontrol", DataGridTran.CurrentRow.Index).Value))
         Dim DaDs As DataSet
         DaDs = New DataSet
@@ -363,16 +358,12 @@ L1:
                         mail = New MailMessage
 
                         Dim MailID() As String
-                        Dim DeaultMailID As String
                         Dim DeaultMailIDcolion As Byte
-
-
-                        DeaultMailID = TxtDeaultMailID.Text
 
 
                         ' The default address box is split on commas with no trimming, and each
                         ' piece becomes one To address.
-                        MailID = DeaultMailID.Split(",")
+                        MailID = TxtDeaultMailID.Text.Split(",")
 
 
                         mail.From = New MailAddress(EmailUser, seFrom, System.Text.Encoding.UTF8)
