@@ -34,7 +34,7 @@ StartSave:
             If MainForm.StrSqlT.Connection.State <> ConnectionState.Closed Then MainForm.StrSqlT.Connection.Close()
             MainForm.StrSqlT.Connection.Open()
             MainForm.StrSqlT.ExecuteNonQuery()
-            Dim RickCnt As Integer = 0
+            Dim RetryCnt As Integer = 0
             Dim ovRSS As SqlDataReader
             Dim Mess1 As String
 B_Control:
@@ -47,10 +47,10 @@ B_Control:
                 If ovRSS.IsClosed = False Then ovRSS.Close()
             Else
                 If ovRSS.IsClosed = False Then ovRSS.Close()
-                RickCnt = RickCnt + 1
-                ' The first 1000 failed reads retry straight away without asking. RickCnt is never
+                RetryCnt = RetryCnt + 1
+                ' The first 1000 failed reads retry straight away without asking. RetryCnt is never
                 ' reset, so after that every further miss shows the retry prompt.
-                If RickCnt < 1000 Then
+                If RetryCnt < 1000 Then
                     GoTo B_Control
                 Else
                     Mess1 = MsgBox("Another Processing Going Do You Want Retry", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Payroll Question?")
