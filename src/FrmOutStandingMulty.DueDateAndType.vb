@@ -2,7 +2,7 @@ Partial Public Class FrmOutStandingMulty
     Inherits System.Windows.Forms.Form
 
     Private Sub DtpDueDate_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DtpDueDate.KeyDown
-        If e.KeyCode <> 13 Then
+        If e.KeyCode <> Keys.Enter Then
             Exit Sub
         End If
 
@@ -139,7 +139,7 @@ Partial Public Class FrmOutStandingMulty
     End Sub
 
     Private Sub RadioJewel_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles RadioJewel.KeyDown
-        If e.KeyCode <> 13 Then Exit Sub
+        If e.KeyCode <> Keys.Enter Then Exit Sub
         ' Enter on either radio button moves focus on to ChkOpening.
         ChkOpening.Focus()
     End Sub
@@ -150,7 +150,7 @@ Partial Public Class FrmOutStandingMulty
     End Sub
 
     Private Sub RadioPB_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles RadioPB.KeyDown
-        If e.KeyCode <> 13 Then Exit Sub
+        If e.KeyCode <> Keys.Enter Then Exit Sub
         ChkOpening.Focus()
 
     End Sub
