@@ -117,8 +117,7 @@ Partial Public Class FrmIncentive
     End Sub
 
     Private Sub CboCashCounter_KeyDown(sender As Object, e As KeyEventArgs) Handles CboCashCounter.KeyDown
-        ' Key code 13 is Enter.
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             If UCase(Trim(compcode)) = "ANNAI" Or UCase(Trim(compcode)) = "ANNA0" Or UCase(Trim(compcode)) = "KOVIL" Or UCase(Trim(compcode)) = "HOANN" Or UCase(Trim(compcode)) = "SRR34" _
             Or UCase(Trim(compcode)) = "SRRM0" Or UCase(Trim(compcode)) = "SRRD2" Or UCase(Trim(compcode)) = "SRR50" Or UCase(Trim(compcode)) = "SRRA2" Or UCase(Trim(compcode)) = "SRR76" Or UCase(Trim(compcode)) = "SRR55" _
              Or UCase(Trim(compcode)) = "SRR74" Or UCase(Trim(compcode)) = "SRR54" Or UCase(Trim(compcode)) = "KPAYR" Then
@@ -129,8 +128,8 @@ Partial Public Class FrmIncentive
             Else
                 CboBranch.Focus()
             End If
-        ElseIf e.KeyCode = 112 Then
-            ' Key code 112 is F1. It reloads with every active counter: this node's counters first
+        ElseIf e.KeyCode = Keys.F1 Then
+            ' F1 reloads with every active counter: this node's counters first
             ' (Sno 0), then the rest (Sno 1). UNION also drops duplicate rows. Only Sno is
             ' ordered, so the order within each group is not fixed.
             Dim mainqry As String

@@ -58,7 +58,7 @@ Partial Public Class FrmIncentive
                     If Val(Mid(cboProject.Text, InStr(cboProject.Text, "`") + 1)) = 0 Then MsgBox("Project Name Empty") : Exit Sub
                     Dim Msgans, Mess As String
                     Msgans = ""
-                    Msgans = 6
+                    Msgans = vbYes
                     If Msgans = vbYes Then
                         ' Any runtime error from here jumps to Lineerr. The normal path also falls
                         ' through to Lineerr, where an empty Err.Description is read as success
