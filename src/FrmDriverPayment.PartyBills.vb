@@ -236,9 +236,8 @@ Partial Public Class FrmDriverPayment
                 With LstName
                     .Items.Clear()
                     .Clear()
-                    Dim SqlCusList As String = "select * from Customer where cuscode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1)))
                     Dim DrCusList As SqlDataReader
-                    DrCusList = conset.SKDATA(SqlCusList, conset.MainCon)
+                    DrCusList = conset.SKDATA("select * from Customer where cuscode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))), conset.MainCon)
                     Dim StrIcn As String
                     ' R counts customer rows. Zero means the code matched no customer.
                     R = 0

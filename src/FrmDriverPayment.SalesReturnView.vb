@@ -71,7 +71,7 @@ Partial Public Class FrmDriverPayment
 
         End While
         FileClose(1)
-        With CType(C1FlexGrid2, C1FlexGrid)
+        With C1FlexGrid2
             .Clear()
             .Rows.Count = 0
             .Cols.Count = 0
