@@ -254,9 +254,8 @@ Partial Public Class FrmOutStandingMulty
             If e.KeyCode = Keys.Delete And .Items.Count > 0 Then
                 .SelectedItems(0).Remove()
                 Dim I As Integer
-                Dim tot As Integer = .Items.Count
                 ' Row numbers are rewritten from 1 so no gap remains after a delete.
-                For I = 1 To tot
+                For I = 1 To .Items.Count
                     .Items(I - 1).Text = I
                 Next
                 calc()

@@ -30,7 +30,7 @@ Partial Public Class FrmOutStandingMulty
         PrintLine(1, mhead(0) + Space(1) + mhead(1))
         mhead(0) = LSet("PHONE: " + phone, 40)
         ' The hour, minute and second are not zero-padded, so the time can print as 9:5:3.
-        mhead(1) = LSet("Time  : " + Trim(CInt(Now.Hour()) & ":" & CInt(Now.Minute) & ":" & CInt(Now.Second())), 25)
+        mhead(1) = LSet("Time  : " + Trim(Now.Hour() & ":" & Now.Minute & ":" & Now.Second()), 25)
         PrintLine(1, mhead(0) + Space(1) + mhead(1))
         Dim rsp As SqlClient.SqlDataReader
         ' The customer code is the text after the backquote in the combo text. If no number is
