@@ -31,7 +31,7 @@ Partial Public Class FrmIncentive
         GenAttnD = 0
         NoofDay = 0
         ' Both ends of the range are counted, so 1 to 30 of a month gives 30 days.
-        NoofDay = DateDiff(DateInterval.Day, CDate(DtpFrDate.Value), CDate(DtpToDate.Value)) + 1
+        NoofDay = DateDiff(DateInterval.Day, DtpFrDate.Value, DtpToDate.Value) + 1
         ' The fixed monthly amount is spread per day and rounded to a whole number, e.g. 4000 / 30
         ' = 133.33 becomes 133. Format gives a string, which goes back into a Double.
         OffAttnD = Format((4000 / NoofDay), "0")
