@@ -11,7 +11,7 @@ Partial Public Class FrmDriverPayment
         Dim str As String
         Dim rdr As SqlClient.SqlDataReader
         Dim Ii As Integer, Fy As String
-        Dim rDate As String, BillDate As Date
+        Dim rBillType As String, BillDate As Date
 
         Dim rRefNo, rBillNo As Double
         Dim Pamt(5) As String
@@ -37,7 +37,7 @@ Partial Public Class FrmDriverPayment
             ElseIf Ii = 2 Then
                 rBillNo = Mid(ap, InStr(1, ap, ":") + 1)
             ElseIf Ii = 3 Then
-                rDate = Mid(ap, InStr(1, ap, ":") + 1)
+                rBillType = Mid(ap, InStr(1, ap, ":") + 1)
             ElseIf Ii = 4 Then
                 Fy = Mid(ap, InStr(1, ap, ":") + 1)
             ElseIf Ii = 5 Then

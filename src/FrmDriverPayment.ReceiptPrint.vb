@@ -4,7 +4,7 @@ Partial Public Class FrmDriverPayment
 
     Private Sub RecPrint()
         Dim RecNo, Total, credit, debit As Double
-        Dim vnobss As Double
+        Dim RefNo As Double
         Dim I As Integer
         Dim S As SqlDataReader
         Dim Qry, tmp As String
@@ -19,7 +19,7 @@ Partial Public Class FrmDriverPayment
             I = I + 1
             ap = LineInput(1)
             If I = 1 Then
-                vnobss = Mid(ap, InStr(1, ap, ":") + 1)
+                RefNo = Mid(ap, InStr(1, ap, ":") + 1)
             ElseIf I = 2 Then
                 RecNo = Mid(ap, InStr(1, ap, ":") + 1)
             ElseIf I = 3 Then
@@ -34,7 +34,7 @@ Partial Public Class FrmDriverPayment
         Loop
         FileClose(1)
 
-        Qry = "select (select Branch from " & mainDB & ".dbo.Branch where Branchcode=d.branch) BranchName,(select projectName from " & mainDB & ".dbo.project where projectcode=d.projectcode) ProjectName,projectcode,Remarks,Rdate,Cuscode,BillDate,Billno,Amount,RecIss,(select top 1 cusname from " & mainDB & ".dbo.customer where cuscode=d.cuscode) CusNAme from Collection D where refno=" & Val(vnobss) & " and RecIssNo=" & Val(RecNo) & " and yearcontrol='" & Replace(Trim(vyear), "'", "''") & "' and isnull(de,'')<>'D' and rdate='" & TranDate.ToString("dd/MMM/yyyy") & "' order by RecIss"
+        Qry = "select (select Branch from " & mainDB & ".dbo.Branch where Branchcode=d.branch) BranchName,(select projectName from " & mainDB & ".dbo.project where projectcode=d.projectcode) ProjectName,projectcode,Remarks,Rdate,Cuscode,BillDate,Billno,Amount,RecIss,(select top 1 cusname from " & mainDB & ".dbo.customer where cuscode=d.cuscode) CusNAme from Collection D where refno=" & Val(RefNo) & " and RecIssNo=" & Val(RecNo) & " and yearcontrol='" & Replace(Trim(vyear), "'", "''") & "' and isnull(de,'')<>'D' and rdate='" & TranDate.ToString("dd/MMM/yyyy") & "' order by RecIss"
         S = SKDATA(Qry, TranCon)
         FileOpen(1, SKCurDir + "\" + "ISSPrint.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
 
@@ -183,7 +183,7 @@ Partial Public Class FrmDriverPayment
     Private Sub TxtRemarks_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtRemarks.KeyDown
         If e.KeyCode = Keys.Enter Then
             With LstAdd
-                Dim AdLrate As Double
+                Dim AcCode As Double
                 Dim S As SqlDataReader
                 Dim Qry As String
                 .Clear()
@@ -196,20 +196,20 @@ Partial Public Class FrmDriverPayment
                 .Columns.Add("Remarks", 300, HorizontalAlignment.Left)
                 .Columns.Add("ChqNo", 100, HorizontalAlignment.Left)
                 .Columns.Add("ChqDate", 100, HorizontalAlignment.Left)
-                Dim Amt As Double = 0
+                Dim CashAcCode As Double = 0
                 If Trim(CboColl.Text) = "CASH" Or Trim(CboColl.Text) = "PETTYCASH" Then
                     Qry = "select * from paramcontrol where paramcode='CASHCODE'"
                     S = SKDATA(Qry, MainCon)
                     If S.Read Then
-                        If Not S("paramlong") Is DBNull.Value Then Amt = S("ParamLong")
+                        If Not S("paramlong") Is DBNull.Value Then CashAcCode = S("ParamLong")
                     End If
-                    If Val(Amt) = 0 Then
+                    If Val(CashAcCode) = 0 Then
                         MsgBox("Please Fill ParamControl Set Cash Account Code")
                         TxtBal.Focus()
                         Exit Sub
                     End If
                     .Items.Add(.Items.Count + 1)
-                    .Items(.Items.Count - 1).SubItems.Add(0).Text = Val(Amt)
+                    .Items(.Items.Count - 1).SubItems.Add(0).Text = Val(CashAcCode)
                     .Items(.Items.Count - 1).SubItems.Add(1).Text = Val(TxtAmount.Text)
                     .Items(.Items.Count - 1).SubItems.Add(2).Text = "C"
                     .Items(.Items.Count - 1).SubItems.Add(3).Text = "I"
@@ -218,19 +218,19 @@ Partial Public Class FrmDriverPayment
                     .Items(.Items.Count - 1).SubItems.Add(6).Text = ""
                     .Items(.Items.Count - 1).SubItems.Add(7).Text = ""
                 ElseIf Trim(CboColl.Text) = "CREDITCARD" Then
-                    AdLrate = 0
+                    AcCode = 0
                     Qry = "select * from paramcontrol where paramcode='CREDITCARDCODE'"
                     S = SKDATA(Qry, MainCon)
                     If S.Read Then
-                        If Not S("paramlong") Is DBNull.Value Then AdLrate = S("ParamLong")
+                        If Not S("paramlong") Is DBNull.Value Then AcCode = S("ParamLong")
                     End If
-                    If Val(AdLrate) = 0 Then
+                    If Val(AcCode) = 0 Then
                         MsgBox("Please Fill ParamControl Set CREDIT CARD Account Code")
                         TxtBal.Focus()
                         Exit Sub
                     End If
                     .Items.Add(.Items.Count + 1)
-                    .Items(.Items.Count - 1).SubItems.Add(0).Text = Val(AdLrate)
+                    .Items(.Items.Count - 1).SubItems.Add(0).Text = Val(AcCode)
                     .Items(.Items.Count - 1).SubItems.Add(1).Text = Val(TxtAmount.Text)
                     .Items(.Items.Count - 1).SubItems.Add(2).Text = "R"
                     .Items(.Items.Count - 1).SubItems.Add(3).Text = "I"
@@ -239,22 +239,22 @@ Partial Public Class FrmDriverPayment
                     .Items(.Items.Count - 1).SubItems.Add(6).Text = Trim(TxtChqNo.Text)
                     .Items(.Items.Count - 1).SubItems.Add(7).Text = Format(DtpChqdate.Value, "dd/MMM/yyyy")
                 ElseIf Trim(CboColl.Text) = "CHEQUE" Then
-                    AdLrate = 0
+                    AcCode = 0
                     Qry = "select * from paramcontrol where paramcode='BANKCODE'"
                     S = SKDATA(Qry, MainCon)
                     If S.Read Then
-                        If Not S("paramlong") Is DBNull.Value Then AdLrate = S("ParamLong")
+                        If Not S("paramlong") Is DBNull.Value Then AcCode = S("ParamLong")
                     End If
-                    If Val(AdLrate) = 0 Then
+                    If Val(AcCode) = 0 Then
                         MsgBox("Please Fill ParamControl Set BANK Account Code")
                         TxtBal.Focus()
                         Exit Sub
                     End If
                     .Items.Add(.Items.Count + 1)
                     If InStr(Trim(CboBank.Text), "`") > 0 AndAlso Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1))) <> 0 Then
-                        AdLrate = Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1)))
+                        AcCode = Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1)))
                     End If
-                    .Items(.Items.Count - 1).SubItems.Add(0).Text = Val(AdLrate)
+                    .Items(.Items.Count - 1).SubItems.Add(0).Text = Val(AcCode)
                     .Items(.Items.Count - 1).SubItems.Add(1).Text = Val(TxtAmount.Text)
                     .Items(.Items.Count - 1).SubItems.Add(2).Text = "Q"
                     .Items(.Items.Count - 1).SubItems.Add(3).Text = "I"

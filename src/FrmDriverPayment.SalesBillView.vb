@@ -6,15 +6,15 @@ Partial Public Class FrmDriverPayment
     ''' SupSalPrint.txt, and any later lines are ignored.
     ''' </summary>
     Private Sub ViewShowS()
-        Dim Da As SqlClient.SqlDataReader, Printctr As Integer, SqlCmd As SqlClient.SqlCommand, rbillno As Double
-        Dim tch As String, billdate As Date, rbilltyp As Double, itotcharges As Double, ftot As Double, ituval As String
-        Dim HdLine(5) As String, rqty As Double, salesQty As Double, ReturnQty As Double, itotQty As Double
+        Dim Da As SqlClient.SqlDataReader, Printctr As Integer, SqlCmd As SqlClient.SqlCommand, rRefNo As Double
+        Dim tch As String, billdate As Date, rBillNo As Double, itotcharges As Double, ftot As Double, ituval As String
+        Dim HdLine(5) As String, rqty As Double, SalesAmt As Double, ReturnAmt As Double, itotQty As Double
 
         itotcharges = 0
         ftot = 0
         itotQty = 0
-        salesQty = 0
-        ReturnQty = 0
+        SalesAmt = 0
+        ReturnAmt = 0
         ' File number 1 must be free here, and it is released at FileClose below.
         FileOpen(1, SKCurDir & "\SupSalPrint.txt", OpenMode.Input, OpenAccess.Read, , Len(1))
         Printctr = 0
@@ -24,14 +24,14 @@ Partial Public Class FrmDriverPayment
             Printctr = Printctr + 1
             ap = LineInput(1)
             Select Case Printctr
-                Case 1 'billno
+                Case 1 'refno
                     ' Takes the text after the first colon. When a line has no colon, InStr
                     ' returns 0 and the whole line is used. Val gives 0 for text that does not
                     ' start with a number.
-                    rbillno = Val(Mid(ap, InStr(1, ap, ":") + 1))
+                    rRefNo = Val(Mid(ap, InStr(1, ap, ":") + 1))
 
-                Case 2 'billtype
-                    rbilltyp = Val(Mid(ap, InStr(1, ap, ":") + 1))
+                Case 2 'billno
+                    rBillNo = Val(Mid(ap, InStr(1, ap, ":") + 1))
                 Case 3 'sbillno
                     ituval = Mid(ap, InStr(1, ap, ":") + 1)
 
@@ -79,17 +79,17 @@ Partial Public Class FrmDriverPayment
             ' wins, so a bill with both credit and card rows shows as CREDIT BILL. All three
             ' queries use the same bill number, type, year and date filters, and quotes in
             ' YearControl are doubled.
-            Da = SKDATA("Select * from Collection S where refno=" & Val(rbillno) & " and RecIssNo=" & Val(rbilltyp) & " and yearcontrol='" & Replace(Trim(YearControl), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & billdate.ToString("dd/MMM/yyyy") & "' and isnull(Flag,'')='CR'", TranCon)
+            Da = SKDATA("Select * from Collection S where refno=" & Val(rRefNo) & " and RecIssNo=" & Val(rBillNo) & " and yearcontrol='" & Replace(Trim(YearControl), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & billdate.ToString("dd/MMM/yyyy") & "' and isnull(Flag,'')='CR'", TranCon)
             If Da.Read = True Then
                 tch = "CREDIT BILL"
             Else
                 Da.Close()
-                Da = SKDATA("Select * from Collection S where refno=" & Val(rbillno) & " and RecIssNo=" & Val(rbilltyp) & " and yearcontrol='" & Replace(Trim(YearControl), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & billdate.ToString("dd/MMM/yyyy") & "' and isnull(Flag,'')='R'", TranCon)
+                Da = SKDATA("Select * from Collection S where refno=" & Val(rRefNo) & " and RecIssNo=" & Val(rBillNo) & " and yearcontrol='" & Replace(Trim(YearControl), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & billdate.ToString("dd/MMM/yyyy") & "' and isnull(Flag,'')='R'", TranCon)
                 If Da.Read = True Then
                     tch = "CARD BILL"
                 Else
                     Da.Close()
-                    Da = SKDATA("Select * from Collection S where refno=" & Val(rbillno) & " and RecIssNo=" & Val(rbilltyp) & " and yearcontrol='" & Replace(Trim(YearControl), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & billdate.ToString("dd/MMM/yyyy") & "' and isnull(Flag,'')='Q'", TranCon)
+                    Da = SKDATA("Select * from Collection S where refno=" & Val(rRefNo) & " and RecIssNo=" & Val(rBillNo) & " and yearcontrol='" & Replace(Trim(YearControl), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & billdate.ToString("dd/MMM/yyyy") & "' and isnull(Flag,'')='Q'", TranCon)
                     If Da.Read = True Then
                         tch = "CHEQUE BILL"
                     Else
@@ -127,7 +127,7 @@ Partial Public Class FrmDriverPayment
             .SetCellStyle(.Rows.Count - 1, 3, s5)
             .SetCellStyle(.Rows.Count - 1, 4, s5)
             .SetCellStyle(.Rows.Count - 1, 5, s5)
-            tch = "select (Select Top 1 SubProname from " & MAINDB & ".Dbo.SubProduct where subcode=S.SubCode) PName,* from sales S where refno=" & Val(rbillno) & " and RecIssNo=" & Val(rbilltyp) & " and yearcontrol='" & Replace(Trim(YearControl), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & billdate.ToString("dd/MMM/yyyy") & "' "
+            tch = "select (Select Top 1 SubProname from " & MAINDB & ".Dbo.SubProduct where subcode=S.SubCode) PName,* from sales S where refno=" & Val(rRefNo) & " and RecIssNo=" & Val(rBillNo) & " and yearcontrol='" & Replace(Trim(YearControl), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & billdate.ToString("dd/MMM/yyyy") & "' "
             SqlCmd = New SqlClient.SqlCommand(tch, TranCon)
             ' A SqlConnection allows one open reader at a time unless multiple active result sets
             ' are enabled. Closing and reopening TranCon ends the payment-kind reader, which stays
@@ -185,14 +185,13 @@ Partial Public Class FrmDriverPayment
                     tch = ""
                 Else
                     tch = Format(Val(tch), "0.00")
-                    ' Despite their names, SalesQty and ReturnQty hold amounts. Positive line
-                    ' totals add to SalesQty, and negative ones add to ReturnQty as positive
-                    ' values. For example, line totals of 200 and -50 give SalesQty 200, ReturnQty
-                    ' 50 and a net Total of 150.00.
+                    ' Positive line totals add to SalesAmt, and negative ones add to ReturnAmt as
+                    ' positive values. For example, line totals of 200 and -50 give SalesAmt 200,
+                    ' ReturnAmt 50 and a net Total of 150.00.
                     If Val(tch) > 0 Then
-                        SalesQty = Val(SalesQty) + Val(tch)
+                        SalesAmt = Val(SalesAmt) + Val(tch)
                     Else
-                        ReturnQty = Val(ReturnQty) + Val(Val(tch) * -1)
+                        ReturnAmt = Val(ReturnAmt) + Val(Val(tch) * -1)
                     End If
 
                 End If
@@ -210,7 +209,7 @@ Partial Public Class FrmDriverPayment
             HdLine(2) = "       Tot.Pcs. "
             HdLine(3) = Val(ftot)
             HdLine(4) = " Total:"
-            HdLine(5) = Format(SalesQty - ReturnQty, "0.00")
+            HdLine(5) = Format(SalesAmt - ReturnAmt, "0.00")
             .Rows.Count = .Rows.Count + 1
             .Item(.Rows.Count - 1, 1) = HdLine(0) & HdLine(1)
             .Item(.Rows.Count - 1, 2) = HdLine(3)
@@ -226,25 +225,25 @@ Partial Public Class FrmDriverPayment
             ' The saving is the MRP total minus the positive sales amount. For example, an MRP
             ' total of 120.00 sold for 100.00 shows Rs.20.00. Any nonzero difference is shown,
             ' including a negative one.
-            If Val(SalesQty) - Val(itotcharges) <> 0 Then
+            If Val(SalesAmt) - Val(itotcharges) <> 0 Then
                 .Rows.Count = .Rows.Count + 1
-                .Item(.Rows.Count - 1, 1) = "Your's Saving Rs." & Format(Val(itotcharges) - Val(SalesQty), "0.00")
+                .Item(.Rows.Count - 1, 1) = "Your's Saving Rs." & Format(Val(itotcharges) - Val(SalesAmt), "0.00")
             End If
             ' A separate Sales and Return breakdown appears only when the bill has returns.
-            If Val(ReturnQty) > 0 Then
+            If Val(ReturnAmt) > 0 Then
                 .Rows.Count = .Rows.Count + 1
                 .Item(.Rows.Count - 1, 1) = "Sales"
-                .Item(.Rows.Count - 1, 5) = SalesQty
+                .Item(.Rows.Count - 1, 5) = SalesAmt
                 .Rows.Count = .Rows.Count + 1
                 .Item(.Rows.Count - 1, 1) = "Return"
-                .Item(.Rows.Count - 1, 5) = ReturnQty
+                .Item(.Rows.Count - 1, 5) = ReturnAmt
             End If
 
             ' Returns one row per customer, counter, bill, year, branch, operator and bill type
             ' group, and only the first row is read. Credit and Total are issues minus receipts.
             ' Cash covers only flag C rows, and Total excludes them. CreditBal and Scheme are
             ' customer-wide balances, with receipts counting positive.
-            tch = "select sum(case when reciss='I' and isnull(flag,'')='CR' then amount when reciss='R' and isnull(flag,'')='CR' then -amount end) Credit,(select sum(case when RecIss='R' then amount else -Amount end) from OutStanding where isnull(de,'')<>'Y' and cuscode=c.tcuscode)CreditBal,(select sum(case when RecIss='R' then amount else -Amount end) from customerpoints where isnull(de,'')<>'Y' and cuscode=c.tcuscode)Scheme,cashcountercode,(select top 1 OperName from " & MAINDB & ".Dbo.operator where oper_code=c.upstaff) OperName,(select top 1 returncash from sales where refno=c.refno  and recissno=c.recissno and yearcontrol=c.yearcontrol and branch=c.branch),(select top 1 UPTime from sales where refno=c.refno  and recissno=c.recissno and yearcontrol=c.yearcontrol and branch=c.branch) UpTime,sum(case when reciss='I' and isnull(flag,'')<>'C' then amount when reciss='R' and isnull(flag,'')<>'C' then -amount end) Total,sum(case when reciss='I' and isnull(flag,'')='C' then amount when reciss='R' and isnull(flag,'')='C' then -amount end) Cash,(select top 1 returncash from sales where refno=c.refno  and recissno=c.recissno and yearcontrol=c.yearcontrol and branch=c.branch and isnull(de,'')<>'Y') Diff from collection c where refno=" & Val(rbillno) & " and RecIssNo=" & Val(rbilltyp) & " and yearcontrol='" & Replace(Trim(YearControl), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & billdate.ToString("dd/MMM/yyyy") & "' group by c.tcuscode,cashcountercode,refno,yearcontrol,branch,upstaff,C.Recissno "
+            tch = "select sum(case when reciss='I' and isnull(flag,'')='CR' then amount when reciss='R' and isnull(flag,'')='CR' then -amount end) Credit,(select sum(case when RecIss='R' then amount else -Amount end) from OutStanding where isnull(de,'')<>'Y' and cuscode=c.tcuscode)CreditBal,(select sum(case when RecIss='R' then amount else -Amount end) from customerpoints where isnull(de,'')<>'Y' and cuscode=c.tcuscode)Scheme,cashcountercode,(select top 1 OperName from " & MAINDB & ".Dbo.operator where oper_code=c.upstaff) OperName,(select top 1 returncash from sales where refno=c.refno  and recissno=c.recissno and yearcontrol=c.yearcontrol and branch=c.branch),(select top 1 UPTime from sales where refno=c.refno  and recissno=c.recissno and yearcontrol=c.yearcontrol and branch=c.branch) UpTime,sum(case when reciss='I' and isnull(flag,'')<>'C' then amount when reciss='R' and isnull(flag,'')<>'C' then -amount end) Total,sum(case when reciss='I' and isnull(flag,'')='C' then amount when reciss='R' and isnull(flag,'')='C' then -amount end) Cash,(select top 1 returncash from sales where refno=c.refno  and recissno=c.recissno and yearcontrol=c.yearcontrol and branch=c.branch and isnull(de,'')<>'Y') Diff from collection c where refno=" & Val(rRefNo) & " and RecIssNo=" & Val(rBillNo) & " and yearcontrol='" & Replace(Trim(YearControl), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & billdate.ToString("dd/MMM/yyyy") & "' group by c.tcuscode,cashcountercode,refno,yearcontrol,branch,upstaff,C.Recissno "
 
             SqlCmd = New SqlClient.SqlCommand(tch, TranCon)
             If SqlCmd.Connection.State <> ConnectionState.Closed Then SqlCmd.Connection.Close()
@@ -275,10 +274,10 @@ Partial Public Class FrmDriverPayment
                 End If
                 tch = ""
                 If Da.Item("Total") Is DBNull.Value = False Then tch = Format(Val(tch) + Val(Da.Item("Total")), "0.00")
-                ' The tendered figure is SalesQty rounded to whole units, then shown with two
+                ' The tendered figure is SalesAmt rounded to whole units, then shown with two
                 ' decimals. For example, 149.60 shows as 150.00. A negative value is shown without
                 ' its sign.
-                tch = Format(Val(SalesQty), "0")
+                tch = Format(Val(SalesAmt), "0")
                 If Val(tch) <> 0 Then
                     If Val(tch) < 0 Then tch = Format(Val(tch) * -1, "0.00") Else tch = Format(Val(tch), "0.00")
                     tch = RSet(tch, 14)
@@ -329,7 +328,7 @@ Partial Public Class FrmDriverPayment
             End If
             ' Adds a blank row to separate the customer block from the totals.
             .Rows.Count = .Rows.Count + 1
-            tch = "Select * from customer where CusCode=(Select top 1 TcusCode from " & TRANDB & ".Dbo.sales S where refno=" & Val(rbillno) & " and RecIssNo=" & Val(rbilltyp) & " and yearcontrol='" & Replace(Trim(YearControl), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & billdate.ToString("dd/MMM/yyyy") & "') "
+            tch = "Select * from customer where CusCode=(Select top 1 TcusCode from " & TRANDB & ".Dbo.sales S where refno=" & Val(rRefNo) & " and RecIssNo=" & Val(rBillNo) & " and yearcontrol='" & Replace(Trim(YearControl), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & billdate.ToString("dd/MMM/yyyy") & "') "
             ' The customer row is read through MainCon. Its customer code comes from the sales
             ' table in TRANDB.
             Da = SKDATA(tch, MainCon)

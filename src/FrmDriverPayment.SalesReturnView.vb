@@ -14,20 +14,20 @@ Partial Public Class FrmDriverPayment
         Dim oStk As SqlDataReader
         Dim Strsql As String
         Dim free As String
-        Dim Rate, TotQty As Double
+        Dim MrpTotal, TotQty As Double
         Dim Amt, sFreeQty As String
         Dim j As Integer
         Dim PrintName(5) As String
-        Dim PRate, PAmt, TAmt As Double
+        Dim PRate, PAmt, LinePcs As Double
         Dim PCUSCode, PCUSName As String
         Dim issueamt, PrevBillAmt As Double
         Dim refno, recissno As Double
         Dim PYearcontrol As String
-        Dim ApCnt, Dummy As Double
+        Dim TotalPcs, Dummy As Double
         Dim cmdstk As SqlCommand
         Dim puYesNo As String
         Dim PRecisNo As Double
-        Dim PRefno, CrAmt, SumTotalAmt, SumNewAmt As Double
+        Dim PRefno, ItemCount, SumTotalAmt, SumReturnAmt As Double
         Dim T1Amt, T2Amt, [Rem] As String
         Dim PRDate As Date
         Dim PBillDate As Date
@@ -35,10 +35,10 @@ Partial Public Class FrmDriverPayment
 
         PRefno = 0
         PRecisNo = 0
-        Rate = 0
-        ApCnt = 0
-        CrAmt = 0
-        SumTotalAmt = 0 : SumNewAmt = 0
+        MrpTotal = 0
+        TotalPcs = 0
+        ItemCount = 0
+        SumTotalAmt = 0 : SumReturnAmt = 0
 
         k = 0
         ' Fields are taken by line position: 1 refno, 2 RecIssNo, 3 remark, 4 yearcontrol, 5 bill
@@ -142,22 +142,22 @@ Partial Public Class FrmDriverPayment
             oStk = cmdstk.ExecuteReader
             k = 9
             While oStk.Read
-                ' CrAmt counts item lines and is printed as Tot.Items. It is not an amount.
-                CrAmt += 1
+                ' ItemCount counts item lines and is printed as Tot.Items.
+                ItemCount += 1
                 k = k + 1
                 Strsql = IIf(oStk.Item("PName") & "" = "", "", oStk.Item("PName"))
                 PrintName(0) = Strsql
                 Strsql = IIf(oStk.Item("Pieces") & "" = "", "", oStk.Item("Pieces"))
-                TAmt = 0
-                ' Blank or zero pieces leave the cell empty and add nothing to ApCnt. Otherwise
+                LinePcs = 0
+                ' Blank or zero pieces leave the cell empty and add nothing to TotalPcs. Otherwise
                 ' pieces are rounded to a whole number before being counted. For example, 2.6
                 ' shows as "3" and adds 3.
                 If Val(Strsql) = 0 Then
                     Strsql = ""
                 Else
                     Strsql = Format(Val(Strsql), "0")
-                    TAmt = Val(Strsql)
-                    ApCnt = Val(ApCnt) + Val(Strsql)
+                    LinePcs = Val(Strsql)
+                    TotalPcs = Val(TotalPcs) + Val(Strsql)
                 End If
                 PrintName(1) = Strsql
                 Strsql = IIf(oStk.Item("FREE") & "" = "", "", oStk.Item("FREE"))
@@ -170,8 +170,8 @@ Partial Public Class FrmDriverPayment
                         Strsql = ""
                     Else
                         Strsql = Format(Val(Strsql), "0.00")
-                        If Val(TAmt) > 0 Then
-                            Rate = Val(Rate) + Val(TAmt) * Val(Strsql)
+                        If Val(LinePcs) > 0 Then
+                            MrpTotal = Val(MrpTotal) + Val(LinePcs) * Val(Strsql)
                         End If
                     End If
                 End If
@@ -188,10 +188,10 @@ Partial Public Class FrmDriverPayment
                     Strsql = ""
                 Else
                     Strsql = Format(Val(Strsql), "0.00")
-                    ' Positive line totals go to SumTotalAmt. Negative ones go to SumNewAmt as
+                    ' Positive line totals go to SumTotalAmt. Negative ones go to SumReturnAmt as
                     ' positive values. For example, lines of 150.00 and -40.00 give Sales 150,
                     ' Return 40 and Total 110.00.
-                    If Val(Strsql) > 0 Then SumTotalAmt = Val(SumTotalAmt) + Val(Strsql) Else SumNewAmt = Val(SumNewAmt) + Val(Val(Strsql) * -1)
+                    If Val(Strsql) > 0 Then SumTotalAmt = Val(SumTotalAmt) + Val(Strsql) Else SumReturnAmt = Val(SumReturnAmt) + Val(Val(Strsql) * -1)
                 End If
                 PrintName(4) = Strsql
                 .Rows.Count += 1
@@ -203,12 +203,12 @@ Partial Public Class FrmDriverPayment
             End While
             k = k + 1
             PrintName(0) = "Tot.Items: "
-            PrintName(1) = CrAmt
+            PrintName(1) = ItemCount
             PrintName(2) = "       Tot.Pcs. "
-            PrintName(3) = Val(ApCnt)
+            PrintName(3) = Val(TotalPcs)
             PrintName(4) = " Total:"
             ' PrintName needs six slots because index 5 holds the net total.
-            PrintName(5) = Format(SumTotalAmt - SumNewAmt, "0.00")
+            PrintName(5) = Format(SumTotalAmt - SumReturnAmt, "0.00")
             .Rows.Count += 1
             .Item(.Rows.Count - 1, 1) = PrintName(0) & PrintName(1)
             .Item(.Rows.Count - 1, 2) = PrintName(3)
@@ -223,13 +223,13 @@ Partial Public Class FrmDriverPayment
             .SetCellStyle(.Rows.Count - 1, 5, cs2)
             ' The Sales and Return breakdown rows appear only when at least one line amount was
             ' negative.
-            If Val(SumNewAmt) > 0 Then
+            If Val(SumReturnAmt) > 0 Then
                 .Rows.Count += 1
                 .Item(.Rows.Count - 1, 1) = "Sales"
                 .Item(.Rows.Count - 1, 5) = SumTotalAmt
                 .Rows.Count += 1
                 .Item(.Rows.Count - 1, 1) = "Return"
-                .Item(.Rows.Count - 1, 5) = SumNewAmt
+                .Item(.Rows.Count - 1, 5) = SumReturnAmt
 
             End If
             ' Cash sums collection rows flagged 'C', with issues added and receipts subtracted.
