@@ -17,11 +17,11 @@ Partial Public Class FrmOutStandingMulty
         DataView.Refresh()
 
         MsfReport.Visible = False
-        Dim Prhas As New SqlClient.SqlConnection
-        Prhas.ConnectionString = TranStr
-        Prhas.Open()
-        Dim Prhades As SqlClient.SqlDataAdapter
-        Dim Prhads As DataSet
+        Dim Cn As New SqlClient.SqlConnection
+        Cn.ConnectionString = TranStr
+        Cn.Open()
+        Dim Da As SqlClient.SqlDataAdapter
+        Dim Ds As DataSet
         Dim StrQ As String
         ' Soft-deleted rows are left out, and isnull keeps rows with a null de flag. RDate stays
         ' raw for ordering, while style 103 gives dd/mm/yyyy display text.
@@ -61,12 +61,12 @@ Partial Public Class FrmOutStandingMulty
 
         StrQ = StrQ & " order by Rdate,RecIssNo "
         ' Both parameters are added even when the query does not use them.
-        Prhades = New SqlClient.SqlDataAdapter(StrQ, Prhas)
-        Prhades.SelectCommand.Parameters.AddWithValue("@ProName", TxtProName.Text)
-        Prhades.SelectCommand.Parameters.AddWithValue("@NodeId", Trim(CboNode.Text))
-        Prhads = New DataSet
-        Prhades.Fill(Prhads, "SKSuperOutView" & Node_Id)
-        Prhas.Dispose()
+        Da = New SqlClient.SqlDataAdapter(StrQ, Cn)
+        Da.SelectCommand.Parameters.AddWithValue("@ProName", TxtProName.Text)
+        Da.SelectCommand.Parameters.AddWithValue("@NodeId", Trim(CboNode.Text))
+        Ds = New DataSet
+        Da.Fill(Ds, "SKSuperOutView" & Node_Id)
+        Cn.Dispose()
         With DataView.ColumnHeadersDefaultCellStyle
             .Alignment = DataGridViewContentAlignment.TopLeft
             .Font = New Font(DataView.ColumnHeadersDefaultCellStyle.Font.FontFamily, _
@@ -82,7 +82,7 @@ Partial Public Class FrmOutStandingMulty
             .DataSource = Nothing
             .RowsDefaultCellStyle.BackColor = Color.PowderBlue
             .AlternatingRowsDefaultCellStyle.BackColor = Color.Beige
-            .DataSource = Prhads.Tables("SKSuperOutView" & Node_Id)
+            .DataSource = Ds.Tables("SKSuperOutView" & Node_Id)
             .Refresh()
             ' These indexes follow the select list order. Changing the query columns shifts every
             ' width.

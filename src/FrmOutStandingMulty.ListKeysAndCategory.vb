@@ -192,16 +192,16 @@ Partial Public Class FrmOutStandingMulty
                 MsgBox("You are not Authorised")
                 Exit Sub
             End If
-            Dim W1 As SqlClient.SqlDataReader
+            Dim DR As SqlClient.SqlDataReader
             ' This looks up the selected receipt row (reciss='R') by all of its key columns. A
             ' match with bckup='Y' blocks the delete; with no match the delete goes ahead.
-            W1 = SKDATA("select * from Collection C where refno=" & Val(DataView.Item("RefNo", DataView.CurrentRow.Index).Value) & " and RecIssNo=" & Val(DataView.Item("RecIssNo", DataView.CurrentRow.Index).Value) & " and Branch=" & Val(DataView.Item("Branch", DataView.CurrentRow.Index).Value) & " and reciss='R' and YearControl='" & Replace(Trim(DataView.Item("YearControl", DataView.CurrentRow.Index).Value), "'", "''") & "' and RDate='" & Format(DataView.Item("RDate", DataView.CurrentRow.Index).Value, "dd/MMM/yyyy") & "' and cashcountercode='" & Replace(Trim(DataView.Item("CashCounterCode", DataView.CurrentRow.Index).Value), "'", "''") & "' and node_id='" & Replace(Trim(DataView.Item("Node_Id", DataView.CurrentRow.Index).Value), "'", "''") & "' and isnull(bckup,'')='Y'", TranCon)
-            If W1.Read = True Then
-                W1.Close()
+            DR = SKDATA("select * from Collection C where refno=" & Val(DataView.Item("RefNo", DataView.CurrentRow.Index).Value) & " and RecIssNo=" & Val(DataView.Item("RecIssNo", DataView.CurrentRow.Index).Value) & " and Branch=" & Val(DataView.Item("Branch", DataView.CurrentRow.Index).Value) & " and reciss='R' and YearControl='" & Replace(Trim(DataView.Item("YearControl", DataView.CurrentRow.Index).Value), "'", "''") & "' and RDate='" & Format(DataView.Item("RDate", DataView.CurrentRow.Index).Value, "dd/MMM/yyyy") & "' and cashcountercode='" & Replace(Trim(DataView.Item("CashCounterCode", DataView.CurrentRow.Index).Value), "'", "''") & "' and node_id='" & Replace(Trim(DataView.Item("Node_Id", DataView.CurrentRow.Index).Value), "'", "''") & "' and isnull(bckup,'')='Y'", TranCon)
+            If DR.Read = True Then
+                DR.Close()
                 MsgBox("Not Allow Delete")
                 Exit Sub
             End If
-            W1.Close()
+            DR.Close()
             If MsgBox("Confirm Delete", vbYesNo, "R.Anand") = vbYes Then
                 Dim Updtn As Boolean = False
                 Dim ReasonSt As String = InputBox("Delete Reason", "R.Anand")

@@ -73,10 +73,10 @@ Partial Public Class FrmOutStandingMulty
         PrintLine(1, lStr)
         lStr = "------------------------------------------------------------------"
         PrintLine(1, lStr)
-        Dim dRec As Double
-        Dim dPay As Double
-        dRec = 0
-        dPay = 0
+        Dim TotalPayment As Double
+        Dim TotalReceipt As Double
+        TotalPayment = 0
+        TotalReceipt = 0
 
         With Msf
             ' Row 0 is the grid header and is skipped.
@@ -105,7 +105,7 @@ Partial Public Class FrmOutStandingMulty
                     Else
                         mhead(2) = LSet(UCase(Trim(Mid(Trim(.Item(i, 7)), 1, 2))), 24)
                     End If
-                    dRec = dRec + Val(Trim(.Item(i, 3)))
+                    TotalPayment = TotalPayment + Val(Trim(.Item(i, 3)))
                     mhead(3) = RSet("", 1)
                     ' The amount is printed as the grid text, while the totals are formatted as
                     ' 0.00.
@@ -116,7 +116,7 @@ Partial Public Class FrmOutStandingMulty
             Next i
         End With
         ' The total block is left out when the column 3 sum is zero.
-        If Val(dRec) <> 0 Then
+        If Val(TotalPayment) <> 0 Then
             lStr = "------------------------------------------------------------------"
             PrintLine(1, lStr)
 
@@ -124,7 +124,7 @@ Partial Public Class FrmOutStandingMulty
             mhead(1) = LSet("", 11)
             mhead(2) = RSet("", 24)
             mhead(3) = RSet("", 1)
-            mhead(4) = RSet(Format(Val(dRec), "0.00"), 16)
+            mhead(4) = RSet(Format(Val(TotalPayment), "0.00"), 16)
             lStr = mhead(0) + mhead(1) + mhead(2) + mhead(3) + mhead(4)
             PrintLine(1, lStr)
 
@@ -153,7 +153,7 @@ Partial Public Class FrmOutStandingMulty
                     Else
                         mhead(2) = LSet(UCase(Trim(Mid(Trim(.Item(i, 7)), 1, 2))), 24)
                     End If
-                    dPay = dPay + Val(Trim(.Item(i, 4)))
+                    TotalReceipt = TotalReceipt + Val(Trim(.Item(i, 4)))
                     mhead(3) = RSet("", 1)
                     mhead(4) = RSet(Trim(.Item(i, 4)), 16)
                     lStr = mhead(0) + mhead(1) + mhead(2) + mhead(3) + mhead(4)
@@ -161,14 +161,14 @@ Partial Public Class FrmOutStandingMulty
                 End If
             Next i
         End With
-        If Val(dPay) <> 0 Then
+        If Val(TotalReceipt) <> 0 Then
             lStr = "------------------------------------------------------------------"
             PrintLine(1, lStr)
             mhead(0) = LSet("Total Receipts", 14)
             mhead(1) = LSet("", 11)
             mhead(2) = RSet("", 24)
             mhead(3) = RSet("", 1)
-            mhead(4) = RSet(Format(Val(dPay), "0.00"), 16)
+            mhead(4) = RSet(Format(Val(TotalReceipt), "0.00"), 16)
             lStr = mhead(0) + mhead(1) + mhead(2) + mhead(3) + mhead(4)
             PrintLine(1, lStr)
             lStr = "------------------------------------------------------------------"
@@ -176,12 +176,12 @@ Partial Public Class FrmOutStandingMulty
         End If
         ' The balance is the column 4 sum minus the column 3 sum. For example, 1000 - 1500 prints
         ' -500.00. A zero balance is not printed.
-        If Val(dRec) - Val(dPay) <> 0 Then
+        If Val(TotalPayment) - Val(TotalReceipt) <> 0 Then
             mhead(0) = LSet("Balance", 14)
             mhead(1) = LSet("", 11)
             mhead(2) = RSet("", 24)
             mhead(3) = RSet("", 1)
-            mhead(4) = RSet(Format((Val(dPay) - Val(dRec)), "0.00"), 16)
+            mhead(4) = RSet(Format((Val(TotalReceipt) - Val(TotalPayment)), "0.00"), 16)
             lStr = mhead(0) + mhead(1) + mhead(2) + mhead(3) + mhead(4)
             PrintLine(1, lStr)
             lStr = "------------------------------------------------------------------"

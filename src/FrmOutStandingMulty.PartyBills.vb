@@ -45,20 +45,20 @@ Partial Public Class FrmOutStandingMulty
                 ' Hidden column keeping the bill number for each row.
                 .Cols(7).Width = 0
 
-                Dim ii As String = ""
+                Dim BillNo As String = ""
                 Dim billdate As Date
                 While RsBills.Read
                     ' A new grid row starts only when the bill number changes (trimmed,
                     ' case-insensitive), so all rows of one bill must arrive together; the
                     ' BillDate, BillNo, RDate ordering in the query ensures that.
-                    If UCase(Trim(ii)) <> UCase(Trim(RsBills!billno & "")) Then
+                    If UCase(Trim(BillNo)) <> UCase(Trim(RsBills!billno & "")) Then
                         ' Days counts from the first RDate of the bill, not later rows, and goes
                         ' negative if the transaction date is earlier.
                         billdate = Format(RsBills!Rdate, "dd/MMM/yyyy")
                         .Rows.Count = .Rows.Count + 1
                         .Row = .Rows.Count - 1
                         billdate = Format(RsBills!Rdate, "dd/MMM/yyyy")
-                        ii = RsBills!billno & ""
+                        BillNo = RsBills!billno & ""
                         .Item(.Row, 0) = Format(RsBills!RDate, "dd/MMM/yyyy")
                         .Item(.Row, 7) = RsBills!BillNo & ""
                         .Item(.Row, 1) = RsBills!RecIssNo & ""
@@ -88,36 +88,36 @@ Partial Public Class FrmOutStandingMulty
 
             Dim LsName As ListView = LstName
             LsName.Items.Clear() : LsName.Clear()
-            Dim LsName1 As SqlDataReader
-            LsName1 = SKDATA("select * from Customer where cuscode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
+            Dim RsName As SqlDataReader
+            RsName = SKDATA("select * from Customer where cuscode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
             R = 0
-            While LsName1.Read = True
+            While RsName.Read = True
                 ' The view is cleared on every customer row, so only the last matching row stays
                 ' shown, with the name as its single column header.
                 LsName.Clear()
-                LsName.Columns.Add(CStr(IIf(LsName1!cusname & "" = "", "", LsName1!cusname)), 500, HorizontalAlignment.Left)
+                LsName.Columns.Add(CStr(IIf(RsName!cusname & "" = "", "", RsName!cusname)), 500, HorizontalAlignment.Left)
                 Dim tem As String = ""
-                tem = IIf(LsName1!sof & "" = "", "", LsName1!sof)
+                tem = IIf(RsName!sof & "" = "", "", RsName!sof)
                 If Trim(tem) <> "" Then
                     LsName.Items.Add(Trim(tem))
                 End If
-                tem = "" : tem = IIf(LsName1!cof & "" = "", "", LsName1!cof)
+                tem = "" : tem = IIf(RsName!cof & "" = "", "", RsName!cof)
                 If Trim(tem) <> "" Then LsName.Items.Add(Trim(tem))
-                tem = "" : tem = IIf(LsName1!doorno & "" = "", "", LsName1!doorno)
+                tem = "" : tem = IIf(RsName!doorno & "" = "", "", RsName!doorno)
                 If Trim(tem) <> "" Then LsName.Items.Add(Trim(tem))
-                tem = "" : tem = IIf(LsName1!add1 & "" = "", "", LsName1!add1)
+                tem = "" : tem = IIf(RsName!add1 & "" = "", "", RsName!add1)
                 If Trim(tem) <> "" Then LsName.Items.Add(Trim(tem))
-                tem = "" : tem = IIf(LsName1!add2 & "" = "", "", LsName1!add2)
+                tem = "" : tem = IIf(RsName!add2 & "" = "", "", RsName!add2)
                 If Trim(tem) <> "" Then LsName.Items.Add(Trim(tem))
-                tem = "" : tem = IIf(LsName1!add3 & "" = "", "", LsName1!add3)
+                tem = "" : tem = IIf(RsName!add3 & "" = "", "", RsName!add3)
                 If Trim(tem) <> "" Then LsName.Items.Add(Trim(tem))
-                tem = "" : tem = IIf(LsName1!area & "" = "", "", LsName1!area)
+                tem = "" : tem = IIf(RsName!area & "" = "", "", RsName!area)
                 If Trim(tem) <> "" Then LsName.Items.Add(Trim(tem))
-                tem = "" : tem = IIf(LsName1!city & "" = "", "", LsName1!city) & "   " & IIf(LsName1!pincode & "" = "", "", LsName1!pincode)
+                tem = "" : tem = IIf(RsName!city & "" = "", "", RsName!city) & "   " & IIf(RsName!pincode & "" = "", "", RsName!pincode)
                 If Trim(tem) <> "" Then LsName.Items.Add(Trim(tem))
-                tem = "" : tem = IIf(LsName1!phone & "" = "", "", LsName1!phone)
+                tem = "" : tem = IIf(RsName!phone & "" = "", "", RsName!phone)
                 If Trim(tem) <> "" Then LsName.Items.Add(Trim(tem))
-                tem = "" : tem = IIf(LsName1!cell & "" = "", "", LsName1!cell)
+                tem = "" : tem = IIf(RsName!cell & "" = "", "", RsName!cell)
                 If Trim(tem) <> "" Then LsName.Items.Add(Trim(tem))
 
                 R = R + 1
@@ -125,22 +125,22 @@ Partial Public Class FrmOutStandingMulty
             ' R counts Customer rows; zero means the code has no customer even though bills may
             ' already be listed.
             If R = 0 Then MsgBox("Party Name Invalid")
-            LsName1.Close()
+            RsName.Close()
             LsName = Nothing
             CboColl.Text = CboColl.Items.Item(0)
             CboColl.Focus()
         ElseIf e.KeyCode = Keys.F1 Then
-            Dim aa As String = ""
-            If ChkRetdStaff.Checked = False Then aa = " and isnull(Retd,'')<>'Y' "
+            Dim StrRetd As String = ""
+            If ChkRetdStaff.Checked = False Then StrRetd = " and isnull(Retd,'')<>'Y' "
             ' For these company codes the category choice is ignored.
             If UCase(Trim(compcode)) = "ANNAI" Or UCase(Trim(compcode)) = "ANNA0" Or UCase(Trim(compcode)) = "HOANN" _
                 Or UCase(Trim(compcode)) = "KOVIL" Then
-                CmbParty = FillComboBox1(CmbParty, "select CusName Name,CusCode Code from Customer where isnull(de,'')<>'Y' and CUSCODE IN(SELECT CUSCODE FROM OPERATOR WHERE ISNULL(DE,'')<>'Y' " & aa & " ) Order by CusName", MainCon, "", 1)
+                CmbParty = FillComboBox1(CmbParty, "select CusName Name,CusCode Code from Customer where isnull(de,'')<>'Y' and CUSCODE IN(SELECT CUSCODE FROM OPERATOR WHERE ISNULL(DE,'')<>'Y' " & StrRetd & " ) Order by CusName", MainCon, "", 1)
             ElseIf Trim(CboCategory.Text) = "" Or Trim(CboCategory.Text) = "ALL" Then
-                CmbParty = FillComboBox1(CmbParty, "select CusName Name,CusCode Code from Customer where isnull(de,'')<>'Y'  and CUSCODE IN(SELECT CUSCODE FROM OPERATOR WHERE ISNULL(DE,'')<>'Y' " & aa & ") Order by CusName", MainCon, "", 1)
+                CmbParty = FillComboBox1(CmbParty, "select CusName Name,CusCode Code from Customer where isnull(de,'')<>'Y'  and CUSCODE IN(SELECT CUSCODE FROM OPERATOR WHERE ISNULL(DE,'')<>'Y' " & StrRetd & ") Order by CusName", MainCon, "", 1)
             Else
                 ' Quotes are doubled so a category containing an apostrophe stays one SQL literal.
-                CmbParty = FillComboBox1(CmbParty, "select CusName Name,CusCode Code from Customer where isnull(de,'')<>'Y'  and CUSCODE IN(SELECT CUSCODE FROM OPERATOR WHERE ISNULL(DE,'')<>'Y' " & aa & ") and category='" & Replace(Trim(CboCategory.Text), "'", "''") & "' Order by CusName", MainCon, "", 1)
+                CmbParty = FillComboBox1(CmbParty, "select CusName Name,CusCode Code from Customer where isnull(de,'')<>'Y'  and CUSCODE IN(SELECT CUSCODE FROM OPERATOR WHERE ISNULL(DE,'')<>'Y' " & StrRetd & ") and category='" & Replace(Trim(CboCategory.Text), "'", "''") & "' Order by CusName", MainCon, "", 1)
             End If
         End If
     End Sub

@@ -13,11 +13,11 @@ Partial Public Class FrmOutStandingMulty
         Dim i As Integer
         Dim RefNo As Double
         Dim RecIssNo As Long
-        Dim price As Double, vat As Double
-        Dim view As Integer, counter As Integer
+        Dim price As Double, DiscountCode As Double
+        Dim TransFlag As Integer, counter As Integer
         Dim voucher As String
         Dim YearControl As String
-        Dim DISAcCode As Double
+        Dim CreditCode As Double
         Dim IRS As New ADODB.Recordset
         Dim cresponse As String
         Dim response As String
@@ -55,32 +55,32 @@ Partial Public Class FrmOutStandingMulty
             cmdBConview = New SqlCommand("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
             Dim REFMES As Integer
 lp:
-            view = 0
+            TransFlag = 0
             Dim Lstaddview As ListView = LstAdd
             REFMES = 0
             Dim drbacc As SqlDataReader
             drbacc = SKDATA("select * from paramcontrol where paramcode='CREDITCODE'", MainCon)
             If drbacc.Read Then
                 If drbacc!paramlong IsNot DBNull.Value Then
-                    DISAcCode = drbacc!ParamLong
+                    CreditCode = drbacc!ParamLong
                 End If
             End If
             drbacc.Close()
-            If Val(DISAcCode) = 0 Then
+            If Val(CreditCode) = 0 Then
                 MsgBox("Please Fill ParamControl Set CREDIT Account Code", MsgBoxStyle.OkOnly)
                 TxtBal.Focus()
                 Exit Sub
             End If
-            vat = 0
+            DiscountCode = 0
 
             drbacc = SKDATA("select * from paramcontrol where paramcode='DISCOUNTCODE'", MainCon)
             If drbacc.Read Then
                 If drbacc!paramlong IsNot DBNull.Value Then
-                    vat = drbacc!ParamLong
+                    DiscountCode = drbacc!ParamLong
                 End If
             End If
             drbacc.Close()
-            If Val(vat) = 0 Then
+            If Val(DiscountCode) = 0 Then
                 MsgBox("Please Fill ParamControl Set DISCOUNTCODE Account Code", MsgBoxStyle.OkOnly)
                 TxtBal.Focus()
                 Exit Sub
@@ -120,7 +120,7 @@ lp:
             TRANS = TranCon.BeginTransaction()
 
             ADOMainCon.BeginTrans()
-            view = 1
+            TransFlag = 1
             If MainCon.State <> ConnectionState.Closed Then
                 MainCon.Close()
             End If
@@ -311,7 +311,7 @@ lp:
 
                 StrColumn = "CusCode,"
                 If CHKCUSTOMER.Checked = True Then
-                    StrInsert = DISAcCode
+                    StrInsert = CreditCode
                 Else
                     StrInsert = Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1)))
                 End If
@@ -425,7 +425,7 @@ lp:
                 If Trim(CboColl.Text) = "PETTYCASH" Then
                     StrColumn = "CusCode,"
                     If CHKCUSTOMER.Checked = True Then
-                        StrInsert = DISAcCode
+                        StrInsert = CreditCode
                     Else
                         StrInsert = Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1)))
                     End If
@@ -550,7 +550,7 @@ lp:
 
                 If Val(TxtDiscount.Text) <> 0 Then
                     StrColumn = "CusCode,"
-                    StrInsert = vat
+                    StrInsert = DiscountCode
                     StrColumn = StrColumn + "RDate,"
                     StrInsert = StrInsert & ",'" & Format(Me.DtpTranDate.Value, "dd/MMM/yyyy") & "',"
 
@@ -662,7 +662,7 @@ lp:
             StrInsert = Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
             StrColumn = StrColumn + "AgainstCusCode,"
             If CHKCUSTOMER.Checked = True Then
-                StrInsert = StrInsert & DISAcCode & ","
+                StrInsert = StrInsert & CreditCode & ","
             Else
                 StrInsert = StrInsert & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
             End If
@@ -767,7 +767,7 @@ L1:
             If Trim(Err.Description) <> "" Then
                 If MsgBox(Err.Description & "Are You Continue", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                     Err.Description = ""
-                    If view = 1 Then
+                    If TransFlag = 1 Then
                         TRANS.Rollback()
                         ADOMainCon.RollbackTrans()
                     End If
@@ -775,7 +775,7 @@ L1:
                     Resume lp
                 Else
                     Err.Description = ""
-                    If view = 1 Then
+                    If TransFlag = 1 Then
                         TRANS.Rollback()
                         ADOMainCon.RollbackTrans()
                     End If
