@@ -30,7 +30,7 @@ Partial Public Class FrmIncentive
                 Dim Fmsg As String = ""
                 ' Answering No leaves the panel hidden but does not clear FindResult.
                 If MsgBox("Confirm Branch UpDate", MsgBoxStyle.YesNo, "J.Doe") = MsgBoxResult.Yes Then
-                    Dim Pusher As Boolean = False
+                    Dim Changed As Boolean = False
                     ' The old branch is recorded in DelReason, e.g. "Branch Change : 5". The
                     ' commission update runs only if the collection update succeeds. Both match
                     ' the same key (refno, RecIssNo, old Branch, YearControl, RDate, cash counter,
@@ -65,11 +65,11 @@ Partial Public Class FrmIncentive
                                     " and cashcountercode='" & Replace(Trim(MsfReport.Item(MsfReport.Row, "CashCounterCode")), "'", "''") & "'" & _
                                     " and node_id='" & Replace(Trim(MsfReport.Item(MsfReport.Row, "Node_Id")), "'", "''") & "' " _
                                     , TranCon) Then
-                            ' Pusher becomes True only when both statements report success.
-                            Pusher = True
+                            ' Changed becomes True only when both statements report success.
+                            Changed = True
                         End If
                     End If
-                    If Pusher = True Then
+                    If Changed = True Then
                         MsgBox("UpDate Success", MsgBoxStyle.OkOnly)
                         ' The summary is re-run so the grid shows the row under its new branch.
                         cmdSummary_Click(cmdSummary, SKClick)

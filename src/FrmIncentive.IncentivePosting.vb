@@ -68,7 +68,7 @@ Partial Public Class FrmIncentive
 ' Answering Yes to the error prompt rolls back and jumps here. Parameter codes, the BControl wait
 ' and all inserts then run again from the start.
 TransactionHere:
-                        Dim I1 As Integer = 0
+                        Dim TransFlag As Integer = 0
                         Dim DupAns As Integer = 0
                         Dim RSC As SqlClient.SqlDataReader
                         Dim CrCode As Double
@@ -81,14 +81,14 @@ TransactionHere:
                         RSC = SKDATA("select * from paramcontrol where paramcode='DISCOUNTCODE'", MainCon)
                         If RSC.Read Then If Not RSC!paramlong Is DBNull.Value Then discode = RSC!ParamLong
                         If Val(discode) = 0 Then MsgBox("Please Fill ParamControl Set DISCOUNTCODE Account Code") : TxtBal.Focus() : Exit Sub
-                        Dim BCont As Double
+                        Dim RefNo As Double
                         ' Polls BControl until a row without Lok='Y' is found. That flag is set by
                         ' another posting in progress. After 1000 misses the user is asked on
                         ' every further pass, and declining leaves before any transaction begins.
                         While True
                             RSC = SKDATA("Select * from BControl where isnull(Lok,'')<>'Y'", TranCon)
                             If RSC.Read Then
-                                If Not RSC!RefNo Is DBNull.Value Then BCont = RSC!RefNo
+                                If Not RSC!RefNo Is DBNull.Value Then RefNo = RSC!RefNo
                                 YearControl = IIf((RSC!YearControl & "") = "", "", RSC!YearControl)
                                 If RSC.IsClosed = False Then RSC.Close()
                                 Exit While
@@ -111,9 +111,9 @@ TransactionHere:
                         ' stay in step.
                         TRANS = TranCon.BeginTransaction
                         ADOMainCon.BeginTrans()
-                        ' I1 set to 1 marks that both transactions are open. An error raised
+                        ' TransFlag set to 1 marks that both transactions are open. An error raised
                         ' before this point reaches Lineerr with nothing to roll back.
-                        I1 = 1
+                        TransFlag = 1
                         ' MainCon is closed if already open so that Open below does not fail.
                         ' BControl is read inside the transaction, which holds its row until the
                         ' commit.
@@ -122,14 +122,14 @@ TransactionHere:
                         MainCon.Open()
                         CmdBCont.ExecuteNonQuery()
                         MainForm.RSS = CmdBCont.ExecuteReader
-                        Dim Cts As Long = 1
-                        BCont = 0
+                        Dim RecIssNo As Long = 1
+                        RefNo = 0
                         YearControl = ""
                         If MainForm.RSS.Read Then
                             ' The reference number actually used is read again here as RefNo+1.
-                            ' The read in the wait loop only confirms the lock is free. BCont was
+                            ' The read in the wait loop only confirms the lock is free. RefNo was
                             ' reset to 0 above, so a missing row or null RefNo gives 0.
-                            If Not MainForm.RSS!RefNo Is DBNull.Value Then BCont = MainForm.RSS!RefNo + 1
+                            If Not MainForm.RSS!RefNo Is DBNull.Value Then RefNo = MainForm.RSS!RefNo + 1
                             YearControl = IIf((MainForm.RSS!YearControl & "") = "", "", MainForm.RSS!YearControl)
                         End If
                         If MainForm.RSS.IsClosed = False Then MainForm.RSS.Close()
@@ -141,7 +141,7 @@ TransactionHere:
                         ' The next issue number is the stored OutStandIssueNo plus one, for
                         ' example 41 gives 42. It stays 1 when no row comes back or the value is
                         ' null.
-                        If rs.BOF = False Then If Not rs("OutStandIssueNo").Value Is DBNull.Value Then Cts = rs("OutStandIssueNo").Value + 1
+                        If rs.BOF = False Then If Not rs("OutStandIssueNo").Value Is DBNull.Value Then RecIssNo = rs("OutStandIssueNo").Value + 1
                         If Not rs.State Then rs.Close()
                         MainForm.StrSqlT = New SqlClient.SqlCommand("select * from StaffCommission where 1=2", TranCon)
                         MainForm.StrSqlT.Transaction = TRANS
@@ -150,20 +150,20 @@ TransactionHere:
                         ' number is not advanced.
                         If EntMode = 2 Then
 
-                            Cts = EReceiptNo
-                            MainForm.StrSqlT.CommandText = "Update Bcontrol set RefNo=" & BCont
+                            RecIssNo = EReceiptNo
+                            MainForm.StrSqlT.CommandText = "Update Bcontrol set RefNo=" & RefNo
                             MainForm.StrSqlT.ExecuteNonQuery()
                             MainForm.StrSqlT.CommandText = "Update StaffCommission set Transfered='',de='Y',DESTAFF=" & Val(UserCode) & ",dedated='" & Now.ToString("dd/MMM/yyyy") & "',DEtime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where RecIssNo=" & Val(EReceiptNo) & " and RefNo=" & Val(ERefNo) & " and YearControl =" & Trim(EYearNo) & " and Rdate='" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & "'"
                             MainForm.StrSqlT.ExecuteNonQuery()
                         Else
                             ' Lok='Y' makes other clients wait in the loop above. It is cleared
                             ' again near the end, inside the same transaction.
-                            MainForm.StrSqlT.CommandText = "Update Bcontrol set Lok='Y',RefNo=" & BCont
+                            MainForm.StrSqlT.CommandText = "Update Bcontrol set Lok='Y',RefNo=" & RefNo
                             MainForm.StrSqlT.ExecuteNonQuery()
                             If UCase(Trim(compcode)) = "GIRIS" Or UCase(Trim(compcode)) = "YERCD" Or UCase(Trim(compcode)) = "HEADS" Then
-                                ADOMainCon.Execute("Update Cashcounter set OutStandIssueNo=" & Cts & "  where cashcountercode='" & Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)) & "'")
+                                ADOMainCon.Execute("Update Cashcounter set OutStandIssueNo=" & RecIssNo & "  where cashcountercode='" & Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)) & "'")
                             Else
-                                ADOMainCon.Execute("Update Cashcounter set OutStandIssueNo=" & Cts)
+                                ADOMainCon.Execute("Update Cashcounter set OutStandIssueNo=" & RecIssNo)
                             End If
                         End If
                         ' Earlier auto-posted rows in the date range are soft-deleted before
@@ -207,17 +207,17 @@ TransactionHere:
                                     StrColumn = StrColumn & "DueDate,"
                                     StrInsert = StrInsert & "'" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "',"
                                     StrColumn = StrColumn & "BillNo,"
-                                    ' Example: counter code "C1", Cts 42, YearControl "24" and
+                                    ' Example: counter code "C1", RecIssNo 42, YearControl "24" and
                                     ' branch 3 build the bill number "CPC142-243".
-                                    StrInsert = StrInsert & "'CP" & Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)) & "" & Val(Cts) & "-" & YearControl & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & "',"
+                                    StrInsert = StrInsert & "'CP" & Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)) & "" & Val(RecIssNo) & "-" & YearControl & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & "',"
                                     StrColumn = StrColumn & "BType,"
                                     StrInsert = StrInsert & "'CPAY',"
                                     StrColumn = StrColumn & "Amount,"
                                     StrInsert = StrInsert & Format(Val(Trim(.Item(I, "CommAmt") & "")), "0.00") & ","
                                     StrColumn = StrColumn & "RefNo,"
-                                    StrInsert = StrInsert & BCont & ","
+                                    StrInsert = StrInsert & RefNo & ","
                                     StrColumn = StrColumn & "RecIssNo,"
-                                    StrInsert = StrInsert & Val(Cts) & ","
+                                    StrInsert = StrInsert & Val(RecIssNo) & ","
                                     StrColumn = StrColumn & "YearControl,"
                                     StrInsert = StrInsert & "'" & YearControl & "',"
                                     StrColumn = StrColumn & "Remarks,"
@@ -269,12 +269,12 @@ Lineerr:
                         If Trim(Err.Description) <> "" Then
                             If MsgBox(Err.Description & "Are You Continue", MsgBoxStyle.YesNo) = vbYes Then
                                 Err.Description = ""
-                                If I1 = 1 Then TRANS.Rollback() : ADOMainCon.RollbackTrans()
+                                If TransFlag = 1 Then TRANS.Rollback() : ADOMainCon.RollbackTrans()
                                 Err.Description = ""
                                 Resume TransactionHere
                             Else
                                 Err.Description = ""
-                                If I1 = 1 Then TRANS.Rollback() : ADOMainCon.RollbackTrans()
+                                If TransFlag = 1 Then TRANS.Rollback() : ADOMainCon.RollbackTrans()
                             End If
                         Else
                             TRANS.Commit() : ADOMainCon.CommitTrans()

@@ -106,13 +106,13 @@ Partial Public Class FrmIncentive
                 If MsgBox("Confirm UpDate", MsgBoxStyle.YesNo, "R.Sample") = MsgBoxResult.Yes Then
                     Dim Changed As Boolean = False
                     Dim ChangeRemark As String, Flag As String
-                    Dim ReDear As String
-                    ReDear = MsgBox("PB [YES]   JEWEL [NO]   EXIT [CANCEL]", vbQuestion + vbOKCancel + vbAbortRetryIgnore, "R.Sample")
+                    Dim Answer As String
+                    Answer = MsgBox("PB [YES]   JEWEL [NO]   EXIT [CANCEL]", vbQuestion + vbOKCancel + vbAbortRetryIgnore, "R.Sample")
                     ' Yes stores Flag "PB" and No stores an empty Flag. Any other answer leaves
                     ' without updating.
-                    If ReDear = vbYes Then
+                    If Answer = vbYes Then
                         Flag = "PB"
-                    ElseIf ReDear = vbNo Then
+                    ElseIf Answer = vbNo Then
                         Flag = ""
                     Else
                         Exit Sub

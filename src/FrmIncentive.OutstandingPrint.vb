@@ -19,8 +19,8 @@ Partial Public Class FrmIncentive
         ' that one opens.
         FileOpen(1, SKCurDir & "\OutStandPrint.txt", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
         Dim MyStr As String
-        Dim Tstr As Double
-        Dim Tval As Double
+        Dim TotalPayment As Double
+        Dim TotalReceipt As Double
 
         MyStr = COM
         ' The escape sequences go to the printer as raw text. A 10-character name gives 24 - 10/2
@@ -109,8 +109,8 @@ Partial Public Class FrmIncentive
         PrintLine(1, MyStr)
         MyStr = "------------------------------------------------------------------"
         PrintLine(1, MyStr)
-        Tstr = 0.0
-        Tval = 0.0
+        TotalPayment = 0.0
+        TotalReceipt = 0.0
         With Msf
             ' Row 0 is the grid header. Payments are listed in this pass and receipts in the next,
             ' so each group has its own total.
@@ -142,7 +142,7 @@ Partial Public Class FrmIncentive
                         Pt(2) = LSet(UCase(Trim(Mid(Trim(.Item(k, 7)), 1, 2))), 24)
 
                     End If
-                    Tstr = Tstr + Val(Trim(.Item(k, 3)))
+                    TotalPayment = TotalPayment + Val(Trim(.Item(k, 3)))
                     Pt(3) = RSet("", 1)
                     Pt(4) = RSet(Trim(.Item(k, 3)), 16)
                     MyStr = Pt(0) & Pt(1) & Pt(2) & Pt(3) & Pt(4)
@@ -151,14 +151,14 @@ Partial Public Class FrmIncentive
             Next
             ' The total is printed only when the sum is non-zero. Rows that cancel out give no
             ' total line.
-            If Val(Tstr) <> 0 Then
+            If Val(TotalPayment) <> 0 Then
                 MyStr = "------------------------------------------------------------------"
                 PrintLine(1, MyStr)
                 Pt(0) = LSet("Total Payment", 14)
                 Pt(1) = LSet("", 11)
                 Pt(2) = RSet("", 24)
                 Pt(3) = RSet("", 1)
-                Pt(4) = RSet(Format(Val(Tstr), "0.00"), 16)
+                Pt(4) = RSet(Format(Val(TotalPayment), "0.00"), 16)
                 MyStr = Pt(0) & Pt(1) & Pt(2) & Pt(3) & Pt(4)
                 PrintLine(1, MyStr)
                 MyStr = "------------------------------------------------------------------"
@@ -189,21 +189,21 @@ Partial Public Class FrmIncentive
                         Pt(2) = LSet(UCase(Trim(Mid(Trim(.Item(k, 7)), 1, 2))), 24)
 
                     End If
-                    Tval = Tval + Val(Trim(.Item(k, 4)))
+                    TotalReceipt = TotalReceipt + Val(Trim(.Item(k, 4)))
                     Pt(3) = RSet("", 1)
                     Pt(4) = RSet(Trim(.Item(k, 4)), 16)
                     MyStr = Pt(0) & Pt(1) & Pt(2) & Pt(3) & Pt(4)
                     PrintLine(1, MyStr)
                 End If
             Next
-            If Val(Tval) <> 0 Then
+            If Val(TotalReceipt) <> 0 Then
                 MyStr = "------------------------------------------------------------------"
                 PrintLine(1, MyStr)
                 Pt(0) = LSet("Total Receipts", 14)
                 Pt(1) = LSet("", 11)
                 Pt(2) = RSet("", 24)
                 Pt(3) = RSet("", 1)
-                Pt(4) = RSet(Format(Val(Tval), "0.00"), 16)
+                Pt(4) = RSet(Format(Val(TotalReceipt), "0.00"), 16)
                 MyStr = Pt(0) & Pt(1) & Pt(2) & Pt(3) & Pt(4)
                 PrintLine(1, MyStr)
                 MyStr = "------------------------------------------------------------------"
@@ -213,12 +213,12 @@ Partial Public Class FrmIncentive
         End With
         ' The balance is printed as receipts minus payments. For payments 1500 and receipts 2000
         ' it shows 500.00.
-        If Val(Tstr) - Val(Tval) <> 0 Then
+        If Val(TotalPayment) - Val(TotalReceipt) <> 0 Then
             Pt(0) = LSet("Balance", 14)
             Pt(1) = LSet("", 11)
             Pt(2) = RSet("", 24)
             Pt(3) = RSet("", 1)
-            Pt(4) = RSet(Format(Val(Tval) - Val(Tstr), "0.00"), 16)
+            Pt(4) = RSet(Format(Val(TotalReceipt) - Val(TotalPayment), "0.00"), 16)
             MyStr = Pt(0) & Pt(1) & Pt(2) & Pt(3) & Pt(4)
             PrintLine(1, MyStr)
             MyStr = "------------------------------------------------------------------"

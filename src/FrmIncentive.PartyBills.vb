@@ -7,7 +7,7 @@ Partial Public Class FrmIncentive
 
     Private Sub CmbParty_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CmbParty.KeyDown
         Dim BILL As String
-        Dim RIP As Date
+        Dim FirstDate As Date
         If e.KeyCode = Keys.Enter Then
             ' The staff code is the number after the backtick in the combo text. No backtick or no
             ' number gives 0, which is rejected here.
@@ -45,12 +45,12 @@ Partial Public Class FrmIncentive
                     ' case-insensitively. Rows of one bill that were not adjacent would split into
                     ' several grid rows.
                     If UCase(Trim(BILL)) <> UCase(Trim(DR("billno") & "")) Then
-                        RIP = Format(DR("Rdate"), "dd/MMM/yyyy")
+                        FirstDate = Format(DR("Rdate"), "dd/MMM/yyyy")
                         .Rows.Count = .Rows.Count + 1
                         .Row = .Rows.Count - 1
-                        ' RIP keeps the first, and so earliest, RDate of the bill. Days is counted
+                        ' FirstDate keeps the first, and so earliest, RDate of the bill. Days is counted
                         ' from it to DtpTranDate, e.g. 01/Mar to 31/Mar gives 30.
-                        RIP = Format(DR("Rdate"), "dd/MMM/yyyy")
+                        FirstDate = Format(DR("Rdate"), "dd/MMM/yyyy")
                         BILL = DR("billno") & ""
                         .Item(.Row, 0) = Format(DR("RDate"), "dd/MMM/yyyy")
                         .Item(.Row, 7) = DR("BillNo") & ""
@@ -67,7 +67,7 @@ Partial Public Class FrmIncentive
                     ' 300.00. It is recomputed on every row, so it is complete after the bill's
                     ' last row.
                     .Item(.Row, 5) = Format(Val(.Item(.Row, 4)) - Val(.Item(.Row, 3)), "0.00")
-                    .Item(.Row, 2) = DateDiff(DateInterval.Day, RIP, DtpTranDate.Value)
+                    .Item(.Row, 2) = DateDiff(DateInterval.Day, FirstDate, DtpTranDate.Value)
                 End While
                 TxtTotBal.Text = Format(Val(TxtTotCr.Text) - Val(TxtTotDr.Text), "0.00")
                 DR.Close()

@@ -10,7 +10,7 @@ Partial Public Class FrmIncentive
             CmbParty.Focus()
             Exit Sub
         End If
-        Dim dtystem As Date
+        Dim FirstDate As Date
         TxtTotCr.Text = ""
         TxtTotDr.Text = ""
         TxtTotBal.Text = ""
@@ -41,13 +41,13 @@ Partial Public Class FrmIncentive
                 ' surrounding spaces. Later rows of the same bill add into the current row.
                 If UCase(Trim(Bno)) = UCase(Trim(Rs!billno & "")) Then
                 Else
-                    dtystem = Format(Rs!Rdate, "dd/MMM/yyyy")
+                    FirstDate = Format(Rs!Rdate, "dd/MMM/yyyy")
                     .Rows.Count = .Rows.Count + 1
                     .Row = .Rows.Count - 1
                     ' The first row of each bill sets this date, so Days counts from the bill's
                     ' earliest entry. The date round-trips through text, so it relies on the
                     ' current culture reading the "dd/MMM/yyyy" form.
-                    dtystem = Format(Rs!Rdate, "dd/MMM/yyyy")
+                    FirstDate = Format(Rs!Rdate, "dd/MMM/yyyy")
                     Bno = Rs!billno & ""
                     .Item(.Row, 0) = Format(Rs!RDate, "dd/MMM/yyyy")
                     .Item(.Row, 7) = Rs!BillNo & ""
@@ -64,9 +64,9 @@ Partial Public Class FrmIncentive
                 ' Balance is receipt minus payment, e.g. receipts 500 and payments 200 give
                 ' 300.00.
                 .Item(.Row, 5) = Format((Val(.Item(.Row, 4)) - Val(.Item(.Row, 3))), "0.00")
-                ' This is recomputed on every row of a bill, but stays the same because dtystem
+                ' This is recomputed on every row of a bill, but stays the same because FirstDate
                 ' changes only when a new bill starts.
-                .Item(.Row, 2) = DateDiff(DateInterval.Day, dtystem, DtpTranDate.Value)
+                .Item(.Row, 2) = DateDiff(DateInterval.Day, FirstDate, DtpTranDate.Value)
             Loop
         End With
         Dim Lststr As String

@@ -31,7 +31,7 @@ Partial Public Class FrmIncentive
 
     Private Sub SAVE()
         Dim wbyes As String
-        Dim RSTAX As New ADODB.Recordset
+        Dim RsCounter As New ADODB.Recordset
         Dim CNT As Integer
         ' Combo text holds the display name, a backtick, then the numeric code, for example
         ' "Name`105" gives 105. A zero code is refused.
@@ -73,7 +73,7 @@ Partial Public Class FrmIncentive
             Dim StrBSql As New SqlClient.SqlCommand("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
 L0:
             Dim StaffLedCode As Double
-            Dim RRBSC As SqlDataReader
+            Dim RsParam As SqlDataReader
             ' CNT stays 0 until both transactions are open, which tells L1 whether there is
             ' anything to roll back.
             CNT = 0
@@ -81,10 +81,10 @@ L0:
             tryTime = 0
             ' The CREDITCODE ledger becomes AgainstCusCode when the customer box is ticked. A
             ' missing or zero value stops the save before any lock or transaction.
-            RRBSC = SKDATA("select * from paramcontrol where paramcode='CREDITCODE'", MainCon)
-            If RRBSC.Read Then
-                If Not IsDBNull(RRBSC.Item("paramlong")) Then
-                    StaffLedCode = RRBSC.Item("ParamLong")
+            RsParam = SKDATA("select * from paramcontrol where paramcode='CREDITCODE'", MainCon)
+            If RsParam.Read Then
+                If Not IsDBNull(RsParam.Item("paramlong")) Then
+                    StaffLedCode = RsParam.Item("ParamLong")
                 End If
             End If
             If Val(StaffLedCode) = 0 Then
@@ -94,10 +94,10 @@ L0:
             End If
             Dim DISCODE As Double = 0
             ' A missing or zero DISCOUNTCODE also stops the save before any lock is taken.
-            RRBSC = SKDATA("select * from paramcontrol where paramcode='DISCOUNTCODE'", MainCon)
-            If RRBSC.Read Then
-                If Not IsDBNull(RRBSC.Item("paramlong")) Then
-                    DISCODE = RRBSC.Item("ParamLong")
+            RsParam = SKDATA("select * from paramcontrol where paramcode='DISCOUNTCODE'", MainCon)
+            If RsParam.Read Then
+                If Not IsDBNull(RsParam.Item("paramlong")) Then
+                    DISCODE = RsParam.Item("ParamLong")
                 End If
             End If
             If Val(DISCODE) = 0 Then
@@ -176,19 +176,19 @@ NextTry:
             ' is the highest number across all counters plus one, and every counter is then set to
             ' it. For example, counters at 17 and 22 give 23 and both become 23.
             If UCase(Trim(compcode)) = "GIRIS" Or UCase(Trim(compcode)) = "YERCD" Or UCase(Trim(compcode)) = "HEADS" Then
-                RSTAX = CashCounterCommand("Select * from CashCounter where cashcountercode=?", Trim(Mid(Me.CboCashCounter.Text, InStr(Trim(Me.CboCashCounter.Text), "`") + 1))).Execute()
+                RsCounter = CashCounterCommand("Select * from CashCounter where cashcountercode=?", Trim(Mid(Me.CboCashCounter.Text, InStr(Trim(Me.CboCashCounter.Text), "`") + 1))).Execute()
             Else
-                RSTAX = SKDATAADODB("Select max(OutStandIssueNo) OutStandIssueNo,max(OutStandReceiptNo) OutStandReceiptNo from CashCounter ", ADOMainCon)
+                RsCounter = SKDATAADODB("Select max(OutStandIssueNo) OutStandIssueNo,max(OutStandReceiptNo) OutStandReceiptNo from CashCounter ", ADOMainCon)
             End If
 
-            If RSTAX.BOF = False Then
-                If Not RSTAX.Fields.Item("OutStandIssueNo").Value Is System.DBNull.Value Then
-                    RecIssNo = RSTAX.Fields.Item("OutStandIssueNo").Value + 1
+            If RsCounter.BOF = False Then
+                If Not RsCounter.Fields.Item("OutStandIssueNo").Value Is System.DBNull.Value Then
+                    RecIssNo = RsCounter.Fields.Item("OutStandIssueNo").Value + 1
 
 
                 End If
             End If
-            If Not RSTAX.State Then RSTAX.Close()
+            If Not RsCounter.State Then RsCounter.Close()
             ' This command is bound to TRANS and reused for every statement below. The parameters
             ' added later are used only by the insert.
             MainForm.StrSqlT = New SqlClient.SqlCommand("select * from StaffCommission where 1=2", TranCon)

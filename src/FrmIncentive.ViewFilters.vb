@@ -16,55 +16,55 @@ Partial Public Class FrmIncentive
             With LstName
                 .Items.Clear()
                 .Clear()
-                Dim SqlCommand As SqlDataReader
+                Dim RsName As SqlDataReader
                 ' The combo text carries the code after a backtick, e.g. "RAVI`125" gives 125.
                 ' Text with no backtick gives Val of the whole text, normally 0.
-                SqlCommand = SKDATA("select * from Customer where cuscode=" & Val(Trim(Mid(CmbParty1.Text, InStr(Trim(CmbParty1.Text), "`") + 1))) & "", MainCon)
+                RsName = SKDATA("select * from Customer where cuscode=" & Val(Trim(Mid(CmbParty1.Text, InStr(Trim(CmbParty1.Text), "`") + 1))) & "", MainCon)
                 R = 0
                 ' Clear() also drops columns, so only the last row read stays on screen. R counts
                 ' the rows read.
-                While SqlCommand.Read
+                While RsName.Read
                     .Clear()
                     ' The name becomes the only column header, 500 wide. The detail lines below
                     ' are added as items under it.
-                    .Columns.Add(IIf(SqlCommand.Item("cusname") & "" = "", "", SqlCommand.Item("cusname")), 500, HorizontalAlignment.Left)
-                    Dim uname As String = ""
+                    .Columns.Add(IIf(RsName.Item("cusname") & "" = "", "", RsName.Item("cusname")), 500, HorizontalAlignment.Left)
+                    Dim szAddress As String = ""
                     ' Appending "" turns a DBNull field into "", so null and blank fields are both
                     ' skipped rather than added as empty lines.
-                    uname = IIf(SqlCommand.Item("sof") & "" = "", "", SqlCommand.Item("sof"))
-                    If Not Trim(uname) = "" Then .Items.Add(Trim(uname))
-                    uname = ""
-                    uname = IIf(SqlCommand.Item("cof") & "" = "", "", SqlCommand.Item("cof"))
-                    If Not Trim(uname) = "" Then .Items.Add(Trim(uname))
-                    uname = ""
-                    uname = IIf(SqlCommand.Item("doorno") & "" = "", "", SqlCommand.Item("doorno"))
-                    If Not Trim(uname) = "" Then .Items.Add(Trim(uname))
-                    uname = ""
-                    uname = IIf(SqlCommand.Item("add1") & "" = "", "", SqlCommand.Item("add1"))
-                    If Not Trim(uname) = "" Then .Items.Add(Trim(uname))
-                    uname = ""
-                    uname = IIf(SqlCommand.Item("add2") & "" = "", "", SqlCommand.Item("add2"))
-                    If Not Trim(uname) = "" Then .Items.Add(Trim(uname))
-                    uname = ""
-                    uname = IIf(SqlCommand.Item("add3") & "" = "", "", SqlCommand.Item("add3"))
-                    If Not Trim(uname) = "" Then .Items.Add(Trim(uname))
-                    uname = ""
-                    uname = IIf(SqlCommand.Item("area") & "" = "", "", SqlCommand.Item("area"))
-                    If Not Trim(uname) = "" Then .Items.Add(Trim(uname))
-                    uname = ""
+                    szAddress = IIf(RsName.Item("sof") & "" = "", "", RsName.Item("sof"))
+                    If Not Trim(szAddress) = "" Then .Items.Add(Trim(szAddress))
+                    szAddress = ""
+                    szAddress = IIf(RsName.Item("cof") & "" = "", "", RsName.Item("cof"))
+                    If Not Trim(szAddress) = "" Then .Items.Add(Trim(szAddress))
+                    szAddress = ""
+                    szAddress = IIf(RsName.Item("doorno") & "" = "", "", RsName.Item("doorno"))
+                    If Not Trim(szAddress) = "" Then .Items.Add(Trim(szAddress))
+                    szAddress = ""
+                    szAddress = IIf(RsName.Item("add1") & "" = "", "", RsName.Item("add1"))
+                    If Not Trim(szAddress) = "" Then .Items.Add(Trim(szAddress))
+                    szAddress = ""
+                    szAddress = IIf(RsName.Item("add2") & "" = "", "", RsName.Item("add2"))
+                    If Not Trim(szAddress) = "" Then .Items.Add(Trim(szAddress))
+                    szAddress = ""
+                    szAddress = IIf(RsName.Item("add3") & "" = "", "", RsName.Item("add3"))
+                    If Not Trim(szAddress) = "" Then .Items.Add(Trim(szAddress))
+                    szAddress = ""
+                    szAddress = IIf(RsName.Item("area") & "" = "", "", RsName.Item("area"))
+                    If Not Trim(szAddress) = "" Then .Items.Add(Trim(szAddress))
+                    szAddress = ""
                     ' City and pincode share one line, three spaces apart. Trim keeps the line
                     ' when only one of them is set and drops it when both are empty.
-                    uname = IIf(SqlCommand.Item("city") & "" = "", "", SqlCommand.Item("city")) & "   " & IIf(SqlCommand.Item("pincode") & "" = "", "", SqlCommand.Item("pincode"))
-                    If Not Trim(uname) = "" Then .Items.Add(Trim(uname))
-                    uname = ""
-                    uname = IIf(SqlCommand.Item("phone") & "" = "", "", SqlCommand.Item("phone"))
-                    If Not Trim(uname) = "" Then .Items.Add(Trim(uname))
-                    uname = ""
-                    uname = IIf(SqlCommand.Item("cell") & "" = "", "", SqlCommand.Item("cell"))
-                    If Not Trim(uname) = "" Then .Items.Add(Trim(uname))
+                    szAddress = IIf(RsName.Item("city") & "" = "", "", RsName.Item("city")) & "   " & IIf(RsName.Item("pincode") & "" = "", "", RsName.Item("pincode"))
+                    If Not Trim(szAddress) = "" Then .Items.Add(Trim(szAddress))
+                    szAddress = ""
+                    szAddress = IIf(RsName.Item("phone") & "" = "", "", RsName.Item("phone"))
+                    If Not Trim(szAddress) = "" Then .Items.Add(Trim(szAddress))
+                    szAddress = ""
+                    szAddress = IIf(RsName.Item("cell") & "" = "", "", RsName.Item("cell"))
+                    If Not Trim(szAddress) = "" Then .Items.Add(Trim(szAddress))
                     R = R + 1
                 End While
-                SqlCommand.Close()
+                RsName.Close()
             End With
             ' A hidden MsfReport reruns the view; a visible one reruns the summary. Every Enter
             ' handler here makes the same choice, so keep them in step.
@@ -237,45 +237,45 @@ Partial Public Class FrmIncentive
         With LstName
             .Items.Clear()
             .Clear()
-            Dim SqlCommand As SqlDataReader
-            SqlCommand = SKDATA("select * from Customer where cuscode=" & Val(Trim(Mid(CmbParty1.Text, InStr(Trim(CmbParty1.Text), "`") + 1))) & "", MainCon)
+            Dim RsName As SqlDataReader
+            RsName = SKDATA("select * from Customer where cuscode=" & Val(Trim(Mid(CmbParty1.Text, InStr(Trim(CmbParty1.Text), "`") + 1))) & "", MainCon)
             R = 0
-            While SqlCommand.Read
+            While RsName.Read
                 .Clear()
-                .Columns.Add(IIf(SqlCommand.Item("cusname") & "" = "", "", SqlCommand.Item("cusname")), 500, HorizontalAlignment.Left)
-                Dim uname As String = ""
-                uname = IIf(SqlCommand.Item("sof") & "" = "", "", SqlCommand.Item("sof"))
-                If Not Trim(uname) = "" Then .Items.Add(Trim(uname))
-                uname = ""
-                uname = IIf(SqlCommand.Item("cof") & "" = "", "", SqlCommand.Item("cof"))
-                If Not Trim(uname) = "" Then .Items.Add(Trim(uname))
-                uname = ""
-                uname = IIf(SqlCommand.Item("doorno") & "" = "", "", SqlCommand.Item("doorno"))
-                If Not Trim(uname) = "" Then .Items.Add(Trim(uname))
-                uname = ""
-                uname = IIf(SqlCommand.Item("add1") & "" = "", "", SqlCommand.Item("add1"))
-                If Not Trim(uname) = "" Then .Items.Add(Trim(uname))
-                uname = ""
-                uname = IIf(SqlCommand.Item("add2") & "" = "", "", SqlCommand.Item("add2"))
-                If Not Trim(uname) = "" Then .Items.Add(Trim(uname))
-                uname = ""
-                uname = IIf(SqlCommand.Item("add3") & "" = "", "", SqlCommand.Item("add3"))
-                If Not Trim(uname) = "" Then .Items.Add(Trim(uname))
-                uname = ""
-                uname = IIf(SqlCommand.Item("area") & "" = "", "", SqlCommand.Item("area"))
-                If Not Trim(uname) = "" Then .Items.Add(Trim(uname))
-                uname = ""
-                uname = IIf(SqlCommand.Item("city") & "" = "", "", SqlCommand.Item("city")) & "   " & IIf(SqlCommand.Item("pincode") & "" = "", "", SqlCommand.Item("pincode"))
-                If Not Trim(uname) = "" Then .Items.Add(Trim(uname))
-                uname = ""
-                uname = IIf(SqlCommand.Item("phone") & "" = "", "", SqlCommand.Item("phone"))
-                If Not Trim(uname) = "" Then .Items.Add(Trim(uname))
-                uname = ""
-                uname = IIf(SqlCommand.Item("cell") & "" = "", "", SqlCommand.Item("cell"))
-                If Not Trim(uname) = "" Then .Items.Add(Trim(uname))
+                .Columns.Add(IIf(RsName.Item("cusname") & "" = "", "", RsName.Item("cusname")), 500, HorizontalAlignment.Left)
+                Dim szAddress As String = ""
+                szAddress = IIf(RsName.Item("sof") & "" = "", "", RsName.Item("sof"))
+                If Not Trim(szAddress) = "" Then .Items.Add(Trim(szAddress))
+                szAddress = ""
+                szAddress = IIf(RsName.Item("cof") & "" = "", "", RsName.Item("cof"))
+                If Not Trim(szAddress) = "" Then .Items.Add(Trim(szAddress))
+                szAddress = ""
+                szAddress = IIf(RsName.Item("doorno") & "" = "", "", RsName.Item("doorno"))
+                If Not Trim(szAddress) = "" Then .Items.Add(Trim(szAddress))
+                szAddress = ""
+                szAddress = IIf(RsName.Item("add1") & "" = "", "", RsName.Item("add1"))
+                If Not Trim(szAddress) = "" Then .Items.Add(Trim(szAddress))
+                szAddress = ""
+                szAddress = IIf(RsName.Item("add2") & "" = "", "", RsName.Item("add2"))
+                If Not Trim(szAddress) = "" Then .Items.Add(Trim(szAddress))
+                szAddress = ""
+                szAddress = IIf(RsName.Item("add3") & "" = "", "", RsName.Item("add3"))
+                If Not Trim(szAddress) = "" Then .Items.Add(Trim(szAddress))
+                szAddress = ""
+                szAddress = IIf(RsName.Item("area") & "" = "", "", RsName.Item("area"))
+                If Not Trim(szAddress) = "" Then .Items.Add(Trim(szAddress))
+                szAddress = ""
+                szAddress = IIf(RsName.Item("city") & "" = "", "", RsName.Item("city")) & "   " & IIf(RsName.Item("pincode") & "" = "", "", RsName.Item("pincode"))
+                If Not Trim(szAddress) = "" Then .Items.Add(Trim(szAddress))
+                szAddress = ""
+                szAddress = IIf(RsName.Item("phone") & "" = "", "", RsName.Item("phone"))
+                If Not Trim(szAddress) = "" Then .Items.Add(Trim(szAddress))
+                szAddress = ""
+                szAddress = IIf(RsName.Item("cell") & "" = "", "", RsName.Item("cell"))
+                If Not Trim(szAddress) = "" Then .Items.Add(Trim(szAddress))
                 R = R + 1
             End While
-            SqlCommand.Close()
+            RsName.Close()
         End With
         If Not MsfReport.Visible Then
             CmdView_Click(CmdView, SKClick)
