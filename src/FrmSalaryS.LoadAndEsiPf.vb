@@ -94,7 +94,7 @@ Partial Public Class FrmSalaryS
         End If
     End Sub
 
-    Private Sub CmdEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdESIPF.Click
+    Private Sub CmdESIPF_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdESIPF.Click
         StrType = "ESIPF" : MsfReport.Visible = True : MsfReport1.Visible = False : Msf.Visible = False
         StrPType = "ESIPF"
         Dim AdvCon As SqlClient.SqlConnection

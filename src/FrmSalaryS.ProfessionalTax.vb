@@ -184,16 +184,16 @@ Partial Public Class FrmSalaryS
 
                 Dim RsEmp As SqlDataReader
                 RsEmp = conset.SKDATA(SqlStr, conset.BackCon)
-                Dim TmpDep As Double
+                Dim PrevOperCode As Double
                 Dim SNo As Integer = 0
-                TmpDep = 0.99999
+                PrevOperCode = 0.99999
                 SNo = 0
                 R = 0
                 Do While RsEmp.Read
                     ' A new grid row begins whenever Oper_Code differs from the previous record's.
                     ' Starting at 0.99999 makes the first record begin a row unless its code
                     ' equals that value.
-                    If Val(TmpDep) <> Val(RsEmp.Item("oper_Code") & "") Then
+                    If Val(PrevOperCode) <> Val(RsEmp.Item("oper_Code") & "") Then
                         SNo = SNo + 1
                         .Rows.Count = .Rows.Count + 1
                         .Row = .Rows.Count - 1
@@ -205,7 +205,7 @@ Partial Public Class FrmSalaryS
                         .Item(.Row, 5) = Trim(RsEmp.Item("EmpID") & "")
                         .Item(.Row, 6) = Trim(RsEmp.Item("UANNumber") & "")
                         .Item(.Row, 7) = Trim(RsEmp.Item("ESINo") & "")
-                        TmpDep = Val(RsEmp.Item("oper_Code") & "")
+                        PrevOperCode = Val(RsEmp.Item("oper_Code") & "")
                     End If
 
                     For I = 8 To .Cols.Count - 3

@@ -143,9 +143,9 @@ Partial Public Class FrmSalaryS
             End If
             .Refresh()
 
-            Dim GrayStyle As C1.Win.C1FlexGrid.CellStyle = Nothing
-            GrayStyle = .Styles.Add("Yellow")
-            GrayStyle.BackColor = System.Drawing.Color.Yellow
+            Dim YellowStyle As C1.Win.C1FlexGrid.CellStyle = Nothing
+            YellowStyle = .Styles.Add("Yellow")
+            YellowStyle.BackColor = System.Drawing.Color.Yellow
             ' Row 0 is the header. Totals are shaded across every column, and only staff rows get
             ' a serial in column 0. The serial is the grid row number, so totals use up numbers:
             ' with three staff in the first branch, its total is row 4 and the next branch starts
@@ -155,7 +155,7 @@ Partial Public Class FrmSalaryS
                 ' as a staff row.
                 If Val(.Item(iRow, "Sno") & "") = 1 Then
                     For iCol = 0 To .Cols.Count - 1
-                        .SetCellStyle(iRow, iCol, GrayStyle)
+                        .SetCellStyle(iRow, iCol, YellowStyle)
                     Next
                 Else
                     .Item(iRow, 0) = iRow

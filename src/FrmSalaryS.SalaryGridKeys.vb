@@ -360,12 +360,12 @@ Partial Public Class FrmSalaryS
       ' The breakdown below relies on the FINAL grid's column layout.
       If StrType = "FINAL" Then
         With Me.Msf
-          Dim FineAmt, BasicSalDefault, HRABasic, Basic, DAo, DA, BasicO As Double
-          Dim TmpDouble, HRA, BataAmt As Double
+          Dim FineAmt, DayRate, HRABasic, Basic, DAo, DA, BasicO As Double
+          Dim LeaveRate, HRA, BataAmt As Double
           Dim DA1, TotalDA, TotalBasic, TotalHRA, TotalPF, TotalESI As Double
           Dim TmpBasic, TmpDA, TmpHRA, TotalSalary As Double
-          TmpDouble = 0 : BasicSalDefault = 0 : FineAmt = 0
-          TmpDouble = 0 : BasicSalDefault = 0 : FineAmt = 0
+          LeaveRate = 0 : DayRate = 0 : FineAmt = 0
+          LeaveRate = 0 : DayRate = 0 : FineAmt = 0
           HRABasic = 0 : Basic = 0 : BasicO = 0 : DAo = 0 : DA = 0 : DA1 = 0 : HRA = 0 : BataAmt = 0 : TotalESI = 0
           TotalSalary = 0 : TotalBasic = 0 : TotalHRA = 0 : TotalDA = 0 : TmpBasic = 0 : TmpDA = 0 : TmpHRA = 0 : TotalPF = 0
 
@@ -377,19 +377,19 @@ Partial Public Class FrmSalaryS
           If Trim(UCase(conset.compcode)) = "SRR74" Or Trim(UCase(conset.compcode)) = "SRR09" Or Trim(UCase(conset.compcode)) = "SRR99" Or Trim(UCase(conset.compcode)) = "SRR13" Or Trim(UCase(conset.compcode)) = "SRR14" Or Trim(UCase(conset.compcode)) = "SRR18" Or Trim(UCase(conset.compcode)) = "SRR15" Or Trim(UCase(conset.compcode)) = "SRR16" Or Trim(UCase(conset.compcode)) = "SRR17" Or Trim(UCase(conset.compcode)) = "SRR19" Or Trim(UCase(conset.compcode)) = "SRR20" Then
             ' For the listed company codes, both rates are the plain per-day basic, rounded to a
             ' whole number. Example: 9000 over 30 days gives 300.
-            TmpDouble = Format((Val(.Item(.Row, 6) & "") / Val(TotalDays)), "0")
-            BasicSalDefault = Format((Val(.Item(.Row, 6) & "") / Val(TotalDays)), "0")
+            LeaveRate = Format((Val(.Item(.Row, 6) & "") / Val(TotalDays)), "0")
+            DayRate = Format((Val(.Item(.Row, 6) & "") / Val(TotalDays)), "0")
           Else
             If Val(.Item(.Row, 6) & "") > 0 And Val(.Item(.Row, 6) & "") < 5000 Then
               ' Under 5000, the leave rate is the per-day basic plus 50%. Example: 4500/30 = 150,
               ' so the rate is 225 and the plain rate stays 150. A basic of 0 or less sets neither
               ' rate, so both stay 0.
-              TmpDouble = Format(Val((Val(.Item(.Row, 6) & "") / Val(TotalDays))) + Val((Val(.Item(.Row, 6) & "") / Val(TotalDays))) * 0.5, "0")
-              BasicSalDefault = Format((Val(.Item(.Row, 6) & "") / Val(TotalDays)), "0")
+              LeaveRate = Format(Val((Val(.Item(.Row, 6) & "") / Val(TotalDays))) + Val((Val(.Item(.Row, 6) & "") / Val(TotalDays))) * 0.5, "0")
+              DayRate = Format((Val(.Item(.Row, 6) & "") / Val(TotalDays)), "0")
             ElseIf Val(.Item(.Row, 6) & "") > 0 And Val(.Item(.Row, 6) & "") >= 5000 Then
               ' At 5000 or more, the increase is 30%. Example: 6000/30 = 200, giving 260.
-              TmpDouble = Format(Val((Val(.Item(.Row, 6) & "") / Val(TotalDays))) + Val((Val(.Item(.Row, 6) & "") / Val(TotalDays))) * 0.3, "0")
-              BasicSalDefault = Format((Val(.Item(.Row, 6) & "") / Val(TotalDays)), "0")
+              LeaveRate = Format(Val((Val(.Item(.Row, 6) & "") / Val(TotalDays))) + Val((Val(.Item(.Row, 6) & "") / Val(TotalDays))) * 0.3, "0")
+              DayRate = Format((Val(.Item(.Row, 6) & "") / Val(TotalDays)), "0")
             End If
           End If
 
@@ -406,7 +406,7 @@ Partial Public Class FrmSalaryS
           ' This line overrides the one above. Zero or positive adjustments go to column 10 at the
           ' raised rate; negative ones go to column 11 at the plain per-day rate. Example: +2 days
           ' at 225 gives 450 in column 14, and -2 days at 150 gives -300.
-          If Val(AdjtBank) >= 0 Then .Item(.Row, 10) = Val(AdjtBank) : .Item(.Row, 13) = Val(TmpDouble) : .Item(.Row, 14) = Val(TmpDouble) * Val(AdjtBank) Else .Item(.Row, 11) = Val(AdjtBank) : .Item(.Row, 13) = Val(BasicSalDefault) : .Item(.Row, 14) = Val(BasicSalDefault) * Val(AdjtBank)
+          If Val(AdjtBank) >= 0 Then .Item(.Row, 10) = Val(AdjtBank) : .Item(.Row, 13) = Val(LeaveRate) : .Item(.Row, 14) = Val(LeaveRate) * Val(AdjtBank) Else .Item(.Row, 11) = Val(AdjtBank) : .Item(.Row, 13) = Val(DayRate) : .Item(.Row, 14) = Val(DayRate) * Val(AdjtBank)
 
           Dim DataRs As SqlDataReader
           ' Fine receipts count as positive and issues as negative for the To date's month. Each
@@ -489,22 +489,22 @@ Partial Public Class FrmSalaryS
             BasicO = 0
             DAo = 0
             DA = 0
-          ElseIf Val(.Item(.Row, 26) & "") * 0.6 < Val(BasicSalDefault) Then
-            BasicO = Val(BasicSalDefault)
-            Basic = Val(BasicSalDefault)
+          ElseIf Val(.Item(.Row, 26) & "") * 0.6 < Val(DayRate) Then
+            BasicO = Val(DayRate)
+            Basic = Val(DayRate)
             DAo = Format(Val(Val(HRABasic) - Val(BasicO)) * 0.6, "0")
             DA = Format(Val(HRABasic) - Val((Val(BasicO) + Val(DAo))), "0")
             If DAo < 0 Then DAo = 0
             If DA < 0 Then DA = 0
-          ElseIf Val(.Item(.Row, 26) & "") >= Val(BasicSalDefault) And Val(Val(HRABasic) * 0.6) < Val(BasicSalDefault) Then
-            BasicO = Val(BasicSalDefault)
-            Basic = Val(BasicSalDefault)
+          ElseIf Val(.Item(.Row, 26) & "") >= Val(DayRate) And Val(Val(HRABasic) * 0.6) < Val(DayRate) Then
+            BasicO = Val(DayRate)
+            Basic = Val(DayRate)
             DAo = Format(Val(Val(HRABasic) - Val(BasicO)) * 0.6, "0")
             DA = Format(Val(HRABasic) - Val((Val(BasicO) + Val(DAo))), "0")
             If DAo < 0 Then DAo = 0
             If DA < 0 Then DA = 0
           Else
-            If Val(HRABasic) * 0.6 < Val(BasicSalDefault) Then
+            If Val(HRABasic) * 0.6 < Val(DayRate) Then
               BasicO = Val(HRABasic)
               DAo = 0
               DA = 0
@@ -619,8 +619,8 @@ Partial Public Class FrmSalaryS
 
           ' Column 57 is posted as Sal_Diff. It is filled only when column 44 is non-zero and the
           ' basic in column 50 is below the per-day rate.
-          If Basic < Val(BasicSalDefault) And Val(.Item(.Row, 44) & "") > 0 Then
-            .Item(.Row, 57) = Val(BasicSalDefault) - Basic
+          If Basic < Val(DayRate) And Val(.Item(.Row, 44) & "") > 0 Then
+            .Item(.Row, 57) = Val(DayRate) - Basic
           End If
 
           Dim Loanflag As Boolean

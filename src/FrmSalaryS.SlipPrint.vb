@@ -12,8 +12,8 @@ Partial Public Class FrmSalaryS
         Dim PPR As System.Drawing.Pen
         Dim STN As String
         Dim Ind As Integer
-        Dim ssssco As String
-        Dim LongS As String
+        Dim CompanyHeading As String
+        Dim CityLine As String
         Dim s1 As String
 
         Dim rowind As Integer
@@ -28,11 +28,11 @@ Partial Public Class FrmSalaryS
         Dim X1 As Boolean = (UCase(Trim(conset.compcode)) = "SOLRERA") Or (UCase(Trim(conset.compcode)) = "ANNA0") Or (UCase(Trim(conset.compcode)) = "KOVIL") Or (UCase(Trim(conset.compcode)) = "HOANN")
         If X1 = True Then
             ' LSet pads or cuts the heading to exactly 50 characters, and the city line to 53.
-            ssssco = LSet("MODEL TRADERS", 50)
-            LongS = LSet("EAST TOWN AND WEST TOWN", 53)
+            CompanyHeading = LSet("MODEL TRADERS", 50)
+            CityLine = LSet("EAST TOWN AND WEST TOWN", 53)
         Else
-            ssssco = LSet(conset.COM, 50)
-            LongS = LSet(conset.city, 53)
+            CompanyHeading = LSet(conset.COM, 50)
+            CityLine = LSet(conset.city, 53)
         End If
 
         PPR = New System.Drawing.Pen(Drawing.Color.Black, 1)
@@ -77,9 +77,9 @@ Partial Public Class FrmSalaryS
 
                 ROW = 0
 
-                s1 = ssssco : e.Graphics.DrawString(s1, TxtAmount1.Font, Brushes.Black, Dline + 200, ROW * 23 + rowind)
+                s1 = CompanyHeading : e.Graphics.DrawString(s1, TxtAmount1.Font, Brushes.Black, Dline + 200, ROW * 23 + rowind)
                 ROW = ROW + 1
-                s1 = LongS : e.Graphics.DrawString(s1, TxtAmount1.Font, Brushes.Black, Dline + 150, ROW * 23 + rowind)
+                s1 = CityLine : e.Graphics.DrawString(s1, TxtAmount1.Font, Brushes.Black, Dline + 150, ROW * 23 + rowind)
                 ROW = ROW + 1
 
                 s1 = "MONTH" : e.Graphics.DrawString(s1, TxtAmount.Font, Brushes.Black, Dline + 0, ROW * 23 + rowind)

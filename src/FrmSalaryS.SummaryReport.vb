@@ -20,8 +20,8 @@ Partial Public Class FrmSalaryS
         BCon.ConnectionString = MainStr
         BCon.Open()
 
-        Dim DaBranch As SqlDataAdapter
-        Dim DsBranch As DataSet
+        Dim DaSummary As SqlDataAdapter
+        Dim DsSummary As DataSet
         Dim TrmStr As String
 
         ' Every query is a union of staff rows with Sno 0 and one total row per branch with Sno 1.
@@ -92,16 +92,16 @@ Partial Public Class FrmSalaryS
             TrmStr = TrmStr & " group by Branch Order by Branch,Sno,Name "
         End If
 
-        DaBranch = New SqlDataAdapter(TrmStr, BCon)
-        DsBranch = New DataSet
+        DaSummary = New SqlDataAdapter(TrmStr, BCon)
+        DsSummary = New DataSet
         ' The same table name is used again for the grid's DataSource, so the two must stay
         ' identical.
-        DaBranch.Fill(DsBranch, "PELTETECReport" & Node_Id)
+        DaSummary.Fill(DsSummary, "PELTETECReport" & Node_Id)
 
         With MsfReport
             .Visible = True
             .DataSource = Nothing
-            .DataSource = DsBranch.Tables("PELTETECReport" & Node_Id)
+            .DataSource = DsSummary.Tables("PELTETECReport" & Node_Id)
             If StrPType = "PERFOMANCE" Then
                 ' Grid column N shows the Nth query column (Rno is 1). Column 0 holds the row
                 ' number written below. In the summary layout, for example, 20 is Sno and 18 is
