@@ -197,14 +197,14 @@ Partial Public Class FrmSalaryReports
             Dim objStream As Stream
             Using objResponse As HttpWebResponse = _HttpWebRequest.GetResponse()
                 Dim objReader As StreamReader
-                Dim sretPaperdet As String
+                Dim ResponseText As String
                 objStream = objResponse.GetResponseStream
                 Using objReader2 As New StreamReader(objStream)
                     objReader = objReader2
-                    sretPaperdet = objReader.ReadToEnd
+                    ResponseText = objReader.ReadToEnd
                     objReader.Close()
                 End Using
-                Return sretPaperdet
+                Return ResponseText
             End Using
         Catch
             Return "0"

@@ -91,30 +91,30 @@ Partial Public Class FrmSalaryReports
                 ' Salary figures come from the SalaryMaster row with the highest Rno. The branch
                 ' comes from the OperDepartMent row with no EndDate. Staff who joined after the
                 ' to-date, deleted staff and retired staff are left out.
-                Dim SSS As String = "select AttnCode,Gender,(select top 1 Branch from Branch where branchcode=(Select top 1 Branch from OperDepartMent where isnull(EndDate,'')='' and isnull(De,'')<>'Y' and Oper_Code=D.oper_Code)) BranchName,(Select top 1 Branch from OperDepartMent where isnull(EndDate,'')='' and isnull(De,'')<>'Y' and Oper_Code=D.oper_Code) BranchCode,CusCode,OperName,Oper_Code,Departmentcode,(Select top 1 Designation from Designation where isnull(de,'')<>'Y' and DesignationCode=D.DesignationCode) Designation,(Select top 1 Department from Department where isnull(de,'')<>'Y' and DepartmentCode=D.DepartmentCode) Department,(select top 1 Basic from SalaryMaster where Oper_Code=D.Oper_Code and isnull(De,'')<>'Y' order by Rno desc) Basic,(select top 1 BankAmt from SalaryMaster where Oper_Code=D.Oper_Code and isnull(De,'')<>'Y' order by Rno desc) BankAmt,(select top 1 PFDeduct from SalaryMaster where Oper_Code=D.Oper_Code and isnull(De,'')<>'Y' order by Rno desc) PFDeduct,(select top 1 ESIDeduct from SalaryMaster where Oper_Code=D.Oper_Code and isnull(De,'')<>'Y' order by Rno desc) ESIDeduct,(select top 1 CashPayment from SalaryMaster where Oper_Code=D.Oper_Code and isnull(De,'')<>'Y' order by Rno desc) CashBank,(select top 1 DA from SalaryMaster where Oper_Code=D.Oper_Code and isnull(De,'')<>'Y' order by Rno desc) DA from Operator D where  JDate<='" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(de,'')<>'Y' and isnull(Retd,'')<>'Y' "
+                Dim StrSql As String = "select AttnCode,Gender,(select top 1 Branch from Branch where branchcode=(Select top 1 Branch from OperDepartMent where isnull(EndDate,'')='' and isnull(De,'')<>'Y' and Oper_Code=D.oper_Code)) BranchName,(Select top 1 Branch from OperDepartMent where isnull(EndDate,'')='' and isnull(De,'')<>'Y' and Oper_Code=D.oper_Code) BranchCode,CusCode,OperName,Oper_Code,Departmentcode,(Select top 1 Designation from Designation where isnull(de,'')<>'Y' and DesignationCode=D.DesignationCode) Designation,(Select top 1 Department from Department where isnull(de,'')<>'Y' and DepartmentCode=D.DepartmentCode) Department,(select top 1 Basic from SalaryMaster where Oper_Code=D.Oper_Code and isnull(De,'')<>'Y' order by Rno desc) Basic,(select top 1 BankAmt from SalaryMaster where Oper_Code=D.Oper_Code and isnull(De,'')<>'Y' order by Rno desc) BankAmt,(select top 1 PFDeduct from SalaryMaster where Oper_Code=D.Oper_Code and isnull(De,'')<>'Y' order by Rno desc) PFDeduct,(select top 1 ESIDeduct from SalaryMaster where Oper_Code=D.Oper_Code and isnull(De,'')<>'Y' order by Rno desc) ESIDeduct,(select top 1 CashPayment from SalaryMaster where Oper_Code=D.Oper_Code and isnull(De,'')<>'Y' order by Rno desc) CashBank,(select top 1 DA from SalaryMaster where Oper_Code=D.Oper_Code and isnull(De,'')<>'Y' order by Rno desc) DA from Operator D where  JDate<='" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(de,'')<>'Y' and isnull(Retd,'')<>'Y' "
 
                 ' The combo text carries its code after a backtick, and Val reads it. For example,
                 ' "SALES`12" gives 12. If there is no backtick, InStr returns 0 and the whole text
                 ' is read. A code of 0 or a non-numeric text adds no filter. The branch and
                 ' department filters below work the same way.
                 If Val(Mid(Trim(cboStaff.Text), (InStr(Trim(cboStaff.Text), "`") + 1))) > 0 Then
-                    SSS = SSS + "  and isnull(D.Oper_Code,0)=" & Val(Mid(Trim(cboStaff.Text), (InStr(Trim(cboStaff.Text), "`") + 1))) & " "
+                    StrSql = StrSql + "  and isnull(D.Oper_Code,0)=" & Val(Mid(Trim(cboStaff.Text), (InStr(Trim(cboStaff.Text), "`") + 1))) & " "
                 End If
 
                 If Val(Mid(Trim(CboBranch.Text), (InStr(Trim(CboBranch.Text), "`") + 1))) > 0 Then
-                    SSS = SSS + "  and isnull(D.Oper_Code,0) in(Select Oper_Code from OperDepartMent where isnull(EndDate,'')='' and isnull(De,'')<>'Y' and branch=" & Val(Mid(Trim(CboBranch.Text), (InStr(Trim(CboBranch.Text), "`") + 1))) & ") "
+                    StrSql = StrSql + "  and isnull(D.Oper_Code,0) in(Select Oper_Code from OperDepartMent where isnull(EndDate,'')='' and isnull(De,'')<>'Y' and branch=" & Val(Mid(Trim(CboBranch.Text), (InStr(Trim(CboBranch.Text), "`") + 1))) & ") "
                 End If
 
                 If Val(Mid(Trim(CboDepartment.Text), (InStr(Trim(CboDepartment.Text), "`") + 1))) > 0 Then
-                    SSS = SSS + "  and isnull(D.DepartmentCode,0)=" & Val(Mid(Trim(CboDepartment.Text), (InStr(Trim(CboDepartment.Text), "`") + 1))) & " "
+                    StrSql = StrSql + "  and isnull(D.DepartmentCode,0)=" & Val(Mid(Trim(CboDepartment.Text), (InStr(Trim(CboDepartment.Text), "`") + 1))) & " "
                 End If
 
                 ' A department header is written whenever Department changes. Because rows are
                 ' ordered by branch first, a department that appears under two branches gets two
                 ' groups.
-                SSS = SSS + " ORDER BY branchcode,Department,opername "
+                StrSql = StrSql + " ORDER BY branchcode,Department,opername "
 
-                DR = SKDATA(SSS, MainCon)
+                DR = SKDATA(StrSql, MainCon)
                 Dim PreDepartment As String = "fgfghfhghgjkghkgh1gfgj"
                 Dim VQ As Integer = 0
                 Dim VQ1 As Integer = 0
@@ -276,19 +276,19 @@ Partial Public Class FrmSalaryReports
                         .Item(VRow, 13) = Val(.Item(VRow, 13) & "") + Val(DR("BalAmount") & "")
                     End While
 
-                    Dim DbTeamp As Double = 0
+                    Dim DayRate As Double = 0
 
                     ' The daily rate is Salary / 30, rounded to a whole number. For example, 15000
                     ' gives 500.
-                    DbTeamp = Format((Val(.Item(VRow, 7) & "") / 30), "0")
+                    DayRate = Format((Val(.Item(VRow, 7) & "") / 30), "0")
 
-                    .Item(VRow, 20) = DbTeamp
+                    .Item(VRow, 20) = DayRate
 
                     ' Leave.Ded is the daily rate times the leave days from Extra, passed through
                     ' conset.SKRoundoff with 10. For example, 500 * -2 = -1000. It is added in the
                     ' NetPay sum, so the sign of Extra decides whether pay goes down or up.
-                    If Val(DbTeamp * TotLeaveDays) <> 0 Then
-                        .Item(VRow, 10) = conset.SKRoundoff(Format(Val(DbTeamp * TotLeaveDays), "0"), 10)
+                    If Val(DayRate * TotLeaveDays) <> 0 Then
+                        .Item(VRow, 10) = conset.SKRoundoff(Format(Val(DayRate * TotLeaveDays), "0"), 10)
                     End If
 
 

@@ -101,7 +101,7 @@ Partial Public Class FrmSalaryReports
             Str.BackColor = System.Drawing.Color.White
         End If
     End Sub
-    Private Sub CmdEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdESIPF.Click
+    Private Sub CmdESIPF_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdESIPF.Click
         Dim ConReport As SqlConnection
         Dim daReport As SqlDataAdapter
         Dim dsReport As DataSet

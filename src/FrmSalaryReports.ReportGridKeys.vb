@@ -71,98 +71,98 @@ Partial Public Class FrmSalaryReports
             If UCase(Trim(compcode)) <> "SRR34" Then
                 Exit Sub
             End If
-            Dim Strcell, aa, dd, Strmyr As String
-            Strcell = "" : dd = "" : Strmyr = ""
+            Dim Strcell, SmsResult, dd, SmsText As String
+            Strcell = "" : dd = "" : SmsText = ""
             With MsfReport
                 Strcell = "MONTH : " & Format(DtpToDate.Value, "MMM/yyyy")
                 For i As Integer = 1 To .Rows.Count - 2
                     If .Item(i, "Sele") = "Y" And Len(Trim(.Item(i, "Cell") & "")) >= 10 Then
-                        Strmyr = ""
+                        SmsText = ""
                         TotalRecord = TotalRecord - 1
 
                         dd = "MONTH : "
-                        Strmyr = dd
+                        SmsText = dd
                         dd = Format(DtpToDate.Value, "MMM/yyyy")
-                        Strmyr = Strmyr & dd
+                        SmsText = SmsText & dd
 
                         dd = " EMP ID"
-                        Strmyr = Strmyr & dd
+                        SmsText = SmsText & dd
                         dd = ": " & .Item(i, "AttnCode") & ""
-                        Strmyr = Strmyr & dd
+                        SmsText = SmsText & dd
 
                         dd = " STAFF NAME"
-                        Strmyr = Strmyr & dd
+                        SmsText = SmsText & dd
                         dd = ": " & .Item(i, "StaffName") & ""
-                        Strmyr = Strmyr & dd
+                        SmsText = SmsText & dd
                         dd = " DESIGNATION"
-                        Strmyr = Strmyr & dd
+                        SmsText = SmsText & dd
                         dd = ": " & .Item(i, "DESIGNATION") & ""
-                        Strmyr = Strmyr & dd
+                        SmsText = SmsText & dd
 
                         dd = " DEPARTMENT"
-                        Strmyr = Strmyr & dd
+                        SmsText = SmsText & dd
                         dd = ": " & .Item(i, "DEPARTMENT") & ""
-                        Strmyr = Strmyr & dd
+                        SmsText = SmsText & dd
 
                         dd = " PRESENT DAYS"
-                        Strmyr = Strmyr & dd
+                        SmsText = SmsText & dd
                         dd = ": " & .Item(i, "OpeLeave") & ""
-                        Strmyr = Strmyr & dd
+                        SmsText = SmsText & dd
                         dd = " (" & Format(DtpToDate.Value, "MMM/yyyy") & ")"
-                        Strmyr = Strmyr & dd
+                        SmsText = SmsText & dd
                         dd = " MONTHLY SALARY"
-                        Strmyr = Strmyr & dd
+                        SmsText = SmsText & dd
 
                         dd = ": " & IIf(Val(.Item(i, "SALARY") & "") = 0, "", Format(Val(.Item(i, "SALARY") & ""), "0"))
-                        Strmyr = Strmyr & dd
+                        SmsText = SmsText & dd
                         dd = " LEAVE SALARY"
-                        Strmyr = Strmyr & dd
+                        SmsText = SmsText & dd
                         dd = IIf(Val(.Item(i, "LEAVE") & "") = 0, "", Format(Val(.Item(i, "LEAVE") & ""), "0.0") & " @ " & Val(.Item(i, "SALPERDAY") & ""))
-                        Strmyr = Strmyr & dd
+                        SmsText = SmsText & dd
                         dd = ": " & IIf(Val(.Item(i, "LEAVEAMT") & "") = 0, "", Format(Val(.Item(i, "LEAVEAMT") & ""), "0"))
-                        Strmyr = Strmyr & dd
+                        SmsText = SmsText & dd
                         dd = " ADVANCE"
-                        Strmyr = Strmyr & dd
+                        SmsText = SmsText & dd
                         dd = ": " & IIf(Val(.Item(i, "ADJJEWEL") & "") + Val(.Item(i, "ADJADVANCE") & "") = 0, "", "-" & Format(Val(.Item(i, "ADJJEWEL") & "") + Val(.Item(i, "ADJADVANCE") & ""), "0"))
-                        Strmyr = Strmyr & dd
+                        SmsText = SmsText & dd
                         dd = " FINE"
-                        Strmyr = Strmyr & dd
+                        SmsText = SmsText & dd
                         dd = ": " & IIf(Val(.Item(i, "Fine") & "") = 0, "", "-" & Format(Val(.Item(i, "Fine") & ""), "0"))
-                        Strmyr = Strmyr & dd
+                        SmsText = SmsText & dd
 
                         dd = " BATA"
-                        Strmyr = Strmyr & dd
+                        SmsText = SmsText & dd
                         dd = IIf(Val(.Item(i, "Incentive") & "") = 0, "", Format(Val(.Item(i, "Incentive") & ""), "0.0") & " @ 5")
-                        Strmyr = Strmyr & dd
+                        SmsText = SmsText & dd
                         dd = ": " & IIf(Val(.Item(i, "BATAAMT") & "") = 0, "", Format(Val(.Item(i, "BATAAMT") & ""), "0"))
-                        Strmyr = Strmyr & dd
+                        SmsText = SmsText & dd
 
                         If Val(.Item(i, "PF") & "") <> 0 Then
                             dd = " PF"
-                            Strmyr = Strmyr & dd
+                            SmsText = SmsText & dd
                             dd = ": " & Val(.Item(i, "PF") & "") * -1
-                            Strmyr = Strmyr & dd
+                            SmsText = SmsText & dd
                         End If
 
                         If Val(.Item(i, "AdjtBANK") & "") <> 0 Then
                             dd = " BANK.PAY"
-                            Strmyr = Strmyr & dd
+                            SmsText = SmsText & dd
                             dd = ": " & IIf(Val(.Item(i, "AdjtBANK") & "") = 0, "", Format(Val(.Item(i, "AdjtBANK") & ""), "0"))
-                            Strmyr = Strmyr & dd
+                            SmsText = SmsText & dd
                         End If
 
                         dd = " NET.PAY"
-                        Strmyr = Strmyr & dd
+                        SmsText = SmsText & dd
                         dd = ": " & IIf(Val(.Item(i, "Balance") & "") = 0, "", Format(Val(.Item(i, "Balance") & ""), "0"))
-                        Strmyr = Strmyr & dd
+                        SmsText = SmsText & dd
 
-                        If Trim(Strmyr) <> "" Then
-                            aa = Apicall("http://trsms.krispal.in/API/pushsms.aspx?username=payroll.user@mail.example&password=YOUR_SMS_PASSWORD&senderid=YOUR_SENDER_ID&mobile=" & Trim(.Item(i, "Cell") & "") & "&text=" & Uri.EscapeDataString(Strmyr) & "")
-                            If aa = "0" Then
-                                MsgBox("This Staff " & Trim(.Item(i, "StaffName") & "") & " At Line " & i & " SMS Result = " & aa)
-                            ElseIf InStr(Trim(aa), "The messages has been sent") > 0 Then
+                        If Trim(SmsText) <> "" Then
+                            SmsResult = Apicall("http://trsms.krispal.in/API/pushsms.aspx?username=payroll.user@mail.example&password=YOUR_SMS_PASSWORD&senderid=YOUR_SENDER_ID&mobile=" & Trim(.Item(i, "Cell") & "") & "&text=" & Uri.EscapeDataString(SmsText) & "")
+                            If SmsResult = "0" Then
+                                MsgBox("This Staff " & Trim(.Item(i, "StaffName") & "") & " At Line " & i & " SMS Result = " & SmsResult)
+                            ElseIf InStr(Trim(SmsResult), "The messages has been sent") > 0 Then
                             Else
-                                MsgBox("This Staff " & Trim(.Item(i, "StaffName") & "") & " At Line " & i & " SMS Result = " & aa)
+                                MsgBox("This Staff " & Trim(.Item(i, "StaffName") & "") & " At Line " & i & " SMS Result = " & SmsResult)
                             End If
                         End If
                     End If

@@ -13,13 +13,13 @@ Partial Public Class FrmSalaryReports
     End Sub
 
     Private Sub CmdView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdView.Click
-        Dim VarType As String
+        Dim Answer As String
         ' The answer codes are 6 for Yes and 7 for No. Cancel, or closing the box, falls through
         ' to the summary report.
-        VarType = MsgBox("PERFOMANCE   [YES]     ESI PF  [NO]     SUMMARY [CANCEL]", vbYesNoCancel + vbQuestion, "R.Anand")
-        If VarType = 6 Then
+        Answer = MsgBox("PERFOMANCE   [YES]     ESI PF  [NO]     SUMMARY [CANCEL]", vbYesNoCancel + vbQuestion, "R.Anand")
+        If Answer = 6 Then
             StrPType = "PERFOMANCE"
-        ElseIf VarType = 7 Then
+        ElseIf Answer = 7 Then
             StrPType = "ESIPF"
         Else
             StrPType = "SUMMARY"

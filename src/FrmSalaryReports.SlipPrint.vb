@@ -371,10 +371,10 @@ Partial Public Class FrmSalaryReports
                             ' headings.
                             LnH = ((LnCnt + 1) * 18) + TopMargin
 
-                            Dim EOtal As Double
-                            Dim DOtal As Double
-                            EOtal = 0
-                            DOtal = 0
+                            Dim EarningsTotal As Double
+                            Dim DeductionsTotal As Double
+                            EarningsTotal = 0
+                            DeductionsTotal = 0
                             LnCnt = LnCnt + 1
                             PrintStr = "Earnings"
                             RD = New System.Drawing.RectangleF(LeftMargin + 10, (LnCnt * 18) + LnC1, 275, 20)
@@ -412,7 +412,7 @@ Partial Public Class FrmSalaryReports
                             ' Each term goes through Format "0.00" and back through Val before it
                             ' is added. This keeps each total equal to the sum of the two-decimal
                             ' figures actually printed.
-                            EOtal = EOtal + Val(Format(Val(.Item(RowNo, "BasicO") & ""), "0.00"))
+                            EarningsTotal = EarningsTotal + Val(Format(Val(.Item(RowNo, "BasicO") & ""), "0.00"))
                             PrintStr = "₹ " & Format(Val(.Item(RowNo, "BasicO") & ""), "0.00")
                             RD = New System.Drawing.RectangleF(LeftMargin + 10 + 125, (LnCnt * 18) + LnC1, 145, 20)
                             e.Graphics.DrawString(PrintStr, aFont3, Brushes.Black, RD, ZR)
@@ -420,7 +420,7 @@ Partial Public Class FrmSalaryReports
                             PrintStr = "Provident Fund"
                             RD = New System.Drawing.RectangleF(LeftMargin + 15 + 275, (LnCnt * 18) + LnC1, 125, 20)
                             e.Graphics.DrawString(PrintStr, aFont3, Brushes.Black, RD, LnPoint)
-                            DOtal = DOtal + Val(Format(Val(.Item(RowNo, "PF") & ""), "0.00"))
+                            DeductionsTotal = DeductionsTotal + Val(Format(Val(.Item(RowNo, "PF") & ""), "0.00"))
                             PrintStr = "₹ " & Format(Val(.Item(RowNo, "PF") & ""), "0.00")
                             RD = New System.Drawing.RectangleF(LeftMargin + 10 + 400, (LnCnt * 18) + LnC1, 135, 20)
                             e.Graphics.DrawString(PrintStr, aFont3, Brushes.Black, RD, ZR)
@@ -430,14 +430,14 @@ Partial Public Class FrmSalaryReports
                             PrintStr = "DA"
                             RD = New System.Drawing.RectangleF(LeftMargin + 10, (LnCnt * 18) + LnC1, 125, 20)
                             e.Graphics.DrawString(PrintStr, aFont3, Brushes.Black, RD, LnPoint)
-                            EOtal = EOtal + Val(Format(Val(.Item(RowNo, "DAO") & ""), "0.00"))
+                            EarningsTotal = EarningsTotal + Val(Format(Val(.Item(RowNo, "DAO") & ""), "0.00"))
                             PrintStr = "₹ " & Format(Val(.Item(RowNo, "DAO") & ""), "0.00")
                             RD = New System.Drawing.RectangleF(LeftMargin + 10 + 125, (LnCnt * 18) + LnC1, 145, 20)
                             e.Graphics.DrawString(PrintStr, aFont3, Brushes.Black, RD, ZR)
                             PrintStr = "ESI"
                             RD = New System.Drawing.RectangleF(LeftMargin + 15 + 275, (LnCnt * 18) + LnC1, 125, 20)
                             e.Graphics.DrawString(PrintStr, aFont3, Brushes.Black, RD, LnPoint)
-                            DOtal = DOtal + Val(Format(Val(.Item(RowNo, "ESI") & ""), "0.00"))
+                            DeductionsTotal = DeductionsTotal + Val(Format(Val(.Item(RowNo, "ESI") & ""), "0.00"))
                             PrintStr = "₹ " & Format(Val(.Item(RowNo, "ESI") & ""), "0.00")
                             RD = New System.Drawing.RectangleF(LeftMargin + 10 + 400, (LnCnt * 18) + LnC1, 135, 20)
                             e.Graphics.DrawString(PrintStr, aFont3, Brushes.Black, RD, ZR)
@@ -446,14 +446,14 @@ Partial Public Class FrmSalaryReports
                             PrintStr = "HRA"
                             RD = New System.Drawing.RectangleF(LeftMargin + 10, (LnCnt * 18) + LnC1, 125, 20)
                             e.Graphics.DrawString(PrintStr, aFont3, Brushes.Black, RD, LnPoint)
-                            EOtal = EOtal + Val(Format(Val(.Item(RowNo, "HRA") & ""), "0.00"))
+                            EarningsTotal = EarningsTotal + Val(Format(Val(.Item(RowNo, "HRA") & ""), "0.00"))
                             PrintStr = "₹ " & Format(Val(.Item(RowNo, "HRA") & ""), "0.00")
                             RD = New System.Drawing.RectangleF(LeftMargin + 10 + 125, (LnCnt * 18) + LnC1, 145, 20)
                             e.Graphics.DrawString(PrintStr, aFont3, Brushes.Black, RD, ZR)
                             PrintStr = "Professional Tax"
                             RD = New System.Drawing.RectangleF(LeftMargin + 15 + 275, (LnCnt * 18) + LnC1, 125, 20)
                             e.Graphics.DrawString(PrintStr, aFont3, Brushes.Black, RD, LnPoint)
-                            DOtal = DOtal + Val(Format(Val(.Item(RowNo, "ProTax") & ""), "0.00"))
+                            DeductionsTotal = DeductionsTotal + Val(Format(Val(.Item(RowNo, "ProTax") & ""), "0.00"))
                             PrintStr = "₹ " & Format(Val(.Item(RowNo, "ProTax") & ""), "0.00")
                             RD = New System.Drawing.RectangleF(LeftMargin + 10 + 400, (LnCnt * 18) + LnC1, 135, 20)
                             e.Graphics.DrawString(PrintStr, aFont3, Brushes.Black, RD, ZR)
@@ -469,7 +469,7 @@ Partial Public Class FrmSalaryReports
                                 ' Gross Earnings (A) = Basic + DA + HRA + this positive part +
                                 ' ExSalAmt + Incentive. Example: 8000 + 2000 + 1500 + 300 + 200 +
                                 ' 0 = 12000.
-                                EOtal = EOtal + Val(Format(Val(Val(.Item(RowNo, "LEAVEAMT") & "") * -1) - Val(Trim(.Item(RowNo, "ExSalAmt") & "")), "0.00"))
+                                EarningsTotal = EarningsTotal + Val(Format(Val(Val(.Item(RowNo, "LEAVEAMT") & "") * -1) - Val(Trim(.Item(RowNo, "ExSalAmt") & "")), "0.00"))
                                 PrintStr = "₹ " & Format(Val(Val(.Item(RowNo, "LEAVEAMT") & "") * -1) - Val(Trim(.Item(RowNo, "ExSalAmt") & "")), "0.00")
                             Else
                                 PrintStr = "₹ 0.00"
@@ -480,7 +480,7 @@ Partial Public Class FrmSalaryReports
                             RD = New System.Drawing.RectangleF(LeftMargin + 15 + 275, (LnCnt * 18) + LnC1, 125, 20)
                             e.Graphics.DrawString(PrintStr, aFont3, Brushes.Black, RD, LnPoint)
                             ' Total Deductions (B) = PF + ESI + ProTax + AdjAdvance - BataAmt.
-                            DOtal = DOtal + Val(Format(Val(.Item(RowNo, "AdjAdvance") & ""), "0.00"))
+                            DeductionsTotal = DeductionsTotal + Val(Format(Val(.Item(RowNo, "AdjAdvance") & ""), "0.00"))
                             PrintStr = "₹ " & Format(Val(.Item(RowNo, "AdjAdvance") & ""), "0.00")
                             RD = New System.Drawing.RectangleF(LeftMargin + 10 + 400, (LnCnt * 18) + LnC1, 135, 20)
                             e.Graphics.DrawString(PrintStr, aFont3, Brushes.Black, RD, ZR)
@@ -492,7 +492,7 @@ Partial Public Class FrmSalaryReports
                             ' ExSalAmt appears as its own line and is also subtracted inside the
                             ' Other Allowance figure. With LEAVEAMT -500 and ExSalAmt 200, the two
                             ' lines print 300 and 200, which add back to 500.
-                            EOtal = EOtal + Val(Format(Val(.Item(RowNo, "ExSalAmt") & ""), "0.00"))
+                            EarningsTotal = EarningsTotal + Val(Format(Val(.Item(RowNo, "ExSalAmt") & ""), "0.00"))
                             PrintStr = "₹ " & Format(Val(.Item(RowNo, "ExSalAmt") & ""), "0.00")
                             RD = New System.Drawing.RectangleF(LeftMargin + 10 + 125, (LnCnt * 18) + LnC1, 145, 20)
                             e.Graphics.DrawString(PrintStr, aFont3, Brushes.Black, RD, ZR)
@@ -501,7 +501,7 @@ Partial Public Class FrmSalaryReports
                             e.Graphics.DrawString(PrintStr, aFont3, Brushes.Black, RD, LnPoint)
                             ' BataAmt is negated, so a stored -250 prints and adds as 250, while a
                             ' positive stored value lowers the total.
-                            DOtal = DOtal + Val(Format((Val(.Item(RowNo, "BataAmt") & "") * -1), "0.00"))
+                            DeductionsTotal = DeductionsTotal + Val(Format((Val(.Item(RowNo, "BataAmt") & "") * -1), "0.00"))
                             PrintStr = "₹ " & Format((Val(.Item(RowNo, "BataAmt") & "") * -1), "0.00")
                             RD = New System.Drawing.RectangleF(LeftMargin + 10 + 400, (LnCnt * 18) + LnC1, 135, 20)
                             e.Graphics.DrawString(PrintStr, aFont3, Brushes.Black, RD, ZR)
@@ -510,7 +510,7 @@ Partial Public Class FrmSalaryReports
                             PrintStr = "Incentive"
                             RD = New System.Drawing.RectangleF(LeftMargin + 10, (LnCnt * 18) + LnC1, 125, 20)
                             e.Graphics.DrawString(PrintStr, aFont3, Brushes.Black, RD, LnPoint)
-                            EOtal = EOtal + Val(Format(Val(.Item(RowNo, "Incentive") & ""), "0.00"))
+                            EarningsTotal = EarningsTotal + Val(Format(Val(.Item(RowNo, "Incentive") & ""), "0.00"))
                             PrintStr = "₹ " & Format(Val(.Item(RowNo, "Incentive") & ""), "0.00")
                             RD = New System.Drawing.RectangleF(LeftMargin + 10 + 125, (LnCnt * 18) + LnC1, 145, 20)
                             e.Graphics.DrawString(PrintStr, aFont3, Brushes.Black, RD, ZR)
@@ -519,13 +519,13 @@ Partial Public Class FrmSalaryReports
                             PrintStr = "Gross Earnings (A)"
                             RD = New System.Drawing.RectangleF(LeftMargin + 10, (LnCnt * 18) + LnC1, 125, 20)
                             e.Graphics.DrawString(PrintStr, aFont5, Brushes.Black, RD, LnPoint)
-                            PrintStr = "₹ " & Format(Val(EOtal), "0.00")
+                            PrintStr = "₹ " & Format(Val(EarningsTotal), "0.00")
                             RD = New System.Drawing.RectangleF(LeftMargin + 10 + 125, (LnCnt * 18) + LnC1, 145, 20)
                             e.Graphics.DrawString(PrintStr, aFont5, Brushes.Black, RD, ZR)
                             PrintStr = "Total Deductions (B)"
                             RD = New System.Drawing.RectangleF(LeftMargin + 15 + 275, (LnCnt * 18) + LnC1, 125, 20)
                             e.Graphics.DrawString(PrintStr, aFont5, Brushes.Black, RD, LnPoint)
-                            PrintStr = "₹ " & Format(Val(DOtal), "0.00")
+                            PrintStr = "₹ " & Format(Val(DeductionsTotal), "0.00")
                             RD = New System.Drawing.RectangleF(LeftMargin + 10 + 400, (LnCnt * 18) + LnC1, 135, 20)
                             e.Graphics.DrawString(PrintStr, aFont5, Brushes.Black, RD, ZR)
                             LnCnt = LnCnt + 1
@@ -586,14 +586,14 @@ Partial Public Class FrmSalaryReports
 
                             LnH = (LnCnt * 18) + TopMargin
 
-                            ' DOtal is reset here and reused for the breakup total: AdjAdvance -
+                            ' DeductionsTotal is reset here and reused for the breakup total: AdjAdvance -
                             ' BataAmt + Fine. LATE DEDUCTION is printed as a fixed 0.00 and is not
                             ' part of the sum.
-                            DOtal = 0
+                            DeductionsTotal = 0
                             PrintStr = "ADVANCE"
                             RD = New System.Drawing.RectangleF(LeftMargin + 10, (LnCnt * 18) + LnC1, 125, 20)
                             e.Graphics.DrawString(PrintStr, aFont3, Brushes.Black, RD, LnPoint)
-                            DOtal = DOtal + Val(Format(Val(.Item(RowNo, "AdjAdvance") & ""), "0.00"))
+                            DeductionsTotal = DeductionsTotal + Val(Format(Val(.Item(RowNo, "AdjAdvance") & ""), "0.00"))
 
                             PrintStr = "₹ " & Format(Val(.Item(RowNo, "AdjAdvance") & ""), "0.00")
                             RD = New System.Drawing.RectangleF(LeftMargin + 10 + 125, (LnCnt * 18) + LnC1, 145, 20)
@@ -611,7 +611,7 @@ Partial Public Class FrmSalaryReports
                             PrintStr = "BETTA"
                             RD = New System.Drawing.RectangleF(LeftMargin + 10, (LnCnt * 18) + LnC1, 125, 20)
                             e.Graphics.DrawString(PrintStr, aFont3, Brushes.Black, RD, LnPoint)
-                            DOtal = DOtal + Val(Format((Val(.Item(RowNo, "BataAmt") & "") * -1), "0.00"))
+                            DeductionsTotal = DeductionsTotal + Val(Format((Val(.Item(RowNo, "BataAmt") & "") * -1), "0.00"))
 
                             PrintStr = "₹ " & Format((Val(.Item(RowNo, "BataAmt") & "") * -1), "0.00")
                             RD = New System.Drawing.RectangleF(LeftMargin + 10 + 125, (LnCnt * 18) + LnC1, 145, 20)
@@ -646,7 +646,7 @@ Partial Public Class FrmSalaryReports
                             PrintStr = "FINES"
                             RD = New System.Drawing.RectangleF(LeftMargin + 10, (LnCnt * 18) + LnC1, 125, 20)
                             e.Graphics.DrawString(PrintStr, aFont3, Brushes.Black, RD, LnPoint)
-                            DOtal = DOtal + Val(Format(Val(.Item(RowNo, "Fine") & ""), "0.00"))
+                            DeductionsTotal = DeductionsTotal + Val(Format(Val(.Item(RowNo, "Fine") & ""), "0.00"))
 
                             PrintStr = "₹  " & Format(Val(.Item(RowNo, "Fine") & ""), "0.00")
                             RD = New System.Drawing.RectangleF(LeftMargin + 10 + 125, (LnCnt * 18) + LnC1, 145, 20)
@@ -666,7 +666,7 @@ Partial Public Class FrmSalaryReports
                             PrintStr = "TOTAL DEDUCTION"
                             RD = New System.Drawing.RectangleF(LeftMargin + 10, (LnCnt * 18) + LnC1, 125, 20)
                             e.Graphics.DrawString(PrintStr, aFont5, Brushes.Black, RD, LnPoint)
-                            PrintStr = "₹ " & Format(Val(DOtal), "0.00")
+                            PrintStr = "₹ " & Format(Val(DeductionsTotal), "0.00")
                             RD = New System.Drawing.RectangleF(LeftMargin + 10 + 125, (LnCnt * 18) + LnC1, 145, 20)
                             e.Graphics.DrawString(PrintStr, aFont5, Brushes.Black, RD, ZR)
                             PrintStr = "BALANCE"
