@@ -52,7 +52,7 @@ Partial Public Class FrmSalaryReports
                 Exit Sub
             End If
             Dim Strcell, aa, dd As String
-            Strcell = Trim(CType(InputBox("Enter the Cell Number", "T.Arjun", Trim(MsfReport.Item(MsfReport.Row, "Cell") & "")), String))
+            Strcell = Trim(InputBox("Enter the Cell Number", "T.Arjun", Trim(MsfReport.Item(MsfReport.Row, "Cell") & "")))
             If Strcell = "" Then
                 Exit Sub
             End If
