@@ -25,7 +25,7 @@ Partial Public Class FrmSalaryReports
             ' MMM prints the month abbreviation of the current culture.
             strTitle = "SALARY " & Format(DtpFrDate.Value, "dd/MMM/yyyy") & " - " & Format(DtpToDate.Value, "dd/MMM/yyyy")
             ' The two tabs push the page-number text into the right-hand footer section.
-            MsfReport1.PrintGrid("REPORT", CType(29, C1.Win.C1FlexGrid.PrintGridFlags), strTitle, vbTab & vbTab & "Page {0} of {1}")
+            MsfReport1.PrintGrid("REPORT", C1.Win.C1FlexGrid.PrintGridFlags.FitToPageWidth Or C1.Win.C1FlexGrid.PrintGridFlags.ShowPreviewDialog Or C1.Win.C1FlexGrid.PrintGridFlags.ShowPrintDialog Or C1.Win.C1FlexGrid.PrintGridFlags.ShowPageSetupDialog, strTitle, vbTab & vbTab & "Page {0} of {1}")
 
             Exit Sub
 

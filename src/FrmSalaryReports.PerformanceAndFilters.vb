@@ -89,11 +89,10 @@ Partial Public Class FrmSalaryReports
         BackColorSk(sender, 1)
     End Sub
     Private Sub CboBranch_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboBranch.KeyDown
-        ' Key 13 is Enter and 112 is F1. Enter moves on to the department list and opens its
-        ' dropdown.
-        If e.KeyCode = 13 Then
+        ' Enter moves on to the department list and opens its dropdown.
+        If e.KeyCode = Keys.Enter Then
             CboDepartment.Focus() : SendKeys.Send("{F4}")
-        ElseIf e.KeyCode = 112 Then
+        ElseIf e.KeyCode = Keys.F1 Then
             ' F1 reloads the active branches. The query used depends on whether the
             ' DEFAULTBRANCHCODE parameter is nonzero.
             CboBranch = FillComboBox(CboBranch, IIf(Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) = 0, "select Branch Name,BranchCode Code from Branch where isnull(active,'')<>'N' order by Branch", "select Branch Name,BranchCode Code,1 Rno from Branch where isnull(active,'')<>'N' and branchcode in(" & Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) & ") union select Branch Name,BranchCode Code,2 Rno from Branch where isnull(active,'')<>'N' and branchcode not in(" & Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) & ") order by rno"), MainCon, "ALL") : SendKeys.Send("{F4}")
@@ -110,7 +109,7 @@ Partial Public Class FrmSalaryReports
     End Sub
     Private Sub cboStaff_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles cboStaff.KeyDown
         Dim Str As String
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             ' Enter with a staff code fills the designation list with that staff member's
             ' designation and selects it. With no code, the designation list is left as it is.
             If Val(Mid(Trim(cboStaff.Text), InStr(Trim(cboStaff.Text), "`") + 1)) > 0 Then
@@ -118,7 +117,7 @@ Partial Public Class FrmSalaryReports
                 If cboPost.Items.Count > 0 Then cboPost.Text = cboPost.Items(0)
             End If
             DtpFrDate.Focus()
-        ElseIf e.KeyCode = 112 Then
+        ElseIf e.KeyCode = Keys.F1 Then
             Str = "select OperName Name,Oper_Code Code from Operator where isnull(de,'')<>'Y' and isnull(Retd,'')<>'Y' "
             ' With a branch chosen, only staff with an open assignment there are listed, meaning
             ' EndDate is empty and the assignment is not flagged De='Y'.

@@ -14,12 +14,11 @@ Partial Public Class FrmSalaryReports
 
     Private Sub CmdView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdView.Click
         Dim Answer As String
-        ' The answer codes are 6 for Yes and 7 for No. Cancel, or closing the box, falls through
-        ' to the summary report.
+        ' Cancel, or closing the box, falls through to the summary report.
         Answer = MsgBox("PERFOMANCE   [YES]     ESI PF  [NO]     SUMMARY [CANCEL]", vbYesNoCancel + vbQuestion, "R.Anand")
-        If Answer = 6 Then
+        If Answer = vbYes Then
             StrPType = "PERFOMANCE"
-        ElseIf Answer = 7 Then
+        ElseIf Answer = vbNo Then
             StrPType = "ESIPF"
         Else
             StrPType = "SUMMARY"
