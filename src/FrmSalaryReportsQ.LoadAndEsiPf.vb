@@ -63,7 +63,7 @@ Partial Public Class FrmSalaryReportsQ
         If Pattern = 1 Then Str.backcolor = Color.Aqua Else Str.BackColor = Color.White
     End Sub
 
-    Private Sub CmdEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdESIPF.Click
+    Private Sub CmdESIPF_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdESIPF.Click
         StrType = "ESIPF"
         MsfReport.Visible = True
         MsfReport1.Visible = False

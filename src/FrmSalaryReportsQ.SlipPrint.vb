@@ -3,7 +3,7 @@ Imports System.Drawing.Printing
 Partial Public Class FrmSalaryReportsQ
     Inherits System.Windows.Forms.Form
 
-    Private Sub PriroLor_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles SKPrint.PrintPage
+    Private Sub SKPrint_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles SKPrint.PrintPage
         Dim i As Integer
         Dim j As Integer
         Dim k As Integer
