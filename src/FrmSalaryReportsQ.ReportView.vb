@@ -12,13 +12,13 @@ Partial Public Class FrmSalaryReportsQ
     End Sub
 
     Private Sub CmdView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdView.Click
-        Dim ssdate, ddd As String
+        Dim StrSql, Answer As String
         ' AbortRetryIgnore (2) plus OkCancel (1) adds up to 3, which is the YesNoCancel button
         ' set, so the dialog shows Yes, No and Cancel.
-        ddd = MsgBox("PERFOMANCE   [YES]     ESI PF  [NO]     SUMMARY [CANCEL]", MsgBoxStyle.Question + MsgBoxStyle.AbortRetryIgnore + MsgBoxStyle.OkCancel, "P.Sample")
-        If ddd = vbYes Then
+        Answer = MsgBox("PERFOMANCE   [YES]     ESI PF  [NO]     SUMMARY [CANCEL]", MsgBoxStyle.Question + MsgBoxStyle.AbortRetryIgnore + MsgBoxStyle.OkCancel, "P.Sample")
+        If Answer = vbYes Then
             StrPType = "PERFOMANCE"
-        ElseIf ddd = vbNo Then
+        ElseIf Answer = vbNo Then
             StrPType = "ESIPF"
         Else
             StrPType = "SUMMARY"
@@ -28,43 +28,43 @@ Partial Public Class FrmSalaryReportsQ
         Mainss.ConnectionString = MainStr
         Mainss.Open()
         If StrPType = "PERFOMANCE" Then
-            ssdate = "Select Rno,Branch,(Select top 1 Branch from Branch where branchcode=D.Branch) BranchName,(select top 1 OperName from Operator where Oper_Code=D.Oper_Code) Name,"
-            ssdate = ssdate & "CusCode,Designation,BasicAmt Basic,OpeLeave Ope,CurLeave Curr,TotLeave Tot,AdjtP [Adjt+],AdjtM [Adjt-],BalLeave Bal,"
-            ssdate = ssdate & "SalPerDay,LeaveAmt SalAmt,Nights,BataAmt,TotalP [Total+],TotalM [Total-],Oper_Code,0 Sno from staffperfomance d "
+            StrSql = "Select Rno,Branch,(Select top 1 Branch from Branch where branchcode=D.Branch) BranchName,(select top 1 OperName from Operator where Oper_Code=D.Oper_Code) Name,"
+            StrSql = StrSql & "CusCode,Designation,BasicAmt Basic,OpeLeave Ope,CurLeave Curr,TotLeave Tot,AdjtP [Adjt+],AdjtM [Adjt-],BalLeave Bal,"
+            StrSql = StrSql & "SalPerDay,LeaveAmt SalAmt,Nights,BataAmt,TotalP [Total+],TotalM [Total-],Oper_Code,0 Sno from staffperfomance d "
             ' Rows flagged 'Y' in de are left out, and a Null de counts as not flagged. The totals
             ' half uses the same filter, so the totals match the rows above them.
-            ssdate = ssdate & "where ISNULL(de,'')<>'Y' and FrDate=@FrDate and ToDate=@ToDate "
+            StrSql = StrSql & "where ISNULL(de,'')<>'Y' and FrDate=@FrDate and ToDate=@ToDate "
             ' Both halves of the UNION ALL must list the same number of columns in the same order,
             ' so Nulls fill the places with no total. Sno is 0 for staff rows and 1 for total
             ' rows, so ordering by Branch then Sno puts each branch's total after its staff.
-            ssdate = ssdate & " union all Select 0 Rno,Branch,(Select top 1 Branch from Branch where branchcode=D.Branch) BranchName,'TOTAL' Name,"
-            ssdate = ssdate & "Null CusCode,Null Designation,Null Basic,Null  Ope,Null  Curr,Null  Tot,Null  [Adjt+],Null  [Adjt-],Null  Bal,"
-            ssdate = ssdate & "Null SalPerDay,sum(LeaveAmt) SalAmt,Null Nights,sum(BataAmt) BataAmt,sum(TotalP) [Total+],sum(TotalM) [Total-],Null Oper_Code,1 Sno from staffperfomance d "
-            ssdate = ssdate & "where ISNULL(de,'')<>'Y' and FrDate=@FrDate and ToDate=@ToDate group by Branch Order by Branch,Sno,Name"
+            StrSql = StrSql & " union all Select 0 Rno,Branch,(Select top 1 Branch from Branch where branchcode=D.Branch) BranchName,'TOTAL' Name,"
+            StrSql = StrSql & "Null CusCode,Null Designation,Null Basic,Null  Ope,Null  Curr,Null  Tot,Null  [Adjt+],Null  [Adjt-],Null  Bal,"
+            StrSql = StrSql & "Null SalPerDay,sum(LeaveAmt) SalAmt,Null Nights,sum(BataAmt) BataAmt,sum(TotalP) [Total+],sum(TotalM) [Total-],Null Oper_Code,1 Sno from staffperfomance d "
+            StrSql = StrSql & "where ISNULL(de,'')<>'Y' and FrDate=@FrDate and ToDate=@ToDate group by Branch Order by Branch,Sno,Name"
 
         ElseIf StrPType = "ESIPF" Then
-            ssdate = "Select Rno,Branch,(Select top 1 Branch from Branch where branchcode=D.Branch) BranchName,(select top 1 OperName from Operator where Oper_Code=D.Oper_Code) Name,"
-            ssdate = ssdate & "CusCode,Designation,Basic Basic,BasicDA,HRA,Conveyance Convey,LeaveAmt [LeaveSal(-)],EMPLOYER_PF,"
-            ssdate = ssdate & "EMPLOYER_ESI,EMPLOYEE_PF,EMPLOYERE_ESI,SALARY,DEDUCT,PAYMENT,PAID,Null Diff,BANK,CASH,CashBank,Oper_Code,DA,0 Sno from staffESIPF d "
-            ssdate = ssdate & "where ISNULL(de,'')<>'Y' and FrDate=@FrDate and ToDate=@ToDate "
-            ssdate = ssdate & " union all Select 0 Rno,Branch,(Select top 1 Branch from Branch where branchcode=D.Branch) BranchName,'TOTAL' Name,"
+            StrSql = "Select Rno,Branch,(Select top 1 Branch from Branch where branchcode=D.Branch) BranchName,(select top 1 OperName from Operator where Oper_Code=D.Oper_Code) Name,"
+            StrSql = StrSql & "CusCode,Designation,Basic Basic,BasicDA,HRA,Conveyance Convey,LeaveAmt [LeaveSal(-)],EMPLOYER_PF,"
+            StrSql = StrSql & "EMPLOYER_ESI,EMPLOYEE_PF,EMPLOYERE_ESI,SALARY,DEDUCT,PAYMENT,PAID,Null Diff,BANK,CASH,CashBank,Oper_Code,DA,0 Sno from staffESIPF d "
+            StrSql = StrSql & "where ISNULL(de,'')<>'Y' and FrDate=@FrDate and ToDate=@ToDate "
+            StrSql = StrSql & " union all Select 0 Rno,Branch,(Select top 1 Branch from Branch where branchcode=D.Branch) BranchName,'TOTAL' Name,"
             ' Unnamed sums take their column names from the first SELECT.
-            ssdate = ssdate & "Null CusCode,Null Designation,sum(Basic) Basic,sum(BasicDA)  BasicDA,sum(HRA),sum(Conveyance)  Convey,sum(LeaveAmt)  [LeaveSal(-)],sum(EMPLOYER_PF),"
-            ssdate = ssdate & "sum(EMPLOYER_ESI),sum(EMPLOYEE_PF),sum(EMPLOYERE_ESI),sum(SALARY),sum(DEDUCT),sum(PAYMENT),sum(PAID),Null Diff,sum(BANK),sum(CASH),Null CashBank,Null Oper_Code,Null DA,1 Sno from staffESIPF d "
-            ssdate = ssdate & "where ISNULL(de,'')<>'Y' and FrDate=@FrDate and ToDate=@ToDate group by Branch Order by Branch,Sno"
+            StrSql = StrSql & "Null CusCode,Null Designation,sum(Basic) Basic,sum(BasicDA)  BasicDA,sum(HRA),sum(Conveyance)  Convey,sum(LeaveAmt)  [LeaveSal(-)],sum(EMPLOYER_PF),"
+            StrSql = StrSql & "sum(EMPLOYER_ESI),sum(EMPLOYEE_PF),sum(EMPLOYERE_ESI),sum(SALARY),sum(DEDUCT),sum(PAYMENT),sum(PAID),Null Diff,sum(BANK),sum(CASH),Null CashBank,Null Oper_Code,Null DA,1 Sno from staffESIPF d "
+            StrSql = StrSql & "where ISNULL(de,'')<>'Y' and FrDate=@FrDate and ToDate=@ToDate group by Branch Order by Branch,Sno"
 
         Else
-            ssdate = "Select Rno,Branch,(Select top 1 Branch from Branch where branchcode=D.Branch) BranchName,(select top 1 OperName from Operator where Oper_Code=D.Oper_Code) Name,"
-            ssdate = ssdate & "CusCode,Designation,Basic Basic,salary BasicDA,BataAmt Bata,TotalSalary [SALARY+BATA],Advance,Jewels,"
-            ssdate = ssdate & "LeaveAmt,TotalDeduct,AdjtBank,Balance,Oper_Code,DA,0 Sno from staffsalary d "
-            ssdate = ssdate & "where ISNULL(de,'')<>'Y' and FrDate=@FrDate and ToDate=@ToDate "
-            ssdate = ssdate & " union all Select 0 Rno,Branch,(Select top 1 Branch from Branch where branchcode=D.Branch) BranchName,'TOTAL' Name,"
-            ssdate = ssdate & "Null CusCode,Null Designation,sum(Basic) Basic,sum(salary) BasicDA,sum(BataAmt) Bata,sum(TotalSalary) [SALARY+BATA],sum(Advance),sum(Jewels),"
-            ssdate = ssdate & "sum(LeaveAmt),sum(TotalDeduct),sum(AdjtBank),sum(Balance),Null Oper_Code,Null DA,1 Sno from staffsalary d "
-            ssdate = ssdate & "where ISNULL(de,'')<>'Y' and FrDate=@FrDate and ToDate=@ToDate group by Branch Order by Branch,Sno"
+            StrSql = "Select Rno,Branch,(Select top 1 Branch from Branch where branchcode=D.Branch) BranchName,(select top 1 OperName from Operator where Oper_Code=D.Oper_Code) Name,"
+            StrSql = StrSql & "CusCode,Designation,Basic Basic,salary BasicDA,BataAmt Bata,TotalSalary [SALARY+BATA],Advance,Jewels,"
+            StrSql = StrSql & "LeaveAmt,TotalDeduct,AdjtBank,Balance,Oper_Code,DA,0 Sno from staffsalary d "
+            StrSql = StrSql & "where ISNULL(de,'')<>'Y' and FrDate=@FrDate and ToDate=@ToDate "
+            StrSql = StrSql & " union all Select 0 Rno,Branch,(Select top 1 Branch from Branch where branchcode=D.Branch) BranchName,'TOTAL' Name,"
+            StrSql = StrSql & "Null CusCode,Null Designation,sum(Basic) Basic,sum(salary) BasicDA,sum(BataAmt) Bata,sum(TotalSalary) [SALARY+BATA],sum(Advance),sum(Jewels),"
+            StrSql = StrSql & "sum(LeaveAmt),sum(TotalDeduct),sum(AdjtBank),sum(Balance),Null Oper_Code,Null DA,1 Sno from staffsalary d "
+            StrSql = StrSql & "where ISNULL(de,'')<>'Y' and FrDate=@FrDate and ToDate=@ToDate group by Branch Order by Branch,Sno"
 
         End If
-        Dim DataAdap As New SqlDataAdapter(ssdate, Mainss)
+        Dim DataAdap As New SqlDataAdapter(StrSql, Mainss)
         ' Only the date part is sent, and the query matches FrDate and ToDate exactly, so only
         ' records saved for exactly this period come back.
         DataAdap.SelectCommand.Parameters.Add("@FrDate", SqlDbType.DateTime).Value = DtpFrDate.Value.Date
