@@ -68,123 +68,123 @@ Partial Public Class FrmSalaryReportsQ
             If UCase(Trim(conset.compcode)) <> "SRR34" Then
                 Exit Sub
             End If
-            Dim CELLNO As String = ""
-            Dim AMOUNT As String = ""
+            Dim SmsText As String = ""
+            Dim SmsResult As String = ""
             Dim msg As String = ""
             With MsfReport
-                CELLNO = "MONTH : " & Format(DtpToDate.Value, "MMM/yyyy")
+                SmsText = "MONTH : " & Format(DtpToDate.Value, "MMM/yyyy")
                 For J = 1 To .Rows.Count - 2
                     ' Only marked rows whose Cell text is at least 10 characters get a message.
                     ' Shorter or empty numbers are skipped without notice.
                     If .Item(J, "Sele") = "Y" And Len(Trim(.Item(J, "Cell") & "")) >= 10 Then
-                        AMOUNT = ""
+                        SmsResult = ""
                         ' TotalRecord counts down once per message attempt, starting from whatever
                         ' the last print count left in it.
                         TotalRecord = TotalRecord - 1
                         msg = "MONTH : "
                         ' The message is rebuilt from scratch for each row, so the value set
                         ' before the loop is always overwritten.
-                        CELLNO = msg
+                        SmsText = msg
                         msg = Format(DtpToDate.Value, "MMM/yyyy")
-                        CELLNO = CELLNO & msg
+                        SmsText = SmsText & msg
                         msg = " EMP ID"
-                        CELLNO = CELLNO & msg
+                        SmsText = SmsText & msg
                         msg = ": " & .Item(J, "AttnCode") & ""
-                        CELLNO = CELLNO & msg
+                        SmsText = SmsText & msg
                         msg = " STAFF NAME"
-                        CELLNO = CELLNO & msg
+                        SmsText = SmsText & msg
                         msg = ": " & .Item(J, "StaffName") & ""
-                        CELLNO = CELLNO & msg
+                        SmsText = SmsText & msg
                         msg = " DESIGNATION"
-                        CELLNO = CELLNO & msg
+                        SmsText = SmsText & msg
                         msg = ": " & .Item(J, "DESIGNATION") & ""
-                        CELLNO = CELLNO & msg
+                        SmsText = SmsText & msg
                         msg = " DEPARTMENT"
-                        CELLNO = CELLNO & msg
+                        SmsText = SmsText & msg
                         msg = ": " & .Item(J, "DEPARTMENT") & ""
-                        CELLNO = CELLNO & msg
+                        SmsText = SmsText & msg
                         msg = " PRESENT DAYS"
-                        CELLNO = CELLNO & msg
+                        SmsText = SmsText & msg
                         msg = ": " & .Item(J, "OpeLeave") & ""
-                        CELLNO = CELLNO & msg
+                        SmsText = SmsText & msg
 
                         msg = Format(DtpToDate.Value, "MMM/yyyy")
 
-                        CELLNO = CELLNO & msg
+                        SmsText = SmsText & msg
 
                         msg = " MONTHLY SALARY"
-                        CELLNO = CELLNO & msg
+                        SmsText = SmsText & msg
 
                         ' A zero amount prints as an empty value after ": ".
                         msg = ": " & IIf(Val(.Item(J, "SALARY") & "") = 0, "", Format(Val(.Item(J, "SALARY") & ""), "0"))
-                        CELLNO = CELLNO & msg
+                        SmsText = SmsText & msg
 
                         msg = " LEAVE SALARY"
-                        CELLNO = CELLNO & msg
+                        SmsText = SmsText & msg
                         msg = IIf(Val(.Item(J, "LEAVE") & "") = 0, "", Format(Val(.Item(J, "LEAVE") & ""), "0.0") & " @ " & Val(.Item(J, "SALPERDAY") & ""))
 
-                        CELLNO = CELLNO & msg
+                        SmsText = SmsText & msg
 
                         msg = ": " & IIf(Val(.Item(J, "LEAVEAMT") & "") = 0, "", Format(Val(.Item(J, "LEAVEAMT") & ""), "0"))
-                        CELLNO = CELLNO & msg
+                        SmsText = SmsText & msg
 
                         msg = " ADVANCE"
-                        CELLNO = CELLNO & msg
+                        SmsText = SmsText & msg
                         ' Advance is ADJJEWEL plus ADJADVANCE, shown as negative. For example, 500
                         ' and 1200 print as "-1700".
                         msg = ": " & IIf(Val(.Item(J, "ADJJEWEL") & "") + Val(.Item(J, "ADJADVANCE") & "") = 0, "", "-" & Format(Val(.Item(J, "ADJJEWEL") & "") + Val(.Item(J, "ADJADVANCE") & ""), "0"))
-                        CELLNO = CELLNO & msg
+                        SmsText = SmsText & msg
 
                         msg = " FINE"
-                        CELLNO = CELLNO & msg
+                        SmsText = SmsText & msg
                         msg = ": " & IIf(Val(.Item(J, "Fine") & "") = 0, "", "-" & Format(Val(.Item(J, "Fine") & ""), "0"))
-                        CELLNO = CELLNO & msg
+                        SmsText = SmsText & msg
 
                         msg = " BATA"
-                        CELLNO = CELLNO & msg
+                        SmsText = SmsText & msg
                         ' Nights are shown with the fixed rate, such as "3.0 @ 5". The amount
                         ' shown comes from BATAAMT and is not computed here.
                         msg = IIf(Val(.Item(J, "NIGHTS") & "") = 0, "", Format(Val(.Item(J, "NIGHTS") & ""), "0.0") & " @ 5")
-                        CELLNO = CELLNO & msg
+                        SmsText = SmsText & msg
 
                         msg = ": " & IIf(Val(.Item(J, "BATAAMT") & "") = 0, "", Format(Val(.Item(J, "BATAAMT") & ""), "0"))
-                        CELLNO = CELLNO & msg
+                        SmsText = SmsText & msg
 
 
                         If Val(.Item(J, "PF") & "") <> 0 Then
                             msg = " PF"
-                            CELLNO = CELLNO & msg
+                            SmsText = SmsText & msg
                             ' PF is negated but not formatted, so any decimals from Val show as
                             ' they are.
                             msg = ": " & Val(.Item(J, "PF") & "") * -1
-                            CELLNO = CELLNO & msg
+                            SmsText = SmsText & msg
                         End If
 
                         If Val(.Item(J, "AdjtBANK") & "") <> 0 Then
                             msg = " BANK.PAY"
-                            CELLNO = CELLNO & msg
+                            SmsText = SmsText & msg
                             msg = ": " & IIf(Val(.Item(J, "AdjtBANK") & "") = 0, "", Format(Val(.Item(J, "AdjtBANK") & ""), "0"))
-                            CELLNO = CELLNO & msg
+                            SmsText = SmsText & msg
                         End If
 
                         msg = " NET.PAY"
-                        CELLNO = CELLNO & msg
+                        SmsText = SmsText & msg
                         msg = ": " & IIf(Val(.Item(J, "Balance") & "") = 0, "", Format(Val(.Item(J, "Balance") & ""), "0"))
-                        CELLNO = CELLNO & msg
+                        SmsText = SmsText & msg
 
-                        If Trim(CELLNO) <> "" Then
+                        If Trim(SmsText) <> "" Then
                             ' The mobile number and text are escaped, so spaces, colons and
                             ' slashes survive in the query string.
-                            AMOUNT = Apicall("http://trsms.krispal.in/API/pushsms.aspx?username=YOUR_USERNAME&password=YOUR_PASSWORD&senderid=YOUR_SENDERID&mobile=" & System.Uri.EscapeDataString(Trim(.Item(J, "Cell") & "")) & "&text=" & System.Uri.EscapeDataString(CELLNO) & "")
+                            SmsResult = Apicall("http://trsms.krispal.in/API/pushsms.aspx?username=YOUR_USERNAME&password=YOUR_PASSWORD&senderid=YOUR_SENDERID&mobile=" & System.Uri.EscapeDataString(Trim(.Item(J, "Cell") & "")) & "&text=" & System.Uri.EscapeDataString(SmsText) & "")
                             ' A reply of "0", or any reply without the success phrase, is shown
                             ' for that staff member. The loop then goes on to the next row.
-                            If AMOUNT = "0" Then
-                                MsgBox("This Staff " & Trim(.Item(J, "StaffName") & "") & " At Line " & J & " SMS Result = " & AMOUNT & "")
+                            If SmsResult = "0" Then
+                                MsgBox("This Staff " & Trim(.Item(J, "StaffName") & "") & " At Line " & J & " SMS Result = " & SmsResult & "")
                             Else
-                                If InStr(Trim(AMOUNT), "The messages has been sent") > 0 Then
+                                If InStr(Trim(SmsResult), "The messages has been sent") > 0 Then
 
                                 Else
-                                    MsgBox("This Staff " & Trim(.Item(J, "StaffName") & "") & " At Line " & J & " SMS Result = " & AMOUNT & "")
+                                    MsgBox("This Staff " & Trim(.Item(J, "StaffName") & "") & " At Line " & J & " SMS Result = " & SmsResult & "")
                                 End If
                             End If
 
