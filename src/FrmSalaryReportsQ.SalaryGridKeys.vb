@@ -7,7 +7,7 @@ Partial Public Class FrmSalaryReportsQ
     ''' </summary>
     Private Sub Msf_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Msf.KeyDown
         If e.KeyCode = Keys.F4 Then
-            Dim xlBook As Object
+            Dim xlApp As Object
             Dim Filename As String
             Dim save As New SaveFileDialog
             Filename = ""
@@ -24,16 +24,16 @@ Partial Public Class FrmSalaryReportsQ
             ' The grid is saved including fixed cells, so headings appear in the file.
             Msf.SaveExcel(Filename, StrType & "REPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             Try
-                xlBook = CreateObject("Excel.Application")
+                xlApp = CreateObject("Excel.Application")
             Catch
-                xlBook = Nothing
+                xlApp = Nothing
             End Try
-            If xlBook Is Nothing Then
+            If xlApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
             Else
-                xlBook.Workbooks.Open(Filename)
-                xlBook.Visible = True
+                xlApp.Workbooks.Open(Filename)
+                xlApp.Visible = True
             End If
         ElseIf e.KeyCode = Keys.P Then
             Dim StrHead As String
@@ -343,8 +343,8 @@ Partial Public Class FrmSalaryReportsQ
             ' Recalculation applies to the current row only.
             If StrType = "FINAL" Then
                 With Msf
-                    Dim iTSal As Double = 0
-                    Dim iBamt As Double = 0
+                    Dim LeaveRate As Double = 0
+                    Dim DayRate As Double = 0
                     Dim BAmount As Double = 0
                     Dim TSal As Double
                     Dim HSAL As Double
@@ -365,8 +365,8 @@ Partial Public Class FrmSalaryReportsQ
                     Dim GrossAmt As Double
                     Dim AdjLeave As Double
                     Dim dtN As SqlDataReader
-                    iTSal = 0
-                    iBamt = 0
+                    LeaveRate = 0
+                    DayRate = 0
                     BAmount = 0
                     TSal = 0
                     HSAL = 0
@@ -387,19 +387,19 @@ Partial Public Class FrmSalaryReportsQ
                     GrossAmt = 0
                     ' For the listed company codes both day rates are a plain month divided by 30.
                     ' Otherwise the rate used for added leave carries 50% extra below 5000 and 30%
-                    ' extra from 5000 up. For example, column 6 = 4500 gives iTSal 225 and iBamt
+                    ' extra from 5000 up. For example, column 6 = 4500 gives LeaveRate 225 and DayRate
                     ' 150, and 6000 gives 260 and 200. A zero or negative column 6 leaves both
                     ' rates at 0.
                     If UCase(Trim(conset.compcode)) = "SRR09" Or UCase(Trim(conset.compcode)) = "SRR99" Or UCase(Trim(conset.compcode)) = "SRR13" Or UCase(Trim(conset.compcode)) = "SRR14" Or UCase(Trim(conset.compcode)) = "SRR18" Or UCase(Trim(conset.compcode)) = "SRR15" Or UCase(Trim(conset.compcode)) = "SRR16" Or UCase(Trim(conset.compcode)) = "SRR17" Or UCase(Trim(conset.compcode)) = "SRR19" Or UCase(Trim(conset.compcode)) = "SRR20" Then
-                        iTSal = Format(((Val(.Item(.Row, 6) & "") / 30)), "0")
-                        iBamt = Format(((Val(.Item(.Row, 6) & "") / 30)), "0")
+                        LeaveRate = Format(((Val(.Item(.Row, 6) & "") / 30)), "0")
+                        DayRate = Format(((Val(.Item(.Row, 6) & "") / 30)), "0")
                     Else
                         If Val(.Item(.Row, 6) & "") > 0 And Val(.Item(.Row, 6) & "") < 5000 Then
-                            iTSal = Format((Val(Val(.Item(.Row, 6) & "") / 30) + (Val(Val(.Item(.Row, 6) & "") / 30) * 0.5)), "0")
-                            iBamt = Format(((Val(.Item(.Row, 6) & "") / 30)), "0")
+                            LeaveRate = Format((Val(Val(.Item(.Row, 6) & "") / 30) + (Val(Val(.Item(.Row, 6) & "") / 30) * 0.5)), "0")
+                            DayRate = Format(((Val(.Item(.Row, 6) & "") / 30)), "0")
                         ElseIf Val(.Item(.Row, 6) & "") > 0 And Val(.Item(.Row, 6) & "") >= 5000 Then
-                            iTSal = Format((Val(Val(.Item(.Row, 6) & "") / 30) + (Val(Val(.Item(.Row, 6) & "") / 30) * 0.3)), "0")
-                            iBamt = Format(((Val(.Item(.Row, 6) & "") / 30)), "0")
+                            LeaveRate = Format((Val(Val(.Item(.Row, 6) & "") / 30) + (Val(Val(.Item(.Row, 6) & "") / 30) * 0.3)), "0")
+                            DayRate = Format(((Val(.Item(.Row, 6) & "") / 30)), "0")
                         End If
                     End If
 
@@ -417,16 +417,16 @@ Partial Public Class FrmSalaryReportsQ
                         .Item(.Row, 11) = Val(AdjLeave)
                     End If
 
-                    ' Zero or positive leave is priced at iTSal and negative leave at iBamt.
+                    ' Zero or positive leave is priced at LeaveRate and negative leave at DayRate.
                     ' Column 14 carries the sign, for example 2 × 225 = 450 or −3 × 150 = −450.
                     If Val(AdjLeave) >= 0 Then
                         .Item(.Row, 10) = Val(AdjLeave)
-                        .Item(.Row, 13) = Val(iTSal)
-                        .Item(.Row, 14) = Val(iTSal) * Val(AdjLeave)
+                        .Item(.Row, 13) = Val(LeaveRate)
+                        .Item(.Row, 14) = Val(LeaveRate) * Val(AdjLeave)
                     Else
                         .Item(.Row, 11) = Val(AdjLeave)
-                        .Item(.Row, 13) = Val(iBamt)
-                        .Item(.Row, 14) = Val(iBamt) * Val(AdjLeave)
+                        .Item(.Row, 13) = Val(DayRate)
+                        .Item(.Row, 14) = Val(DayRate) * Val(AdjLeave)
                     End If
                     .Item(.Row, 12) = Val(Val(.Item(.Row, 7) & "") + Val(.Item(.Row, 8) & "")) - Val(Val(.Item(.Row, 10) & "") + Val(.Item(.Row, 11) & ""))
 
@@ -658,15 +658,15 @@ Partial Public Class FrmSalaryReportsQ
                     'Case III
 
                     Dim AdvFound As Boolean
-                    Dim iII As Double
-                    Dim iIO As Double
+                    Dim BankAdjt As Double
+                    Dim CashAdjt As Double
                     AdvFound = False
-                    iII = 0
-                    iIO = 0
+                    BankAdjt = 0
+                    CashAdjt = 0
                     Dim AdvSel As String
                     ' This query totals this month's 'SALARY ADJT' receipts for the row's Cuscode,
-                    ' using the month and year of the To date. BREC/BPAY types count as bank (iII)
-                    ' and all others as cash (iIO). Flag PB goes to column 54 and other flags to
+                    ' using the month and year of the To date. BREC/BPAY types count as bank (BankAdjt)
+                    ' and all others as cash (CashAdjt). Flag PB goes to column 54 and other flags to
                     ' column 55. Both columns are cleared first and then added to in this method.
                     .Item(.Row, 54) = ""
                     .Item(.Row, 55) = ""
@@ -675,9 +675,9 @@ Partial Public Class FrmSalaryReportsQ
                     While dtN.Read
                         If UCase(Trim(dtN("Btype") & "")) = "BREC" Or UCase(Trim(dtN("Btype") & "")) = "BPAY" Then
 
-                            iII = iII + Val(dtN("BalAmount") & "")
+                            BankAdjt = BankAdjt + Val(dtN("BalAmount") & "")
                         Else
-                            iIO = iIO + Val(dtN("BalAmount") & "")
+                            CashAdjt = CashAdjt + Val(dtN("BalAmount") & "")
                         End If
                         If UCase(Trim(dtN("Flag") & "")) = "PB" Then
                             .Item(.Row, 54) = Val(.Item(.Row, 54) & "") + Val(dtN("BalAmount") & "")
@@ -688,7 +688,7 @@ Partial Public Class FrmSalaryReportsQ
 
                     ' The net is reduced by bank adjustments. Cash adjustments come off column 41
                     ' below, and only when it is positive.
-                    iNet = iNet + Val(.Item(.Row, 22) & "") - Val(iII)
+                    iNet = iNet + Val(.Item(.Row, 22) & "") - Val(BankAdjt)
                     ' Column 58 is the sum of columns 54–57. Column 60 is what remains of column
                     ' 53 after that sum and the adjusted net.
                     .Item(.Row, 58) = Val(.Item(.Row, 54) & "") + Val(.Item(.Row, 55) & "") + Val(.Item(.Row, 56) & "") + Val(.Item(.Row, 57) & "")
@@ -696,9 +696,9 @@ Partial Public Class FrmSalaryReportsQ
                     .Item(.Row, 60) = Val(.Item(.Row, 53) & "") - Val(Val(.Item(.Row, 58) & "") + Val(iNet))
                     .Item(.Row, 40) = iNet
                     If Val(.Item(.Row, 41) & "") > 0 Then
-                        .Item(.Row, 41) = Val(.Item(.Row, 41) & "") - iIO
+                        .Item(.Row, 41) = Val(.Item(.Row, 41) & "") - CashAdjt
                     End If
-                    .Item(.Row, 45) = iII + iIO
+                    .Item(.Row, 45) = BankAdjt + CashAdjt
                     .Item(.Row, 41) = conset.SKRoundoff(Val(.Item(.Row, 41) & ""), 10)
                     .Item(.Row, 60) = conset.SKRoundoff(Val(.Item(.Row, 60) & ""), 10)
                     .Item(.Row, 58) = conset.SKRoundoff(Val(.Item(.Row, 58) & ""), 10)
@@ -851,14 +851,14 @@ Partial Public Class FrmSalaryReportsQ
         ElseIf e.KeyCode = Keys.F1 Then
             With Msf
 
-                Dim iSum As Double
-                Dim iSum1 As Double
+                Dim BankAdjt As Double
+                Dim CashAdjt As Double
                 Dim dtN As SqlDataReader
 
                 Dim AdvSel As String
 
-                iSum = 0
-                iSum1 = 0
+                BankAdjt = 0
+                CashAdjt = 0
                 ' This is the same query as in the leave recalculation, but it only displays the
                 ' totals for the current row without changing the grid.
                 AdvSel = "Select sum(case when RecIss='R' then Amount else 0 end) BalAmount,isnull(Flag,'') Flag,isnull(BType,'') Btype from outstanding where isnull(de,'')<>'Y' and month(RDate)= " & Month(Format(DtpToDate.Value, "dd/MMM/yyyy")) & " and year(RDate)=" & Year(Format(DtpToDate.Value, "dd/MMM/yyyy")) & " and Remarks='SALARY ADJT' and Cuscode=" & Val(.Item(.Row, 4) & "") & " group by isnull(Flag,''),isnull(BType,'') "
@@ -867,15 +867,15 @@ Partial Public Class FrmSalaryReportsQ
                 While dtN.Read
                     If UCase(Trim(dtN("Btype") & "")) = "BREC" Or UCase(Trim(dtN("Btype") & "")) = "BPAY" Then
 
-                        iSum = iSum + Val(dtN("BalAmount") & "")
+                        BankAdjt = BankAdjt + Val(dtN("BalAmount") & "")
                     Else
-                        iSum1 = iSum1 + Val(dtN("BalAmount") & "")
+                        CashAdjt = CashAdjt + Val(dtN("BalAmount") & "")
                     End If
                 End While
                 dtN.Close()
 
 
-                MsgBox("Cash Adjt : " & iSum1 & vbCrLf & " Bank Adjt : " & iSum)
+                MsgBox("Cash Adjt : " & CashAdjt & vbCrLf & " Bank Adjt : " & BankAdjt)
             End With
         End If
     End Sub
