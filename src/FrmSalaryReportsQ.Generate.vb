@@ -278,7 +278,7 @@ Partial Public Class FrmSalaryReportsQ
 
             Dim CashDayWages As Double = 0
             Dim BasicTot As Double = 0
-            Dim NetPayTot As Double = 0
+            Dim AdvRetTot As Double = 0
             Dim OPfTot As Double = 0
             Dim OAdvRet As Double = 0
             Dim OBankTot As Double = 0
@@ -289,52 +289,51 @@ Partial Public Class FrmSalaryReportsQ
             Dim NhWage As Double = 0
             Dim EsiTot As Double = 0
             Dim EpfTot As Double = 0
-            Dim DedTot As Double = 0
+            Dim PfTot As Double = 0
             Dim LDays As Double = 0
             Dim BankDays As Double = 0
             Dim CBasic As Double = 0
-            Dim D2 As Double = 0
-            Dim T2 As Double = 0
-            Dim D3 As Double = 0
-            Dim M1 As Double = 0
-            Dim Tot3 As Double = 0
-            Dim Oper_Ot As Double = 0
-            Dim Bank3 As Double = 0
-            Dim Cash3 As Double = 0
+            Dim GrossTot As Double = 0
+            Dim CashTot As Double = 0
+            Dim LeaveDedTot As Double = 0
+            Dim BetaTot As Double = 0
+            Dim FineTot As Double = 0
+            Dim NetTot As Double = 0
+            Dim LeaveDaysTot As Double = 0
+            Dim DayRateTot As Double = 0
             Dim VisTot(38) As Double
 
 
             ' Stops one row short of the last row, because the last row is the grand total row
             ' being filled.
             For K = 1 To .Rows.Count - 2
-                ' The accumulator names do not match their columns. Each accumulator is written
-                ' back to the column it was summed from (7-14, 18, 19, 21, 22), then reset for the
-                ' next department.
+                ' Each accumulator is written back to the column it was summed from (7-14, 18, 19,
+                ' 21, 22), then reset for the next department.
                 If UCase(Trim(.Item(K, 20) & "")) = "ST" Then
 
                     .Item(K, 7) = Val(CBasic)
-                    .Item(K, 8) = Val(M1)
-                    .Item(K, 9) = Val(D2)
-                    .Item(K, 10) = Val(D3)
-                    .Item(K, 11) = Val(Tot3)
-                    .Item(K, 12) = Val(DedTot)
-                    .Item(K, 13) = Val(NetPayTot)
-                    .Item(K, 14) = Val(Oper_Ot)
-                    .Item(K, 18) = Val(Bank3)
-                    .Item(K, 19) = Val(Cash3)
-                    .Item(K, 21) = Val(T2)
+                    .Item(K, 8) = Val(BetaTot)
+                    .Item(K, 9) = Val(GrossTot)
+                    .Item(K, 10) = Val(LeaveDedTot)
+                    .Item(K, 11) = Val(FineTot)
+                    .Item(K, 12) = Val(PfTot)
+                    .Item(K, 13) = Val(AdvRetTot)
+                    .Item(K, 14) = Val(NetTot)
+                    .Item(K, 18) = Val(LeaveDaysTot)
+                    .Item(K, 19) = Val(DayRateTot)
+                    .Item(K, 21) = Val(CashTot)
                     .Item(K, 22) = Val(OBankTot)
                     CBasic = 0
-                    M1 = 0
-                    D2 = 0
-                    D3 = 0
-                    Tot3 = 0
-                    DedTot = 0
-                    NetPayTot = 0
-                    Oper_Ot = 0
-                    Bank3 = 0
-                    Cash3 = 0
-                    T2 = 0
+                    BetaTot = 0
+                    GrossTot = 0
+                    LeaveDedTot = 0
+                    FineTot = 0
+                    PfTot = 0
+                    AdvRetTot = 0
+                    NetTot = 0
+                    LeaveDaysTot = 0
+                    DayRateTot = 0
+                    CashTot = 0
                     OBankTot = 0
                     For K1 = 26 To 38
                         If K1 <> 28 And K1 <> 31 Then .Item(K, K1) = VisTot(K1)
@@ -367,16 +366,16 @@ Partial Public Class FrmSalaryReportsQ
 
 
                         CBasic = Val(.Item(K, 7) & "") + Val(CBasic)
-                        M1 = Val(.Item(K, 8) & "") + Val(M1)
-                        D2 = Val(.Item(K, 9) & "") + Val(D2)
-                        D3 = Val(.Item(K, 10) & "") + Val(D3)
-                        Tot3 = Val(.Item(K, 11) & "") + Val(Tot3)
-                        DedTot = Val(.Item(K, 12) & "") + Val(DedTot)
-                        NetPayTot = Val(.Item(K, 13) & "") + Val(NetPayTot)
-                        Oper_Ot = Val(.Item(K, 14) & "") + Val(Oper_Ot)
-                        Bank3 = Val(.Item(K, 18) & "") + Val(Bank3)
-                        Cash3 = Val(.Item(K, 19) & "") + Val(Cash3)
-                        T2 = Val(.Item(K, 21) & "") + Val(T2)
+                        BetaTot = Val(.Item(K, 8) & "") + Val(BetaTot)
+                        GrossTot = Val(.Item(K, 9) & "") + Val(GrossTot)
+                        LeaveDedTot = Val(.Item(K, 10) & "") + Val(LeaveDedTot)
+                        FineTot = Val(.Item(K, 11) & "") + Val(FineTot)
+                        PfTot = Val(.Item(K, 12) & "") + Val(PfTot)
+                        AdvRetTot = Val(.Item(K, 13) & "") + Val(AdvRetTot)
+                        NetTot = Val(.Item(K, 14) & "") + Val(NetTot)
+                        LeaveDaysTot = Val(.Item(K, 18) & "") + Val(LeaveDaysTot)
+                        DayRateTot = Val(.Item(K, 19) & "") + Val(DayRateTot)
+                        CashTot = Val(.Item(K, 21) & "") + Val(CashTot)
                         OBankTot = Val(.Item(K, 22) & "") + Val(OBankTot)
                         For K1 = 26 To 38
                             If K1 <> 28 And K1 <> 31 Then
