@@ -120,20 +120,20 @@ Partial Public Class FrmSalaryReportsQ
                 .Item(.Row, .Cols.Count - 1) = "Oper_Code"
                 .Cols(.Cols.Count - 1).Visible = False
 
-                ' CheckEmp copies the weekday row (row 0) and OldCheckEmp copies the day-number
+                ' WeekdayRow copies the weekday row (row 0) and DayNumberRow copies the day-number
                 ' row (row 1). Both are replayed above every department after the first.
-                Dim CheckEmp As String()
-                ReDim CheckEmp(.Cols.Count - 1)
-                Dim OldCheckEmp As String()
-                ReDim OldCheckEmp(.Cols.Count - 1)
+                Dim WeekdayRow As String()
+                ReDim WeekdayRow(.Cols.Count - 1)
+                Dim DayNumberRow As String()
+                ReDim DayNumberRow(.Cols.Count - 1)
 
                 Dim M As Integer
                 M = .Row
                 For j = 0 To .Cols.Count - 1
                     .SetCellStyle(M, j, Sty9)
                     .SetCellStyle(M - 1, j, Sty49)
-                    CheckEmp(j) = .Item(M - 1, j)
-                    OldCheckEmp(j) = .Item(M, j)
+                    WeekdayRow(j) = .Item(M - 1, j)
+                    DayNumberRow(j) = .Item(M, j)
                 Next
 
                 SSQL = "select (Select top 1 Department from Department where Departmentcode=D.DepartmentCode) Department,D.Departmentcode,D.Oper_code,D.OperName from Operator D where isnull(Retd,'')<>'Y' and isnull(de,'')<>'Y' and isnull(AttnCode,'')<>'' "
@@ -156,13 +156,13 @@ Partial Public Class FrmSalaryReportsQ
                             .Rows.Count = .Rows.Count + 2
                             .Row = .Rows.Count - 1
                             For J = 0 To .Cols.Count - 1
-                                .Item(.Row, J) = CheckEmp(J)
+                                .Item(.Row, J) = WeekdayRow(J)
                                 .SetCellStyle(.Row, J, Sty49)
                             Next
                             .Rows.Count = .Rows.Count + 1
                             .Row = .Rows.Count - 1
                             For J = 0 To .Cols.Count - 1
-                                .Item(.Row, J) = OldCheckEmp(J)
+                                .Item(.Row, J) = DayNumberRow(J)
                                 .SetCellStyle(.Row, J, Sty9)
                             Next
                         End If
