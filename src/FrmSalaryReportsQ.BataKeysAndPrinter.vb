@@ -30,8 +30,7 @@ Partial Public Class FrmSalaryReportsQ
                     ' never shows an amount the records did not take. The Rno cell is joined with
                     ' an empty string before Val, so an empty or null cell gives 0 rather than an
                     ' error.
-                    Dim Updated As Boolean = SKCREATE("Update StaffLatePay set Wages=" & Val(Cgbeta) & " where Rno=" & Val(.Item(.Row, "Rno") & ""), MainCon)
-                    If Updated Then
+                    If SKCREATE("Update StaffLatePay set Wages=" & Val(Cgbeta) & " where Rno=" & Val(.Item(.Row, "Rno") & ""), MainCon) Then
                         .Item(.Row, "Wages") = Val(Cgbeta)
                     Else
                         MsgBox("Failed Kindly Retry")
