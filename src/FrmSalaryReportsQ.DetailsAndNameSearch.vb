@@ -201,7 +201,7 @@ Partial Public Class FrmSalaryReportsQ
     End Sub
 
     Private Sub TxtName_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtName.KeyDown
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             ' Moving one row ahead first lets a repeated Enter find the next match rather than the
             ' current one, and it wraps to row 1 after the last row.
             If Msf.Rows.Count - 1 = Msf.Row Then
