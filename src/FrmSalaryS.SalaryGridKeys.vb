@@ -839,9 +839,9 @@ Partial Public Class FrmSalaryS
 
       With Msf
 
-        Dim recamount, issamount As Double
+        Dim BankAdjt, CashAdjt As Double
 
-        recamount = 0 : issamount = 0
+        BankAdjt = 0 : CashAdjt = 0
 
         Dim AdjRs As SqlDataReader
         ' This is the same selection as the L recalculation, shown so the cash and bank split can
@@ -849,13 +849,13 @@ Partial Public Class FrmSalaryS
         AdjRs = conset.SKDATA("Select sum(case when RecIss='R' then Amount else 0 end) BalAmount,isnull(Flag,'') Flag,isnull(BType,'') Btype from outstanding where isnull(de,'')<>'Y' and month(RDate)= " & Month(Format(Me.DtpToDate.Value, "dd/MMM/yyyy")) & " and year(RDate)=" & Year(Format(Me.DtpToDate.Value, "dd/MMM/yyyy")) & " and Remarks='SALARY ADJT' and Cuscode=" & Val(.Item(.Row, 4) & "") & " group by isnull(Flag,''),isnull(BType,'') ", conset.TranCon)
         While AdjRs.Read
           If UCase(Trim(AdjRs.Item("Btype") & "")) = "BREC" Or UCase(Trim(AdjRs.Item("Btype") & "")) = "BPAY" Then
-            recamount = recamount + Val(AdjRs.Item("BalAmount") & "")
+            BankAdjt = BankAdjt + Val(AdjRs.Item("BalAmount") & "")
           Else
-            issamount = issamount + Val(AdjRs.Item("BalAmount") & "")
+            CashAdjt = CashAdjt + Val(AdjRs.Item("BalAmount") & "")
           End If
         End While
         AdjRs.Close()
-        MsgBox("Cash Adjt : " & issamount & vbCrLf & " Bank Adjt : " & recamount)
+        MsgBox("Cash Adjt : " & CashAdjt & vbCrLf & " Bank Adjt : " & BankAdjt)
       End With
 
     End If
