@@ -10,16 +10,16 @@ Partial Public Class frmSalary
     ''' </summary>
     Private Sub Print2()
         Dim xfromdate As Date, xbillno, xref As Double
-        Dim Crbal, Crdays As Double
-        Dim ds As SqlDataReader, xopername As String, izcmd As SqlCommand
+        Dim Crbal, Cramt As Double
+        Dim ds As SqlDataReader, xopername As String, xcmd As SqlCommand
         Dim strArray(5) As String
-        Dim totrows, Deduct As Double, xLeaverows As Integer
+        Dim totsalary, Deduct As Double, xleavetaken As Integer
         Dim xbilldate As Date
         Dim xoperator As String
 
         FileOpen(1, conset.SKCurDir + "\" + "SupSalPrint.txt", OpenMode.Input, OpenAccess.Read, , Len(1))
-        Dim ctr As Integer = 0, yearcontrol As String = "", xLacs As String
-        xLacs = ""
+        Dim ctr As Integer = 0, yearcontrol As String = "", xtrandate As String
+        xtrandate = ""
         xoperator = ""
 
 
@@ -41,7 +41,7 @@ Partial Public Class frmSalary
                 ' matches on the date alone.
                 xbilldate = Mid(conset.ap, InStr(1, conset.ap, ":") + 1) : xfromdate = CDate(xbilldate.ToString("dd/MMM/yyyy"))
             ElseIf ctr = 6 Then
-                xbilldate = Mid(conset.ap, InStr(1, conset.ap, ":") + 1) : xLacs = xbilldate.ToString("dd/MMM/yyyy")
+                xbilldate = Mid(conset.ap, InStr(1, conset.ap, ":") + 1) : xtrandate = xbilldate.ToString("dd/MMM/yyyy")
             End If
         End While
 
@@ -75,7 +75,7 @@ Partial Public Class frmSalary
         xopername = IIf(Trim(conset.area) = "", "", conset.area & ", ") & conset.city
 
         strArray(0) = LSet(xopername, 26)
-        strArray(1) = LSet("Date  : " & Trim(xLacs), 20)
+        strArray(1) = LSet("Date  : " & Trim(xtrandate), 20)
         PrintLine(1, strArray(0) & strArray(1))
 
 
@@ -109,29 +109,29 @@ Partial Public Class frmSalary
         ' 1800. It decides whether the deduction block prints. Rows with de='Y' are left out.
         xopername = "select isnull(Total,0)-isnull(NetAmt,0) Deduct,* from SalaryTran S where RefNo=" & Val(xref) & " and Oper_Code=" & Val(Trim(xoperator)) & " and yearcontrol=@yearcontrol and isnull(de,'')<>'Y' and fromdate=@fromdate "
 
-        izcmd = New SqlCommand(xopername, conset.MainCon)
-        izcmd.Parameters.AddWithValue("@yearcontrol", Trim(yearcontrol))
+        xcmd = New SqlCommand(xopername, conset.MainCon)
+        xcmd.Parameters.AddWithValue("@yearcontrol", Trim(yearcontrol))
         ' fromdate is sent as a Date value, so it does not depend on the current culture.
-        izcmd.Parameters.AddWithValue("@fromdate", xfromdate)
+        xcmd.Parameters.AddWithValue("@fromdate", xfromdate)
 
         ' MainCon is closed if open, then opened again, so the reader below always starts on a
         ' freshly opened connection.
-        If izcmd.Connection.State <> ConnectionState.Closed Then izcmd.Connection.Close()
-        izcmd.Connection.Open()
-        izcmd.ExecuteNonQuery()
-        ds = izcmd.ExecuteReader
+        If xcmd.Connection.State <> ConnectionState.Closed Then xcmd.Connection.Close()
+        xcmd.Connection.Open()
+        xcmd.ExecuteNonQuery()
+        ds = xcmd.ExecuteReader
         ' Only the first matching row is printed.
-        totrows = 0 : Deduct = 0 : xLeaverows = 0 : Crbal = 0 : Crdays = 0
+        totsalary = 0 : Deduct = 0 : xleavetaken = 0 : Crbal = 0 : Cramt = 0
 
         If ds.Read = True Then
             ' Total leave taken is the sum of the four leave columns. Nulls and blanks count as 0
             ' through Val.
-            xLeaverows = xLeaverows + Val(Trim(ds("leavetakencl") & ""))
-            xLeaverows = xLeaverows + Val(Trim(ds("leavetakenel") & ""))
-            xLeaverows = xLeaverows + Val(Trim(ds("leavetakenml") & ""))
-            xLeaverows = xLeaverows + Val(Trim(ds("leavetakensl") & ""))
+            xleavetaken = xleavetaken + Val(Trim(ds("leavetakencl") & ""))
+            xleavetaken = xleavetaken + Val(Trim(ds("leavetakenel") & ""))
+            xleavetaken = xleavetaken + Val(Trim(ds("leavetakenml") & ""))
+            xleavetaken = xleavetaken + Val(Trim(ds("leavetakensl") & ""))
             Crbal = Val(Trim(ds("CrBal") & ""))
-            Crdays = Val(Trim(ds("Credit") & ""))
+            Cramt = Val(Trim(ds("Credit") & ""))
             ' Title reads "SALARY dd/MMM/yy - dd/MMM/yy", followed by the Salary column
             ' right-aligned in 12 columns.
             xopername = "SALARY " & Format(ds("FromDate"), "dd/MMM/yy") : xopername = xopername & " - " & Format(ds("ToDate"), "dd/MMM/yy")
@@ -155,7 +155,7 @@ Partial Public Class frmSalary
             strArray(1) = RSet(xopername, 14)
             xopername = strArray(0) & Space(2) & strArray(1)
             If Val(strArray(1)) <> 0 Then PrintLine(1, xopername)
-            totrows = totrows + Val(strArray(1))
+            totsalary = totsalary + Val(strArray(1))
             xopername = "DA" : strArray(0) = LSet(xopername, 24)
             xopername = IIf(ds("DA") & "" = "", "", ds("DA"))
             If Val(xopername) = 0 Then
@@ -167,7 +167,7 @@ Partial Public Class frmSalary
             strArray(1) = RSet(xopername, 14)
             xopername = strArray(0) & Space(2) & strArray(1)
             If Val(strArray(1)) <> 0 Then PrintLine(1, xopername)
-            totrows = totrows + Val(strArray(1))
+            totsalary = totsalary + Val(strArray(1))
 
             xopername = "HRA" : strArray(0) = LSet(xopername, 24)
             xopername = IIf(ds("HRA") & "" = "", "", ds("HRA"))
@@ -180,7 +180,7 @@ Partial Public Class frmSalary
             strArray(1) = RSet(xopername, 14)
             xopername = strArray(0) & Space(2) & strArray(1)
             If Val(strArray(1)) <> 0 Then PrintLine(1, xopername)
-            totrows = totrows + Val(strArray(1))
+            totsalary = totsalary + Val(strArray(1))
 
             xopername = "PF" : strArray(0) = LSet(xopername, 24)
             xopername = IIf(ds("PF") & "" = "", "", ds("PF"))
@@ -193,7 +193,7 @@ Partial Public Class frmSalary
             strArray(1) = RSet(xopername, 14)
             xopername = strArray(0) & Space(2) & strArray(1)
             If Val(strArray(1)) <> 0 Then PrintLine(1, xopername)
-            totrows = totrows + Val(strArray(1))
+            totsalary = totsalary + Val(strArray(1))
 
             xopername = "ESI" : strArray(0) = LSet(xopername, 24)
             xopername = IIf(ds("ESI") & "" = "", "", ds("ESI"))
@@ -206,7 +206,7 @@ Partial Public Class frmSalary
             strArray(1) = RSet(xopername, 14)
             xopername = strArray(0) & Space(2) & strArray(1)
             If Val(strArray(1)) <> 0 Then PrintLine(1, xopername)
-            totrows = totrows + Val(strArray(1))
+            totsalary = totsalary + Val(strArray(1))
 
             xopername = "CONVEYANCE" : strArray(0) = LSet(xopername, 24)
             xopername = IIf(ds("CONVEYANCE") & "" = "", "", ds("CONVEYANCE"))
@@ -219,7 +219,7 @@ Partial Public Class frmSalary
             strArray(1) = RSet(xopername, 14)
             xopername = strArray(0) & Space(2) & strArray(1)
             If Val(strArray(1)) <> 0 Then PrintLine(1, xopername)
-            totrows = totrows + Val(strArray(1))
+            totsalary = totsalary + Val(strArray(1))
 
             xopername = "LEAVE SALARY" : strArray(0) = LSet(xopername, 24)
             xopername = IIf(ds("LEAVESALARY") & "" = "", "", ds("LEAVESALARY"))
@@ -233,7 +233,7 @@ Partial Public Class frmSalary
             xopername = strArray(0) & Space(2) & strArray(1)
             ' Leave salary is listed and totalled here only when positive. A negative value goes
             ' to the deduction block.
-            If Val(strArray(1)) > 0 Then PrintLine(1, xopername) : totrows = totrows + Val(strArray(1))
+            If Val(strArray(1)) > 0 Then PrintLine(1, xopername) : totsalary = totsalary + Val(strArray(1))
 
             xopername = "OTHERS" : strArray(0) = LSet(xopername, 24)
             xopername = IIf(ds("OTHERS") & "" = "", "", ds("OTHERS"))
@@ -246,7 +246,7 @@ Partial Public Class frmSalary
             strArray(1) = RSet(xopername, 14)
             xopername = strArray(0) & Space(2) & strArray(1)
             If Val(strArray(1)) <> 0 Then PrintLine(1, xopername)
-            totrows = totrows + Val(strArray(1))
+            totsalary = totsalary + Val(strArray(1))
 
             xopername = IIf(ds("REASONADD") & "" = "", "", ds("REASONADD")) : If Trim(xopername) <> "" Then PrintLine(1, xopername)
 
@@ -255,7 +255,7 @@ Partial Public Class frmSalary
             xopername = "Salary" : strArray(0) = LSet(xopername, 24)
 
             ' The Salary line is the sum of the listed additions, not the Salary column.
-            xopername = totrows : If Val(xopername) = 0 Then
+            xopername = totsalary : If Val(xopername) = 0 Then
                 xopername = ""
             Else
                 xopername = Format(Val(xopername), "0.00")
@@ -378,14 +378,14 @@ Partial Public Class frmSalary
             ' Leave lines show allowed leave minus taken, times the daily rate. For example, [2-1]
             ' * 500 = 500. The bonus line appears only when the leave amount is positive.
             If Val(ds("Leavesalaryaddded") & "") < 0 Then
-                PrintLine(1, "Leave [" & Val(ds("Leavepermonth") & "") & "-" & Val(xLeaverows) & "] * " & Val(ds("salaryperday") & "") & " = " & Val(ds("Leavesalaryaddded") & ""))
+                PrintLine(1, "Leave [" & Val(ds("Leavepermonth") & "") & "-" & Val(xleavetaken) & "] * " & Val(ds("salaryperday") & "") & " = " & Val(ds("Leavesalaryaddded") & ""))
             ElseIf Val(ds("Leavesalaryaddded") & "") > 0 Then
-                PrintLine(1, "Leave [" & Val(ds("Leavepermonth") & "") & "-" & Val(xLeaverows) & "] * " & Val(ds("salaryperday") & "") & " = " & Val(ds("Leavesalaryaddded") & ""))
+                PrintLine(1, "Leave [" & Val(ds("Leavepermonth") & "") & "-" & Val(xleavetaken) & "] * " & Val(ds("salaryperday") & "") & " = " & Val(ds("Leavesalaryaddded") & ""))
                 If Val(ds("Leavebonus") & "") <> 0 Then
-                    PrintLine(1, "Bonus [" & Val(ds("Leavepermonth") & "") & "-" & Val(xLeaverows) & "] * " & Val(ds("leavebonusperday") & "") & " = " & Val(ds("Leavebonus") & ""))
+                    PrintLine(1, "Bonus [" & Val(ds("Leavepermonth") & "") & "-" & Val(xleavetaken) & "] * " & Val(ds("leavebonusperday") & "") & " = " & Val(ds("Leavebonus") & ""))
                 End If
             Else
-                PrintLine(1, "Leave [" & Val(ds("Leavepermonth") & "") & "-" & Val(xLeaverows) & "] ")
+                PrintLine(1, "Leave [" & Val(ds("Leavepermonth") & "") & "-" & Val(xleavetaken) & "] ")
             End If
 
             ' Outstanding bills print only when CREDIT is nonzero. The query reads its keys from
@@ -440,14 +440,14 @@ Partial Public Class frmSalary
         ' The balance is CrBal plus Credit. A positive sum prints as Credit Bal and a negative one
         ' as Debit Bal with its minus sign. Zero prints nothing, which is also the case when no
         ' salary row was found.
-        If Val(Crbal) + Val(Crdays) > 0 Then
+        If Val(Crbal) + Val(Cramt) > 0 Then
             PrintLine(1, " ")
-            xopername = LSet("Credit Bal ", 11) : xopername = xopername & RSet(Format(Val(Crbal) + Val(Crdays), "0.00"), 12)
+            xopername = LSet("Credit Bal ", 11) : xopername = xopername & RSet(Format(Val(Crbal) + Val(Cramt), "0.00"), 12)
             PrintLine(1, xopername)
         Else
-            If Val(Crbal) + Val(Crdays) < 0 Then
+            If Val(Crbal) + Val(Cramt) < 0 Then
                 PrintLine(1, " ")
-                xopername = LSet("Debit Bal ", 11) : xopername = xopername & RSet(Format(Val(Crbal) + Val(Crdays), "0.00"), 12)
+                xopername = LSet("Debit Bal ", 11) : xopername = xopername & RSet(Format(Val(Crbal) + Val(Cramt), "0.00"), 12)
                 PrintLine(1, xopername)
             End If
         End If

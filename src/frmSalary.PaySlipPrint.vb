@@ -32,7 +32,7 @@ Partial Public Class frmSalary
         i = 0
         Dim yearcontrol As String = ""
         Dim oper As String = ""
-        Dim advamt As Double = 0
+        Dim partycode As Double = 0
         Do While Not EOF(1)
             i = i + 1
             conset.ap = LineInput(1)
@@ -41,7 +41,7 @@ Partial Public Class frmSalary
                 ' than 6 lines, FromDate keeps its default Date value.
                 tranno = Mid(conset.ap, InStr(1, conset.ap, ":") + 1)
             ElseIf i = 2 Then
-                advamt = Mid(conset.ap, InStr(1, conset.ap, ":") + 1)
+                partycode = Mid(conset.ap, InStr(1, conset.ap, ":") + 1)
             ElseIf i = 3 Then
                 oper = Mid(conset.ap, InStr(1, conset.ap, ":") + 1)
             ElseIf i = 4 Then
@@ -119,20 +119,20 @@ Partial Public Class frmSalary
         orig_Dset = Mycmd.ExecuteReader
         i = 9
         Dim tsalary, tdeduct As Double
-        Dim totrec As Integer
+        Dim leavetaken As Integer
         Dim BalAmt, Receipt As Double
         tsalary = 0
         tdeduct = 0
         BalAmt = 0
         Receipt = 0
-        totrec = 0
+        leavetaken = 0
         ' Only the first matching row is printed. With no match, the slip has the header and
         ' nothing else.
         If orig_Dset.Read Then
-            totrec = totrec + Val(Trim(orig_Dset.Item("leavetakencl") & ""))
-            totrec = totrec + Val(Trim(orig_Dset.Item("leavetakenel") & ""))
-            totrec = totrec + Val(Trim(orig_Dset.Item("leavetakenml") & ""))
-            totrec = totrec + Val(Trim(orig_Dset.Item("leavetakensl") & ""))
+            leavetaken = leavetaken + Val(Trim(orig_Dset.Item("leavetakencl") & ""))
+            leavetaken = leavetaken + Val(Trim(orig_Dset.Item("leavetakenel") & ""))
+            leavetaken = leavetaken + Val(Trim(orig_Dset.Item("leavetakenml") & ""))
+            leavetaken = leavetaken + Val(Trim(orig_Dset.Item("leavetakensl") & ""))
             BalAmt = Val(Trim(orig_Dset.Item("CrBal") & ""))
             Receipt = Val(Trim(orig_Dset.Item("Credit") & ""))
             comp = Format(orig_Dset.Item("FromDate"), "dd/MMM/yyyy")
@@ -396,19 +396,19 @@ Partial Public Class frmSalary
             PrintLine(1, comp)
             comp = "------------------------------------------------------------------"
             PrintLine(1, comp)
-            ' totrec is the sum of the four leave-taken columns. With 2 allowed, 3 taken and 500
+            ' leavetaken is the sum of the four leave-taken columns. With 2 allowed, 3 taken and 500
             ' per day, the line reads "Leave [2-3] * 500 = -500". The amount shown is the stored
             ' Leavesalaryaddded.
             If Val(orig_Dset.Item("Leavesalaryaddded") & "") < 0 Then
-                PrintLine(1, "Leave [" & Val(orig_Dset.Item("Leavepermonth") & "") & "-" & Val(totrec) & "] * " & Val(orig_Dset.Item("salaryperday") & "") & " = " & Val(orig_Dset.Item("Leavesalaryaddded") & ""))
+                PrintLine(1, "Leave [" & Val(orig_Dset.Item("Leavepermonth") & "") & "-" & Val(leavetaken) & "] * " & Val(orig_Dset.Item("salaryperday") & "") & " = " & Val(orig_Dset.Item("Leavesalaryaddded") & ""))
             ElseIf Val(orig_Dset.Item("Leavesalaryaddded") & "") > 0 Then
-                PrintLine(1, "Leave [" & Val(orig_Dset.Item("Leavepermonth") & "") & "-" & Val(totrec) & "] * " & Val(orig_Dset.Item("salaryperday") & "") & " = " & Val(orig_Dset.Item("Leavesalaryaddded") & ""))
+                PrintLine(1, "Leave [" & Val(orig_Dset.Item("Leavepermonth") & "") & "-" & Val(leavetaken) & "] * " & Val(orig_Dset.Item("salaryperday") & "") & " = " & Val(orig_Dset.Item("Leavesalaryaddded") & ""))
                 ' The bonus line is printed only when the leave amount is positive.
                 If Val(orig_Dset.Item("Leavebonus") & "") <> 0 Then
-                    PrintLine(1, "Bonus [" & Val(orig_Dset.Item("Leavepermonth") & "") & "-" & Val(totrec) & "] * " & Val(orig_Dset.Item("leavebonusperday") & "") & " = " & Val(orig_Dset.Item("Leavebonus") & ""))
+                    PrintLine(1, "Bonus [" & Val(orig_Dset.Item("Leavepermonth") & "") & "-" & Val(leavetaken) & "] * " & Val(orig_Dset.Item("leavebonusperday") & "") & " = " & Val(orig_Dset.Item("Leavebonus") & ""))
                 End If
             Else
-                PrintLine(1, "Leave [" & Val(orig_Dset.Item("Leavepermonth") & "") & "-" & Val(totrec) & "] ")
+                PrintLine(1, "Leave [" & Val(orig_Dset.Item("Leavepermonth") & "") & "-" & Val(leavetaken) & "] ")
             End If
             ' Outstanding bills are listed only when Credit is non-zero. Text fields have their
             ' quotes doubled and numeric fields go through Val. This query runs on TranCon, not

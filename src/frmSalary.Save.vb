@@ -9,7 +9,7 @@ Partial Public Class frmSalary
     ''' OutStanding plus Collection pair for each settled advance in the grid.
     ''' </summary>
     Private Sub SAVE()
-        Dim Amt As Double
+        Dim CashAcCode As Double
         ' Compared with the server date, so a wrong clock on this desktop cannot let a
         ' future-dated payment through.
         If DtpTranDate.Value > MainForm.DtpServerDate.Value Then
@@ -83,18 +83,18 @@ L5:              'Control Table Record Lock Condition
             End If
             If Val(cashcode) = 0 Then MsgBox("Please Fill ParamControl Set CASH Account Code", MsgBoxStyle.ApplicationModal) : CmdSave.Enabled = True : Exit Sub
 
-            ' Amt holds an account code here, not an amount. It is the CASHCODE parameter by
+            ' CashAcCode is the account the cash side posts to: the CASHCODE parameter by
             ' default, or the code picked in CboCashAc.
-            Amt = cashcode
+            CashAcCode = cashcode
             If Trim(CboCashAc.Text) <> "" Then
                 If Val(Trim(Mid(Trim(CboCashAc.Text), InStr(Trim(CboCashAc.Text), "`") + 1))) = 0 Then
                     MsgBox("Invalid A/C", MsgBoxStyle.ApplicationModal)
                     CmdSave.Enabled = True
                     Exit Sub
                 End If
-                Amt = Val(Trim(Mid(Trim(CboCashAc.Text), InStr(Trim(CboCashAc.Text), "`") + 1)))
+                CashAcCode = Val(Trim(Mid(Trim(CboCashAc.Text), InStr(Trim(CboCashAc.Text), "`") + 1)))
             End If
-            If Val(Amt) = 0 Then MsgBox("Please Fill ParamControl Set CASH Account Code", MsgBoxStyle.ApplicationModal) : CmdSave.Enabled = True : Exit Sub
+            If Val(CashAcCode) = 0 Then MsgBox("Please Fill ParamControl Set CASH Account Code", MsgBoxStyle.ApplicationModal) : CmdSave.Enabled = True : Exit Sub
             Rst = SKDATA("select * from paramcontrol where paramcode='CREDITCODE'", MainCon)
 
 
@@ -427,7 +427,7 @@ L5:              'Control Table Record Lock Condition
             StrColumn = "CusCode,"
             ' The cash side uses the net balance alone, with RecIss the other way round: 'R' when
             ' positive. With the numbers above this posts 9000 as 'R'.
-            StrInsert = Amt ''cash in credit
+            StrInsert = CashAcCode ''cash in credit
             StrColumn = StrColumn & "RDate,"
             StrInsert = StrInsert & ",'" & Format(Me.DtpTranDate.Value, "dd/MMM/yyyy") & "',"
             If (Me.DtpTranDate).Checked() Then
