@@ -23,9 +23,9 @@ Partial Public Class frmSalary
             PhotoPictureEmp.Load(SKCurDir & "\lantalor.jpg")
             If Trim(TxtPictPath.Text) = "" Then MsgBox("Operator Picture Path Set in Controls") : VfrmSalary = False : Me.Close() : Exit Sub
             My.Forms.MainForm.StrSql = New SqlCommand("select * from Operator where Oper_Code=" & Val(Trim(Mid(cboStaff.Text, InStr(Trim(cboStaff.Text), "`") + 1))), MainCon)
-            ' State <> 0 means the connection is not Closed. It is closed first because
+            ' A connection that is not Closed is closed first, because
             ' SqlConnection.Open throws on a connection that is already open.
-            If My.Forms.MainForm.StrSql.Connection.State <> 0 Then My.Forms.MainForm.StrSql.Connection.Close()
+            If My.Forms.MainForm.StrSql.Connection.State <> ConnectionState.Closed Then My.Forms.MainForm.StrSql.Connection.Close()
             My.Forms.MainForm.StrSql.Connection.Open()
             My.Forms.MainForm.StrSql.ExecuteNonQuery()
             My.Forms.MainForm.RSS = My.Forms.MainForm.StrSql.ExecuteReader
@@ -46,7 +46,7 @@ Partial Public Class frmSalary
             ' Rows are sorted by Rno descending, so the single Read below takes the latest
             ' non-deleted salary row.
             My.Forms.MainForm.StrSql = New SqlCommand("select * from SalaryMaster where Oper_Code=" & Val(Trim(Mid(cboStaff.Text, InStr(Trim(cboStaff.Text), "`") + 1))) & " and isnull(De,'')<>'Y' order by Rno desc", MainCon)
-            If My.Forms.MainForm.StrSql.Connection.State <> 0 Then My.Forms.MainForm.StrSql.Connection.Close()
+            If My.Forms.MainForm.StrSql.Connection.State <> ConnectionState.Closed Then My.Forms.MainForm.StrSql.Connection.Close()
             My.Forms.MainForm.StrSql.Connection.Open()
             My.Forms.MainForm.StrSql.ExecuteNonQuery()
             My.Forms.MainForm.RSS = My.Forms.MainForm.StrSql.ExecuteReader
