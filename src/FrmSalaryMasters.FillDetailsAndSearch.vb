@@ -160,21 +160,21 @@ Partial Public Class FrmSalaryMasters
                 Msf.Row = Msf.Row + 1
             End If
 ' This is the restart point when the user answers Yes.
-Funa:       If Trim(TxtName.Text) = "" Then Exit Sub
+SearchAgain: If Trim(TxtName.Text) = "" Then Exit Sub
             With Msf
-                Dim StaffName As String = ""
+                Dim MatchPos As String = ""
                 If .Row < 1 Then Exit Sub
                 For I As Integer = .Row To .Rows.Count - 1
                     If Trim(.Item(I, 3) & "") <> "" Then
-                        ' StaffName holds the match position returned by InStr, so any value above
+                        ' MatchPos holds the match position returned by InStr, so any value above
                         ' 0 means the typed text occurs in the name.
-                        StaffName = InStr(UCase(Trim(.Item(I, 3) & "")), UCase(Trim(TxtName.Text)))
-                        If StaffName > 0 Then .Row = I : .Focus() : Exit Sub
+                        MatchPos = InStr(UCase(Trim(.Item(I, 3) & "")), UCase(Trim(TxtName.Text)))
+                        If MatchPos > 0 Then .Row = I : .Focus() : Exit Sub
                     End If
                 Next I
                 ' No match was found from the start row down, so the next search begins at row 1.
                 .Row = 1
-                If MsgBox("No Record Found Are You Find First", MsgBoxStyle.YesNo, "S.Solsatro") = MsgBoxResult.Yes Then GoTo Funa
+                If MsgBox("No Record Found Are You Find First", MsgBoxStyle.YesNo, "S.Solsatro") = MsgBoxResult.Yes Then GoTo SearchAgain
             End With
         End If
     End Sub

@@ -69,7 +69,7 @@ Partial Public Class FrmSalaryMasters
             Str.BackColor = Color.White
         End If
     End Sub
-    Private Sub CmdEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdESIPF.Click
+    Private Sub CmdESIPF_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdESIPF.Click
         Dim da As SqlDataAdapter
         Dim ds As DataSet
         Dim SqlStr As String

@@ -229,22 +229,22 @@ Partial Public Class FrmSalaryMasters
                         End If
                     End If
                 End If
-                Dim LateMnts As Double = 0
-                Dim Basicleave As Double = 0
+                Dim LateLeaveDays As Double = 0
+                Dim LateGrace As Double = 0
                 Dim LateComplint As Double = 0
-                Dim Nightbata As Double = 0
+                Dim LateAmt As Double = 0
                 Dim LBasic As Double = 0
 
                 ' Late and leave deductions
                 If UCase(Trim(conset.compcode)) = "SRR09" Then
                     Dim Ochar As String
                     Ochar = ""
-                    LateMnts = 0
-                    Basicleave = 2
+                    LateLeaveDays = 0
+                    LateGrace = 2
                     LateComplint = 2
                     LBasic = 2
                     ' The grace allowance for short lates is three per period.
-                    If UCase(Trim(conset.compcode)) = "SRR09" Then Basicleave = 3
+                    If UCase(Trim(conset.compcode)) = "SRR09" Then LateGrace = 3
                     RsTemp = conset.SKDATA("Select * from StaffLatePay where isnull(de,'')<>'Y' and Oper_code=" & Val(.Item(I, 19) & "") & " and Rdate Between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' Order by RDate", conset.MainCon)
                     Do While RsTemp.Read = True
                         Ochar = Format(RsTemp("Rdate"), "dd/MMM/yyyy")
@@ -254,48 +254,48 @@ Partial Public Class FrmSalaryMasters
                         ' minutes adds 200, and 11-60 minutes adds a half day. Over 60 minutes
                         ' is always a half day and never uses the grace count.
                         If Val((Val(RsTemp("AmLate") & "") * -1)) > 0 And Val((Val(RsTemp("AmLate") & "") * -1)) <= 60 Then
-                            If Val(Basicleave) > 0 Then
-                                Basicleave = Basicleave - 1
+                            If Val(LateGrace) > 0 Then
+                                LateGrace = LateGrace - 1
                             Else
                                 If Val((Val(RsTemp("AmLate") & "") * -1)) > 0 And Val((Val(RsTemp("AmLate") & "") * -1)) <= 5 Then
-                                    Nightbata = Nightbata + 100
+                                    LateAmt = LateAmt + 100
                                 ElseIf Val((Val(RsTemp("AmLate") & "") * -1)) > 5 And Val((Val(RsTemp("AmLate") & "") * -1)) <= 10 Then
-                                    Nightbata = Nightbata + 200
+                                    LateAmt = LateAmt + 200
                                 Else
-                                    LateMnts = LateMnts + 0.5
+                                    LateLeaveDays = LateLeaveDays + 0.5
                                 End If
                             End If
                         ElseIf Val((Val(RsTemp("AmLate") & "") * -1)) > 60 Then
-                            LateMnts = LateMnts + 0.5
+                            LateLeaveDays = LateLeaveDays + 0.5
                         End If
 
                         If Val((Val(RsTemp("PmLate") & "") * -1)) > 0 And Val((Val(RsTemp("PmLate") & "") * -1)) <= 60 Then
-                            If Val(Basicleave) > 0 Then
-                                Basicleave = Basicleave - 1
+                            If Val(LateGrace) > 0 Then
+                                LateGrace = LateGrace - 1
                             Else
                                 If Val((Val(RsTemp("PmLate") & "") * -1)) > 0 And Val((Val(RsTemp("PmLate") & "") * -1)) <= 5 Then
-                                    Nightbata = Nightbata + 100
+                                    LateAmt = LateAmt + 100
                                 ElseIf Val((Val(RsTemp("PmLate") & "") * -1)) > 5 And Val((Val(RsTemp("PmLate") & "") * -1)) <= 10 Then
-                                    Nightbata = Nightbata + 200
+                                    LateAmt = LateAmt + 200
                                 Else
-                                    LateMnts = LateMnts + 0.5
+                                    LateLeaveDays = LateLeaveDays + 0.5
                                 End If
                             End If
                         ElseIf Val((Val(RsTemp("PmLate") & "") * -1)) > 60 Then
-                            LateMnts = LateMnts + 0.5
+                            LateLeaveDays = LateLeaveDays + 0.5
                         End If
 
                         ' A lunch lateness over 9 minutes adds half its minutes, so 20 minutes
                         ' adds 10. This applies with no grace.
                         If Val((Val(RsTemp("LuLate") & "") * -1)) > 9 Then
-                            Nightbata = Nightbata + Val((Val(RsTemp("LuLate") & "") * -1)) * 0.5
+                            LateAmt = LateAmt + Val((Val(RsTemp("LuLate") & "") * -1)) * 0.5
                         End If
                     Loop
                     ' Both totals are negated so they act as deductions. Example: three
                     ' 4-minute lates are forgiven, then a fourth 4-minute late and a 30-minute
-                    ' late leave Nightbata = -100 and LateMnts = -0.5.
-                    Nightbata = Nightbata * -1
-                    LateMnts = LateMnts * -1
+                    ' late leave LateAmt = -100 and LateLeaveDays = -0.5.
+                    LateAmt = LateAmt * -1
+                    LateLeaveDays = LateLeaveDays * -1
                 End If
 
                 ' Extras = Present - (days - W_Off) + ExDw + ExNw. Example: 28 present in a
@@ -337,7 +337,7 @@ Partial Public Class FrmSalaryMasters
 
                 ' Late half-days reduce the leave total before it is priced.
                 If UCase(Trim(conset.compcode)) = "SRR09" Then
-                    .Item(.Row, 9) = Val(.Item(.Row, 9) & "") + LateMnts
+                    .Item(.Row, 9) = Val(.Item(.Row, 9) & "") + LateLeaveDays
                 End If
 
                 ' A non-negative leave balance is paid at Tbasic. A negative one is deducted
@@ -359,7 +359,7 @@ Partial Public Class FrmSalaryMasters
 
                 ' Bal is Ope + Curr minus whichever of Adjt+ or Adjt- holds the total. It is
                 ' therefore 0, except when column 9 also includes the late half-days; then Bal
-                ' equals the negated LateMnts.
+                ' equals the negated LateLeaveDays.
                 .Item(.Row, 12) = Val(Val(.Item(.Row, 7) & "") + Val(.Item(.Row, 8) & "")) - Val(Val(.Item(.Row, 10) & "") + Val(.Item(.Row, 11) & ""))
 
                 If UCase(Trim(conset.compcode)) = "ANNAI" Or UCase(Trim(conset.compcode)) = "ANNA0" Or UCase(Trim(conset.compcode)) = "KOVIL" Or UCase(Trim(conset.compcode)) = "HOANN" Then
@@ -369,7 +369,7 @@ Partial Public Class FrmSalaryMasters
                     ' kept as is.
                     GoTo BATA
                 ElseIf UCase(Trim(conset.compcode)) = "SRR09" Then
-                    .Item(.Row, 16) = conset.SKRoundoff(CDbl(Format(Val(Nightbata), "0")), 10)
+                    .Item(.Row, 16) = conset.SKRoundoff(CDbl(Format(Val(LateAmt), "0")), 10)
                 Else
                     .Item(.Row, 16) = 5 * Val(.Item(.Row, 15) & "")
                 End If

@@ -148,17 +148,17 @@ Partial Public Class FrmSalaryMasters
                 .Cols(19).Visible = False
             End If
             .Refresh()
-            Dim BackColor As CellStyle
-            BackColor = Nothing
-            BackColor = .Styles.Add("Yellow")
-            BackColor.BackColor = Yellow
+            Dim YellowStyle As CellStyle
+            YellowStyle = Nothing
+            YellowStyle = .Styles.Add("Yellow")
+            YellowStyle.BackColor = Yellow
             ' Row 0 is the fixed header row, so data starts at row 1.
             For i As Integer = 1 To .Rows.Count - 1
                 ' Appending "" turns a DBNull into an empty string, which Val reads as 0. Only
                 ' total rows have Sno 1.
                 If Val(.Item(i, "Sno") & "") = 1 Then
                     For j As Integer = 0 To .Cols.Count - 1
-                        .SetCellStyle(i, j, BackColor)
+                        .SetCellStyle(i, j, YellowStyle)
                     Next
                 Else
                     ' The serial number is the grid row index, so total rows are counted too. With

@@ -283,7 +283,7 @@ Partial Public Class FrmSalaryMasters
             If StrType = "FINAL" Then
                 With Msf
                     Dim BasicAmt As Double, LeaveAmt As Double, BaseBasic As Double
-                    Dim Rs_Branch As SqlDataReader
+                    Dim Rs_Sum As SqlDataReader
                     Dim BaseBasicDA As Double, HRA As Double, Conveyance As Double, TotalBasic As Double, TotalEarn As Double
                     Dim TotalDeduct As Double, Employer_PF As Double, BasicDiff As Double, MonBasic As Double, DABasic As Double
                     Dim BasicDiffDA As Double, uniform As Double, Pf As Double, esi As Double
@@ -342,9 +342,9 @@ Partial Public Class FrmSalaryMasters
                     ' Sums FineTrans receipts minus issues for the month and year of the To date,
                     ' for the customer code in col 4, into col 72.
                     .Item(.Row, 72) = 0
-                    Rs_Branch = SKDATA("Select sum(case when RecIss='R' then Amount else -Amount end) BalAmount,isnull(Flag,'') Flag,isnull(BType,'') Btype from FineTrans where isnull(de,'')<>'Y' and month(RDate)= " & Month(CDate(Format(DtpToDate.Value, "dd/MMM/yyyy"))) & " and year(RDate)=" & Year(CDate(Format(DtpToDate.Value, "dd/MMM/yyyy"))) & " and Cuscode=" & Val(.Item(.Row, 4) & "") & " group by isnull(Flag,''),isnull(BType,'') ", TranCon)
-                    While Rs_Branch.Read
-                        .Item(.Row, 72) = Val(.Item(.Row, 72) & "") + Val(Rs_Branch("BalAmount") & "")
+                    Rs_Sum = SKDATA("Select sum(case when RecIss='R' then Amount else -Amount end) BalAmount,isnull(Flag,'') Flag,isnull(BType,'') Btype from FineTrans where isnull(de,'')<>'Y' and month(RDate)= " & Month(CDate(Format(DtpToDate.Value, "dd/MMM/yyyy"))) & " and year(RDate)=" & Year(CDate(Format(DtpToDate.Value, "dd/MMM/yyyy"))) & " and Cuscode=" & Val(.Item(.Row, 4) & "") & " group by isnull(Flag,''),isnull(BType,'') ", TranCon)
+                    While Rs_Sum.Read
+                        .Item(.Row, 72) = Val(.Item(.Row, 72) & "") + Val(Rs_Sum("BalAmount") & "")
                     End While
                     ' Balance leave = (opening + current) − (plus adj + minus adj). The minus
                     ' adjustment is stored negative, so it adds back. Example: 3 + 2 − (0 + −2) =
@@ -519,19 +519,19 @@ SKJUMP:
                     ' StaffSalary record.
                     .Item(.Row, 56) = .Item(.Row, 18)
                     .Item(.Row, 52) = .Item(.Row, 17)
-                    Dim AdjDay As Double, AdjAmt As Double
-                    AdjDay = 0 : AdjAmt = 0
-                    ' AdjDay holds col 40 and AdjAmt col 41. col 51 is their sum.
-                    AdjDay = Val(.Item(.Row, 40) & "")
-                    AdjAmt = Val(.Item(.Row, 41) & "")
+                    Dim AdjBank As Double, AdjCash As Double
+                    AdjBank = 0 : AdjCash = 0
+                    ' AdjBank holds col 40 and AdjCash col 41. col 51 is their sum.
+                    AdjBank = Val(.Item(.Row, 40) & "")
+                    AdjCash = Val(.Item(.Row, 41) & "")
                     If Val(.Item(.Row, 14) & "") > Val(.Item(.Row, 16) & "") Or Val(.Item(.Row, 14) & "") > 0 Then
-                        .Item(.Row, 51) = Val(AdjDay) + Val(AdjAmt)
+                        .Item(.Row, 51) = Val(AdjBank) + Val(AdjCash)
                         .Item(.Row, 53) = Val(.Item(.Row, 52) & "") + Val(.Item(.Row, 51) & "") + Val(.Item(.Row, 56) & "")
                     ElseIf Val(.Item(.Row, 14) & "") < 0 Then
-                        .Item(.Row, 51) = Val(AdjDay) + Val(AdjAmt) + LeaveAmt
+                        .Item(.Row, 51) = Val(AdjBank) + Val(AdjCash) + LeaveAmt
                         .Item(.Row, 53) = Val(.Item(.Row, 52) & "") + Val(.Item(.Row, 51) & "")
                     Else
-                        .Item(.Row, 51) = Val(AdjDay) + Val(AdjAmt)
+                        .Item(.Row, 51) = Val(AdjBank) + Val(AdjCash)
                         .Item(.Row, 53) = Val(.Item(.Row, 52) & "") + Val(.Item(.Row, 51) & "") + Val(.Item(.Row, 56) & "")
                     End If
                     LeaveAmt = Val(.Item(.Row, 56) & "")
@@ -551,29 +551,29 @@ SKJUMP:
                     ' This month's receipts marked 'SALARY ADJT'. BREC/BPAY types count as bank
                     ' adjustments, all others as cash. Flag 'PB' goes to col 54 and the rest to
                     ' col 55.
-                    Rs_Branch = SKDATA("Select sum(case when RecIss='R' then Amount else 0 end) BalAmount,isnull(Flag,'') Flag,isnull(BType,'') Btype from outstanding where isnull(de,'')<>'Y' and  month(RDate)= " & Month(CDate(Format(DtpToDate.Value, "dd/MMM/yyyy"))) & " and year(RDate)=" & Year(CDate(Format(DtpToDate.Value, "dd/MMM/yyyy"))) & "  and Remarks='SALARY ADJT' and Cuscode=" & Val(.Item(.Row, 4) & "") & " group by isnull(Flag,''),isnull(BType,'') ", TranCon)
-                    While Rs_Branch.Read
-                        If UCase(Trim(Rs_Branch("Btype") & "")) = "BREC" Or UCase(Trim(Rs_Branch("Btype") & "")) = "BPAY" Then
-                            Advctotal += Val(Rs_Branch("BalAmount") & "")
+                    Rs_Sum = SKDATA("Select sum(case when RecIss='R' then Amount else 0 end) BalAmount,isnull(Flag,'') Flag,isnull(BType,'') Btype from outstanding where isnull(de,'')<>'Y' and  month(RDate)= " & Month(CDate(Format(DtpToDate.Value, "dd/MMM/yyyy"))) & " and year(RDate)=" & Year(CDate(Format(DtpToDate.Value, "dd/MMM/yyyy"))) & "  and Remarks='SALARY ADJT' and Cuscode=" & Val(.Item(.Row, 4) & "") & " group by isnull(Flag,''),isnull(BType,'') ", TranCon)
+                    While Rs_Sum.Read
+                        If UCase(Trim(Rs_Sum("Btype") & "")) = "BREC" Or UCase(Trim(Rs_Sum("Btype") & "")) = "BPAY" Then
+                            Advctotal += Val(Rs_Sum("BalAmount") & "")
                         Else
-                            Advdtotal += Val(Rs_Branch("BalAmount") & "")
+                            Advdtotal += Val(Rs_Sum("BalAmount") & "")
                         End If
-                        If UCase(Trim(Rs_Branch("Flag") & "")) = "PB" Then
-                            .Item(.Row, 54) = Val(.Item(.Row, 54) & "") + Val(Rs_Branch("BalAmount") & "")
+                        If UCase(Trim(Rs_Sum("Flag") & "")) = "PB" Then
+                            .Item(.Row, 54) = Val(.Item(.Row, 54) & "") + Val(Rs_Sum("BalAmount") & "")
                         Else
-                            .Item(.Row, 55) = Val(.Item(.Row, 55) & "") + Val(Rs_Branch("BalAmount") & "")
+                            .Item(.Row, 55) = Val(.Item(.Row, 55) & "") + Val(Rs_Sum("BalAmount") & "")
                         End If
                     End While
                     ' col 22 was cleared above, so it adds 0 here. The bank adjustments reduce the
                     ' bank figure.
-                    AdjDay = AdjDay + Val(.Item(.Row, 22) & "") - Val(Advctotal)
+                    AdjBank = AdjBank + Val(.Item(.Row, 22) & "") - Val(Advctotal)
                     ' col 58 = col 54 + col 55 + leave (col 56) + salary difference (col 57).
                     .Item(.Row, 58) = Val(.Item(.Row, 54) & "") + Val(.Item(.Row, 55) & "") + Val(.Item(.Row, 56) & "") + Val(.Item(.Row, 57) & "")
-                    .Item(.Row, 59) = AdjDay
+                    .Item(.Row, 59) = AdjBank
                     ' Balance = total salary (col 53) − (deductions + bank figure).
-                    .Item(.Row, 60) = Val(.Item(.Row, 53) & "") - Val(Val(.Item(.Row, 58) & "") + Val(AdjDay))
+                    .Item(.Row, 60) = Val(.Item(.Row, 53) & "") - Val(Val(.Item(.Row, 58) & "") + Val(AdjBank))
                     '----------Adding Adjt Adv With Balance--------------------------
-                    .Item(.Row, 40) = AdjDay
+                    .Item(.Row, 40) = AdjBank
                     ' Cash adjustments come off col 41 only when it is positive.
                     If Val(.Item(.Row, 41) & "") > 0 Then
                         .Item(.Row, 41) = Val(.Item(.Row, 41) & "") - Advdtotal
@@ -597,31 +597,31 @@ SKJUMP:
                     DtpTmpDate.Value = "01" & Format(DtpToDate.Value, "MMM") & Format(DtpToDate.Value, "yyyy")
                     ' Opening balance = issues minus receipts before the month. 'PB' goes to col
                     ' 63, others to col 67.
-                    Rs_Branch = SKDATA("Select sum(case when RecIss='I' then Amount else -Amount end) BalAmount,isnull(Flag,'') Flag from outstanding where isnull(de,'')<>'Y' and RDate<'" & Format(DtpTmpDate.Value, "dd/MMM/yyyy") & "'  and Cuscode=" & Val(.Item(.Row, 4) & "") & " group by isnull(Flag,'') ", TranCon)
-                    While Rs_Branch.Read
-                        If UCase(Trim(Rs_Branch("Flag") & "")) = "PB" Then
-                            advivsl = Val(advivsl) + Val(Rs_Branch("BalAmount") & "")
+                    Rs_Sum = SKDATA("Select sum(case when RecIss='I' then Amount else -Amount end) BalAmount,isnull(Flag,'') Flag from outstanding where isnull(de,'')<>'Y' and RDate<'" & Format(DtpTmpDate.Value, "dd/MMM/yyyy") & "'  and Cuscode=" & Val(.Item(.Row, 4) & "") & " group by isnull(Flag,'') ", TranCon)
+                    While Rs_Sum.Read
+                        If UCase(Trim(Rs_Sum("Flag") & "")) = "PB" Then
+                            advivsl = Val(advivsl) + Val(Rs_Sum("BalAmount") & "")
                         Else
-                            advivs = Val(advivs) + Val(Rs_Branch("BalAmount") & "")
+                            advivs = Val(advivs) + Val(Rs_Sum("BalAmount") & "")
                         End If
                     End While
                     ' This month's issues, excluding salary adjustments, go to col 64 and col 68.
-                    Rs_Branch = SKDATA("Select sum(case when RecIss='I' then Amount else -Amount end) BalAmount,isnull(Flag,'') Flag from outstanding where isnull(de,'')<>'Y' and month(RDate)= " & Month(CDate(Format(DtpToDate.Value, "dd/MMM/yyyy"))) & " and year(RDate)=" & Year(CDate(Format(DtpToDate.Value, "dd/MMM/yyyy"))) & " and isnull(Remarks,'')<>'SALARY ADJT' and Cuscode=" & Val(.Item(.Row, 4) & "") & " group by isnull(Flag,'') ", TranCon)
-                    While Rs_Branch.Read
-                        If UCase(Trim(Rs_Branch("Flag") & "")) = "PB" Then
-                            advisl = Val(advisl) + Val(Rs_Branch("BalAmount") & "")
+                    Rs_Sum = SKDATA("Select sum(case when RecIss='I' then Amount else -Amount end) BalAmount,isnull(Flag,'') Flag from outstanding where isnull(de,'')<>'Y' and month(RDate)= " & Month(CDate(Format(DtpToDate.Value, "dd/MMM/yyyy"))) & " and year(RDate)=" & Year(CDate(Format(DtpToDate.Value, "dd/MMM/yyyy"))) & " and isnull(Remarks,'')<>'SALARY ADJT' and Cuscode=" & Val(.Item(.Row, 4) & "") & " group by isnull(Flag,'') ", TranCon)
+                    While Rs_Sum.Read
+                        If UCase(Trim(Rs_Sum("Flag") & "")) = "PB" Then
+                            advisl = Val(advisl) + Val(Rs_Sum("BalAmount") & "")
                         Else
-                            advis = Val(advis) + Val(Rs_Branch("BalAmount") & "")
+                            advis = Val(advis) + Val(Rs_Sum("BalAmount") & "")
                         End If
                     End While
                     'Recovery
-                    Rs_Branch = SKDATA("Select sum(case when RecIss='R' then Amount else -Amount end) BalAmount,isnull(Flag,'') Flag from outstanding where isnull(de,'')<>'Y' and month(RDate)= " & Month(CDate(Format(DtpToDate.Value, "dd/MMM/yyyy"))) & " and year(RDate)=" & Year(CDate(Format(DtpToDate.Value, "dd/MMM/yyyy"))) & " and Remarks='SALARY ADJT' and Cuscode=" & Val(.Item(.Row, 4) & "") & " group by isnull(Flag,'') ", TranCon)
+                    Rs_Sum = SKDATA("Select sum(case when RecIss='R' then Amount else -Amount end) BalAmount,isnull(Flag,'') Flag from outstanding where isnull(de,'')<>'Y' and month(RDate)= " & Month(CDate(Format(DtpToDate.Value, "dd/MMM/yyyy"))) & " and year(RDate)=" & Year(CDate(Format(DtpToDate.Value, "dd/MMM/yyyy"))) & " and Remarks='SALARY ADJT' and Cuscode=" & Val(.Item(.Row, 4) & "") & " group by isnull(Flag,'') ", TranCon)
                     ' This month's 'SALARY ADJT' receipts minus issues go to col 65 and col 69.
-                    While Rs_Branch.Read
-                        If UCase(Trim(Rs_Branch("Flag") & "")) = "PB" Then
-                            advirsl = Val(advirsl) + Val(Rs_Branch("BalAmount") & "")
+                    While Rs_Sum.Read
+                        If UCase(Trim(Rs_Sum("Flag") & "")) = "PB" Then
+                            advirsl = Val(advirsl) + Val(Rs_Sum("BalAmount") & "")
                         Else
-                            advirs = Val(advirs) + Val(Rs_Branch("BalAmount") & "")
+                            advirs = Val(advirs) + Val(Rs_Sum("BalAmount") & "")
                         End If
                     End While
                     'Balance
@@ -629,12 +629,12 @@ SKJUMP:
                     ' Moving to the next month's first day makes the closing balance include the
                     ' whole To month. It goes to col 66 and col 70.
                     DtpTmpDate.Value = DateAdd(DateInterval.Month, 1, DtpTmpDate.Value)
-                    Rs_Branch = SKDATA("Select sum(case when RecIss='I' then Amount else -Amount end) BalAmount,isnull(Flag,'') Flag from outstanding where isnull(de,'')<>'Y' and RDate<'" & Format(DtpTmpDate.Value, "dd/MMM/yyyy") & "'  and Cuscode=" & Val(.Item(.Row, 4) & "") & " group by isnull(Flag,'') ", TranCon)
-                    While Rs_Branch.Read
-                        If UCase(Trim(Rs_Branch("Flag") & "")) = "PB" Then
-                            totlb1 = Val(totlb1) + Val(Rs_Branch("BalAmount") & "")
+                    Rs_Sum = SKDATA("Select sum(case when RecIss='I' then Amount else -Amount end) BalAmount,isnull(Flag,'') Flag from outstanding where isnull(de,'')<>'Y' and RDate<'" & Format(DtpTmpDate.Value, "dd/MMM/yyyy") & "'  and Cuscode=" & Val(.Item(.Row, 4) & "") & " group by isnull(Flag,'') ", TranCon)
+                    While Rs_Sum.Read
+                        If UCase(Trim(Rs_Sum("Flag") & "")) = "PB" Then
+                            totlb1 = Val(totlb1) + Val(Rs_Sum("BalAmount") & "")
                         Else
-                            totlb2 = Val(totlb2) + Val(Rs_Branch("BalAmount") & "")
+                            totlb2 = Val(totlb2) + Val(Rs_Sum("BalAmount") & "")
                         End If
                     End While
                     .Item(.Row, 63) = advivsl
@@ -693,21 +693,21 @@ SKJUMP:
             End With
         ElseIf e.KeyCode = Keys.F1 Then
             With Msf
-                Dim BasicAmt As Double, LeaveAmt As Double
-                Dim Rs_Branch As SqlDataReader
-                BasicAmt = 0 : LeaveAmt = 0
-                ' BasicAmt and LeaveAmt are reused here as bank and cash totals of this month's
+                Dim BankAdjt As Double, CashAdjt As Double
+                Dim Rs_Sum As SqlDataReader
+                BankAdjt = 0 : CashAdjt = 0
+                ' BankAdjt and CashAdjt are the bank and cash totals of this month's
                 ' 'SALARY ADJT' receipts.
-                Rs_Branch = SKDATA("Select sum(case when RecIss='R' then Amount else 0 end) BalAmount,isnull(Flag,'') Flag,isnull(BType,'') Btype from outstanding where isnull(de,'')<>'Y' and month(RDate)= " & Month(CDate(Format(DtpToDate.Value, "dd/MMM/yyyy"))) & " and year(RDate)=" & Year(CDate(Format(DtpToDate.Value, "dd/MMM/yyyy"))) & " and Remarks='SALARY ADJT' and Cuscode=" & Val(.Item(.Row, 4) & "") & " group by isnull(Flag,''),isnull(BType,'') ", TranCon)
-                While Rs_Branch.Read
-                    If UCase(Trim(Rs_Branch("Btype") & "")) = "BREC" Or UCase(Trim(Rs_Branch("Btype") & "")) = "BPAY" Then
-                        BasicAmt = BasicAmt + Val(Rs_Branch("BalAmount") & "")
+                Rs_Sum = SKDATA("Select sum(case when RecIss='R' then Amount else 0 end) BalAmount,isnull(Flag,'') Flag,isnull(BType,'') Btype from outstanding where isnull(de,'')<>'Y' and month(RDate)= " & Month(CDate(Format(DtpToDate.Value, "dd/MMM/yyyy"))) & " and year(RDate)=" & Year(CDate(Format(DtpToDate.Value, "dd/MMM/yyyy"))) & " and Remarks='SALARY ADJT' and Cuscode=" & Val(.Item(.Row, 4) & "") & " group by isnull(Flag,''),isnull(BType,'') ", TranCon)
+                While Rs_Sum.Read
+                    If UCase(Trim(Rs_Sum("Btype") & "")) = "BREC" Or UCase(Trim(Rs_Sum("Btype") & "")) = "BPAY" Then
+                        BankAdjt = BankAdjt + Val(Rs_Sum("BalAmount") & "")
                     Else
-                        LeaveAmt = LeaveAmt + Val(Rs_Branch("BalAmount") & "")
+                        CashAdjt = CashAdjt + Val(Rs_Sum("BalAmount") & "")
                     End If
                 End While
-                Rs_Branch.Close()
-                MsgBox("Cash Adjt : " & LeaveAmt & vbCrLf & " Bank Adjt : " & BasicAmt)
+                Rs_Sum.Close()
+                MsgBox("Cash Adjt : " & CashAdjt & vbCrLf & " Bank Adjt : " & BankAdjt)
             End With
         End If
     End Sub

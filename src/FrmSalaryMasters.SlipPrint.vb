@@ -11,7 +11,7 @@ Partial Public Class FrmSalaryMasters
         Dim pn1 As New System.Drawing.Pen(Color.Black, 1)
         Dim c As Integer
         Dim Mymonth As String
-        Dim lastmonth As Integer
+        Dim slipTop As Integer
         Dim columnSpace As Integer
         Dim COMP_NAME As String
         Dim COMP_ADDR1 As String
@@ -29,7 +29,7 @@ Partial Public Class FrmSalaryMasters
 
         Dim i As Integer
         i = 0
-        lastmonth = 16
+        slipTop = 16
 
         Dim childcount As Integer
 
@@ -45,7 +45,7 @@ Partial Public Class FrmSalaryMasters
             If MsfReport(c, "Sele") = "Y" Then
                 If childcount = 2 Then childcount = 0
                 childcount = childcount + 1
-                lastmonth = 16
+                slipTop = 16
                 ' Only 1 and 2 occur on one page, because the loop exits after the second slip.
                 ' The first slip sits at x offset 10 and the second at 575, so the second slip's
                 ' 525-wide boxes span 575 to 1100.
@@ -59,65 +59,65 @@ Partial Public Class FrmSalaryMasters
                 Line = COMP_NAME
                 ' Text rows sit at y = i * 23 + 16. Row 0 is at 16, and the amount-in-words row (i
                 ' = 19) is at 453.
-                e.Graphics.DrawString(Line, TxtAmount1.Font, Brushes.Black, 200 + columnSpace, i * 23 + lastmonth)
+                e.Graphics.DrawString(Line, TxtAmount1.Font, Brushes.Black, 200 + columnSpace, i * 23 + slipTop)
                 i = i + 1
                 Line = COMP_ADDR1
-                e.Graphics.DrawString(Line, TxtAmount1.Font, Brushes.Black, 150 + columnSpace, i * 23 + lastmonth)
+                e.Graphics.DrawString(Line, TxtAmount1.Font, Brushes.Black, 150 + columnSpace, i * 23 + slipTop)
                 i = i + 1
                 Line = "MONTH"
-                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 0 + columnSpace, i * 23 + lastmonth)
+                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 0 + columnSpace, i * 23 + slipTop)
                 Line = Format(DtpToDate.Value, "MMM/yyyy")
-                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Red, 75 + columnSpace, i * 23 + lastmonth)
+                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Red, 75 + columnSpace, i * 23 + slipTop)
                 Line = "EMP ID No"
-                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 175 + columnSpace, i * 23 + lastmonth)
+                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 175 + columnSpace, i * 23 + slipTop)
                 Line = ": " & MsfReport(c, "AttnCode") & ""
-                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Blue, 250 + columnSpace, i * 23 + lastmonth)
+                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Blue, 250 + columnSpace, i * 23 + slipTop)
                 i = i + 1
                 Line = "STAFF NAME"
-                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 0 + columnSpace, i * 23 + lastmonth)
+                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 0 + columnSpace, i * 23 + slipTop)
                 Line = ": " & MsfReport(c, "StaffName") & ""
-                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Blue, 250 + columnSpace, i * 23 + lastmonth)
+                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Blue, 250 + columnSpace, i * 23 + slipTop)
                 i = i + 1
                 Line = "DESIGNATION"
-                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 0 + columnSpace, i * 23 + lastmonth)
+                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 0 + columnSpace, i * 23 + slipTop)
                 Line = ": " & MsfReport(c, "DESIGNATION") & ""
-                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 250 + columnSpace, i * 23 + lastmonth)
+                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 250 + columnSpace, i * 23 + slipTop)
                 i = i + 1
                 Line = "BRANCH"
-                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 0 + columnSpace, i * 23 + lastmonth)
+                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 0 + columnSpace, i * 23 + slipTop)
                 Line = ": " & MsfReport(c, "BRANCHName") & ""
-                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 250 + columnSpace, i * 23 + lastmonth)
+                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 250 + columnSpace, i * 23 + slipTop)
                 i = i + 1
                 Line = "DEPARTMENT"
-                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 0 + columnSpace, i * 23 + lastmonth)
+                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 0 + columnSpace, i * 23 + slipTop)
                 Line = ": " & MsfReport(c, "DEPARTMENT") & ""
-                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 250 + columnSpace, i * 23 + lastmonth)
+                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 250 + columnSpace, i * 23 + slipTop)
                 i = i + 1
                 Line = "ADDITIONS"
-                e.Graphics.DrawString(Line, TxtRed8U.Font, Brushes.Red, 225 + columnSpace, i * 23 + lastmonth)
+                e.Graphics.DrawString(Line, TxtRed8U.Font, Brushes.Red, 225 + columnSpace, i * 23 + slipTop)
                 i = i + 1
                 Line = Format(DtpToDate.Value, "MMM/yyyy")
-                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Red, 0 + columnSpace, i * 23 + lastmonth)
+                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Red, 0 + columnSpace, i * 23 + slipTop)
                 Line = "MONTHLY SALARY"
-                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 75 + columnSpace, i * 23 + lastmonth)
+                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 75 + columnSpace, i * 23 + slipTop)
                 ' Appending "" turns an empty cell into an empty string, so Val gives 0 and the
                 ' amount prints blank instead of 0. IIf evaluates both branches, so the Format
                 ' call runs even when the value is zero.
                 Line = ": " & IIf(Val(MsfReport(c, "SALARY") & "") = 0, "", Format(Val(MsfReport(c, "SALARY") & ""), "0"))
-                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 250 + columnSpace, i * 23 + lastmonth)
+                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 250 + columnSpace, i * 23 + slipTop)
                 i = i + 1
                 Line = "LEAVE SALARY"
-                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 0 + columnSpace, i * 23 + lastmonth)
+                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 0 + columnSpace, i * 23 + slipTop)
                 Line = IIf(Val(MsfReport(c, "LEAVE") & "") = 0, "", Format(Val(MsfReport(c, "LEAVE") & ""), "0.0") & " @ " & Val(MsfReport(c, "SALPERDAY") & ""))
-                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Red, 110 + columnSpace, i * 23 + lastmonth)
+                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Red, 110 + columnSpace, i * 23 + slipTop)
                 Line = ": " & IIf(Val(MsfReport(c, "LEAVEAMT") & "") = 0, "", Format(Val(MsfReport(c, "LEAVEAMT") & ""), "0"))
-                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 250 + columnSpace, i * 23 + lastmonth)
+                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 250 + columnSpace, i * 23 + slipTop)
                 i = i + 1
                 If UCase(Trim(conset.compcode)) = "SRR74" Then
                     ' The leave counts are printed as stored text, trimmed but not converted to
                     ' numbers, so blanks and zeros appear as they are.
                     Line = " EL : " & Trim(MsfReport(c, "EL") & "") & " CL : " & Trim(MsfReport(c, "CL") & "") & " AL : " & Trim(MsfReport(c, "AL") & "") & " ML : " & Trim(MsfReport(c, "ML") & "")
-                    e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 0 + columnSpace, i * 23 + lastmonth)
+                    e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 0 + columnSpace, i * 23 + slipTop)
                 Else
                     Line = "EXTRA OT BATA"
                     If UCase(Trim(conset.compcode)) = "SOLRERA" Or UCase(Trim(conset.compcode)) = "ANNA0" Or UCase(Trim(conset.compcode)) = "KOVIL" Or UCase(Trim(conset.compcode)) = "HOANN" Then
@@ -128,13 +128,13 @@ Partial Public Class FrmSalaryMasters
                     Else
                         Line = IIf(Val(MsfReport(c, "NIGHTS") & "") = 0, "", Format(Val(MsfReport(c, "NIGHTS") & ""), "0.0") & " @ " & "5")
                     End If
-                    e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Red, 110 + columnSpace, i * 23 + lastmonth)
+                    e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Red, 110 + columnSpace, i * 23 + slipTop)
                     Line = ": " & IIf(Val(MsfReport(c, "BATAAMT") & "") = 0, "", Format(Val(MsfReport(c, "BATAAMT") & ""), "0"))
-                    e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 250 + columnSpace, i * 23 + lastmonth)
+                    e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 250 + columnSpace, i * 23 + slipTop)
                 End If
                 i = i + 1
                 Line = "TOTAL SALARY"
-                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 0 + columnSpace, i * 23 + lastmonth)
+                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 0 + columnSpace, i * 23 + slipTop)
                 ' For SRR74 the bata row is replaced by leave counts, so its total leaves out
                 ' BATAAMT. Every other code adds salary, bata and leave amount.
                 If UCase(Trim(conset.compcode)) = "SRR74" Then
@@ -142,10 +142,10 @@ Partial Public Class FrmSalaryMasters
                 Else
                     Line = ": " & IIf(Val(MsfReport(c, "SALARY") & "") + Val(MsfReport(c, "LEAVEAMT") & "") + Val(MsfReport(c, "BATAAMT") & "") = 0, "", Format(Val(MsfReport(c, "SALARY") & "") + Val(MsfReport(c, "BATAAMT") & "") + Val(MsfReport(c, "LEAVEAMT") & ""), "0"))
                 End If
-                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 250 + columnSpace, i * 23 + lastmonth)
+                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 250 + columnSpace, i * 23 + slipTop)
                 i = i + 1
                 Line = "DEDUCTIONS"
-                e.Graphics.DrawString(Line, TxtRed8U.Font, Brushes.Red, 225 + columnSpace, i * 23 + lastmonth)
+                e.Graphics.DrawString(Line, TxtRed8U.Font, Brushes.Red, 225 + columnSpace, i * 23 + slipTop)
                 i = i + 1
                 If UCase(Trim(conset.compcode)) = "SOLRERA" Or UCase(Trim(conset.compcode)) = "ANNA0" Or UCase(Trim(conset.compcode)) = "KOVIL" Or UCase(Trim(conset.compcode)) = "HOANN" Then
                     Line = "STAFF JEWEL BALANCE + ADVANCE"
@@ -154,43 +154,43 @@ Partial Public Class FrmSalaryMasters
                 Else
                     Line = "STAFF PURCHASE BALANCE + ADVANCE"
                 End If
-                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 0 + columnSpace, i * 23 + lastmonth)
+                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 0 + columnSpace, i * 23 + slipTop)
                 ' The jewel or purchase adjustment and the advance adjustment are shown as one
                 ' combined deduction.
                 Line = ": " & IIf(Val(MsfReport(c, "ADJJEWEL") & "") + Val(MsfReport(c, "ADJADVANCE") & "") = 0, "", Format(Val(MsfReport(c, "ADJJEWEL") & "") + Val(MsfReport(c, "ADJADVANCE") & ""), "0"))
-                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 250 + columnSpace, i * 23 + lastmonth)
+                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 250 + columnSpace, i * 23 + slipTop)
                 i = i + 1
                 Line = "EXTRA LEAVE ADJ"
-                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 0 + columnSpace, i * 23 + lastmonth)
+                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 0 + columnSpace, i * 23 + slipTop)
                 Line = IIf(Val(MsfReport(c, "LEAVEMINUS") & "") = 0, "", Format(Val(MsfReport(c, "LEAVEMINUS") & ""), "0.0") & " @ " & Val(MsfReport(c, "SALPERDAY") & ""))
-                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Red, 110 + columnSpace, i * 23 + lastmonth)
+                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Red, 110 + columnSpace, i * 23 + slipTop)
                 Line = ": " & IIf(Val(MsfReport(c, "LEAVEMINUSAMT") & "") = 0, "", Format(Val(MsfReport(c, "LEAVEMINUSAMT") & ""), "0"))
-                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 250 + columnSpace, i * 23 + lastmonth)
+                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 250 + columnSpace, i * 23 + slipTop)
                 i = i + 1
                 Line = "PF"
-                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Red, 0 + columnSpace, i * 23 + lastmonth)
+                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Red, 0 + columnSpace, i * 23 + slipTop)
                 Line = IIf(Val(MsfReport(c, "PF") & "") = 0, "", Format(Val(MsfReport(c, "PF") & ""), "0"))
-                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 20 + columnSpace, i * 23 + lastmonth)
+                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 20 + columnSpace, i * 23 + slipTop)
                 Line = "ESI"
-                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Red, 65 + columnSpace, i * 23 + lastmonth)
+                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Red, 65 + columnSpace, i * 23 + slipTop)
                 Line = IIf(Val(MsfReport(c, "ESI") & "") = 0, "", Format(Val(MsfReport(c, "ESI") & ""), "0"))
-                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 95 + columnSpace, i * 23 + lastmonth)
+                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 95 + columnSpace, i * 23 + slipTop)
                 Line = "TOTAL"
-                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Red, 140 + columnSpace, i * 23 + lastmonth)
+                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Red, 140 + columnSpace, i * 23 + slipTop)
                 ' PF plus ESI is printed twice: once beside the labels and once in the amount
                 ' column with the other deductions.
                 Line = IIf(Val(MsfReport(c, "PF") & "") + Val(MsfReport(c, "ESI") & "") = 0, "", Format(Val(MsfReport(c, "PF") & "") + Val(MsfReport(c, "ESI") & ""), "0"))
-                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 185 + columnSpace, i * 23 + lastmonth)
+                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 185 + columnSpace, i * 23 + slipTop)
                 Line = ": " & IIf(Val(MsfReport(c, "PF") & "") + Val(MsfReport(c, "ESI") & "") = 0, "", Format(Val(MsfReport(c, "PF") & "") + Val(MsfReport(c, "ESI") & ""), "0"))
-                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 250 + columnSpace, i * 23 + lastmonth)
+                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 250 + columnSpace, i * 23 + slipTop)
                 i = i + 1
                 Line = "BANK REMITTENCE - " & IIf(Val(MsfReport(c, "ADJTBANK") & "") = 0, "", Format(Val(MsfReport(c, "ADJTBANK") & ""), "0"))
-                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 0 + columnSpace, i * 23 + lastmonth)
+                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 0 + columnSpace, i * 23 + slipTop)
                 Line = ": " & IIf(Val(MsfReport(c, "ADJTBANK") & "") = 0, "", Format(Val(MsfReport(c, "ADJTBANK") & ""), "0"))
-                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 250 + columnSpace, i * 23 + lastmonth)
+                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 250 + columnSpace, i * 23 + slipTop)
                 i = i + 1
                 Line = "AFTER TOTAL DEDUCTIONS"
-                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 0 + columnSpace, i * 23 + lastmonth)
+                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 0 + columnSpace, i * 23 + slipTop)
                 ' SRR74 takes the net-after-deductions figure from the TOTAL column; other codes
                 ' take it from AFTERTOTALDEDUCTIONS.
                 If UCase(Trim(conset.compcode)) = "SRR74" Then
@@ -198,17 +198,17 @@ Partial Public Class FrmSalaryMasters
                 Else
                     Line = ": " & IIf(Val(MsfReport(c, "AFTERTOTALDEDUCTIONS") & "") = 0, "", Format(Val(MsfReport(c, "AFTERTOTALDEDUCTIONS") & ""), "0"))
                 End If
-                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 250 + columnSpace, i * 23 + lastmonth)
+                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 250 + columnSpace, i * 23 + slipTop)
                 i = i + 1
                 Line = "BALANCE AMOUNT TO PAID"
-                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 0 + columnSpace, i * 23 + lastmonth)
+                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 0 + columnSpace, i * 23 + slipTop)
                 Line = ": " & IIf(Val(MsfReport(c, "BALANCE") & "") = 0, "", Format(Val(MsfReport(c, "BALANCE") & ""), "0"))
-                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 250 + columnSpace, i * 23 + lastmonth)
+                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 250 + columnSpace, i * 23 + slipTop)
                 i = i + 1
                 ' The amount in words is given the absolute value, so a negative balance shows its
                 ' minus sign only in the figure on the row above.
                 Line = "(" & conset.SKPer.NoToWord(IIf(Val(MsfReport(c, "BALANCE") & "") < 0, Val(MsfReport(c, "BALANCE") & "") * -1, Val(MsfReport(c, "BALANCE") & ""))) & ")"
-                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 0 + columnSpace, i * 23 + lastmonth)
+                e.Graphics.DrawString(Line, TxtAmount.Font, Brushes.Black, 0 + columnSpace, i * 23 + slipTop)
                 i = i + 1
                 ' The boxes use fixed y values from 480 down, not i. Any row added above must keep
                 ' i * 23 + 16 under 480; one more row would land at 476, against the top line.
@@ -329,7 +329,7 @@ Partial Public Class FrmSalaryMasters
                 If childcount >= 2 Then
                     pageno = pageno + 1
                     i = 0
-                    lastmonth = 16
+                    slipTop = 16
                     currow = c
                     If TotalRecord > 0 AndAlso HasTickedRowAfter(c) Then e.HasMorePages = True
                     Exit For
