@@ -151,7 +151,7 @@ Partial Public Class FrmSalaryMasters
 
 
     Private Sub TxtName_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtName.KeyDown
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             ' Each Enter moves the search start one row down, wrapping to row 1 after the last
             ' row, so repeated Enters step through successive matches.
             If (Msf.Rows.Count - 1) = Msf.Row Then

@@ -166,7 +166,7 @@ PrintReport:
             End Try
 
             If oExcel Is Nothing Then
-                MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", 16)
+                MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
             End If
             oExcel.Workbooks.Open(FILEPATHNAME)
