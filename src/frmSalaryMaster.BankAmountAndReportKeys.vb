@@ -10,7 +10,7 @@ Imports System.Windows.Forms.Form
 Partial Public Class frmSalaryMaster
     Inherits System.Windows.Forms.Form
 
-#Region " ByShort Customer "
+#Region " Bank Amount Change "
     ''' <summary>
     ''' F3 handler. Retires the current salary record of one or all staff and inserts a copy with
     ''' the new bank amount from the chosen start date.
@@ -42,15 +42,15 @@ Partial Public Class frmSalaryMaster
         Dim TR As SqlTransaction = CONN.BeginTransaction()
         CMD.Transaction = TR
         With Msf
-            Dim VLIST As Integer = 0, VLASTROW As Integer = 0
+            Dim VFIRSTROW As Integer = 0, VLASTROW As Integer = 0
             If MsgBox("All Staff UpDate Bank Amount", MsgBoxStyle.DefaultButton2 + MsgBoxStyle.YesNo, "R.Prakash") = vbYes Then
                 ' Row 0 holds the captions, so the all-staff run starts at row 1.
-                VLIST = 1 : VLASTROW = .Rows.Count - 1
+                VFIRSTROW = 1 : VLASTROW = .Rows.Count - 1
             Else
                 ' In single mode only the grid's current row is processed.
-                VLIST = .Row : VLASTROW = .Row
+                VFIRSTROW = .Row : VLASTROW = .Row
             End If
-            For i = VLIST To VLASTROW
+            For i = VFIRSTROW To VLASTROW
                 ' A row qualifies when its PF cell is non-zero, or when the entered amount is
                 ' zero, which makes every row in range qualify. Val returns 0 for a blank or
                 ' cancelled InputBox, so that case also applies to every row.

@@ -17,14 +17,14 @@ Partial Public Class frmSalaryMaster
         ' conset.upstaff is set when a password is accepted with Enter. A rejected password sets
         ' it to Val("") = 0, which blocks the save.
         If Val(conset.upstaff) = 0 Then MsgBox("You Are Not Authorised Kindly ReEnter Password", MsgBoxStyle.OkOnly, Me.Text) : Exit Sub
-        Dim OverwriteStr As Boolean = False
+        Dim ShiftRowExists As Boolean = False
         ' A shift is required only when Fixed is "NO".
         If UCase(Trim(CboFixed.Text)) = "NO" Then If Val(Trim(Mid(CboShift.Text, InStr(Trim(CboShift.Text), "`") + 1))) = 0 Then MsgBox("Invalid Shifts", MsgBoxStyle.OkOnly, Me.Text) : Exit Sub
         Dim SqlCheck As SqlCommand
-        ' A live StaffShifts row for this staff member and from-date sets OverwriteStr, and then
+        ' A live StaffShifts row for this staff member and from-date sets ShiftRowExists, and then
         ' no second shift row is inserted.
         Dim Rs As SqlDataReader = conset.SKDATA("Select * from StaffShifts where isnull(de,'')<>'Y' and Oper_Code=" & Val(Trim(Mid(cboStaff.Text, InStr(Trim(cboStaff.Text), "`") + 1))) & " and RDate='" & Format(DtpSalaryFrDate.Value, "dd/MMM/yyyy") & "'", MainCon)
-        If Rs.Read Then OverwriteStr = True
+        If Rs.Read Then ShiftRowExists = True
         Rs.Close()
         If EntMode = 1 Then SaveKeyStroke = MsgBox("Do You Want Add Record", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Contoso Question?")
         If EntMode = 2 Then SaveKeyStroke = MsgBox("Do You Want Edit Record", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Contoso Question?")
@@ -126,8 +126,8 @@ Partial Public Class frmSalaryMaster
         StrColumn = StrColumn & "CusCode"
         StrInsert = StrInsert & "" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))
 
-        ' Errors raised before this line are not caught by SalesErr.
-        On Error GoTo SalesErr
+        ' Errors raised before this line are not caught by SaveErr.
+        On Error GoTo SaveErr
         Sqlcon1 = New SqlConnection(MainStr)
         Sqlcon1.Open()
         SqlCheck = New SqlCommand("Select * from sysobjects", Sqlcon1)
@@ -150,7 +150,7 @@ Partial Public Class frmSalaryMaster
 
         ' The shift row is written in the same transaction as the salary row, so a failure rolls
         ' back both.
-        If UCase(Trim(CboFixed.Text)) = "NO" And OverwriteStr = False Then
+        If UCase(Trim(CboFixed.Text)) = "NO" And ShiftRowExists = False Then
             StrColumn = "Oper_Code,"
             StrInsert = "" & Val(Trim(Mid(cboStaff.Text, InStr(Trim(cboStaff.Text), "`") + 1))) & ","
 
@@ -179,7 +179,7 @@ Partial Public Class frmSalaryMaster
             SqlCheck.ExecuteNonQuery()
         End If
 GoTo okk
-SalesErr:
+SaveErr:
         ' Rollback happens only when the error carries a description.
         If Trim(Err.Description) <> "" Then
             MsgBox(Err.Description, MsgBoxStyle.OkOnly, Me.Text)

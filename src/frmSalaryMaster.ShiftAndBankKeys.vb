@@ -107,12 +107,12 @@ Partial Public Class frmSalaryMaster
         End If
     End Sub
 
-    Private Sub TxtCash_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles TxtBank.Enter
+    Private Sub TxtBank_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles TxtBank.Enter
         BackColorSk(eventSender, 1)
 
     End Sub
 
-    Private Sub TxtCash_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtBank.KeyDown
+    Private Sub TxtBank_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtBank.KeyDown
         Dim eventKeyCode As Integer = eventArgs.KeyCode
         If eventKeyCode = System.Windows.Forms.Keys.Enter Then
             ' Enter in the bank field runs the party handler with the same key arguments.
@@ -120,7 +120,7 @@ Partial Public Class frmSalaryMaster
         End If
     End Sub
 
-    Private Sub TxtCash_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles TxtBank.Leave
+    Private Sub TxtBank_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles TxtBank.Leave
         BackColorSk(eventSender, 0)
     End Sub
 

@@ -134,22 +134,22 @@ Partial Public Class frmSalaryMaster
         ' amount.
         If e.KeyCode = Keys.Enter Then TxtDA.Focus()
         If e.KeyCode = Keys.F3 Then
-            Dim valInt As Double
-            valInt = Val(InputBox("Enter the Salary"))
+            Dim GrossSal As Double
+            GrossSal = Val(InputBox("Enter the Salary"))
             ' A cancelled InputBox or non-numeric entry reads as 0, and no field is changed.
-            If Val(valInt) = 0 Then Exit Sub
+            If Val(GrossSal) = 0 Then Exit Sub
 
             ' The gross is split with HRA at 20% and Basic as the remainder, so the three always
             ' add back to the gross. At 17000 or more DA is 30%, so 20000 gives DA 6000, HRA 4000
             ' and Basic 10000. Below that DA is fixed at 5087, so 10000 gives HRA 2000 and Basic
             ' 2913. Format "0" rounds each part to whole units.
-            If Val(valInt) >= 17000 Then
-                TxtDA.Text = Format(Val(valInt) * (0.3), "0")
+            If Val(GrossSal) >= 17000 Then
+                TxtDA.Text = Format(Val(GrossSal) * (0.3), "0")
             Else
                 TxtDA.Text = 5087
             End If
-            TxtHRA.Text = Format(Val(valInt) * (0.2), "0")
-            TxtBasic.Text = Format(Val(valInt) - Val(Val(TxtHRA.Text) + Val(TxtDA.Text)), "0")
+            TxtHRA.Text = Format(Val(GrossSal) * (0.2), "0")
+            TxtBasic.Text = Format(Val(GrossSal) - Val(Val(TxtHRA.Text) + Val(TxtDA.Text)), "0")
         End If
     End Sub
 
