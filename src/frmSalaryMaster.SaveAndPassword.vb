@@ -215,8 +215,7 @@ last:
             MainForm.StrSql.Connection.Open()
             MainForm.StrSql.ExecuteNonQuery()
             MainForm.RSS = MainForm.StrSql.ExecuteReader
-            Dim Checkvalue As Boolean = MainForm.RSS.Read
-            If Checkvalue = True Then
+            If MainForm.RSS.Read = True Then
                 PanelSavMast.Enabled = True
                 lblUserName.Text = MainForm.RSS("OperName")
                 lblUserCode.Text = MainForm.RSS("Oper_Code")
@@ -357,8 +356,7 @@ last:
             MainForm.StrSql.Connection.Open()
             MainForm.StrSql.ExecuteNonQuery()
             MainForm.RSS = MainForm.StrSql.ExecuteReader
-            Dim Checkvalue As Boolean = MainForm.RSS.Read
-            If Checkvalue = True Then
+            If MainForm.RSS.Read = True Then
                 PanelSavMast.Enabled = True
                 lblUserName.Text = MainForm.RSS("OperName")
                 lblUserCode.Text = MainForm.RSS("Oper_Code")

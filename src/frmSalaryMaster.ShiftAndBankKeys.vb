@@ -99,9 +99,7 @@ Partial Public Class frmSalaryMaster
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
             End If
-            Dim eWb As Object
-            eWb = excel.Workbooks
-            eWb.Open(File)
+            excel.Workbooks.Open(File)
             ' Excel is shown only after the workbook has opened.
             excel.Visible = True
         End If
