@@ -93,7 +93,7 @@ Partial Public Class frmSalaryMaster
         BackColorSk(sender, 1)
     End Sub
     Private Sub chkCashBank_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles chkCashBank.KeyDown
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             CboFixed.Focus()
         End If
     End Sub

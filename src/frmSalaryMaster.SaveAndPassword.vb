@@ -28,8 +28,8 @@ Partial Public Class frmSalaryMaster
         Rs.Close()
         If EntMode = 1 Then SaveKeyStroke = MsgBox("Do You Want Add Record", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Contoso Question?")
         If EntMode = 2 Then SaveKeyStroke = MsgBox("Do You Want Edit Record", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Contoso Question?")
-        ' MsgBox returns 6 for Yes. Any other answer leaves without saving.
-        If SaveKeyStroke <> 6 Then Exit Sub
+        ' Any answer other than Yes leaves without saving.
+        If SaveKeyStroke <> MsgBoxResult.Yes Then Exit Sub
         ' StrColumn and StrInsert must grow in step, one value per column in the same order. The
         ' last pair (CusCode) has no trailing comma.
         StrColumn = "Oper_Code,"
@@ -201,7 +201,7 @@ last:
     Private Sub TxtOper_Pass_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtOper_Pass.KeyDown
         ' Tells the Leave handler to check the password again when focus moves away.
         StrPass = True
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
 
             ' The text box is overwritten with the characters built up in PassStr from the
             ' keystrokes. PassStr is then cleared so the next attempt starts empty.
@@ -382,9 +382,9 @@ last:
     Private Sub LstAdd_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles LstAdd.KeyDown
         With LstAdd
             Dim i As Integer
-            ' Delete (46) removes the first selected item, then renumbers the remaining items 1..n
+            ' Delete removes the first selected item, then renumbers the remaining items 1..n
             ' in their Text.
-            If e.KeyCode = 46 And .Items.Count > 0 And .SelectedItems.Count > 0 Then
+            If e.KeyCode = Keys.Delete And .Items.Count > 0 And .SelectedItems.Count > 0 Then
                 .SelectedItems(0).Remove()
                 For i = 1 To .Items.Count
                     .Items(i - 1).Text = i
