@@ -87,11 +87,9 @@ Partial Public Class frmSalary
             SKCLEAR("OutStandRec" & Trim(Node_Id), TranCon)
             SKCREATE("Create Table OutStandRec" & Trim(Node_Id) & "(Rno int identity(1,1),RDate smalldatetime,BillNo varchar(30),InvoiceNo varchar(30),CusName varchar(50),Cell Varchar(50),Address varchar(500),CusCode Decimal(20,5),Credit Decimal(15,2),Debit Decimal(15,2),Balance Decimal(15,2),Days int,AgainstCusCode decimal(20,5),ProjectCode int)", TranCon)
             With Msf
-                Dim rowIndex As Long
                 Dim Rno As Long
                 Dim StrId, StrFld As String
-                rowIndex = 1
-                For Rno = rowIndex To .Rows.Count - 1
+                For Rno = 1 To .Rows.Count - 1
                     .Row = Rno
                     StrFld = "RDate,"
                     StrId = "'" & Trim(.Item(.Row, 0)) & "',"
