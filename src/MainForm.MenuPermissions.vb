@@ -81,8 +81,8 @@ ERR1:   MsgBox(Err.Description)
     End Sub
 
     Private Sub DataProduct_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DataProduct.KeyDown
-        ' Key code 13 is Enter, so Enter on a row acts like a double-click.
-        If e.KeyCode = 13 Then
+        ' Enter on a row acts like a double-click.
+        If e.KeyCode = Keys.Enter Then
             With DataProduct
                 MenuShow = False : StrMenuName = ""
                 If .CurrentCell Is Nothing Then Exit Sub
@@ -95,9 +95,9 @@ ERR1:   MsgBox(Err.Description)
 
     Private Sub MnuCalculator_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuCalculator.Click
         ' Dir returns an empty string when the file is missing.
-        If Dir(SKCurDir & "\" & "CALC.EXE", 0) = "" Then MsgBox("FILE NOT FOUND") : Exit Sub
-        ' Window style 3 opens the calculator maximized with focus.
-        Shell(SKCurDir & "\" & "CALC.EXE", 3)
+        If Dir(SKCurDir & "\" & "CALC.EXE", FileAttribute.Normal) = "" Then MsgBox("FILE NOT FOUND") : Exit Sub
+        ' The calculator opens maximized with focus.
+        Shell(SKCurDir & "\" & "CALC.EXE", AppWinStyle.MaximizedFocus)
     End Sub
 
     Private Sub MnuOperatorLogRelease_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuOperatorLogRelease.Click
