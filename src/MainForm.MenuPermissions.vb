@@ -197,10 +197,10 @@ ERR1:   MsgBox(Err.Description)
         FrmPendingMessages.Close()
 ERR1:   FrmPendingMessages.Show()
     End Sub
-    Private Sub SRRMessages_BalloonTipClicked(ByVal sender As Object, ByVal e As EventArgs) Handles LANVALIOMessages.BalloonTipClicked
+    Private Sub LANVALIOMessages_BalloonTipClicked(ByVal sender As Object, ByVal e As EventArgs) Handles LANVALIOMessages.BalloonTipClicked
         SKNotificationShows()
     End Sub
-    Private Sub SRRMessages_Click(ByVal sender As Object, ByVal e As EventArgs) Handles LANVALIOMessages.Click
+    Private Sub LANVALIOMessages_Click(ByVal sender As Object, ByVal e As EventArgs) Handles LANVALIOMessages.Click
         SKNotificationShows()
     End Sub
 

@@ -205,7 +205,7 @@ Partial Public Class MainForm
         reportform.Show()
     End Sub
 
-    Private Sub MnuSuperOutstandingReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuAdvanceReport.Click
+    Private Sub MnuAdvanceReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuAdvanceReport.Click
         ' The handler does nothing while the menu item is hidden, even if the Click event still
         ' fires.
         If MnuAdvanceReport.Visible = False Then
