@@ -97,9 +97,7 @@ L1:
         If CMD.Connection.State <> ConnectionState.Closed Then CMD.Connection.Close()
         CMD.Connection.Open()
         CMD.ExecuteNonQuery()
-        Dim DR As SqlClient.SqlDataReader
-        DR = CMD.ExecuteReader
-        Return DR
+        Return CMD.ExecuteReader
 ERR1:
         If Trim(Err.Description) <> "" Then
             If MsgBox(Err.Description & " Are You Retry ", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
