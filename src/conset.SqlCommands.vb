@@ -25,7 +25,7 @@ retry1:
         ' PARAMTYPE names the column read, aliased as PARAM so the reader below finds it.
         COM = New SqlCommand("SELECT " & Trim$(PARAMTYPE) & " PARAM FROM PARAMCONTROL WHERE PARAMCODE=@PARAMCODE", MainCon)
         COM.Parameters.AddWithValue("@PARAMCODE", Trim$(PARMCODE))
-        If COM.Connection.State <> 0 Then COM.Connection.Close()
+        If COM.Connection.State <> ConnectionState.Closed Then COM.Connection.Close()
         COM.Connection.Open()
         COM.ExecuteNonQuery()
         REC = COM.ExecuteReader
