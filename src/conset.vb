@@ -45,7 +45,7 @@ Boot:
         ' year.txt already holds. BootYN is never set for "KGL12".
         If Not UCase(Trim(compcode)) = "KGL12" Then
             If Not BootYN Then
-                ''Commanded for set first application run to year.txt is unallowd access  (16-Feb-2018)
+                ''Commanded for set first application run to year.txt is unallowd access
                 If Now.Month > 3 Then
                     ' April to December start the year in the current calendar year. A call in May
                     ' of year Y gives 01/Apr/Y to 31/Mar/Y+1. January to March belong to the year
