@@ -139,8 +139,8 @@ Partial Friend Class reportform
                         PrintLine(1, "Exit")
                         FileClose(1)
                     End If
-                    ' Window style 2 runs the batch minimized with focus.
-                    Shell("""" & SKCurDir & "\SKAddress.Bat""", 2)
+                    ' The batch runs minimized with focus.
+                    Shell("""" & SKCurDir & "\SKAddress.Bat""", AppWinStyle.MinimizedFocus)
                 End If
             End If
         ElseIf e.KeyCode = System.Windows.Forms.Keys.S Then
