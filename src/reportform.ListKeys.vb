@@ -200,7 +200,6 @@ Partial Friend Class reportform
                 Dim STR_PhoneField As String
                 Dim STR_VenCode As String
                 Dim STR_Column_PID As String
-                Dim StrTxt As String
                 STR_SMSDB = MAINDB
                 STR_SMSTable = "SMSTABLE"
                 STR_PhoneField = "MOBILE"
@@ -262,8 +261,6 @@ Partial Friend Class reportform
                                 STR_COLUMN = STR_COLUMN & ",CUSCODE"
                             End If
                             STR_COLUMN = STR_COLUMN & "," & STR_PhoneField
-                            StrTxt = STR_VALUE
-                            STR_VALUE = StrTxt
                             ' CUSCODE is added to the column list at 224 and @CusCode to the value
                             ' list here under the same flag, so both must stay in the same
                             ' position and under the same condition or the insert's column and

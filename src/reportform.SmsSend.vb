@@ -49,7 +49,6 @@ Partial Class reportform
                     If Len(Trim(.Items(i).SubItems(9).Text)) >= 10 And Len(Trim(.Items(i).SubItems(9).Text)) < 12 And Trim(.Items(i).SubItems(14).Text) <> "" Then
                         Dim SMSMES As String
                         Dim NEWCOLUMN As String
-                        Dim NEWVALUE As String
                         Dim PARAMS As New Dictionary(Of String, Object)
 
                         NEWCOLUMN = MESSAGE
@@ -99,8 +98,6 @@ Partial Class reportform
                         End If
 
                         NEWCOLUMN = NEWCOLUMN & "," & MOBILE
-                        NEWVALUE = SMSMES
-                        SMSMES = NEWVALUE
                         If UCase(Trim(SMSCUSCODE)) <> "N" Then
                             SMSMES = SMSMES + ",@CUSCODE"
                             ' Val turns a non-numeric customer code into 0.
