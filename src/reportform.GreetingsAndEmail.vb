@@ -16,8 +16,8 @@ Partial Friend Class reportform
     'For Stickers Print
     Private Sub DatePrint()
         Dim j As Integer = 0
-        X1 = Val(SKPARAMCONTROL("GREETINGSDATETOP", "ParamLong"))
-        Y1 = Val(SKPARAMCONTROL("GREETINGSDATELEFT", "ParamLong"))
+        DateTop = Val(SKPARAMCONTROL("GREETINGSDATETOP", "ParamLong"))
+        DateLeft = Val(SKPARAMCONTROL("GREETINGSDATELEFT", "ParamLong"))
         If SKPrintDialog.ShowDialog() <> DialogResult.OK Then Exit Sub
         PrintName = SKPrintDialog.PrinterSettings.PrinterName
         SKPrint1.PrinterSettings.PrinterName = PrintName
@@ -98,11 +98,11 @@ Partial Friend Class reportform
                 Else
                     ' Checked rows with a blank e-mail column are skipped.
                     If Len(Trim(lst.Items(j).SubItems(10).Text)) > 0 Then
-                        Dim db As New SmtpClient
-                        db.Credentials = New System.Net.NetworkCredential(Address, Password)
-                        db.Port = Port
-                        db.Host = Server
-                        db.EnableSsl = True
+                        Dim Smtp As New SmtpClient
+                        Smtp.Credentials = New System.Net.NetworkCredential(Address, Password)
+                        Smtp.Port = Port
+                        Smtp.Host = Server
+                        Smtp.EnableSsl = True
                         mail = New MailMessage
                         TXTEMAIL.Text = LCase(Trim(lst.Items(j).SubItems(10).Text))
 
@@ -140,12 +140,12 @@ Partial Friend Class reportform
 
                             mail.DeliveryNotificationOptions = DeliveryNotificationOptions.OnFailure
                             mail.ReplyTo = New MailAddress(Address)
-                            db.Send(mail)
+                            Smtp.Send(mail)
                         Catch ex As Exception
                             MsgBox(ex.ToString)
                         Finally
                             mail.Dispose()
-                            db.Dispose()
+                            Smtp.Dispose()
                         End Try
                     End If
                 End If
@@ -170,8 +170,8 @@ Partial Friend Class reportform
     Private Sub TxtSMSmsg_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtSMSmsg.TextChanged
     End Sub
     Private Currow As Integer
-    Dim X1 As Integer
-    Dim Y1 As Integer
+    Dim DateTop As Integer
+    Dim DateLeft As Integer
 
     Private Sub LstAll_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LstAll.SelectedIndexChanged
     End Sub

@@ -12,7 +12,7 @@ Partial Class reportform
     ''' across as many pages as needed.
     ''' </summary>
     Private Sub SKPrint_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles SKPrint.PrintPage
-        Dim Row, TmpFont As Integer
+        Dim Row, LineStep As Integer
         Dim Tmpdes As String
         Dim Tmpsize As Integer
         Dim I As Integer = 0
@@ -20,19 +20,19 @@ Partial Class reportform
         Tmpsize = Val(TxtFontSize.Text)
         If Val(Tmpsize) = 0 Then Tmpsize = 8
         Dim printFont As New Font("Lucida Console", Tmpsize, FontStyle.Bold)
-        ' TmpFont is the vertical step between sticker lines for the chosen size. At size 10 and
+        ' LineStep is the vertical step between sticker lines for the chosen size. At size 10 and
         ' TxtTop 20, the fourth line (I = 3) is drawn at 3 * 17 + 20 = 71. Sizes other than 8, 10,
         ' 11 and 12 use the size-8 step of 10.
         If Val(Tmpsize) = 8 Then
-            TmpFont = 10
+            LineStep = 10
         ElseIf Val(Tmpsize) = 10 Then
-            TmpFont = 17
+            LineStep = 17
         ElseIf Val(Tmpsize) = 11 Then
-            TmpFont = 19
+            LineStep = 19
         ElseIf Val(Tmpsize) = 12 Then
-            TmpFont = 21
+            LineStep = 21
         Else
-            TmpFont = 10
+            LineStep = 10
         End If
         If Greetings = True Then
             Row = Currow
@@ -138,7 +138,7 @@ Partial Class reportform
                     If I > 0 AndAlso I >= Val(TxtNoLinesPrintPerPageH.Text) Then
                         For BlankLine As Integer = I To Val(TxtNoLinesPerPageH.Text)
                             Tmpdes = ""
-                            e.Graphics.DrawString(Tmpdes, printFont, System.Drawing.Brushes.Black, 0 + Val(TxtLeft.Text), (I * TmpFont) + Val(TxtTop.Text))
+                            e.Graphics.DrawString(Tmpdes, printFont, System.Drawing.Brushes.Black, 0 + Val(TxtLeft.Text), (I * LineStep) + Val(TxtTop.Text))
                         Next
                         ' Saving the row here makes the next PrintPage call resume at the first
                         ' row not yet printed. Currow must therefore be set to the start row
@@ -155,7 +155,7 @@ Partial Class reportform
                     Tmpdes = LSet(Trim(LstSticker.Items.Item(Row).SubItems(1).Text), Val(TxtNoLettersPerLblV.Text))
                     Tmpdes = Tmpdes & Space(Val(TxtNoSpacePerLblV.Text))
                     Tmpdes = Tmpdes & LSet(Trim(LstSticker.Items.Item(Row).SubItems(2).Text), Val(TxtNoLettersPerLblV.Text))
-                    e.Graphics.DrawString(Tmpdes, printFont, System.Drawing.Brushes.Black, 0 + Val(TxtLeft.Text), (I * TmpFont) + Val(TxtTop.Text))
+                    e.Graphics.DrawString(Tmpdes, printFont, System.Drawing.Brushes.Black, 0 + Val(TxtLeft.Text), (I * LineStep) + Val(TxtTop.Text))
                     I = I + 1
                 Next
                 e.HasMorePages = False
@@ -194,18 +194,18 @@ Partial Class reportform
         Row = Currow
         If Trim(LstAll.Items(Row).SubItems(7).Text) <> "" Then
             Strl = "DATE   : "
-            ' Y1 sets the horizontal offset and X1 the vertical one. n starts at 0, so the first
-            ' line is drawn at X1.
-            e.Graphics.DrawString(Trim(Strl), TxtFont1.Font, System.Drawing.Brushes.Blue, Y1 + 0, (n * 30 + X1))
+            ' DateLeft sets the horizontal offset and DateTop the vertical one. n starts at 0, so
+            ' the first line is drawn at DateTop.
+            e.Graphics.DrawString(Trim(Strl), TxtFont1.Font, System.Drawing.Brushes.Blue, DateLeft + 0, (n * 30 + DateTop))
             ' Drops the last four characters of the stored text and appends the four-digit year of
             ' DtpToDate. The text must hold at least four characters.
             Tmp = Mid(Trim(LstAll.Items(Row).SubItems(7).Text), 1, Len(Trim(LstAll.Items(Row).SubItems(7).Text)) - 4) & Format(DtpToDate.Value, "yyyy")
-            e.Graphics.DrawString(Trim(Tmp), TxtFont1.Font, System.Drawing.Brushes.Red, Y1 + 100, (n * 30 + X1))
+            e.Graphics.DrawString(Trim(Tmp), TxtFont1.Font, System.Drawing.Brushes.Red, DateLeft + 100, (n * 30 + DateTop))
             n = n + 1
             Tmp = UCase(Trim(LstAll.Items(Row).SubItems(1).Text))
             If Trim(Tmp) <> "" Then
                 Tmp = "NAME : " & Tmp
-                e.Graphics.DrawString(Tmp, TxtFont1.Font, System.Drawing.Brushes.Blue, Y1 + 0, (n * 30 + X1))
+                e.Graphics.DrawString(Tmp, TxtFont1.Font, System.Drawing.Brushes.Blue, DateLeft + 0, (n * 30 + DateTop))
                 n = n + 1
             End If
         End If
@@ -220,7 +220,7 @@ Partial Class reportform
         InitializeComponent()
     End Sub
 
-    Private Sub TextBox2_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtTop.TextChanged
+    Private Sub TxtTop_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtTop.TextChanged
     End Sub
 
 End Class
