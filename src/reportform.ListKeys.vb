@@ -82,8 +82,8 @@ Partial Friend Class reportform
                 ' Only the line-printer branch below reads the checkboxes.
                 Msf.PrintGrid("ADDRESSREPORT", , FTitle)
             Else
-                ' File number 1 is closed at 110 before it is reused for the batch file, so that
-                ' order must hold.
+                ' File number 1 is closed after the loop before it is reused for the batch file, so
+                ' that order must hold.
                 FileOpen(1, SKCurDir & "\Address.Txt", OpenMode.Output, )
                 PrintLine(1, ChrW(14) & "Address Print " & ChrW(15))
                 For a = 0 To LstAll.Items.Count - 1
@@ -106,7 +106,7 @@ Partial Friend Class reportform
                                 PrintLine(1, MainForm.RSS.Item("CusCode"))
                             End If
                             ' Appending "" turns DBNull into "", so blank fields print no line and
-                            ' each customer block has no gaps before the separator at 105.
+                            ' each customer block has no gaps before the blank separator line.
                             If VB.Trim(IIf(MainForm.RSS.Item("CusName") & "" = "", "", MainForm.RSS.Item("CusName"))) = "" Then Else PrintLine(1, IIf(MainForm.RSS.Item("CusName") & "" = "", "", MainForm.RSS.Item("CusName")))
                             If VB.Trim(IIf(MainForm.RSS.Item("sof") & "" = "", "", MainForm.RSS.Item("sof"))) = "" Then Else PrintLine(1, IIf(MainForm.RSS.Item("sof") & "" = "", "", "S/o." & MainForm.RSS.Item("sof")))
                             If VB.Trim(IIf(MainForm.RSS.Item("cof") & "" = "", "", MainForm.RSS.Item("cof"))) = "" Then Else PrintLine(1, IIf(MainForm.RSS.Item("cof") & "" = "", "", "C/o." & MainForm.RSS.Item("cof")))
@@ -166,7 +166,7 @@ Partial Friend Class reportform
                     Exit Sub
                 End If
 
-                ' The length shown is the trimmed length, which matches the text stored at 200.
+                ' The length shown is the trimmed length, which matches the text stored below.
                 If MsgBox(S_Messg & vbCrLf & "Your Message Check and Click Send [Yes]" & " " & vbCrLf & " Message Length " & Len(Trim(S_Messg)), vbQuestion + vbYesNo, "T.Brennan") = vbNo Then
                     MsgBox("No SMS Send")
                     Exit Sub
@@ -261,7 +261,7 @@ Partial Friend Class reportform
                                 STR_COLUMN = STR_COLUMN & ",CUSCODE"
                             End If
                             STR_COLUMN = STR_COLUMN & "," & STR_PhoneField
-                            ' CUSCODE is added to the column list at 224 and @CusCode to the value
+                            ' CUSCODE is added to the column list above and @CusCode to the value
                             ' list here under the same flag, so both must stay in the same
                             ' position and under the same condition or the insert's column and
                             ' value counts stop matching.
