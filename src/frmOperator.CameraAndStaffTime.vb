@@ -195,12 +195,12 @@ L0:
         If e.KeyCode = Keys.Enter Then
             If Trim(Mid(CboStaffTime.Text, InStr(Trim(CboStaffTime.Text), "`") + 1)) <> "0" Then
                 Dim RsEmp As SqlDataReader
-                Dim Amount As Double, PostCode As String
+                Dim EmpDeptId As Double, EmpDesignation As String
                 RsEmp = SKDATA("select * from solrera_web.etimetracklite1.dbo.Employees where EmployeeCode='" & Replace(Trim(Mid(CboStaffTime.Text, InStr(Trim(CboStaffTime.Text), "`") + 1)), "'", "''") & "' ", MainCon)
                 If RsEmp.Read Then
                     cboGender.Text = UCase(Trim(RsEmp.Item("Gender") & ""))
-                    Amount = Val(RsEmp.Item("DepartmentID") & "")
-                    PostCode = Trim(RsEmp.Item("Designation") & "")
+                    EmpDeptId = Val(RsEmp.Item("DepartmentID") & "")
+                    EmpDesignation = Trim(RsEmp.Item("Designation") & "")
                     TxtAttnCode.Text = Trim(Mid(CboStaffTime.Text, InStr(Trim(CboStaffTime.Text), "`") + 1))
 
                     DtpJoinDate.Value = Format(RsEmp.Item("DOJ"), "dd/MMM/yyyy")
@@ -221,8 +221,8 @@ L0:
                     ElseIf Val(RsEmp.Item("CompanyId") & "") = 3 Then
                         CboBranch = FillComboBox(CboBranch, "select Branch Name,branchCode Code from Branch where Branchcode=7 order by Branch", HeadMainCon, "")
                     End If
-                    CboDepartment = FillComboBox(CboDepartment, "select Department Name,DepartmentCode Code from Department where departmentcode=" & Amount & " order by Department", HeadMainCon, "")
-                    CboDesignation = FillComboBox(CboDesignation, "select Designation Name,DesignationCode Code from Designation where designation='" & Replace(PostCode, "'", "''") & "' order by Designation", HeadMainCon, "")
+                    CboDepartment = FillComboBox(CboDepartment, "select Department Name,DepartmentCode Code from Department where departmentcode=" & EmpDeptId & " order by Department", HeadMainCon, "")
+                    CboDesignation = FillComboBox(CboDesignation, "select Designation Name,DesignationCode Code from Designation where designation='" & Replace(EmpDesignation, "'", "''") & "' order by Designation", HeadMainCon, "")
                     If CboBranch.Items.Count > 0 Then CboBranch.Text = CboBranch.Items(0)
                     If CboDepartment.Items.Count > 0 Then CboDepartment.Text = CboDepartment.Items(0)
                     If CboDesignation.Items.Count > 0 Then CboDesignation.Text = CboDesignation.Items(0)
@@ -243,12 +243,12 @@ L0:
     Private Sub CboStaffTime_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboStaffTime.SelectedIndexChanged
         If Trim(Mid(CboStaffTime.Text, InStr(Trim(CboStaffTime.Text), "`") + 1)) <> "0" Then
             Dim RsEmp As SqlDataReader
-            Dim Amount As Double, PostCode As String
+            Dim EmpDeptId As Double, EmpDesignation As String
             RsEmp = SKDATA("select * from solrera_web.etimetracklite1.dbo.Employees where EmployeeCode='" & Replace(Trim(Mid(CboStaffTime.Text, InStr(Trim(CboStaffTime.Text), "`") + 1)), "'", "''") & "' ", MainCon)
             If RsEmp.Read Then
                 cboGender.Text = UCase(Trim(RsEmp.Item("Gender") & ""))
-                Amount = Val(RsEmp.Item("DepartmentID") & "")
-                PostCode = Trim(RsEmp.Item("Designation") & "")
+                EmpDeptId = Val(RsEmp.Item("DepartmentID") & "")
+                EmpDesignation = Trim(RsEmp.Item("Designation") & "")
                 TxtAttnCode.Text = Trim(Mid(CboStaffTime.Text, InStr(Trim(CboStaffTime.Text), "`") + 1))
 
                 DtpJoinDate.Value = Format(RsEmp.Item("DOJ"), "dd/MMM/yyyy")
@@ -269,8 +269,8 @@ L0:
                 ElseIf Val(RsEmp.Item("CompanyId") & "") = 3 Then
                     CboBranch = FillComboBox(CboBranch, "select Branch Name,branchCode Code from Branch where Branchcode=7 order by Branch", HeadMainCon, "")
                 End If
-                CboDepartment = FillComboBox(CboDepartment, "select Department Name,DepartmentCode Code from Department where departmentcode=" & Amount & " order by Department", HeadMainCon, "")
-                CboDesignation = FillComboBox(CboDesignation, "select Designation Name,DesignationCode Code from Designation where designation='" & Replace(PostCode, "'", "''") & "' order by Designation", HeadMainCon, "")
+                CboDepartment = FillComboBox(CboDepartment, "select Department Name,DepartmentCode Code from Department where departmentcode=" & EmpDeptId & " order by Department", HeadMainCon, "")
+                CboDesignation = FillComboBox(CboDesignation, "select Designation Name,DesignationCode Code from Designation where designation='" & Replace(EmpDesignation, "'", "''") & "' order by Designation", HeadMainCon, "")
                 If CboBranch.Items.Count > 0 Then CboBranch.Text = CboBranch.Items(0)
                 If CboDepartment.Items.Count > 0 Then CboDepartment.Text = CboDepartment.Items(0)
                 If CboDesignation.Items.Count > 0 Then CboDesignation.Text = CboDesignation.Items(0)

@@ -120,11 +120,11 @@ Partial Public Class frmOperator
             If Val(a) > 255 Then b = b + ChrW(a) Else b = b + Chr(a)
         End If
     End Sub
-    Sub BackColorSk(ByVal Str As Object, ByVal Pattern As Integer)
+    Sub BackColorSk(ByVal Ctl As Object, ByVal Pattern As Integer)
         If Pattern = 1 Then
-            Str.backcolor = Color.Aqua   'In Focus Form Text Background
+            Ctl.backcolor = Color.Aqua   'In Focus Form Text Background
         Else
-            Str.backcolor = Color.White ' Exit Focus Form Text White Color
+            Ctl.backcolor = Color.White ' Exit Focus Form Text White Color
         End If
     End Sub
     Private Sub TxtOper_Pass_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtOper_Pass.Leave

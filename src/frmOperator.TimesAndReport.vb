@@ -231,7 +231,7 @@ Partial Public Class frmOperator
     Private Sub CmdMaster_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdMaster.Click
         Dim cb As New SqlCommandBuilder
         Dim da As New SqlDataAdapter
-        Dim DaConnect As SqlClient.SqlTransaction
+        Dim DaTrans As SqlClient.SqlTransaction
         Dim DaCon As SqlClient.SqlConnection
         Dim DaCommand As SqlClient.SqlCommand
         Dim RsDa As SqlClient.SqlDataReader
@@ -334,9 +334,9 @@ Partial Public Class frmOperator
             ' The reader must be closed before BeginTransaction and before the command is run
             ' again on this connection.
             If RsDa.IsClosed = False Then RsDa.Close()
-            DaConnect = DaCon.BeginTransaction
+            DaTrans = DaCon.BeginTransaction
             ' The update and the insert share this command, so both run inside the transaction.
-            DaCommand.Transaction = DaConnect
+            DaCommand.Transaction = DaTrans
             ' The set list is placed right after De='Y' because StrBranchSave ends with a comma.
             DaCommand.CommandText = "update StaffTimeMaster set De='Y'," & StrBranchSave & "DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",dedated='" & Now.ToString("dd/MMM/yyyy") & "',DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where isnull(de,'')<>'Y' "
             DaCommand.ExecuteNonQuery()
@@ -350,12 +350,12 @@ Errhand:
             ' to Commit.
             If Trim(Err.Description) <> "" Then
                 MsgBox(Err.Description)
-                If Not DaConnect Is Nothing Then DaConnect.Rollback()
+                If Not DaTrans Is Nothing Then DaTrans.Rollback()
                 If Not DaCon Is Nothing Then DaCon.Close()
                 Exit Sub
             End If
 done:
-            DaConnect.Commit()
+            DaTrans.Commit()
             DaCon.Close()
             MsgBox("Saved", MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "S.Solsatro")
         End If
