@@ -107,10 +107,10 @@ Partial Public Class frmOperator
     Private Sub HoConChk()
         On Error GoTo L0
         HoCon = False
-        If HeadMainCon.State <> 0 Then HeadMainCon.Close()
+        If HeadMainCon.State <> ConnectionState.Closed Then HeadMainCon.Close()
         HeadMainCon.ConnectionString = HeadMainStr
         HeadMainCon.Open()
-        If HeadTranCon.State <> 0 Then HeadTranCon.Close()
+        If HeadTranCon.State <> ConnectionState.Closed Then HeadTranCon.Close()
         HeadTranCon.ConnectionString = HeadTranStr
         HeadTranCon.Open()
         HoCon = True
