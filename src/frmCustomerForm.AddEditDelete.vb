@@ -73,8 +73,7 @@ Partial Public Class frmCustomerForm
 
         ' Integer division leaves only the modifier bits: Shift gives 1, Ctrl 2 and Alt 4.
         Dim Shift As Short = eventArgs.KeyData \ &H10000
-        ' Key code 13 is Enter.
-        If KeyCode = 13 Then
+        If KeyCode = Keys.Enter Then
             CboOccupation.Text = Nothing
             CboOccupation.Focus()
         End If

@@ -132,7 +132,7 @@ Partial Public Class frmCustomerForm
             Call Member(1)
             Exit Sub
         End If
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             If Trim(cbomember.Text) <> "" Then
                 ' A member of SPOUSE disables the wedding date. Any other value re-enables it. A
                 ' blank member ignores Enter, so focus stays.
@@ -144,7 +144,7 @@ Partial Public Class frmCustomerForm
     End Sub
 
     Private Sub TxtChildName_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtChildName.KeyDown
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             ' A child name is required before moving on. If it is blank, the message shows and
             ' focus stays here.
             If Trim(TxtChildName.Text) <> "" Then
@@ -156,7 +156,7 @@ Partial Public Class frmCustomerForm
 
 
     Private Sub TxtEmail_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtEmail.KeyDown
-        If e.KeyCode = 13 Then CboCategory.Focus()
+        If e.KeyCode = Keys.Enter Then CboCategory.Focus()
     End Sub
     Private Sub Txtemail_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles TxtEmail.Leave
         Call BackColorSk(eventSender, 0)
@@ -175,7 +175,7 @@ Partial Public Class frmCustomerForm
         ' F1 and Enter are checked separately, so one key press can only match one of them.
         If e.KeyCode = Keys.F1 Then Call occupation(1)
 
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             If UCase(Trim(cbomember.Text)) = "SPOUSE" Then
                 DtpWeddingDate.Enabled = False
                 ' Calls the Enter handler directly because a disabled control cannot take focus. A

@@ -229,8 +229,8 @@ Partial Public Class frmCustomerForm
         ' KeyData divided by &H10000 moves the modifier bits down: Shift gives 1, Control 2 and
         ' Alt 4. So Shift+Enter gives 1.
         Dim Shift As Short = eventArgs.KeyData \ &H10000
-        ' Key code 13 is Enter. Each field's Enter handler fixes the order of the cursor moves.
-        If (KeyCode = 13) Then
+        ' Each field's Enter handler fixes the order of the cursor moves.
+        If (KeyCode = Keys.Enter) Then
             TxtCo.Focus()
         End If
     End Sub
@@ -238,7 +238,7 @@ Partial Public Class frmCustomerForm
     Private Sub TxtCo_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtCo.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
-        If (KeyCode = 13) Then
+        If (KeyCode = Keys.Enter) Then
             TxtDoorNo.Focus()
         End If
     End Sub
@@ -246,7 +246,7 @@ Partial Public Class frmCustomerForm
     Private Sub TxtDoorNo_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtDoorNo.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
-        If (KeyCode = 13) Then
+        If (KeyCode = Keys.Enter) Then
             ' After DoorNo the cursor goes to the PAN field, not to Address1.
             TxtPanNo.Focus()
         End If
@@ -255,7 +255,7 @@ Partial Public Class frmCustomerForm
     Private Sub TxtAddress1_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtAddress1.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
-        If (KeyCode = 13) Then
+        If (KeyCode = Keys.Enter) Then
             TxtAddress2.Focus()
         End If
     End Sub
@@ -263,7 +263,7 @@ Partial Public Class frmCustomerForm
     Private Sub TxtAddress2_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtAddress2.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
-        If (KeyCode = 13) Then
+        If (KeyCode = Keys.Enter) Then
             TxtAddress3.Focus()
         End If
     End Sub
@@ -271,7 +271,7 @@ Partial Public Class frmCustomerForm
     Private Sub TxtAddress3_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtAddress3.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
-        If (KeyCode = 13) Then
+        If (KeyCode = Keys.Enter) Then
             CboArea.Focus()
         End If
     End Sub
@@ -285,7 +285,7 @@ Partial Public Class frmCustomerForm
             ' F1 replaces the box with the one AreaBox returns, then F4 drops its list open.
             CboArea = AreaBox(CboArea) : CboArea.Focus() : System.Windows.Forms.SendKeys.Send("{f4}")
         End If
-        If (KeyCode = 13) Then
+        If (KeyCode = Keys.Enter) Then
             ' A blank area is accepted and moves on to City without a lookup.
             If Not Trim(CboArea.Text) = "" Then
                 ' Single quotes are doubled so the area text stays one SQL literal. An area counts
@@ -316,7 +316,7 @@ Partial Public Class frmCustomerForm
         If KeyCode = Keys.F1 Then
             CboCity = CityBox(CboCity) : CboCity.Focus() : System.Windows.Forms.SendKeys.Send("{f4}")
         End If
-        If (KeyCode = 13) Then
+        If (KeyCode = Keys.Enter) Then
             CboState.Focus()
         ElseIf KeyCode = Keys.F3 Then
             ' CustSearch is set to the city value before frmarea opens for the city master.
@@ -327,14 +327,14 @@ Partial Public Class frmCustomerForm
     Private Sub txtPincode_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtPincode.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
-        If (KeyCode = 13) Then
+        If (KeyCode = Keys.Enter) Then
             TxtPhone.Focus()
         End If
     End Sub
     Private Sub TxtcellNo_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtCellNo.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
-        If (KeyCode = 13) Then
+        If (KeyCode = Keys.Enter) Then
             CboAreaMaster.Focus()
         End If
     End Sub
@@ -342,7 +342,7 @@ Partial Public Class frmCustomerForm
     Private Sub TxtPhone_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtPhone.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
-        If (KeyCode = 13) Then
+        If (KeyCode = Keys.Enter) Then
             TxtCellNo.Focus()
         End If
     End Sub
