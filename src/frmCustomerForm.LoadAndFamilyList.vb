@@ -65,8 +65,7 @@ Partial Public Class frmCustomerForm
                         If UCase(Trim(MainForm.RSS.Item("sms") & "")) = "N" Then chkSms.Checked = False
 
                         chkBadDebts.Checked = False
-                        Dim badflg As String = MainForm.RSS.Item("baddebts") & ""
-                        If UCase(Trim(badflg)) = "Y" Then chkBadDebts.Checked = True
+                        If UCase(Trim(MainForm.RSS.Item("baddebts") & "")) = "Y" Then chkBadDebts.Checked = True
 
                         ' Ecuscode is the key used later to load this customer's family rows in
                         ' chkSms_KeyDown and ChkCredit_KeyDown.
