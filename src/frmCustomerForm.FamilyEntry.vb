@@ -200,14 +200,14 @@ Partial Public Class frmCustomerForm
     End Sub
 
     ''' <summary>
-    ''' Str is late-bound, so any control with a BackColor property works. Pattern 1 highlights it,
+    ''' Ctl is late-bound, so any control with a BackColor property works. Pattern 1 highlights it,
     ''' and any other value restores the form colour.
     ''' </summary>
-    Public Sub BackColorSk(ByVal Str As Object, ByVal Pattern As Integer)
+    Public Sub BackColorSk(ByVal Ctl As Object, ByVal Pattern As Integer)
         If Pattern = 1 Then
-            Str.backcolor = Color.FromArgb(255, 224, 192)
+            Ctl.backcolor = Color.FromArgb(255, 224, 192)
         Else
-            Str.backcolor = Me.BackColor
+            Ctl.backcolor = Me.BackColor
         End If
     End Sub
     Private Sub CboReligion_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboReligion.Leave
