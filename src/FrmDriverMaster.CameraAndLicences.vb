@@ -14,11 +14,11 @@ Partial Public Class FrmDriverMaster
 
     Private Sub CmdJewelSnap_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdJewelSnap.Click
         Dim sk As New PELVONEX.SKWEBCAM
-        SendMessage(hCap, 1074, 0, 0)
+        SendMessage(hCap, WM_CAP_SET_PREVIEW, 0, 0)
         ' The jewel file name depends only on Node_Id, so each snap replaces the previous jewel
         ' photo for this node.
-        sk.SKWeb(hCap, 1049, 0, SKCurDir & "\Jewel" & Node_Id & ".JPG")
-        SendMessage(hCap, 1074, -1, 0)
+        sk.SKWeb(hCap, WM_CAP_FILE_SAVEDIB, 0, SKCurDir & "\Jewel" & Node_Id & ".JPG")
+        SendMessage(hCap, WM_CAP_SET_PREVIEW, -1, 0)
         ' Loads the file just written by SKWeb, so this must come after the capture call.
         PhotoPictureJewels.Load(SKCurDir & "\Jewel" & Node_Id & ".jpg")
         cmdCloseCamara_Click(cmdCloseCamara, e)
@@ -40,12 +40,12 @@ Partial Public Class FrmDriverMaster
         PhotoPicture1.Refresh()
         ' The handle is kept in hCap for the snap and close handlers. It stays 0 if no capture
         ' window could be made, and then no setup messages are sent.
-        If hCap <> 0 Then SendMessage(hCap, 1035, 0, 0) : SendMessage(hCap, &H10, 0, 0)
-        hCap = capCreateCaptureWindow("Take a Camera Shot", &H50000000, 0, 0, PhotoPicture1.Width, PhotoPicture1.Height, PhotoPicture1.Handle.ToInt32, 0)
+        If hCap <> 0 Then SendMessage(hCap, WM_CAP_DISCONNECT, 0, 0) : SendMessage(hCap, &H10, 0, 0)
+        hCap = capCreateCaptureWindow("Take a Camera Shot", WS_CHILD Or WS_VISIBLE, 0, 0, PhotoPicture1.Width, PhotoPicture1.Height, PhotoPicture1.Handle.ToInt32, 0)
         If hCap <> 0 Then
-            SendMessage(hCap, 1034, 0, 0)
-            SendMessage(hCap, 1076, 66, 0)
-            SendMessage(hCap, 1074, -1, 0)
+            SendMessage(hCap, WM_CAP_CONNECT, 0, 0)
+            SendMessage(hCap, WM_CAP_SET_PREVIEWRATE, 66, 0)
+            SendMessage(hCap, WM_CAP_SET_PREVIEW, -1, 0)
         End If
     End Sub
 
@@ -76,18 +76,18 @@ Partial Public Class FrmDriverMaster
         PhotoPicture1.Left = 0
         PhotoPicture.Refresh()
         PhotoPicture1.Refresh()
-        If hCap <> 0 Then SendMessage(hCap, 1035, 0, 0) : SendMessage(hCap, &H10, 0, 0)
-        hCap = capCreateCaptureWindow("Take a Camera Shot", &H50000000, 0, 0, PhotoPicture1.Width, PhotoPicture1.Height, PhotoPicture1.Handle.ToInt32, 0)
+        If hCap <> 0 Then SendMessage(hCap, WM_CAP_DISCONNECT, 0, 0) : SendMessage(hCap, &H10, 0, 0)
+        hCap = capCreateCaptureWindow("Take a Camera Shot", WS_CHILD Or WS_VISIBLE, 0, 0, PhotoPicture1.Width, PhotoPicture1.Height, PhotoPicture1.Handle.ToInt32, 0)
         If hCap <> 0 Then
-            SendMessage(hCap, 1034, 0, 0)
-            SendMessage(hCap, 1076, 66, 0)
-            SendMessage(hCap, 1074, -1, 0)
+            SendMessage(hCap, WM_CAP_CONNECT, 0, 0)
+            SendMessage(hCap, WM_CAP_SET_PREVIEWRATE, 66, 0)
+            SendMessage(hCap, WM_CAP_SET_PREVIEW, -1, 0)
         End If
     End Sub
 
     Private Sub cmdCloseCamara_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCloseCamara.Click
         Dim lRet As Integer
-        lRet = SendMessage(hCap, 1035, 0, 0)
+        lRet = SendMessage(hCap, WM_CAP_DISCONNECT, 0, 0)
         If hCap <> 0 Then SendMessage(hCap, &H10, 0, 0) : hCap = 0
         PhotoPicture.Visible = True
         PhotoPicture1.Visible = False
@@ -98,11 +98,11 @@ Partial Public Class FrmDriverMaster
 
     Private Sub cmdSnap_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSnap.Click
         Dim sk As New PELVONEX.SKWEBCAM
-        SendMessage(hCap, 1074, 0, 0)
+        SendMessage(hCap, WM_CAP_SET_PREVIEW, 0, 0)
         ' The person photo and a file picked through cmdFile share this path, so whichever comes
         ' last is the one shown.
-        sk.SKWeb(hCap, 1049, 0, SKCurDir & "\" & Node_Id & ".JPG")
-        SendMessage(hCap, 1074, -1, 0)
+        sk.SKWeb(hCap, WM_CAP_FILE_SAVEDIB, 0, SKCurDir & "\" & Node_Id & ".JPG")
+        SendMessage(hCap, WM_CAP_SET_PREVIEW, -1, 0)
         PhotoPicture.Load(SKCurDir & "\" & Node_Id & ".jpg")
         cmdCloseCamara_Click(cmdCloseCamara, e)
         TxtOper_Name.Focus()
