@@ -59,7 +59,7 @@ Partial Public Class FrmDriverMaster
         BackColorSk((sender), 0)
     End Sub
 
-    Private Sub TxtBatchNo_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtLMV.TextChanged
+    Private Sub TxtLMV_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtLMV.TextChanged
 
     End Sub
 

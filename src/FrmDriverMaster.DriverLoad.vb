@@ -224,14 +224,14 @@ Partial Public Class FrmDriverMaster
     End Sub
 
     ''' <summary>
-    ''' Str is late-bound, so any object with a backcolor property works. Pattern 1 gives aqua and
+    ''' Ctl is late-bound, so any object with a backcolor property works. Pattern 1 gives aqua and
     ''' any other value gives white.
     ''' </summary>
-    Sub BackColorSk(ByVal Str As Object, ByVal Pattern As Integer)
+    Sub BackColorSk(ByVal Ctl As Object, ByVal Pattern As Integer)
         If Pattern = 1 Then
-            Str.backcolor = Color.Aqua
+            Ctl.backcolor = Color.Aqua
         Else
-            Str.backcolor = Color.White
+            Ctl.backcolor = Color.White
         End If
     End Sub
 
