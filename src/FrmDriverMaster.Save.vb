@@ -182,7 +182,7 @@ Partial Public Class FrmDriverMaster
 ' Probe upward from the code in the box until no Operator row uses it. For example, if 17 and 18
 ' exist, the box ends at 19. The chosen code is written back into TxtOper_Code, so the user sees
 ' it.
-GenCustomerCode:
+GenOperatorCode:
                 ' Only one reader may be open on a connection at a time, so the shared reader is
                 ' closed before each new command on HeadMainCon.
                 If MainForm.RSS.IsClosed = False Then MainForm.RSS.Close()
@@ -190,7 +190,7 @@ GenCustomerCode:
                 MainForm.RSS = MainForm.StrSql.ExecuteReader
                 If MainForm.RSS.Read = True Then
                     TxtOper_Code.Text = Val(TxtOper_Code.Text) + 1
-                    GoTo GenCustomerCode
+                    GoTo GenOperatorCode
                 End If
                 If MainForm.RSS.IsClosed = False Then MainForm.RSS.Close()
                 MainForm.StrSql = New SqlClient.SqlCommand("Select * from code", HeadMainCon)
