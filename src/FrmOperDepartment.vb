@@ -53,10 +53,10 @@ Partial Public Class FrmOperDepartMent
         ' is required. Rows whose code is zero or not numeric are skipped.
         Do While R < dt.Rows.Count
             If Val(dt.Rows(R)("BranchCode") & "") = 0 Then
-                GoTo Lx6x
+                GoTo NextBranch
             End If
             branch = branch & "BR" & Val(dt.Rows(R)("BranchCode") & "") & "='',"
-Lx6x:
+NextBranch:
             R = R + 1
         Loop
         SkCon = MsgBox("Do You Want Add Record", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Lantalor Question?")
@@ -174,8 +174,8 @@ ENDOFF:
 
     Dim b As String
 
-    Sub BackColorSk(ByVal Str As Object, ByVal Pattern As Integer)
-        If Pattern = 1 Then Str.backcolor = Color.Aqua Else Str.backcolor = Color.White
+    Sub BackColorSk(ByVal Ctl As Object, ByVal Pattern As Integer)
+        If Pattern = 1 Then Ctl.backcolor = Color.Aqua Else Ctl.backcolor = Color.White
     End Sub
 
     ''' <summary>
