@@ -241,90 +241,90 @@ ERR1:
     Private Sub TxtSo_KeyDown(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtSo.KeyDown
         Dim KeyCode As Integer = eventArgs.KeyCode
         Dim Shift As Integer = eventArgs.KeyData \ &H10000
-        If KeyCode = 13 Then
+        If KeyCode = Keys.Enter Then
             TxtCo.Focus()
         End If
     End Sub
     Private Sub TxtCo_KeyDown(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtCo.KeyDown
         Dim KeyCode As Integer = eventArgs.KeyCode
         Dim Shift As Integer = eventArgs.KeyData \ &H10000
-        If KeyCode = 13 Then
+        If KeyCode = Keys.Enter Then
             TxtDoorNo.Focus()
         End If
     End Sub
     Private Sub TxtDoorNo_KeyDown(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtDoorNo.KeyDown
         Dim KeyCode As Integer = eventArgs.KeyCode
         Dim Shift As Integer = eventArgs.KeyData \ &H10000
-        If KeyCode = 13 Then
+        If KeyCode = Keys.Enter Then
             TxtAddress1.Focus()
         End If
     End Sub
     Private Sub TxtAddress1_KeyDown(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtAddress1.KeyDown
         Dim KeyCode As Integer = eventArgs.KeyCode
         Dim Shift As Integer = eventArgs.KeyData \ &H10000
-        If KeyCode = 13 Then
+        If KeyCode = Keys.Enter Then
             TxtAddress2.Focus()
         End If
     End Sub
     Private Sub TxtAddress2_KeyDown(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtAddress2.KeyDown
         Dim KeyCode As Integer = eventArgs.KeyCode
         Dim Shift As Integer = eventArgs.KeyData \ &H10000
-        If KeyCode = 13 Then
+        If KeyCode = Keys.Enter Then
             TxtAddress3.Focus()
         End If
     End Sub
     Private Sub TxtAddress3_KeyDown(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtAddress3.KeyDown
         Dim KeyCode As Integer = eventArgs.KeyCode
         Dim Shift As Integer = eventArgs.KeyData \ &H10000
-        If KeyCode = 13 Then
+        If KeyCode = Keys.Enter Then
             CboArea.Focus()
         End If
     End Sub
     Private Sub CboArea_KeyDown(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles CboArea.KeyDown
         Dim KeyCode As Integer = eventArgs.KeyCode
         Dim Shift As Integer = eventArgs.KeyData \ &H10000
-        ' 112 is F1. It refills the area list through AreaBox, then F4 drops the list open.
-        If KeyCode = 112 Then
+        ' F1 refills the area list through AreaBox, then F4 drops the list open.
+        If KeyCode = Keys.F1 Then
             ' Assigning to a WithEvents field moves the Handles wiring to the box that is
             ' returned.
             CboArea = AreaBox(CboArea)
             CboArea.Focus()
             SendKeys.Send("{f4}")
         End If
-        If KeyCode = 13 Then
+        If KeyCode = Keys.Enter Then
             CboCity.Focus()
         End If
     End Sub
     Private Sub CboCity_KeyDown(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles CboCity.KeyDown
         Dim KeyCode As Integer = eventArgs.KeyCode
         Dim Shift As Integer = eventArgs.KeyData \ &H10000
-        If KeyCode = 112 Then
+        If KeyCode = Keys.F1 Then
             CboCity = CityBox(CboCity)
             CboCity.Focus()
             SendKeys.Send("{f4}")
         End If
-        If KeyCode = 13 Then
+        If KeyCode = Keys.Enter Then
             CboState.Focus()
         End If
     End Sub
     Private Sub txtPincode_KeyDown(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtPincode.KeyDown
         Dim KeyCode As Integer = eventArgs.KeyCode
         Dim Shift As Integer = eventArgs.KeyData \ &H10000
-        If KeyCode = 13 Then
+        If KeyCode = Keys.Enter Then
             TxtPhone.Focus()
         End If
     End Sub
     Private Sub TxtcellNo_KeyDown(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtCellNo.KeyDown
         Dim KeyCode As Integer = eventArgs.KeyCode
         Dim Shift As Integer = eventArgs.KeyData \ &H10000
-        If KeyCode = 13 Then
+        If KeyCode = Keys.Enter Then
             TxtEmail.Focus()
         End If
     End Sub
     Private Sub TxtPhone_KeyDown(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtPhone.KeyDown
         Dim KeyCode As Integer = eventArgs.KeyCode
         Dim Shift As Integer = eventArgs.KeyData \ &H10000
-        If KeyCode = 13 Then
+        If KeyCode = Keys.Enter Then
             TxtCellNo.Focus()
         End If
     End Sub
@@ -520,8 +520,8 @@ ERR1:
             If ad = 2 Then
                 SkCon = MsgBox("Do You Want Edit Record", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Examplesoft Question?")
             End If
-            ' 6 is the Yes result of MsgBox. The prompt is shown only when ad is 1 or 2.
-            If SkCon = 6 Then
+            ' The prompt is shown only when ad is 1 or 2.
+            If SkCon = MsgBoxResult.Yes Then
                 Dim CmdSql As SqlCommandBuilder
                 Dim myDA As SqlDataAdapter
                 Dim myDT As DataTable
