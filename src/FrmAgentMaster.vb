@@ -239,50 +239,37 @@ ERR1:
         BackColorSk(eventSender, 1)
     End Sub
     Private Sub TxtSo_KeyDown(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtSo.KeyDown
-        Dim KeyCode As Integer = eventArgs.KeyCode
-        Dim Shift As Integer = eventArgs.KeyData \ &H10000
-        If KeyCode = Keys.Enter Then
+        If eventArgs.KeyCode = Keys.Enter Then
             TxtCo.Focus()
         End If
     End Sub
     Private Sub TxtCo_KeyDown(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtCo.KeyDown
-        Dim KeyCode As Integer = eventArgs.KeyCode
-        Dim Shift As Integer = eventArgs.KeyData \ &H10000
-        If KeyCode = Keys.Enter Then
+        If eventArgs.KeyCode = Keys.Enter Then
             TxtDoorNo.Focus()
         End If
     End Sub
     Private Sub TxtDoorNo_KeyDown(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtDoorNo.KeyDown
-        Dim KeyCode As Integer = eventArgs.KeyCode
-        Dim Shift As Integer = eventArgs.KeyData \ &H10000
-        If KeyCode = Keys.Enter Then
+        If eventArgs.KeyCode = Keys.Enter Then
             TxtAddress1.Focus()
         End If
     End Sub
     Private Sub TxtAddress1_KeyDown(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtAddress1.KeyDown
-        Dim KeyCode As Integer = eventArgs.KeyCode
-        Dim Shift As Integer = eventArgs.KeyData \ &H10000
-        If KeyCode = Keys.Enter Then
+        If eventArgs.KeyCode = Keys.Enter Then
             TxtAddress2.Focus()
         End If
     End Sub
     Private Sub TxtAddress2_KeyDown(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtAddress2.KeyDown
-        Dim KeyCode As Integer = eventArgs.KeyCode
-        Dim Shift As Integer = eventArgs.KeyData \ &H10000
-        If KeyCode = Keys.Enter Then
+        If eventArgs.KeyCode = Keys.Enter Then
             TxtAddress3.Focus()
         End If
     End Sub
     Private Sub TxtAddress3_KeyDown(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtAddress3.KeyDown
-        Dim KeyCode As Integer = eventArgs.KeyCode
-        Dim Shift As Integer = eventArgs.KeyData \ &H10000
-        If KeyCode = Keys.Enter Then
+        If eventArgs.KeyCode = Keys.Enter Then
             CboArea.Focus()
         End If
     End Sub
     Private Sub CboArea_KeyDown(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles CboArea.KeyDown
         Dim KeyCode As Integer = eventArgs.KeyCode
-        Dim Shift As Integer = eventArgs.KeyData \ &H10000
         ' F1 refills the area list through AreaBox, then F4 drops the list open.
         If KeyCode = Keys.F1 Then
             ' Assigning to a WithEvents field moves the Handles wiring to the box that is
@@ -297,7 +284,6 @@ ERR1:
     End Sub
     Private Sub CboCity_KeyDown(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles CboCity.KeyDown
         Dim KeyCode As Integer = eventArgs.KeyCode
-        Dim Shift As Integer = eventArgs.KeyData \ &H10000
         If KeyCode = Keys.F1 Then
             CboCity = CityBox(CboCity)
             CboCity.Focus()
@@ -308,23 +294,17 @@ ERR1:
         End If
     End Sub
     Private Sub txtPincode_KeyDown(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtPincode.KeyDown
-        Dim KeyCode As Integer = eventArgs.KeyCode
-        Dim Shift As Integer = eventArgs.KeyData \ &H10000
-        If KeyCode = Keys.Enter Then
+        If eventArgs.KeyCode = Keys.Enter Then
             TxtPhone.Focus()
         End If
     End Sub
     Private Sub TxtcellNo_KeyDown(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtCellNo.KeyDown
-        Dim KeyCode As Integer = eventArgs.KeyCode
-        Dim Shift As Integer = eventArgs.KeyData \ &H10000
-        If KeyCode = Keys.Enter Then
+        If eventArgs.KeyCode = Keys.Enter Then
             TxtEmail.Focus()
         End If
     End Sub
     Private Sub TxtPhone_KeyDown(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtPhone.KeyDown
-        Dim KeyCode As Integer = eventArgs.KeyCode
-        Dim Shift As Integer = eventArgs.KeyData \ &H10000
-        If KeyCode = Keys.Enter Then
+        If eventArgs.KeyCode = Keys.Enter Then
             TxtCellNo.Focus()
         End If
     End Sub
