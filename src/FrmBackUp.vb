@@ -455,7 +455,7 @@ Partial Public Class FrmBackUp
 
                         Query1 = SKDATA(" dbcc shrinkfile(N'" & SqlText(Trim(CQuery.Item("Name"))) & "',1)", CreatCon)
                     End If
-                    If CreatCon.State <> 0 Then
+                    If CreatCon.State <> ConnectionState.Closed Then
                         CreatCon.Close()
                     End If
                     CreatCon.ConnectionString = MastStr
@@ -463,7 +463,7 @@ Partial Public Class FrmBackUp
                     ' After the SIMPLE/FULL round trip the log backup chain restarts only with the
                     ' next full database backup.
                     CQuery = SKDATA("ALTER DATABASE [" & Replace(Trim(.Items.Item(i).SubItems(0).Text), "]", "]]") & "] SET RECOVERY FULL WITH NO_WAIT", CreatCon)
-                    If CreatCon.State <> 0 Then
+                    If CreatCon.State <> ConnectionState.Closed Then
                         CreatCon.Close()
                     End If
                     CreatCon.ConnectionString = MastStr
@@ -528,13 +528,13 @@ Partial Public Class FrmBackUp
 
                         Query1 = SKDATA(" dbcc shrinkfile(N'" & SqlText(Trim(CQuery.Item("Name"))) & "',1)", CreatCon)
                     End If
-                    If CreatCon.State <> 0 Then
+                    If CreatCon.State <> ConnectionState.Closed Then
                         CreatCon.Close()
                     End If
                     CreatCon.ConnectionString = MastStr
                     CreatCon.Open()
                     CQuery = SKDATA("ALTER DATABASE [" & Replace(Trim(.Items.Item(i).SubItems(0).Text), "]", "]]") & "] SET RECOVERY FULL WITH NO_WAIT", CreatCon)
-                    If CreatCon.State <> 0 Then
+                    If CreatCon.State <> ConnectionState.Closed Then
                         CreatCon.Close()
                     End If
                     CreatCon.ConnectionString = MastStr
@@ -678,14 +678,14 @@ Partial Public Class FrmBackUp
                             ' same file are overwritten. The backup set name is the weekday name
                             ' whatever mode is chosen.
                             cmd = New SqlCommand("BACKUP DATABASE [" & Replace(Trim(.Items.Item(i).SubItems(0).Text), "]", "]]") & "] TO  DISK = N'" & Replace(Trim(BKskba2), "'", "''") & "' with format,name='" & Replace(Trim(Str), "'", "''") & ".bak'", SqlCon)
-                            If cmd.Connection.State <> 0 Then
+                            If cmd.Connection.State <> ConnectionState.Closed Then
                                 cmd.Connection.Close()
                             End If
                             cmd.Connection.Open()
                             ' 0 removes the command timeout, so large backups are not cut off.
                             cmd.CommandTimeout = 0
                             cmd.ExecuteNonQuery()
-                            If SqlCon.State <> 0 Then
+                            If SqlCon.State <> ConnectionState.Closed Then
                                 SqlCon.Close()
                             End If
                             ' UpStatus 'B' marks a finished backup. NewBackUp writes the same
@@ -872,7 +872,7 @@ Err:
             Exit Sub
         End If
         Dim ConCreate As New SqlConnection
-        If ConCreate.State <> 0 Then
+        If ConCreate.State <> ConnectionState.Closed Then
             ConCreate.Close()
         End If
         ' DROP DATABASE fails while other sessions use the database, hence the request to close
@@ -904,7 +904,7 @@ Err:
             End If
 
         Next
-        If ConCreate.State <> 0 Then
+        If ConCreate.State <> ConnectionState.Closed Then
             ConCreate.Close()
         End If
         If BL = True Then
@@ -915,7 +915,7 @@ Err:
         Exit Sub
 Err:
         MsgBox(Err.Description)
-        If ConCreate.State <> 0 Then
+        If ConCreate.State <> ConnectionState.Closed Then
             ConCreate.Close()
         End If
     End Sub
