@@ -407,7 +407,7 @@ L3:
                     MainForm.RSS = ConSet.SKDATA("select * from bcontrol", TranCon)
                     If MainForm.RSS.IsClosed = False Then MainForm.RSS.Close()
                     MainForm.StrSqlT = New SqlCommand("select * from WorkSchedule where 1=2", TranCon)
-                    If MainForm.StrSqlT.Connection.State <> 0 Then MainForm.StrSqlT.Connection.Close()
+                    If MainForm.StrSqlT.Connection.State <> ConnectionState.Closed Then MainForm.StrSqlT.Connection.Close()
                     MainForm.StrSqlT.Connection.Open()
                     MainForm.StrSqlT.ExecuteNonQuery()
 
@@ -457,7 +457,7 @@ L2:
                     ' i = 1 records that TRANS exists. L4 rolls back only when it is set, because
                     ' an error before this point leaves no transaction to undo.
                     i = 1
-                    If Mstrsqlm.Connection.State <> 0 Then Mstrsqlm.Connection.Close()
+                    If Mstrsqlm.Connection.State <> ConnectionState.Closed Then Mstrsqlm.Connection.Close()
                     ' The BControl row is locked inside TRANS before the counters are read, and
                     ' the counters are read as part of TRANS, so a second save waits here until
                     ' the first commits.
