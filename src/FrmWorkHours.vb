@@ -404,19 +404,19 @@ SaveErr:
         End If
     End Sub
     Private Sub DtpDate_KeyDown(sender As System.Object, e As System.Windows.Forms.KeyEventArgs) Handles DtpDate.KeyDown
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             DtpFrDate.Focus()
         End If
 
     End Sub
     Private Sub DtpFrDate_KeyDown(sender As System.Object, e As System.Windows.Forms.KeyEventArgs) Handles DtpFrDate.KeyDown
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             DtpToDate.Focus()
         End If
     End Sub
 
     Private Sub DtpToDate_KeyDown(sender As System.Object, e As System.Windows.Forms.KeyEventArgs) Handles DtpToDate.KeyDown
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             Dim TmStr As String
             Dim Hr As Double
             Dim Mn As Double
@@ -448,7 +448,7 @@ SaveErr:
         End If
     End Sub
     Private Sub TxtRemarks_KeyDown(sender As System.Object, e As System.Windows.Forms.KeyEventArgs) Handles TxtRemarks.KeyDown
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             ' These checks run before Save. The staff code is checked inside Save itself.
             If Trim(CboCompany.Text) = "" Then
                 MsgBox("Invalid Company")
