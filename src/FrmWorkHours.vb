@@ -624,13 +624,13 @@ SaveErr:
             Msf.PrintGrid("WORK HOURS", C1.Win.C1FlexGrid.PrintGridFlags.FitToPage Or C1.Win.C1FlexGrid.PrintGridFlags.ShowPageSetupDialog, "WORK HOURS REPORT - " & Format(DtpFrDate.Value, "dd/MMM/yyyy"), "")
         ElseIf e.KeyCode = Keys.F4 Then
             Dim xl As Object
-            Dim fileName As New SaveFileDialog
+            Dim SaveDialog As New SaveFileDialog
             Dim Fl As String = ""
-            fileName.Filter = "(*.xls)|*.xls"
-            If fileName.ShowDialog = Windows.Forms.DialogResult.OK Then
-                Fl = fileName.FileName
+            SaveDialog.Filter = "(*.xls)|*.xls"
+            If SaveDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
+                Fl = SaveDialog.FileName
             End If
-            fileName.Dispose()
+            SaveDialog.Dispose()
             If Trim(Fl) = "" Then
                 MsgBox("InValid File")
                 Exit Sub
