@@ -38,7 +38,7 @@ Public Class FrmOperLogRelease
     End Sub
 
     Private Sub CboOperator_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboOperator.Enter
-        Call BackColorSk(CType(sender, Object), 1)
+        Call BackColorSk(sender, 1)
         SendKeys.Send("{f4}")
     End Sub
 
@@ -79,7 +79,7 @@ Public Class FrmOperLogRelease
     End Sub
 
     Private Sub TxtOper_Pass_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtOper_Pass.Enter
-        Call BackColorSk(CType(sender, Object), 1)
+        Call BackColorSk(sender, 1)
 
     End Sub
 
@@ -133,7 +133,7 @@ Public Class FrmOperLogRelease
     End Sub
 
     Private Sub TxtOper_Pass_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtOper_Pass.Leave
-        Call BackColorSk(CType(sender, Object), 0)
+        Call BackColorSk(sender, 0)
         If StrPass = True Then
             If b <> "" Then TxtOper_Pass.Text = b
             b = Nothing
@@ -197,7 +197,7 @@ Public Class FrmOperLogRelease
 
 
     Private Sub CboOperator_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboOperator.Leave
-        Call BackColorSk(CType(sender, Object), 0)
+        Call BackColorSk(sender, 0)
     End Sub
 
     Private Sub imgFish_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
