@@ -22,7 +22,7 @@ Public Class FrmSMS
     Dim SmsInsertTime As String
     Dim STRUPDATE As String
     Private Sub SkTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SkTimer.Tick
-        Dim TODO As String
+        Dim SmsText As String
         Dim CellNo As String
         Dim PictPath, MailID, EMAILPASSWORD, EmailServerPortNo, EmailServerName As String
         Dim SmsApiHost, SmsApiMailID, SmsApiPassword As String
@@ -31,7 +31,7 @@ Public Class FrmSMS
         Dim UpdateQuery As String
         Dim sdrred, sdrS As SqlClient.SqlDataReader
         Dim cmdS As SqlClient.SqlCommand
-        Dim DisPageName As String
+        Dim DbName As String
         Dim Dcon As SqlClient.SqlConnection
         Dim sdrdb, sdrBackdb As SqlClient.SqlDataReader
         Dim R As Integer
@@ -39,20 +39,20 @@ Public Class FrmSMS
             SmsCnt = 0
             For R = 0 To 2
                 On Error GoTo Lekic
-                DisPageName = ""
+                DbName = ""
                 If R = 0 Then
-                    DisPageName = conset.MAINDB
+                    DbName = conset.MAINDB
                 ElseIf R = 1 Then
-                    DisPageName = conset.TRANDB
+                    DbName = conset.TRANDB
                 ElseIf R = 2 Then
-                    DisPageName = conset.BACKDB
+                    DbName = conset.BACKDB
                 End If
                 Dcon = New SqlClient.SqlConnection
                 Dcon.ConnectionString = conset.MastStr
                 Dcon.Open()
-                sdrdb = conset.SKDATA("ALTER DATABASE [" & Trim(DisPageName) & "] SET RECOVERY SIMPLE WITH NO_WAIT", Dcon)
+                sdrdb = conset.SKDATA("ALTER DATABASE [" & Trim(DbName) & "] SET RECOVERY SIMPLE WITH NO_WAIT", Dcon)
                 If Dcon.State <> ConnectionState.Closed Then Dcon.Close()
-                Dcon = conset.SKConnection(Trim(DisPageName))
+                Dcon = conset.SKConnection(Trim(DbName))
                 sdrdb = conset.SKDATA("SELECT NAME FROM SYSFILES WHERE FILEID = 2", Dcon)
                 If sdrdb.Read = True Then
                     Dim LogFileName As String = Trim(sdrdb.Item("Name"))
@@ -64,7 +64,7 @@ Public Class FrmSMS
                 If Dcon.State <> ConnectionState.Closed Then Dcon.Close()
                 Dcon.ConnectionString = conset.MastStr
                 Dcon.Open()
-                sdrdb = conset.SKDATA("ALTER DATABASE [" & Trim(DisPageName) & "] SET RECOVERY FULL WITH NO_WAIT", Dcon)
+                sdrdb = conset.SKDATA("ALTER DATABASE [" & Trim(DbName) & "] SET RECOVERY FULL WITH NO_WAIT", Dcon)
                 If Dcon.State <> ConnectionState.Closed Then Dcon.Close()
                 Dcon.ConnectionString = conset.MastStr
                 Dcon.Open()
@@ -78,7 +78,7 @@ Lekic:
         SmsApiHost = "api.cutesms.in"
         SmsApiMailID = "smsaccount@example.com"
         CellNo = ""
-        TODO = ""
+        SmsText = ""
         Dim OldMessage As String
         OldMessage = ""
         SmsApiPassword = "YOUR_API_PASSWORD"
@@ -389,54 +389,54 @@ LekicS:
                         On Error GoTo ActionHere
                         OldMessage = ""
                         If Len(Trim(.Item("Message", J).Value & "")) > 160 Then
-                            TODO = Trim(Mid(Trim(.Item("Message", J).Value & ""), 1, 160))
+                            SmsText = Trim(Mid(Trim(.Item("Message", J).Value & ""), 1, 160))
                             OldMessage = Trim(Mid(Trim(.Item("Message", J).Value & ""), 161, 160))
                         Else
-                            TODO = Trim(Mid(Trim(.Item("Message", J).Value & ""), 1, 160))
+                            SmsText = Trim(Mid(Trim(.Item("Message", J).Value & ""), 1, 160))
                         End If
 
 
 Line:
                         CellNo = Trim(.Item("Mobile", J).Value & "")
                         lblcell.Text = CellNo
-                        lblmsg.Text = TODO
+                        lblmsg.Text = SmsText
                         lblstatus.Text = "Processing   " & J + 1 & "  Out Of  " & .RowCount - 1
                         lblcell.Refresh()
                         lblmsg.Refresh()
                         lblstatus.Refresh()
-                        If Trim(TODO) = "" Then GoTo LekicOk
+                        If Trim(SmsText) = "" Then GoTo LekicOk
                         If UCase(Trim(compcode)) = "ANNAI" Or UCase(Trim(compcode)) = "ANNA0" Or UCase(Trim(compcode)) = "KOVIL" Or UCase(Trim(compcode)) = "HOANN" Then
 
 
-                            APIcode = Apicall("http://www.smsjust.com/sms/user/urlsms.php?username=SMS_USER_A&pass=SMS_PASSWORD_A&senderid=YOUR_SENDER_ID_A&dest_mobileno=" & CellNo & "&message=" & System.Uri.EscapeDataString(TODO) & "&response=Y")
+                            APIcode = Apicall("http://www.smsjust.com/sms/user/urlsms.php?username=SMS_USER_A&pass=SMS_PASSWORD_A&senderid=YOUR_SENDER_ID_A&dest_mobileno=" & CellNo & "&message=" & System.Uri.EscapeDataString(SmsText) & "&response=Y")
 
                         ElseIf UCase(Trim(compcode)) = "SRILJ" Then
 
-                            APIcode = Apicall("http://msgbox.sendbyt.com/api/pushsms.php?usr=SMS_USER_B&pwd=SMS_PASSWORD_B&ph=" & CellNo & "&text=" & System.Uri.EscapeDataString(TODO) & "&rpt=1")
+                            APIcode = Apicall("http://msgbox.sendbyt.com/api/pushsms.php?usr=SMS_USER_B&pwd=SMS_PASSWORD_B&ph=" & CellNo & "&text=" & System.Uri.EscapeDataString(SmsText) & "&rpt=1")
 
                         ElseIf UCase(Trim(compcode)) = "SRR02" Then
-                            APIcode = Apicall("http://203.0.113.10:8080/sendsms/bulksms?username=SMS_USER_C&password=SMS_PASSWORD_C&type=0&dlr=1&destination=" & CellNo & "&source=YOUR_SENDER_ID_C&message=" & System.Uri.EscapeDataString(TODO))
+                            APIcode = Apicall("http://203.0.113.10:8080/sendsms/bulksms?username=SMS_USER_C&password=SMS_PASSWORD_C&type=0&dlr=1&destination=" & CellNo & "&source=YOUR_SENDER_ID_C&message=" & System.Uri.EscapeDataString(SmsText))
                         ElseIf UCase(Trim(compcode)) = "SRR09" Or UCase(Trim(compcode)) = "SRR99" Or UCase(Trim(compcode)) = "SRR15" Or UCase(Trim(compcode)) = "SRR20" Then
 
                             ''API CALL  
-                            APIcode = Apicall("http://www.smsjust.com/sms/user/urlsms.php?username=SMS_USER_D&pass=SMS_PASSWORD_D&senderid=YOUR_SENDER_ID_D&dest_mobileno=" & CellNo & "&message=" & System.Uri.EscapeDataString(TODO) & "&response=Y")
+                            APIcode = Apicall("http://www.smsjust.com/sms/user/urlsms.php?username=SMS_USER_D&pass=SMS_PASSWORD_D&senderid=YOUR_SENDER_ID_D&dest_mobileno=" & CellNo & "&message=" & System.Uri.EscapeDataString(SmsText) & "&response=Y")
 
                         ElseIf UCase(Trim(compcode)) = "SRR11" Then
 
                             ''API CALL  
-                            APIcode = Apicall("http://www.smsjust.com/sms/user/urlsms.php?username=SMS_USER_E&pass=SMS_PASSWORD_E&senderid=YOUR_SENDER_ID_E&dest_mobileno=" & CellNo & "&message=" & System.Uri.EscapeDataString(TODO) & "&response=Y")
+                            APIcode = Apicall("http://www.smsjust.com/sms/user/urlsms.php?username=SMS_USER_E&pass=SMS_PASSWORD_E&senderid=YOUR_SENDER_ID_E&dest_mobileno=" & CellNo & "&message=" & System.Uri.EscapeDataString(SmsText) & "&response=Y")
 
                         ElseIf UCase(Trim(compcode)) = "GIRIS" Or UCase(Trim(compcode)) = "YERCD" Or UCase(Trim(compcode)) = "HEADS" Then
 
                             ''API CALL 
 
-                            APIcode = Apicall("http://www.smsjust.com/sms/user/urlsms.php?username=SMS_USER_F&pass=SMS_PASSWORD_F&senderid=YOUR_SENDER_ID_F&dest_mobileno=" & CellNo & "&message=" & System.Uri.EscapeDataString(TODO) & "&response=Y")
+                            APIcode = Apicall("http://www.smsjust.com/sms/user/urlsms.php?username=SMS_USER_F&pass=SMS_PASSWORD_F&senderid=YOUR_SENDER_ID_F&dest_mobileno=" & CellNo & "&message=" & System.Uri.EscapeDataString(SmsText) & "&response=Y")
                         ElseIf UCase(Trim(compcode)) = "SRR04" Or UCase(Trim(compcode)) = "SRR05" Then
                             APIcode = Apicall("http://sms-gateway.example/GatewayAPI/rest?method=sendMessage&send_to=" & CellNo & "&msg= Dear Customer, Thank u for shopping with us. Follow 'Our Store' on Facebook for the latest collections and offers.&userid=SMS_USER_G&password=SMS_PASSWORD_G&v=1.1&msg_type=TEXT&auth_scheme=PLAIN")
                         ElseIf UCase(Trim(compcode)) = "AEJ12" Then
 
                             ''API CALL 
-                            APIcode = Apicall("http://" & SmsApiHost & "/sms.aspx?a=submit&email=" & SmsApiMailID & "&pw=" & SmsApiPassword & "&sid=" & SmsSender & "&sno=9000000000&msg=" & System.Uri.EscapeDataString(TODO) & "&to=" & CellNo)
+                            APIcode = Apicall("http://" & SmsApiHost & "/sms.aspx?a=submit&email=" & SmsApiMailID & "&pw=" & SmsApiPassword & "&sid=" & SmsSender & "&sno=9000000000&msg=" & System.Uri.EscapeDataString(SmsText) & "&to=" & CellNo)
 
                         Else
                             MsgBox("Your Company Not Authorised")
@@ -445,7 +445,7 @@ Line:
 
                         If APIcode = "0" Then GoTo ActionHere
                         If Trim(OldMessage) = "" Then GoTo SkipLine
-                        TODO = Trim(OldMessage)
+                        SmsText = Trim(OldMessage)
                         OldMessage = ""
                         GoTo Line
 SkipLine:
