@@ -621,7 +621,7 @@ ActionHere:
 
         mail = New MailMessage
         TXTEMAIL.Text = LCase(Trim(PersonMailID))
-        Dim arrMailTo() As String = TXTEMAIL.Text.Split(CChar(","c))
+        Dim arrMailTo() As String = TXTEMAIL.Text.Split(","c)
 
         Try
             mail.From = New MailAddress(EMAILID, COM, System.Text.Encoding.UTF8)
