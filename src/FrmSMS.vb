@@ -882,7 +882,7 @@ ActionHere:
 
         RetStr = CStr(MsgBox("Do You Want Clear the SMS Database", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Lantalor Question?"))
 
-        If CDbl(RetStr) = 6 Then
+        If CDbl(RetStr) = MsgBoxResult.Yes Then
             On Error GoTo ext
             MainCon = New SqlClient.SqlConnection(conset.MainStr)
             MainCon.Open()
