@@ -128,7 +128,7 @@ Public Class FrmSalaryFile
         Dim Amt15 As String
         Dim PrintCount As Integer
         Dim vYposition As Integer
-        Dim voddphT As Integer
+        Dim SlipOnPage As Integer
         Dim cnt As Integer
         With DataGrid
             ' LSet pads or cuts each piece to a fixed width, so the right-hand copy starts at the
@@ -149,7 +149,7 @@ Public Class FrmSalaryFile
             Dim Amt23 As String = LSet("  Employer'S Signature          Employee Signature", 54)
             PrintCount = 0
             vYposition = 10
-            voddphT = 0
+            SlipOnPage = 0
             Amt1 = ""
             Amt2 = ""
             Amt3 = ""
@@ -168,15 +168,15 @@ Public Class FrmSalaryFile
                 ' column 19 exactly "Y".
                 If Val(Trim(.Item(0, RowCnt).Value & "")) > 0 And Trim(.Item(19, RowCnt).Value & "") = "Y" Then
                     TotalRecord = TotalRecord - 1
-                    ' voddphT is 1 for the upper slip on the page and 2 for the lower one.
-                    If voddphT = 2 Then
-                        voddphT = 0
+                    ' SlipOnPage is 1 for the upper slip on the page and 2 for the lower one.
+                    If SlipOnPage = 2 Then
+                        SlipOnPage = 0
                     End If
-                    voddphT = voddphT + 1
+                    SlipOnPage = SlipOnPage + 1
                     vYposition = 10
                     ' Both branches draw the same layout. PrintCount is not reset between the two
                     ' slips, so the second starts where the first ended.
-                    If voddphT = 1 Or voddphT = 3 Then
+                    If SlipOnPage = 1 Or SlipOnPage = 3 Then
                         ' Columns used: 1 name, 17 relation, 18 post, 16 join date, 2, 4, 3 and 5
                         ' earnings, 8 and 9 deductions, 12 total. Val turns text that is not
                         ' numeric into 0, and format "0" rounds to whole units.
@@ -314,7 +314,7 @@ Public Class FrmSalaryFile
                     End If
                     ' After the second slip, record where to resume. Ask for another page only if
                     ' marked rows are left.
-                    If voddphT >= 2 Then
+                    If SlipOnPage >= 2 Then
                         pageno = pageno + 1
                         PrintCount = 0
                         vYposition = 10
