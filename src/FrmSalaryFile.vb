@@ -58,8 +58,7 @@ Public Class FrmSalaryFile
         Dim dscmd As New System.Data.OleDb.OleDbDataAdapter("select * from [" & Replace(Trim(TxtSheetName.Text), "]", "") & "$]", ConExcel)
         Dim ds As New DataSet()
         dscmd.Fill(ds)
-        Dim dt As DataTable = ds.Tables(0)
-        DataGrid.DataSource = dt
+        DataGrid.DataSource = ds.Tables(0)
         ' Prints as soon as the sheet is loaded, using whatever marks column 19 already holds in
         ' the file.
         cmdPrint_Click(cmdPrint, e)
@@ -385,8 +384,7 @@ Public Class FrmSalaryFile
             Dim dscmd As New System.Data.OleDb.OleDbDataAdapter("select * from [" & Replace(Trim(TxtSheetName.Text), "]", "") & "$]", ConExcel)
             Dim ds As New DataSet()
             dscmd.Fill(ds)
-            Dim dt As DataTable = ds.Tables(0)
-            DataGrid.DataSource = dt
+            DataGrid.DataSource = ds.Tables(0)
             ' Opens the printer dialog and fills the paper, resolution and source combos for the
             ' chosen printer before focus moves to them.
             cmdPrintSettings_Click(cmdPrintSettings, e)
@@ -513,7 +511,6 @@ Public Class FrmSalaryFile
                 Dim Basic As Double
                 Dim DA As Double
                 Dim Designation As String = ""
-                Dim desg As String = ""
                 Dim rs As SqlClient.SqlDataReader
                 Basic = Val(Trim(DataGrid.Item(3, RowCnt).Value & ""))
                 DA = Val(Trim(DataGrid.Item(2, RowCnt).Value & ""))
@@ -526,8 +523,7 @@ Public Class FrmSalaryFile
                     rs.Close()
                     Continue For
                 End If
-                desg = "select Designation Name,DesignationCode Code from Designation where isnull(active,'')<>'N' and DesignationCode=(select Top 1 Designationcode from Operator where Oper_Code=" & Val(OperCode) & ") "
-                rs = SKDATA(desg, MainCon)
+                rs = SKDATA("select Designation Name,DesignationCode Code from Designation where isnull(active,'')<>'N' and DesignationCode=(select Top 1 Designationcode from Operator where Oper_Code=" & Val(OperCode) & ") ", MainCon)
                 If rs.Read = True Then
                     ' Packs name and code as "Name`Code". SalaryUpDate splits it again at the
                     ' backtick.
