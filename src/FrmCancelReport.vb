@@ -459,7 +459,7 @@ Public Class FrmCancelReport
             ch = 1
         End If
         If ch = 1 Then
-            Dim StrFind As String = "" : Dim PrintBranch As String : Dim PrintTitle As String : Dim StrPrint As String
+            Dim StrFind As String = "" : Dim PrintTitle As String : Dim StrPrint As String
             Dim StrAllBranch As String
             Dim Val_Var As Integer
             StrAllBranch = "" : StrFind = "" : StrPrint = ""
@@ -477,9 +477,8 @@ Public Class FrmCancelReport
             End With
             ' With no branch ticked, the title says All Branch, matching the unfiltered query.
             If Trim(StrPrint) = "" Then StrPrint = "All Branch"
-            PrintBranch = StrPrint
             ' Only the to-date goes into the title.
-            PrintTitle = "CANCEL REPORT [" & PrintBranch & "] AS ON " & Format(DtpToDate.Value, "dd/MMM/yyyy")
+            PrintTitle = "CANCEL REPORT [" & StrPrint & "] AS ON " & Format(DtpToDate.Value, "dd/MMM/yyyy")
             MsfReport.PrintGrid("CANCELREPORT", PrintGridFlags.FitToPage Or PrintGridFlags.ShowPageSetupDialog Or PrintGridFlags.ShowPreviewDialog Or PrintGridFlags.ShowPrintDialog, PrintTitle, vbTab & vbTab & "Page {0} of {1}")
         ElseIf e.KeyCode = Keys.F4 Then
             Dim sdialog As SaveFileDialog = New SaveFileDialog
