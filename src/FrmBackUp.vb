@@ -33,10 +33,8 @@ Partial Public Class FrmBackUp
         Dim Counti As Double
         Dim CQuery As SqlDataReader
         Dim CQuery1 As SqlDataReader
-        Dim CmpCode As String = ""
         Dim StrData As String
         Dim SqlCon As New SqlConnection()
-        CmpCode = MastStr
         SqlCon.ConnectionString = MastStr
         SqlCon.Open()
         ' Puts the connection in master so the unqualified sysdatabases and sysprocesses below
@@ -152,10 +150,8 @@ Partial Public Class FrmBackUp
         Dim Counti As Double
         Dim CQuery As SqlDataReader
         Dim CQuery1 As SqlDataReader
-        Dim CmpCode As String = ""
         Dim StrData As String
         Dim SqlCon As New SqlConnection()
-        CmpCode = MastStr
         SqlCon.ConnectionString = MastStr
         SqlCon.Open()
         CQuery1 = SKDATA("Use Master", SqlCon)
