@@ -25,7 +25,6 @@ Public Class FrmPendingMessages
         Dim Scn As New SqlConnection : Scn.ConnectionString = BackStr : Scn.Open()
         EntMode = 3
         Dim I As Integer = 0
-        Dim Relinq As String = ""
 
         ' Only this node's unhandled messages are listed, Adjt 'N', empty or null, oldest first.
         ' The first four columns are shown, and KeyDown reads Rno and Adjt by name, so both must
