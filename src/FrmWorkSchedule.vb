@@ -19,9 +19,6 @@ Public Class FrmWorkSchedule
     Dim ERefNo As Double
 
     Private Sub FrmWorkSchedule_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
-        Dim StrTable As String = ""
-        Dim StrCostCol As String = ""
-        Dim StrRange As String = ""
         Me.Width = 1024
         Me.Height = 768
         Me.KeyPreview = True
