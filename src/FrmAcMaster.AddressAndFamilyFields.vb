@@ -24,7 +24,7 @@ Partial Public Class FrmAcMaster
         ' the next field in entry order.
         Dim KeyAscii As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
-        If KeyAscii = 13 Then
+        If KeyAscii = Keys.Enter Then
             TxtDoorNo.Focus()
         End If
     End Sub
@@ -33,7 +33,7 @@ Partial Public Class FrmAcMaster
     Private Sub TxtDoorNo_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtDoorNo.KeyDown
         Dim KeyAscii As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
-        If KeyAscii = 13 Then
+        If KeyAscii = Keys.Enter Then
             TxtAddress1.Focus()
         End If
     End Sub
@@ -41,7 +41,7 @@ Partial Public Class FrmAcMaster
     Private Sub TxtAddress1_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtAddress1.KeyDown
         Dim KeyAscii As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
-        If KeyAscii = 13 Then
+        If KeyAscii = Keys.Enter Then
             TxtAddress2.Focus()
         End If
     End Sub
@@ -50,7 +50,7 @@ Partial Public Class FrmAcMaster
     Private Sub TxtAddress2_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtAddress2.KeyDown
         Dim KeyAscii As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
-        If KeyAscii = 13 Then
+        If KeyAscii = Keys.Enter Then
             TxtAddress3.Focus()
         End If
     End Sub
@@ -59,7 +59,7 @@ Partial Public Class FrmAcMaster
     Private Sub TxtAddress3_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtAddress3.KeyDown
         Dim KeyAscii As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
-        If KeyAscii = 13 Then
+        If KeyAscii = Keys.Enter Then
             CboArea.Focus()
         End If
     End Sub
@@ -77,7 +77,7 @@ Partial Public Class FrmAcMaster
             ' this combo's list.
             System.Windows.Forms.SendKeys.Send("{f4}")
         End If
-        If KeyAscii = 13 Then
+        If KeyAscii = Keys.Enter Then
             ' A blank area skips the lookup, leaves the pincode as it is and still moves on to
             ' city.
             If Trim(CboArea.Text) <> "" Then
@@ -107,7 +107,7 @@ Partial Public Class FrmAcMaster
             CboCity.Focus()
             System.Windows.Forms.SendKeys.Send("{f4}")
         End If
-        If KeyAscii = 13 Then
+        If KeyAscii = Keys.Enter Then
             CboState.Focus()
         End If
     End Sub
@@ -118,7 +118,7 @@ Partial Public Class FrmAcMaster
     Private Sub txtPincode_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtPincode.KeyDown
         Dim KeyAscii As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
-        If KeyAscii = 13 Then
+        If KeyAscii = Keys.Enter Then
             TxtPhone.Focus()
         End If
     End Sub
@@ -127,7 +127,7 @@ Partial Public Class FrmAcMaster
     Private Sub TxtcellNo_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtCellNo.KeyDown
         Dim KeyAscii As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
-        If KeyAscii = 13 Then
+        If KeyAscii = Keys.Enter Then
             TxtEmail.Focus()
         End If
     End Sub
@@ -136,7 +136,7 @@ Partial Public Class FrmAcMaster
     Private Sub TxtPhone_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtPhone.KeyDown
         Dim KeyAscii As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
-        If KeyAscii = 13 Then
+        If KeyAscii = Keys.Enter Then
             TxtCellNo.Focus()
         End If
     End Sub

@@ -133,7 +133,7 @@ Partial Public Class FrmAcMaster
     End Sub
 
     Private Sub TxtTamilName_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtTamilName.KeyPress
-        If Asc(e.KeyChar) = 8 Then
+        If Asc(e.KeyChar) = Keys.Back Then
             'Do Nothing
         Else
             ' Only ASCII digits 48 to 57 and backspace (8) get through from the keyboard. The name

@@ -18,9 +18,9 @@ Partial Public Class FrmAcMaster
                     ' is exact on the trimmed name.
                     MainForm.StrSql = New SqlClient.SqlCommand("select distinct rno,cusname,doorno,add1,area,city,cuscode from customer where isnull(de,'')<>'Y' and cusname =@cusname order by cusname", MainCon)
                     MainForm.StrSql.Parameters.AddWithValue("@cusname", Trim(TxtName.Text))
-                    ' State 0 is Closed. Closing first lets Open succeed when the shared
-                    ' connection was left open by an earlier lookup.
-                    If MainForm.StrSql.Connection.State <> 0 Then MainForm.StrSql.Connection.Close()
+                    ' Closing first lets Open succeed when the shared connection was left open
+                    ' by an earlier lookup.
+                    If MainForm.StrSql.Connection.State <> ConnectionState.Closed Then MainForm.StrSql.Connection.Close()
                     MainForm.StrSql.Connection.Open()
                     MainForm.StrSql.ExecuteNonQuery()
                     MainForm.RSS = MainForm.StrSql.ExecuteReader
@@ -57,7 +57,7 @@ Partial Public Class FrmAcMaster
                         MainForm.rs = New DataTable
                         MainForm.StrSql = New SqlClient.SqlCommand("select distinct rno,cusname,doorno,add1,area,city,cuscode from customer where isnull(de,'')<>'Y' and cusname =@cusname order by cusname", MainCon)
                         MainForm.StrSql.Parameters.AddWithValue("@cusname", Trim(TxtName.Text))
-                        If MainForm.StrSql.Connection.State <> 0 Then MainForm.StrSql.Connection.Close()
+                        If MainForm.StrSql.Connection.State <> ConnectionState.Closed Then MainForm.StrSql.Connection.Close()
                         MainForm.StrSql.Connection.Open()
                         MainForm.StrSql.ExecuteNonQuery()
                         MainForm.RSS = MainForm.StrSql.ExecuteReader
@@ -85,7 +85,7 @@ Partial Public Class FrmAcMaster
                         ' that code never counts as its own duplicate.
                         MainForm.StrSql = New SqlClient.SqlCommand("select distinct rno,cusname,doorno,add1,area,city,cuscode from customer where isnull(de,'')<>'Y' and cusname =@cusname and Cuscode not in(" & Ecuscode & ") order by cusname", MainCon)
                         MainForm.StrSql.Parameters.AddWithValue("@cusname", Trim(TxtName.Text))
-                        If MainForm.StrSql.Connection.State <> 0 Then MainForm.StrSql.Connection.Close()
+                        If MainForm.StrSql.Connection.State <> ConnectionState.Closed Then MainForm.StrSql.Connection.Close()
                         MainForm.StrSql.Connection.Open()
                         MainForm.StrSql.ExecuteNonQuery()
                         MainForm.RSS = MainForm.StrSql.ExecuteReader
