@@ -3,12 +3,12 @@ Partial Public Class FrmAdd
     Inherits System.Windows.Forms.Form
 
     Private Sub CboFind_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboFind.KeyDown
-        ' Key code 27 is Escape, which clears FindResult and hides the panel without saving. Key
-        ' code 13 is Enter, which starts the branch change.
-        If e.KeyCode = 27 Then
+        ' Escape clears FindResult and hides the panel without saving. Enter starts the branch
+        ' change.
+        If e.KeyCode = Keys.Escape Then
             FindResult = ""
             PanelFind.Visible = False
-        ElseIf e.KeyCode = 13 Then
+        ElseIf e.KeyCode = Keys.Enter Then
             PanelFind.Visible = False
 
             ' The branch code is the number after the backtick in the combo text. If there is no
