@@ -83,7 +83,7 @@ Partial Public Class FrmFine
             End If
             ' Preselects the first entry so Enter can proceed without picking.
             If CboBranch.Items.Count > 0 Then CboBranch.Text = CboBranch.Items(0)
-        ElseIf ((e.KeyCode = 49 Or e.KeyCode = 97) And e.Modifiers = Keys.Alt) Then
+        ElseIf ((e.KeyCode = Keys.D1 Or e.KeyCode = Keys.NumPad1) And e.Modifiers = Keys.Alt) Then
 
 
             If UCase(Trim(compcode)) = "SRR09" Or UCase(Trim(compcode)) = "SRR99" Or UCase(Trim(compcode)) = "SRR15" Or UCase(Trim(compcode)) = "SRR20" Then
