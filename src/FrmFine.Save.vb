@@ -197,7 +197,7 @@ L2:
                 MainForm.StrSqlT.ExecuteNonQuery()
             Else
                 ' Setting Lok='Y' inside the transaction means a rollback also clears the lock.
-                ' The commit at the end keeps the lock only until the release at 308.
+                ' The commit at the end keeps the lock only until the release below.
                 MainForm.StrSqlT.CommandText = "Update Bcontrol set Lok='Y',RefNo=" & CurRefNo
                 MainForm.StrSqlT.ExecuteNonQuery()
 
