@@ -20,64 +20,63 @@ Partial Public Class FrmAcMaster
     End Sub
 
     Private Sub TxtCo_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtCo.KeyDown
-        ' KeyAscii holds the key code, not a character code. 13 is Keys.Enter, so Enter steps to
-        ' the next field in entry order.
-        Dim KeyAscii As Short = eventArgs.KeyCode
+        ' Enter steps to the next field in entry order.
+        Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
-        If KeyAscii = Keys.Enter Then
+        If KeyCode = Keys.Enter Then
             TxtDoorNo.Focus()
         End If
     End Sub
 
 
     Private Sub TxtDoorNo_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtDoorNo.KeyDown
-        Dim KeyAscii As Short = eventArgs.KeyCode
+        Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
-        If KeyAscii = Keys.Enter Then
+        If KeyCode = Keys.Enter Then
             TxtAddress1.Focus()
         End If
     End Sub
 
     Private Sub TxtAddress1_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtAddress1.KeyDown
-        Dim KeyAscii As Short = eventArgs.KeyCode
+        Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
-        If KeyAscii = Keys.Enter Then
+        If KeyCode = Keys.Enter Then
             TxtAddress2.Focus()
         End If
     End Sub
 
 
     Private Sub TxtAddress2_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtAddress2.KeyDown
-        Dim KeyAscii As Short = eventArgs.KeyCode
+        Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
-        If KeyAscii = Keys.Enter Then
+        If KeyCode = Keys.Enter Then
             TxtAddress3.Focus()
         End If
     End Sub
 
 
     Private Sub TxtAddress3_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtAddress3.KeyDown
-        Dim KeyAscii As Short = eventArgs.KeyCode
+        Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
-        If KeyAscii = Keys.Enter Then
+        If KeyCode = Keys.Enter Then
             CboArea.Focus()
         End If
     End Sub
 
     Private Sub CboArea_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles CboArea.KeyDown
-        Dim KeyAscii As Short = eventArgs.KeyCode
+        Dim KeyCode As Short = eventArgs.KeyCode
         Dim DR As SqlDataReader
         Dim Shift As Short = eventArgs.KeyData \ &H10000
         ' F1 replaces CboArea with the combo returned by AreaBox. Because the field is WithEvents,
         ' the Handles bindings follow the new object.
-        If KeyAscii = System.Windows.Forms.Keys.F1 Then
+        If KeyCode = System.Windows.Forms.Keys.F1 Then
             CboArea = conset.AreaBox(CboArea)
             CboArea.Focus()
             ' SendKeys goes to whichever control has focus, so Focus must run first for F4 to open
             ' this combo's list.
             System.Windows.Forms.SendKeys.Send("{f4}")
         End If
-        If KeyAscii = Keys.Enter Then
+        If KeyCode = Keys.Enter Then
             ' A blank area skips the lookup, leaves the pincode as it is and still moves on to
             ' city.
             If Trim(CboArea.Text) <> "" Then
@@ -100,14 +99,14 @@ Partial Public Class FrmAcMaster
         End If
     End Sub
     Private Sub CboCity_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles CboCity.KeyDown
-        Dim KeyAscii As Short = eventArgs.KeyCode
+        Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
-        If KeyAscii = System.Windows.Forms.Keys.F1 Then
+        If KeyCode = System.Windows.Forms.Keys.F1 Then
             CboCity = conset.CityBox(CboCity)
             CboCity.Focus()
             System.Windows.Forms.SendKeys.Send("{f4}")
         End If
-        If KeyAscii = Keys.Enter Then
+        If KeyCode = Keys.Enter Then
             CboState.Focus()
         End If
     End Sub
@@ -116,27 +115,27 @@ Partial Public Class FrmAcMaster
     ''' Second Enter chain: pincode, phone, cell, email, contact person.
     ''' </summary>
     Private Sub txtPincode_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtPincode.KeyDown
-        Dim KeyAscii As Short = eventArgs.KeyCode
+        Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
-        If KeyAscii = Keys.Enter Then
+        If KeyCode = Keys.Enter Then
             TxtPhone.Focus()
         End If
     End Sub
 
 
     Private Sub TxtcellNo_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtCellNo.KeyDown
-        Dim KeyAscii As Short = eventArgs.KeyCode
+        Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
-        If KeyAscii = Keys.Enter Then
+        If KeyCode = Keys.Enter Then
             TxtEmail.Focus()
         End If
     End Sub
 
 
     Private Sub TxtPhone_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtPhone.KeyDown
-        Dim KeyAscii As Short = eventArgs.KeyCode
+        Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
-        If KeyAscii = Keys.Enter Then
+        If KeyCode = Keys.Enter Then
             TxtCellNo.Focus()
         End If
     End Sub
