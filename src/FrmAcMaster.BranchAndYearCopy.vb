@@ -219,29 +219,29 @@ Partial Public Class FrmAcMaster
     Private Sub LSTYEAR_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles LSTYEAR.KeyDown
         If e.KeyCode = Keys.F1 Then
             Dim Str As String = Nothing
-            Dim Cur As String
-            Dim Filt As String
-            Dim CurDt As String
+            Dim FromDb As String
+            Dim ColumnList As String
+            Dim ToDb As String
             With LSTYEAR
                 ' F1 runs the copy on the selected row only. With no selection or a blank database
                 ' name, it stops before any SQL runs.
                 If .SelectedItems.Count = 0 Then MsgBox("Invalid Selection") : Exit Sub
                 ' Column 1 is the FROM database and column 2 the TO database, both built in
                 ' CmdCopy_Click.
-                Cur = Trim(.SelectedItems(0).SubItems(1).Text)
-                CurDt = Trim(.SelectedItems(0).SubItems(2).Text)
-                If Trim(Cur) = "" Or Trim(CurDt) = "" Then MsgBox("Invalid Selection") : Exit Sub
-                If MsgBox("Are You Confirm " & .SelectedItems(0).SubItems(0).Text & "  " & Cur & " - " & CurDt, vbYesNo + vbQuestion, "P.Raman") = vbYes Then
+                FromDb = Trim(.SelectedItems(0).SubItems(1).Text)
+                ToDb = Trim(.SelectedItems(0).SubItems(2).Text)
+                If Trim(FromDb) = "" Or Trim(ToDb) = "" Then MsgBox("Invalid Selection") : Exit Sub
+                If MsgBox("Are You Confirm " & .SelectedItems(0).SubItems(0).Text & "  " & FromDb & " - " & ToDb, vbYesNo + vbQuestion, "P.Raman") = vbYes Then
                     ' Both sides of the insert use the same column list taken from AcHeadMaster,
                     ' so values land in matching columns whatever their physical order in the two
                     ' databases.
-                    Filt = FetchCol("AcHeadMaster", "", TranCon, 1)
+                    ColumnList = FetchCol("AcHeadMaster", "", TranCon, 1)
                     ' Order matters: the delete clears target rows whose CusCode is in the source,
                     ' so the insert then copies every source row, and the update finally marks
                     ' those rows with an empty Transfered value.
-                    SKCREATE("Delete from " & CurDt & ".Dbo.AcHeadMaster where CusCode in(select Cuscode from " & Cur & ".Dbo.AcHeadMaster) ", TranCon)
-                    SKCREATE("insert into " & CurDt & ".Dbo.AcHeadMaster(" & Filt & ") select " & Filt & " from " & Cur & ".Dbo.AcHeadMaster where cuscode not in(Select CusCode from " & CurDt & ".Dbo.AcHeadMaster) ", TranCon)
-                    SKCREATE("UpDate " & CurDt & ".Dbo.AcHeadMaster set Transfered='' where CusCode in(select Cuscode from " & Cur & ".Dbo.AcHeadMaster) ", TranCon)
+                    SKCREATE("Delete from " & ToDb & ".Dbo.AcHeadMaster where CusCode in(select Cuscode from " & FromDb & ".Dbo.AcHeadMaster) ", TranCon)
+                    SKCREATE("insert into " & ToDb & ".Dbo.AcHeadMaster(" & ColumnList & ") select " & ColumnList & " from " & FromDb & ".Dbo.AcHeadMaster where cuscode not in(Select CusCode from " & ToDb & ".Dbo.AcHeadMaster) ", TranCon)
+                    SKCREATE("UpDate " & ToDb & ".Dbo.AcHeadMaster set Transfered='' where CusCode in(select Cuscode from " & FromDb & ".Dbo.AcHeadMaster) ", TranCon)
                     MsgBox("UpDate Over")
                 End If
             End With
