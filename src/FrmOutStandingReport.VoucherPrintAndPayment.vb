@@ -254,19 +254,18 @@ Start2:
                 ' With a zero amount the list is left empty, with headers only.
                 If Val(TxtAmount.Text) = 0 Then Exit Sub
 
-                ' amount holds a ledger account code read from ParamLong, not a sum of money.
-                Dim SqlStr As String, Mh As SqlDataReader, amount As Double
-                amount = 0
+                Dim SqlStr As String, Mh As SqlDataReader, AccountCode As Double
+                AccountCode = 0
                 If Trim(CboColl.Text) = "CASH" Then
                     SqlStr = "select * from paramcontrol where paramcode='CASHCODE'"
                     Mh = SKDATA(SqlStr, MainCon)
                     If Mh.Read Then
                         If Mh("paramlong") IsNot DBNull.Value Then
-                            amount = Mh("ParamLong")
+                            AccountCode = Mh("ParamLong")
                         End If
                     End If
                     ' A missing or zero code stops the entry before any item is added.
-                    If Val(amount) = 0 Then
+                    If Val(AccountCode) = 0 Then
                         MsgBox("Please Fill ParamControl Set Cash Account Code")
                         TxtBal.Focus() : Exit Sub
                     End If
@@ -274,7 +273,7 @@ Start2:
                     ' After Clear the count is 0, so Nos is always 1. Each later SubItems.Add
                     ' fills the next column in order.
                     .Items.Add(.Items.Count + 1)
-                    .Items(.Items.Count - 1).SubItems.Add(0).Text = Val(amount)
+                    .Items(.Items.Count - 1).SubItems.Add(0).Text = Val(AccountCode)
                     .Items(.Items.Count - 1).SubItems.Add(1).Text = Val(TxtAmount.Text)  'Amount
                     ' The flag marks the payment type: C for cash, R for credit card, Q for
                     ' cheque. R/I is always "I".
@@ -286,21 +285,21 @@ Start2:
                     .Items(.Items.Count - 1).SubItems.Add(7).Text = ""
 
                 ElseIf Trim(CboColl.Text) = "CREDITCARD" Then
-                    amount = 0
+                    AccountCode = 0
                     SqlStr = "select * from paramcontrol where paramcode='CREDITCARDCODE'"
                     Mh = SKDATA(SqlStr, MainCon)
                     If Mh.Read Then
                         If Mh("paramlong") IsNot DBNull.Value Then
-                            amount = Mh("ParamLong")
+                            AccountCode = Mh("ParamLong")
                         End If
                     End If
-                    If Val(amount) = 0 Then
+                    If Val(AccountCode) = 0 Then
                         MsgBox("Please Fill ParamControl Set CREDIT CARD Account Code")
                         TxtBal.Focus() : Exit Sub
                     End If
 
                     .Items.Add(.Items.Count + 1)
-                    .Items(.Items.Count - 1).SubItems.Add(0).Text = Val(amount)
+                    .Items(.Items.Count - 1).SubItems.Add(0).Text = Val(AccountCode)
                     .Items(.Items.Count - 1).SubItems.Add(1).Text = Val(TxtAmount.Text)  'Amount
                     .Items(.Items.Count - 1).SubItems.Add(2).Text = "R" 'Flag
                     .Items(.Items.Count - 1).SubItems.Add(3).Text = "I" 'R/I
@@ -310,15 +309,15 @@ Start2:
                     .Items(.Items.Count - 1).SubItems.Add(7).Text = Format(DtpChqdate.Value, "dd/MMM/yyyy")
 
                 ElseIf Trim(CboColl.Text) = "CHEQUE" Then
-                    amount = 0
+                    AccountCode = 0
                     SqlStr = "select * from paramcontrol where paramcode='BANKCODE'"
                     Mh = SKDATA(SqlStr, MainCon)
                     If Mh.Read Then
                         If Mh("paramlong") IsNot DBNull.Value Then
-                            amount = Mh("ParamLong")
+                            AccountCode = Mh("ParamLong")
                         End If
                     End If
-                    If Val(amount) = 0 Then
+                    If Val(AccountCode) = 0 Then
                         MsgBox("Please Fill ParamControl Set BANK Account Code")
                         TxtBal.Focus() : Exit Sub
                     End If
@@ -328,9 +327,9 @@ Start2:
                     ' gives account 1205. BANKCODE must still be set, because the check above runs
                     ' first.
                     If InStr(Trim(CboBank.Text), "`") > 0 AndAlso Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1))) <> 0 Then
-                        amount = Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1)))
+                        AccountCode = Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1)))
                     End If
-                    .Items(.Items.Count - 1).SubItems.Add(0).Text = Val(amount)
+                    .Items(.Items.Count - 1).SubItems.Add(0).Text = Val(AccountCode)
                     .Items(.Items.Count - 1).SubItems.Add(1).Text = Val(TxtAmount.Text)  'Amount
                     .Items(.Items.Count - 1).SubItems.Add(2).Text = "Q" 'Flag
                     .Items(.Items.Count - 1).SubItems.Add(3).Text = "I" 'R/I
