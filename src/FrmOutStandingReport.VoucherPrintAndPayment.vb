@@ -13,12 +13,12 @@ Partial Public Class FrmOutStandingReport
         FPartyName = ""
 
 
-        Dim SqlStr As String, aa As Integer, Make_Txt As String
+        Dim SqlStr As String, aa As Integer, RemarksText As String
         Dim Fyear As String = ""
 
         FileOpen(1, SKCurDir & "\Print.txt", OpenMode.Input, OpenAccess.Read, OpenShare.Default, Len(1))
         aa = 0
-        Dim tt1 As Double, tt2 As Double, tt21 As String, tt3 As DateTime
+        Dim RefNo As Double, RecIssNo As Double, BillType As String, BillDate As DateTime
         Dim sdate As DateTime
         ' Only the first five lines are used, each taken after its first colon; a line with no
         ' colon is used whole, because InStr returns 0 and Mid then starts at 1.
@@ -26,25 +26,25 @@ Partial Public Class FrmOutStandingReport
             aa = aa + 1
             ap = LineInput(1)
             If aa = 1 Then
-                tt1 = Mid(ap, InStr(1, ap, ":") + 1)
+                RefNo = Mid(ap, InStr(1, ap, ":") + 1)
             ElseIf aa = 2 Then
-                tt2 = Mid(ap, InStr(1, ap, ":") + 1)
+                RecIssNo = Mid(ap, InStr(1, ap, ":") + 1)
             ElseIf aa = 3 Then
-                tt21 = Mid(ap, InStr(1, ap, ":") + 1)
+                BillType = Mid(ap, InStr(1, ap, ":") + 1)
             ElseIf aa = 4 Then
                 Fyear = Mid(ap, InStr(1, ap, ":") + 1)
             ElseIf aa = 5 Then
-                tt3 = Mid(ap, InStr(1, ap, ":") + 1)
+                BillDate = Mid(ap, InStr(1, ap, ":") + 1)
                 ' The date is passed through text to drop its time part, so the date-only rdate
                 ' comparison below can match.
-                sdate = CDate(tt3.ToString("dd/MMM/yyyy"))
+                sdate = CDate(BillDate.ToString("dd/MMM/yyyy"))
             End If
         Loop
         FileClose(1)
-        ' tt1 and tt2 go through Val, so only numbers reach the SQL; Fyear has its quotes doubled.
-        ' Rows marked 'D' in de are left out, and a null de counts as not marked.
+        ' RefNo and RecIssNo go through Val, so only numbers reach the SQL; Fyear has its quotes
+        ' doubled. Rows marked 'D' in de are left out, and a null de counts as not marked.
         SqlStr = "select (select Branch from " & MAINDB & ".dbo.Branch where Branchcode=d.branch) BranchName,(select projectName from " & MAINDB & ".dbo.project where projectcode=d.projectcode) ProjectName,projectcode,Remarks,Rdate" & _
-                ",Cuscode,BillDate,Billno,Amount,RecIss,(select top 1 cusname from " & MAINDB & ".dbo.customer where cuscode=d.cuscode) CusNAme from DPurchase D where refno=" & Val(tt1) & " and RecIssNo=" & Val(tt2) & " and yearcontrol='" & Replace(Trim(Fyear), "'", "''") & "' and isnull(de,'')<>'D' and rdate='" & sdate.ToString("dd/MMM/yyyy") & "' order by RecIss"
+                ",Cuscode,BillDate,Billno,Amount,RecIss,(select top 1 cusname from " & MAINDB & ".dbo.customer where cuscode=d.cuscode) CusNAme from DPurchase D where refno=" & Val(RefNo) & " and RecIssNo=" & Val(RecIssNo) & " and yearcontrol='" & Replace(Trim(Fyear), "'", "''") & "' and isnull(de,'')<>'D' and rdate='" & sdate.ToString("dd/MMM/yyyy") & "' order by RecIss"
 
         Dim ct As SqlDataReader
         ct = SKDATA(SqlStr, TranCon)
@@ -60,42 +60,42 @@ Partial Public Class FrmOutStandingReport
 
         ' This 70-dash rule matches the row width: 5 + 1 + 34 + 1 + 14 + 1 + 14 = 70.
         PrintLine(1, Chr(27) & "!" & Chr(14) & "----------------------------------------------------------------------" & Chr(27) & "!" & Chr(1))
-        Dim aka1, aka2 As Double
-        ' aka1 totals the Credit column and aka2 the Debit column.
-        R = 0 : aka1 = 0 : aka2 = 0
+        Dim CreditTotal, DebitTotal As Double
+        ' CreditTotal sums the Credit column and DebitTotal the Debit column.
+        R = 0 : CreditTotal = 0 : DebitTotal = 0
         While ct.Read
             ' The header is printed only when the first row is read. With no rows, only the rules,
             ' a Total line with blank amounts and the signatures are printed.
             If R = 0 Then
-                Dim TexDate As String = ""
+                Dim BillDateText As String = ""
                 If ct("BillDate") IsNot System.DBNull.Value Then
-                    TexDate = "BillDate : " & Format(ct("BillDate"), "dd/MMM/yyyy")
+                    BillDateText = "BillDate : " & Format(ct("BillDate"), "dd/MMM/yyyy")
                 End If
                 ' The printed date comes from DtpTranDate, not from the row's rdate.
                 MainArry(0) = "Date : " & Format(DtpTranDate.Value, "dd/MMM/yyyy")
-                MainArry(1) = "   No : " & tt2
-                MainArry(2) = "   " & TexDate
-                Dim TexDate1 As String = ""
+                MainArry(1) = "   No : " & RecIssNo
+                MainArry(2) = "   " & BillDateText
+                Dim BillNoText As String = ""
                 If ct("BillNo") IsNot System.DBNull.Value Then
-                    TexDate1 = "BillNo : " & ct("BillNo")
+                    BillNoText = "BillNo : " & ct("BillNo")
                 End If
-                MainArry(3) = "   " & TexDate1
+                MainArry(3) = "   " & BillNoText
                 PrintLine(1, Chr(27) & "!" & Chr(14) & MainArry(0) & Space(1) & MainArry(1) & Space(10) & MainArry(2) & MainArry(3))
-                Dim TexRemarks As String = ""
+                Dim ProjectText As String = ""
                 If ct("ProjectName") IsNot System.DBNull.Value Then
-                    TexRemarks = ct("ProjectName")
+                    ProjectText = ct("ProjectName")
                 End If
-                MainArry(0) = TexRemarks
+                MainArry(0) = ProjectText
                 MainArry(1) = ""
                 MainArry(2) = ""
                 MainArry(3) = ""
 
-                Dim FNAme As String = ""
+                Dim BranchText As String = ""
                 If ct("BranchName") IsNot System.DBNull.Value Then
-                    FNAme = ct("BranchName")
+                    BranchText = ct("BranchName")
                 End If
                 ' The branch name is right-aligned in 40 columns at the end of the project line.
-                MainArry(3) = RSet(Trim(FNAme), 40)
+                MainArry(3) = RSet(Trim(BranchText), 40)
                 PrintLine(1, Chr(27) & "!" & Chr(14) & MainArry(0) & Space(1) & MainArry(1) & Space(1) & MainArry(2) & MainArry(3))
                 PrintLine(1, Chr(27) & "!" & Chr(14) & "----------------------------------------------------------------------" & Chr(27) & "!" & Chr(1))
 
@@ -126,20 +126,20 @@ Partial Public Class FrmOutStandingReport
                 ' Only RecIss "R", in any case, goes to Credit; every other value goes to Debit.
                 If UCase(Trim(ct("RecIss"))) = "R" Then
                     MainArry(2) = RSet(Format(Val(FAmount), "0.00"), 14)
-                    aka1 = aka1 + Val(FAmount)
+                    CreditTotal = CreditTotal + Val(FAmount)
                 Else
                     MainArry(3) = RSet(Format(Val(FAmount), "0.00"), 14)
-                    aka2 = aka2 + Val(FAmount)
+                    DebitTotal = DebitTotal + Val(FAmount)
                 End If
             End If
-            Make_Txt = ""
+            RemarksText = ""
             If ct("Remarks") IsNot System.DBNull.Value Then
-                Make_Txt = ct("Remarks")
+                RemarksText = ct("Remarks")
             End If
             PrintLine(1, Chr(27) & "!" & Chr(14) & MainArry(0) & Space(1) & MainArry(1) & Space(1) & MainArry(2) & Space(1) & MainArry(3) & Chr(27) & "!" & Chr(1))
             ' Remarks go on their own line at full length, not cut to a column.
-            If Trim(Make_Txt) <> "" Then
-                PrintLine(1, Chr(27) & "!" & Chr(14) & Make_Txt & Chr(27) & "!" & Chr(1))
+            If Trim(RemarksText) <> "" Then
+                PrintLine(1, Chr(27) & "!" & Chr(14) & RemarksText & Chr(27) & "!" & Chr(1))
             End If
 
         End While
@@ -151,13 +151,13 @@ Partial Public Class FrmOutStandingReport
         MainArry(3) = Space(14)
         MainArry(1) = LSet("Total", 34)
         ' A zero total leaves its column blank rather than printing 0.00.
-        If Val(aka1) <> 0 Then
-            MainArry(2) = RSet(Format(Val(aka1), "0.00"), 14)
+        If Val(CreditTotal) <> 0 Then
+            MainArry(2) = RSet(Format(Val(CreditTotal), "0.00"), 14)
         End If
-        If Val(aka2) <> 0 Then
-            MainArry(3) = RSet(Format(Val(aka2), "0.00"), 14)
+        If Val(DebitTotal) <> 0 Then
+            MainArry(3) = RSet(Format(Val(DebitTotal), "0.00"), 14)
         End If
-        Make_Txt = ""
+        RemarksText = ""
         PrintLine(1, Chr(27) & "!" & Chr(14) & MainArry(0) & Space(1) & MainArry(1) & Space(1) & MainArry(2) & Space(1) & MainArry(3) & Chr(27) & "!" & Chr(1))
 
         PrintLine(1, Chr(27) & "!" & Chr(14) & "----------------------------------------------------------------------" & Chr(27) & "!" & Chr(1))
