@@ -11,12 +11,12 @@ Partial Public Class FrmOutStandingReport
     Private Sub ViewShow()
         Dim I1, PcsAmt, tMRPAmt As Double
         Dim BRowNo As Integer
-        Dim CurCode As String
-        Dim Bridate As Date
+        Dim BillType As String
+        Dim BillDate As Date
         Dim rs As SqlDataReader
 
-        Dim selrate, seramount, irate As Double
-        Dim rstemp As Double
+        Dim selrate, seramount, RefNo As Double
+        Dim RecIssNo As Double
         Dim cmd As SqlCommand
         Dim TRate As Double, tPcs As Double
 
@@ -31,7 +31,7 @@ Partial Public Class FrmOutStandingReport
         FileOpen(1, SKCurDir & "\SupSalPrint.txt", OpenMode.Input, OpenAccess.Read, OpenShare.Default, Len(1))
         BRowNo = 0
         Dim YearControl As String = ""
-        ' Only the first five lines are used, by position: reference, slip number, currency code,
+        ' Only the first five lines are used, by position: reference, slip number, bill type,
         ' year and date. Any further lines are read and ignored.
         While Not EOF(1)
             BRowNo = BRowNo + 1
@@ -40,17 +40,17 @@ Partial Public Class FrmOutStandingReport
                 ' Each value is the text after the first colon. A line with no colon is taken
                 ' whole, because InStr returns 0. Non-numeric text fails the implicit conversion
                 ' to Double.
-                Irate = Mid(ap, InStr(1, ap, ":") + 1)
+                RefNo = Mid(ap, InStr(1, ap, ":") + 1)
             ElseIf BRowNo = 2 Then
-                rstemp = Mid(ap, InStr(1, ap, ":") + 1)
+                RecIssNo = Mid(ap, InStr(1, ap, ":") + 1)
             ElseIf BRowNo = 3 Then
-                CurCode = Mid(ap, InStr(1, ap, ":") + 1)
+                BillType = Mid(ap, InStr(1, ap, ":") + 1)
             ElseIf BRowNo = 4 Then
                 YearControl = Mid(ap, InStr(1, ap, ":") + 1)
             ElseIf BRowNo = 5 Then
                 ' Parsing, formatting to dd/MMM/yyyy and parsing again drops any time part, so the
                 ' value matches rdate as a plain day. Both conversions follow the current culture.
-                Bridate = CDate(CDate(Mid(ap, InStr(1, ap, ":") + 1)).ToString("dd/MMM/yyyy"))
+                BillDate = CDate(CDate(Mid(ap, InStr(1, ap, ":") + 1)).ToString("dd/MMM/yyyy"))
             End If
         End While
         FileClose(1)
@@ -63,7 +63,7 @@ Partial Public Class FrmOutStandingReport
             .Cols(2).Width = 50 : .Cols(3).Width = 75
             .Cols(4).Width = 75 : .Cols(5).Width = 100
             .Rows.Count = .Rows.Count + 1
-            .Item(.Rows.Count - 1, 1) = Format(Bridate, "dd/MMM/yyyy")
+            .Item(.Rows.Count - 1, 1) = Format(BillDate, "dd/MMM/yyyy")
             Dim stlg2 As C1.Win.C1FlexGrid.CellStyle = Nothing
             stlg2 = .Styles.Add("Yellow")
             stlg2.BackColor = Color.Yellow
@@ -75,7 +75,7 @@ Partial Public Class FrmOutStandingReport
 
             ' The slip is credit if any live row (de not 'Y') matching these keys has BillType
             ' 'CR'. Otherwise it is cash.
-            rs = SKDATA("Select * from Dpurchase S where refno=" & Val(Irate) & " and RecIssNo=" & Val(rstemp) & " and yearcontrol='" & Replace(Trim(YearControl), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & Bridate.ToString("dd/MMM/yyyy") & "' and isnull(BillType,'')='CR'", TranCon)
+            rs = SKDATA("Select * from Dpurchase S where refno=" & Val(RefNo) & " and RecIssNo=" & Val(RecIssNo) & " and yearcontrol='" & Replace(Trim(YearControl), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & BillDate.ToString("dd/MMM/yyyy") & "' and isnull(BillType,'')='CR'", TranCon)
             If rs.Read = True Then
                 tmpStr = "CREDIT BILL"
             Else
@@ -113,7 +113,7 @@ Partial Public Class FrmOutStandingReport
             .SetCellStyle(.Rows.Count - 1, 5, stlg2)
             ' Only 'D' rows with a nonzero subcode are listed, in Rno order. The name is the first
             ' SubProduct match in the main database.
-            tmpStr = "select (Select Top 1 SubProname from " & MAINDB & ".Dbo.SubProduct where subcode=S.SubCode) PName,* from Dpurchase S where refno=" & Val(Irate) & " and RecIssNo=" & Val(rstemp) & " and yearcontrol='" & Replace(Trim(YearControl), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & Bridate.ToString("dd/MMM/yyyy") & "' and flag in('D') and isnull(subcode,0)<>0 order by Rno"
+            tmpStr = "select (Select Top 1 SubProname from " & MAINDB & ".Dbo.SubProduct where subcode=S.SubCode) PName,* from Dpurchase S where refno=" & Val(RefNo) & " and RecIssNo=" & Val(RecIssNo) & " and yearcontrol='" & Replace(Trim(YearControl), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & BillDate.ToString("dd/MMM/yyyy") & "' and flag in('D') and isnull(subcode,0)<>0 order by Rno"
             cmd = New SqlClient.SqlCommand(tmpStr, TranCon)
             ' Closing first makes the following Open valid whatever state the shared connection
             ' was left in.
@@ -206,7 +206,7 @@ Partial Public Class FrmOutStandingReport
             .Rows.Count = .Rows.Count + 1
             ' The customer comes from the first live 'D' row of this slip. The query runs on
             ' MainCon, so the slip table is named through TRANDB.
-            rs = SKDATA("Select * from customer where CusCode=(Select top 1 CusCode from " & TRANDB & ".Dbo.DPurchase S where refno=" & Val(Irate) & " and RecIssNo=" & Val(rstemp) & " and yearcontrol='" & Replace(Trim(YearControl), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & Bridate.ToString("dd/MMM/yyyy") & "' and flag='D') ", MainCon)
+            rs = SKDATA("Select * from customer where CusCode=(Select top 1 CusCode from " & TRANDB & ".Dbo.DPurchase S where refno=" & Val(RefNo) & " and RecIssNo=" & Val(RecIssNo) & " and yearcontrol='" & Replace(Trim(YearControl), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & BillDate.ToString("dd/MMM/yyyy") & "' and flag='D') ", MainCon)
             If rs.Read Then
                 tmpStr = rs("cuscode") & ""
                 ' Each customer line is added only when it is not blank after trimming, so missing
