@@ -190,8 +190,7 @@ Partial Public Class FrmOutStandingReport
             ' queries run.
             If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
                 If ChkTransaction.Checked = True Then
-                    ' 6 is the value of MsgBoxResult.Yes.
-                    If MsgBox("With Opening", MsgBoxStyle.YesNo, "A.Sample") = 6 Then
+                    If MsgBox("With Opening", MsgBoxStyle.YesNo, "A.Sample") = MsgBoxResult.Yes Then
                         CrWithOPB = True
                     End If
                     If Trim(CboCategory.Text) = "" Or Trim(CboCategory.Text) = "ALL" Then
@@ -215,7 +214,7 @@ Partial Public Class FrmOutStandingReport
                         Qry = Qry & " Select 1 Sno,o.cuscode,o.RecIssNo,o.BillNo,o.invoiceno,o.rdate,o.reciss,o.amount,C.CusName,C.DoorNo,C.Add1,C.Add2,C.Add3,C.Area,C.City,C.Pincode,C.Phone,C.Cell from Outstanding o left join " & MAINDB & ".Dbo.Customer C on C.Cuscode=O.Cuscode Where rdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(o.de,'')<>'Y' and isnull(c.de,'')<>'Y' and isnull(Billno,'')<>''  and o.cuscode in(Select cuscode from " & MAINDB & ".Dbo.customer where isnull(category,'')='" & Replace(Trim(CboCategory.Text), "'", "''") & "') Order by  Cusname,Sno,RDate,BillNo"
                     End If
                 Else
-                    If MsgBox("Bill Date Filter", MsgBoxStyle.YesNo, "A.Sample") = 6 Then
+                    If MsgBox("Bill Date Filter", MsgBoxStyle.YesNo, "A.Sample") = MsgBoxResult.Yes Then
                         CrWithOPB = True
                     End If
                     If Trim(CboCategory.Text) = "" Or Trim(CboCategory.Text) = "ALL" Then
@@ -241,7 +240,7 @@ Partial Public Class FrmOutStandingReport
                 End If
             Else
                 If ChkTransaction.Checked = True Then
-                    If MsgBox("With Opening", MsgBoxStyle.YesNo, "A.Sample") = 6 Then
+                    If MsgBox("With Opening", MsgBoxStyle.YesNo, "A.Sample") = MsgBoxResult.Yes Then
                         CrWithOPB = True
                     End If
                     If CrWithOPB = True Then

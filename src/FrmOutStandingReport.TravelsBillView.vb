@@ -148,9 +148,9 @@ Partial Public Class FrmOutStandingReport
         ' The year control is trimmed here the same way it is for the customer lookup, so both
         ' queries compare the same value.
         Cmd.Parameters.AddWithValue("@YearCon", Trim(YearCon))
-        ' Any state other than Closed (0) is closed first, so Open never runs against a connection
+        ' Any state other than Closed is closed first, so Open never runs against a connection
         ' left open by an earlier call.
-        If Cmd.Connection.State <> 0 Then Cmd.Connection.Close()
+        If Cmd.Connection.State <> ConnectionState.Closed Then Cmd.Connection.Close()
         Cmd.Connection.Open()
         Cmd.ExecuteNonQuery()
         Rs = Cmd.ExecuteReader
@@ -602,7 +602,7 @@ Partial Public Class FrmOutStandingReport
         StrSelect = "select (select top 1 OperName from " & MAINDB & ".Dbo.Operator where oper_code=S.upstaff) OperName,* from TravelsBill S  with (nolock) where refno=" & Val(RefNo) & " and RecIssNo=" & Val(RLNO) & " and yearcontrol=@YearCon and isnull(de,'')<>'Y' and rdate='" & RDate.ToString("dd/MMM/yyyy") & "' "
         Cmd = New SqlCommand(StrSelect, TranCon)
         Cmd.Parameters.AddWithValue("@YearCon", Trim(YearCon))
-        If Cmd.Connection.State <> 0 Then Cmd.Connection.Close()
+        If Cmd.Connection.State <> ConnectionState.Closed Then Cmd.Connection.Close()
         Cmd.Connection.Open()
         Cmd.ExecuteNonQuery()
         Rs = Cmd.ExecuteReader
