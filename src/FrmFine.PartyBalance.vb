@@ -2,7 +2,7 @@ Partial Public Class FrmFine
     Inherits System.Windows.Forms.Form
 
     Private Sub CmbParty_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmbParty.SelectedIndexChanged
-        Dim TmpRsBalDat As Date
+        Dim BillDate As Date
         Dim rs As SqlClient.SqlDataReader, strsql As String, Opt As String, Str As String
         ' The party code is the text after the backtick. Val gives 0 when there is no backtick or
         ' no number, and that is rejected.
@@ -44,10 +44,10 @@ Partial Public Class FrmFine
                 If UCase(Trim(Str)) = UCase(Trim(rs("billno") & "")) Then GoTo Skip
                 ' The bill's first row has the earliest RDate, so Days counts from the bill's
                 ' first entry.
-                TmpRsBalDat = Format(rs("Rdate"), "dd/MMM/yyyy")
+                BillDate = Format(rs("Rdate"), "dd/MMM/yyyy")
                 .Rows.Count = .Rows.Count + 1
                 .Row = .Rows.Count - 1
-                TmpRsBalDat = Format(rs("Rdate"), "dd/MMM/yyyy")
+                BillDate = Format(rs("Rdate"), "dd/MMM/yyyy")
                 Str = rs("billno") & ""
                 .Item(.Row, 0) = Format(rs("RDate"), "dd/MMM/yyyy")
                 .Item(.Row, 7) = rs("BillNo") & ""
@@ -69,7 +69,7 @@ Skip:           Opt = UCase(Trim(rs("RecIss") & ""))
                 .Item(.Row, 5) = Format(Val(.Item(.Row, 4)) - Val(.Item(.Row, 3)), "0.00")
                 ' This is negative when the transaction date is earlier than the bill's first
                 ' entry.
-                .Item(.Row, 2) = DateDiff(DateInterval.Day, TmpRsBalDat, Me.DtpTranDate.Value)
+                .Item(.Row, 2) = DateDiff(DateInterval.Day, BillDate, Me.DtpTranDate.Value)
             End While
         End With
         rs.Close()

@@ -16,7 +16,7 @@ Partial Public Class FrmFine
             Dim BilStamp As Date
             Dim Str As String
             Dim MyRdr As SqlClient.SqlDataReader
-            Dim LstTmp As String
+            Dim PrevBillNo As String
             ' The subquery keeps only bills whose receipts minus payments do not net to zero, so
             ' settled bills never appear. Ordering by BillNo then RDate brings each bill's rows
             ' together, with its earliest row first.
@@ -40,12 +40,12 @@ Partial Public Class FrmFine
                 .Item(.Row, 7) = "BillNo"
                 .Cols(7).Width = 0
             End With
-            LstTmp = ""
+            PrevBillNo = ""
             While MyRdr.Read = True
                 ' A new grid row starts only when the trimmed, case-insensitive bill number
                 ' changes. Later rows of the same bill add into that row, so RDate and InvNo come
                 ' from the bill's first row.
-                If UCase(Trim(LstTmp)) = UCase(Trim(MyRdr.Item("billno") & "")) Then
+                If UCase(Trim(PrevBillNo)) = UCase(Trim(MyRdr.Item("billno") & "")) Then
                 Else
                     ' Formatting through dd/MMM/yyyy drops the time of day from the bill date
                     ' before Days is counted.
@@ -53,7 +53,7 @@ Partial Public Class FrmFine
                     Msf.Rows.Count = Msf.Rows.Count + 1
                     Msf.Row = Msf.Rows.Count - 1
                     BilStamp = Format(MyRdr.Item("Rdate"), "dd/MMM/yyyy")
-                    LstTmp = MyRdr.Item("billno") & ""
+                    PrevBillNo = MyRdr.Item("billno") & ""
                     Msf.Item(Msf.Row, 0) = Format(MyRdr.Item("RDate"), "dd/MMM/yyyy")
                     Msf.Item(Msf.Row, 7) = MyRdr.Item("BillNo") & ""
                     Msf.Item(Msf.Row, 1) = MyRdr.Item("RecIssNo") & ""
@@ -150,12 +150,12 @@ Partial Public Class FrmFine
             TxtAmount.Focus()
         ElseIf e.KeyCode = Keys.F3 Then
             If MsgBox("Are You Confirm UpDate Incentive Bulk", MsgBoxStyle.Critical + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "T.Ravi") = vbYes Then
-                Dim g As Double
-                g = 0
-                g = Val(InputBox("Enter then Amount"))
+                Dim BulkAmount As Double
+                BulkAmount = 0
+                BulkAmount = Val(InputBox("Enter then Amount"))
                 ' InputBox returns an empty string on cancel, and Val of that or of non-numeric
                 ' text is 0, which stops the bulk post.
-                If Val(g) = 0 Then
+                If Val(BulkAmount) = 0 Then
                     MsgBox("Invalid Amount")
                     Exit Sub
                 End If
@@ -185,7 +185,7 @@ Partial Public Class FrmFine
                         ' Each employee is put into the combo and the key handler is rerun with E1
                         ' before the amount is set and SAVE is called.
                         CmbParty_KeyDown(CmbParty, E1)
-                        TxtAmount.Text = g
+                        TxtAmount.Text = BulkAmount
                         BulkUpdate = True
                         SAVE()
                     Next I
