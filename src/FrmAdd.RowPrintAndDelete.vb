@@ -52,9 +52,7 @@ Partial Public Class FrmAdd
                 ' and Transfered is cleared. DeTime is not zero-padded, so 09:05:07 is stored as
                 ' "9:5:7".
                 SqlT = "Update FineTrans set Transfered='',DelReason='" & Replace(Trim(DelReason), "'", "''") & "',de='Y',DeStaff=" & Val(Trim(frmRENVARA.lblusercode.Text)) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where refno=" & Val(DataView.Item("RefNo", DataView.CurrentRow.Index).Value) & " and RecIssNo=" & Val(DataView.Item("RecIssNo", DataView.CurrentRow.Index).Value) & " and Branch=" & Val(DataView.Item("Branch", DataView.CurrentRow.Index).Value) & " and YearControl='" & Replace(Trim(DataView.Item("YearControl", DataView.CurrentRow.Index).Value), "'", "''") & "' and RDate='" & Format(DataView.Item("RDate", DataView.CurrentRow.Index).Value(), "dd/MMM/yyyy") & "' and cashcountercode='" & Replace(Trim(DataView.Item("CashCounterCode", DataView.CurrentRow.Index).Value), "'", "''") & "' and node_id='" & Replace(Trim(DataView.Item("Node_Id", DataView.CurrentRow.Index).Value), "'", "''") & "' "
-                Dim RAC As Boolean
-                RAC = SKCREATE(SqlT, TranCon)
-                If RAC = True Then W = True
+                If SKCREATE(SqlT, TranCon) = True Then W = True
                 If W = True Then
                     ' After a successful update the list is reloaded so the deleted entry's new
                     ' state shows.
