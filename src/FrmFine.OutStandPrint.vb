@@ -10,9 +10,9 @@ Partial Public Class FrmFine
     Private Sub OutPrint()
         Dim Ino As Integer
         Dim RsPurchase As SqlDataReader
-        Dim prev As Double
+        Dim ReceiptTotal As Double
         Dim RowBuff(5), Str1 As String
-        Dim Bal As Double
+        Dim PaymentTotal As Double
         Dim Out As Double
         FileOpen(1, SKCurDir & "\OutStandPrint.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
         Str1 = COM
@@ -104,8 +104,8 @@ Partial Public Class FrmFine
         Str1 = "------------------------------------------------------------------"
         PrintLine(1, Str1)
 
-        Bal = 0
-        prev = 0
+        PaymentTotal = 0
+        ReceiptTotal = 0
         With Msf
             ' Row 0 is the grid header. This pass prints only rows with an amount in column 3
             ' (payments). The next pass prints column 4 (receipts), so every payment line comes
@@ -135,21 +135,21 @@ Partial Public Class FrmFine
                         RowBuff(2) = LSet(UCase(Trim(Mid(Trim(.Item(Ino, 7)), 1, 2))), 24)
                     End If
 
-                    Bal = Bal + Val(Trim(.Item(Ino, 3)))
+                    PaymentTotal = PaymentTotal + Val(Trim(.Item(Ino, 3)))
                     RowBuff(3) = RSet("", 1)
                     RowBuff(4) = RSet(Trim(.Item(Ino, 3)), 16)
                     PrintLine(1, RowBuff(0) & RowBuff(1) & RowBuff(2) & RowBuff(3) & RowBuff(4))
                 End If
             Next
             ' A zero sum leaves out the total block, including when amounts cancel out.
-            If Not Val(Bal) = 0 Then
+            If Not Val(PaymentTotal) = 0 Then
                 Str1 = "------------------------------------------------------------------"
                 PrintLine(1, Str1)
                 RowBuff(0) = LSet("Total Payment", 14)
                 RowBuff(1) = LSet("", 11)
                 RowBuff(2) = RSet("", 24)
                 RowBuff(3) = RSet("", 1)
-                RowBuff(4) = RSet(Format(Val(Bal), "0.00"), 16)
+                RowBuff(4) = RSet(Format(Val(PaymentTotal), "0.00"), 16)
                 PrintLine(1, RowBuff(0) & RowBuff(1) & RowBuff(2) & RowBuff(3) & RowBuff(4))
                 Str1 = "------------------------------------------------------------------"
                 PrintLine(1, Str1)
@@ -176,20 +176,20 @@ Partial Public Class FrmFine
                     Else
                         RowBuff(2) = LSet(UCase(Trim(Mid(Trim(.Item(Ino, 7)), 1, 2))), 24)
                     End If
-                    prev = prev + Val(Trim(.Item(Ino, 4)))
+                    ReceiptTotal = ReceiptTotal + Val(Trim(.Item(Ino, 4)))
                     RowBuff(3) = RSet("", 1)
                     RowBuff(4) = RSet(Trim(.Item(Ino, 4)), 16)
                     PrintLine(1, RowBuff(0) & RowBuff(1) & RowBuff(2) & RowBuff(3) & RowBuff(4))
                 End If
             Next
-            If Not Val(prev) = 0 Then
+            If Not Val(ReceiptTotal) = 0 Then
                 Str1 = "------------------------------------------------------------------"
                 PrintLine(1, Str1)
                 RowBuff(0) = LSet("Total Receipts", 14)
                 RowBuff(1) = LSet("", 11)
                 RowBuff(2) = RSet("", 24)
                 RowBuff(3) = RSet("", 1)
-                RowBuff(4) = RSet(Format(Val(prev), "0.00"), 16)
+                RowBuff(4) = RSet(Format(Val(ReceiptTotal), "0.00"), 16)
                 PrintLine(1, RowBuff(0) & RowBuff(1) & RowBuff(2) & RowBuff(3) & RowBuff(4))
                 Str1 = "------------------------------------------------------------------"
                 PrintLine(1, Str1)
@@ -197,12 +197,12 @@ Partial Public Class FrmFine
         End With
         ' Balance is receipts minus payments. Payments of 500 and receipts of 300 print -200.00.
         ' Nothing prints when they are equal.
-        If Not (Val(Bal)) - Val(prev) = 0 Then
+        If Not (Val(PaymentTotal)) - Val(ReceiptTotal) = 0 Then
             RowBuff(0) = LSet("Balance", 14)
             RowBuff(1) = LSet("", 11)
             RowBuff(2) = RSet("", 24)
             RowBuff(3) = RSet("", 1)
-            RowBuff(4) = RSet(Format(Val(prev) - Val(Bal), "0.00"), 16)
+            RowBuff(4) = RSet(Format(Val(ReceiptTotal) - Val(PaymentTotal), "0.00"), 16)
             PrintLine(1, RowBuff(0) & RowBuff(1) & RowBuff(2) & RowBuff(3) & RowBuff(4))
             Str1 = "------------------------------------------------------------------"
             PrintLine(1, Str1)
