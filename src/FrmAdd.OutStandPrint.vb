@@ -106,10 +106,10 @@ Partial Public Class FrmAdd
         PrintLine(1, ps)
         ps = "------------------------------------------------------------------"
         PrintLine(1, ps)
-        Dim tamt As Double
-        Dim tamt1 As Double
-        tamt = 0
-        tamt1 = 0
+        Dim PaymentTotal As Double
+        Dim ReceiptTotal As Double
+        PaymentTotal = 0
+        ReceiptTotal = 0
         With Msf
             ' Row 0 is the grid header. Column 0 is the date, 7 the reference, 3 the payment
             ' amount and 4 the receipt amount.
@@ -139,7 +139,7 @@ Partial Public Class FrmAdd
                         ar(2) = LSet(UCase(Trim(Mid(Trim(.Item(i, 7)), 1, 2))), 24)
                     End If
 
-                    tamt = tamt + Val(Trim(.Item(i, 3)))
+                    PaymentTotal = PaymentTotal + Val(Trim(.Item(i, 3)))
                     ar(3) = RSet("", 1)
                     ' Amounts are printed as the grid text; only the totals are formatted to 0.00.
                     ar(4) = RSet(Trim(.Item(i, 3)), 16)
@@ -149,14 +149,14 @@ Partial Public Class FrmAdd
 
             Next
 
-            If Not Val(tamt) = 0 Then
+            If Not Val(PaymentTotal) = 0 Then
                 ps = "------------------------------------------------------------------"
                 PrintLine(1, ps)
                 ar(0) = LSet("Total Payment", 14)
                 ar(1) = LSet("", 11)
                 ar(2) = RSet("", 24)
                 ar(3) = RSet("", 1)
-                ar(4) = RSet(Format(Val(tamt), "0.00"), 16)
+                ar(4) = RSet(Format(Val(PaymentTotal), "0.00"), 16)
                 ps = ar(0) & ar(1) & ar(2) & ar(3) & ar(4)
                 PrintLine(1, ps)
                 ps = "------------------------------------------------------------------"
@@ -186,7 +186,7 @@ Partial Public Class FrmAdd
                         ar(2) = LSet(UCase(Trim(Mid(Trim(.Item(i, 7)), 1, 2))), 24)
                     End If
 
-                    tamt1 = tamt1 + Val(Trim(.Item(i, 4)))
+                    ReceiptTotal = ReceiptTotal + Val(Trim(.Item(i, 4)))
                     ar(3) = RSet("", 1)
                     ar(4) = RSet(Trim(.Item(i, 4)), 16)
                     ps = ar(0) & ar(1) & ar(2) & ar(3) & ar(4)
@@ -194,14 +194,14 @@ Partial Public Class FrmAdd
                 End If
 
             Next
-            If Not Val(tamt1) = 0 Then
+            If Not Val(ReceiptTotal) = 0 Then
                 ps = "------------------------------------------------------------------"
                 PrintLine(1, ps)
                 ar(0) = LSet("Total Receipts", 14)
                 ar(1) = LSet("", 11)
                 ar(2) = RSet("", 24)
                 ar(3) = RSet("", 1)
-                ar(4) = RSet(Format(Val(tamt1), "0.00"), 16)
+                ar(4) = RSet(Format(Val(ReceiptTotal), "0.00"), 16)
                 ps = ar(0) & ar(1) & ar(2) & ar(3) & ar(4)
                 PrintLine(1, ps)
                 ps = "------------------------------------------------------------------"
@@ -211,12 +211,12 @@ Partial Public Class FrmAdd
         End With
 
         ' Balance is receipts minus payments. Receipts of 500 and payments of 1200 print -700.00.
-        If Not Val(tamt) - Val(tamt1) = 0 Then
+        If Not Val(PaymentTotal) - Val(ReceiptTotal) = 0 Then
             ar(0) = LSet("Balance", 14)
             ar(1) = LSet("", 11)
             ar(2) = RSet("", 24)
             ar(3) = RSet("", 1)
-            ar(4) = RSet(Format(Val(tamt1) - Val(tamt), "0.00"), 16)
+            ar(4) = RSet(Format(Val(ReceiptTotal) - Val(PaymentTotal), "0.00"), 16)
             ps = ar(0) & ar(1) & ar(2) & ar(3) & ar(4)
             PrintLine(1, ps)
             ps = "------------------------------------------------------------------"
