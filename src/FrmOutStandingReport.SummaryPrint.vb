@@ -5,7 +5,7 @@ Partial Public Class FrmOutStandingReport
 
     Private Sub SumPrint()
         Dim Headline(5) As String
-        Dim SEP As String
+        Dim LineText As String
         FileOpen(1, SKCurDir & "\OutStandPrint.txt", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
         Try
         Dim I As Integer
@@ -14,15 +14,15 @@ Partial Public Class FrmOutStandingReport
         Dim Roll As Double
         Dim coll As Double
 
-        SEP = COM
-        PrintLine(1, Space(Format(24 - (Len(Trim(SEP)) / 2), "0")) & Chr(27) & "!" & " " & Trim(SEP) & Chr(27) & "!" & Chr(2))
-        SEP = IIf(Trim(add1) = "", "", add1 & ", ") & IIf(Trim(add2) = "", "", add2 & ",")
-        Headline(0) = LSet(SEP, 40)
+        LineText = COM
+        PrintLine(1, Space(Format(24 - (Len(Trim(LineText)) / 2), "0")) & Chr(27) & "!" & " " & Trim(LineText) & Chr(27) & "!" & Chr(2))
+        LineText = IIf(Trim(add1) = "", "", add1 & ", ") & IIf(Trim(add2) = "", "", add2 & ",")
+        Headline(0) = LSet(LineText, 40)
         Headline(1) = LSet("Tin No: " & "33100000001", 25)
         PrintLine(1, Chr(27) & Chr(14) & Headline(0) & Space(1) & Headline(1))
 
-        SEP = IIf(Trim(area) = "", "", area & ", ") & city
-        Headline(0) = LSet(SEP, 40)
+        LineText = IIf(Trim(area) = "", "", area & ", ") & city
+        Headline(0) = LSet(LineText, 40)
         Headline(1) = LSet("Date  : " & Now.ToString("dd/MMM/yyyy"), 25)
         PrintLine(1, Headline(0) & Space(1) & Headline(1))
 
@@ -31,15 +31,15 @@ Partial Public Class FrmOutStandingReport
         Headline(1) = LSet("Time  : " & Trim(Now.Hour & ":" & Now.Minute & ":" & Now.Second), 25)
         PrintLine(1, Headline(0) & Space(1) & Headline(1))
 
-        SEP = "------------------------------------------------------------------"
-        PrintLine(1, SEP)
+        LineText = "------------------------------------------------------------------"
+        PrintLine(1, LineText)
 
-        SEP = "OutStanding Print"
-        SEP = Space(Format((66 - Len(SEP)) / 2, "0")) & SEP
-        PrintLine(1, SEP)
+        LineText = "OutStanding Print"
+        LineText = Space(Format((66 - Len(LineText)) / 2, "0")) & LineText
+        PrintLine(1, LineText)
 
-        SEP = "------------------------------------------------------------------"
-        PrintLine(1, SEP)
+        LineText = "------------------------------------------------------------------"
+        PrintLine(1, LineText)
 
 
         Headline(0) = LSet("Date", 14)
@@ -47,11 +47,11 @@ Partial Public Class FrmOutStandingReport
         Headline(2) = LSet("Name", 34)
         Headline(3) = RSet("", 1)
         Headline(4) = RSet("Amount", 16)
-        SEP = Headline(0) & Headline(1) & Headline(2) & Headline(3) & Headline(4)
-        PrintLine(1, SEP)
+        LineText = Headline(0) & Headline(1) & Headline(2) & Headline(3) & Headline(4)
+        PrintLine(1, LineText)
 
-        SEP = "------------------------------------------------------------------"
-        PrintLine(1, SEP)
+        LineText = "------------------------------------------------------------------"
+        PrintLine(1, LineText)
         Tot = 0
         coll = 0
         With Msf
@@ -73,25 +73,25 @@ Partial Public Class FrmOutStandingReport
                     Headline(4) = RSet("", 16)
                 End If
 
-                SEP = Headline(0) & Headline(1) & Headline(2) & Headline(3) & Headline(4)
-                PrintLine(1, SEP)
+                LineText = Headline(0) & Headline(1) & Headline(2) & Headline(3) & Headline(4)
+                PrintLine(1, LineText)
             Next I
 
             ' If the amounts cancel to zero, no total block is printed.
             If Val(Tot) <> 0 Then
-                SEP = "------------------------------------------------------------------"
-                PrintLine(1, SEP)
+                LineText = "------------------------------------------------------------------"
+                PrintLine(1, LineText)
                 ' The widths 14+11+24+1+16 add up to the same 66 columns as each detail line.
                 Headline(0) = LSet("Total ", 14)
                 Headline(1) = LSet("", 11)
                 Headline(2) = RSet("", 24)
                 Headline(3) = RSet("", 1)
                 Headline(4) = RSet(Format(Val(Tot), "0.00"), 16)
-                SEP = Headline(0) & Headline(1) & Headline(2) & Headline(3) & Headline(4)
-                PrintLine(1, SEP)
+                LineText = Headline(0) & Headline(1) & Headline(2) & Headline(3) & Headline(4)
+                PrintLine(1, LineText)
 
-                SEP = "------------------------------------------------------------------"
-                PrintLine(1, SEP)
+                LineText = "------------------------------------------------------------------"
+                PrintLine(1, LineText)
 
                 PrintLine(1, "")
 
