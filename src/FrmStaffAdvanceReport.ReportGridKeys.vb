@@ -97,7 +97,7 @@ Partial Public Class FrmStaffAdvanceReport
                     Exit Sub
                 End If
                 If MsgBox("Confirm UpDate", MsgBoxStyle.YesNo, "R.Devan") = MsgBoxResult.Yes Then
-                    Dim strType As String
+                    Dim ChangeReason As String
                     Dim strPBFlag As String
                     Dim strChk As Boolean
                     strChk = Nothing
@@ -113,12 +113,12 @@ Partial Public Class FrmStaffAdvanceReport
                     End If
                     ' The old PB column value is kept in DelReason, for example "Type Change :
                     ' PB".
-                    strType = "Type Change : " & Trim(MsfReport.Item(MsfReport.Row, "PB") & "")
+                    ChangeReason = "Type Change : " & Trim(MsfReport.Item(MsfReport.Row, "PB") & "")
                     Dim StrUp As String = ""
                     ' The update clears Transfered and stamps Edi, EdiStaff and EdiTime. EdiTime
                     ' has no zero padding, so 09:05:07 is stored as "9:5:7". The WHERE uses the
                     ' same seven keys without the bckup filter.
-                    StrUp = "Update OutStanding set Flag='" & Trim(strPBFlag) & "',Transfered='',DelReason='" & Replace(Trim(strType), "'", "''") & "',Edi='Y',EdiStaff=" & Val(Trim(frmRENVARA.lblusercode.Text)) & ",EdiTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where refno=" & Val(MsfReport.Item(MsfReport.Row, "RefNo")) & " and RecIssNo=" & Val(MsfReport.Item(MsfReport.Row, "RecIssNo")) & " and Branch=" & Val(MsfReport.Item(MsfReport.Row, "Branch")) & " and YearControl='" & Replace(Trim(MsfReport.Item(MsfReport.Row, "YearControl")), "'", "''") & "'" & " and RDate='" & Format(MsfReport.Item(MsfReport.Row, "RDate"), "dd/MMM/yyyy") & "'" & " and cashcountercode='" & Replace(Trim(MsfReport.Item(MsfReport.Row, "CashCounterCode")), "'", "''") & "' and node_id='" & Replace(Trim(MsfReport.Item(MsfReport.Row, "Node_Id")), "'", "''") & "' "
+                    StrUp = "Update OutStanding set Flag='" & Trim(strPBFlag) & "',Transfered='',DelReason='" & Replace(Trim(ChangeReason), "'", "''") & "',Edi='Y',EdiStaff=" & Val(Trim(frmRENVARA.lblusercode.Text)) & ",EdiTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where refno=" & Val(MsfReport.Item(MsfReport.Row, "RefNo")) & " and RecIssNo=" & Val(MsfReport.Item(MsfReport.Row, "RecIssNo")) & " and Branch=" & Val(MsfReport.Item(MsfReport.Row, "Branch")) & " and YearControl='" & Replace(Trim(MsfReport.Item(MsfReport.Row, "YearControl")), "'", "''") & "'" & " and RDate='" & Format(MsfReport.Item(MsfReport.Row, "RDate"), "dd/MMM/yyyy") & "'" & " and cashcountercode='" & Replace(Trim(MsfReport.Item(MsfReport.Row, "CashCounterCode")), "'", "''") & "' and node_id='" & Replace(Trim(MsfReport.Item(MsfReport.Row, "Node_Id")), "'", "''") & "' "
                     ' strChk becomes True only when SKCREATE returns True, so any other result
                     ' reports "Fail".
                     If SKCREATE(StrUp, TranCon) = True Then strChk = True
