@@ -22,15 +22,15 @@ Partial Public Class FrmFine
 
             If MsgBox("Confirm Branch UpDate", MsgBoxStyle.YesNo, "S.Solsatro") = MsgBoxResult.Yes Then
                 Dim SK As Boolean = False
-                Dim Rvalue As String
+                Dim ChangeReason As String
                 ' The old branch is kept in DelReason. For example, a row in branch 3 is stored as
                 ' "Branch Change : 3".
-                Rvalue = "Branch Change : " & Val(MsfReport.Item(MsfReport.Row, "Branch"))
+                ChangeReason = "Branch Change : " & Val(MsfReport.Item(MsfReport.Row, "Branch"))
                 ' The WHERE clause matches the grid row on every key column, including its current
                 ' Branch, so the row is found only while it still holds the old branch. EdiTime is
                 ' not zero-padded: 9:05:03 is stored as "9:5:3".
                 SqlFine = "Update Collection " & _
-                " set Branch=" & Val(Trim(Mid(Trim(CboFind.Text), InStr(Trim(CboFind.Text), "`") + 1))) & ",Transfered='',DelReason='" & Trim(Rvalue) & "',Edi='Y',EdiStaff=" & Val(Trim(frmRENVARA.lblusercode.Text)) & _
+                " set Branch=" & Val(Trim(Mid(Trim(CboFind.Text), InStr(Trim(CboFind.Text), "`") + 1))) & ",Transfered='',DelReason='" & Trim(ChangeReason) & "',Edi='Y',EdiStaff=" & Val(Trim(frmRENVARA.lblusercode.Text)) & _
                 ",EdiTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where refno=" & Val(MsfReport.Item(MsfReport.Row, "RefNo")) & _
                 " and RecIssNo=" & Val(MsfReport.Item(MsfReport.Row, "RecIssNo")) & " and Branch=" & Val(MsfReport.Item(MsfReport.Row, "Branch")) & _
                 " and YearControl='" & Replace(Trim(MsfReport.Item(MsfReport.Row, "YearControl")), "'", "''") & "' and RDate='" & Format(MsfReport.Item(MsfReport.Row, "RDate"), "dd/MMM/yyyy") & _
@@ -39,7 +39,7 @@ Partial Public Class FrmFine
                 ' only when both succeed; otherwise the message is "Fail".
                 If SKCREATE(SqlFine, TranCon) Then
                     SqlFine = "Update FineTrans" & _
-                    " set Branch=" & Val(Trim(Mid(Trim(CboFind.Text), InStr(Trim(CboFind.Text), "`") + 1))) & ",Transfered='',DelReason='" & Trim(Rvalue) & "',Edi='Y',EdiStaff=" & Val(Trim(frmRENVARA.lblusercode.Text)) & _
+                    " set Branch=" & Val(Trim(Mid(Trim(CboFind.Text), InStr(Trim(CboFind.Text), "`") + 1))) & ",Transfered='',DelReason='" & Trim(ChangeReason) & "',Edi='Y',EdiStaff=" & Val(Trim(frmRENVARA.lblusercode.Text)) & _
                     ",EdiTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where refno=" & Val(MsfReport.Item(MsfReport.Row, "RefNo")) & _
                     " and RecIssNo=" & Val(MsfReport.Item(MsfReport.Row, "RecIssNo")) & " and Branch=" & Val(MsfReport.Item(MsfReport.Row, "Branch")) & _
                     " and YearControl='" & Replace(Trim(MsfReport.Item(MsfReport.Row, "YearControl")), "'", "''") & "' and RDate='" & Format(MsfReport.Item(MsfReport.Row, "RDate"), "dd/MMM/yyyy") & _
