@@ -22,7 +22,6 @@ Partial Public Class FrmAcMaster
     Private Sub TxtCo_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtCo.KeyDown
         ' Enter steps to the next field in entry order.
         Dim KeyCode As Short = eventArgs.KeyCode
-        Dim Shift As Short = eventArgs.KeyData \ &H10000
         If KeyCode = Keys.Enter Then
             TxtDoorNo.Focus()
         End If
@@ -31,7 +30,6 @@ Partial Public Class FrmAcMaster
 
     Private Sub TxtDoorNo_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtDoorNo.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
-        Dim Shift As Short = eventArgs.KeyData \ &H10000
         If KeyCode = Keys.Enter Then
             TxtAddress1.Focus()
         End If
@@ -39,7 +37,6 @@ Partial Public Class FrmAcMaster
 
     Private Sub TxtAddress1_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtAddress1.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
-        Dim Shift As Short = eventArgs.KeyData \ &H10000
         If KeyCode = Keys.Enter Then
             TxtAddress2.Focus()
         End If
@@ -48,7 +45,6 @@ Partial Public Class FrmAcMaster
 
     Private Sub TxtAddress2_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtAddress2.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
-        Dim Shift As Short = eventArgs.KeyData \ &H10000
         If KeyCode = Keys.Enter Then
             TxtAddress3.Focus()
         End If
@@ -57,7 +53,6 @@ Partial Public Class FrmAcMaster
 
     Private Sub TxtAddress3_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtAddress3.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
-        Dim Shift As Short = eventArgs.KeyData \ &H10000
         If KeyCode = Keys.Enter Then
             CboArea.Focus()
         End If
@@ -66,7 +61,6 @@ Partial Public Class FrmAcMaster
     Private Sub CboArea_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles CboArea.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
         Dim DR As SqlDataReader
-        Dim Shift As Short = eventArgs.KeyData \ &H10000
         ' F1 replaces CboArea with the combo returned by AreaBox. Because the field is WithEvents,
         ' the Handles bindings follow the new object.
         If KeyCode = System.Windows.Forms.Keys.F1 Then
@@ -100,7 +94,6 @@ Partial Public Class FrmAcMaster
     End Sub
     Private Sub CboCity_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles CboCity.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
-        Dim Shift As Short = eventArgs.KeyData \ &H10000
         If KeyCode = System.Windows.Forms.Keys.F1 Then
             CboCity = conset.CityBox(CboCity)
             CboCity.Focus()
@@ -116,7 +109,6 @@ Partial Public Class FrmAcMaster
     ''' </summary>
     Private Sub txtPincode_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtPincode.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
-        Dim Shift As Short = eventArgs.KeyData \ &H10000
         If KeyCode = Keys.Enter Then
             TxtPhone.Focus()
         End If
@@ -125,7 +117,6 @@ Partial Public Class FrmAcMaster
 
     Private Sub TxtcellNo_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtCellNo.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
-        Dim Shift As Short = eventArgs.KeyData \ &H10000
         If KeyCode = Keys.Enter Then
             TxtEmail.Focus()
         End If
@@ -134,7 +125,6 @@ Partial Public Class FrmAcMaster
 
     Private Sub TxtPhone_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtPhone.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
-        Dim Shift As Short = eventArgs.KeyData \ &H10000
         If KeyCode = Keys.Enter Then
             TxtCellNo.Focus()
         End If

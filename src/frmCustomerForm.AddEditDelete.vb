@@ -72,7 +72,6 @@ Partial Public Class frmCustomerForm
         Dim KeyCode As Short = eventArgs.KeyCode
 
         ' Integer division leaves only the modifier bits: Shift gives 1, Ctrl 2 and Alt 4.
-        Dim Shift As Short = eventArgs.KeyData \ &H10000
         If KeyCode = Keys.Enter Then
             CboOccupation.Text = Nothing
             CboOccupation.Focus()

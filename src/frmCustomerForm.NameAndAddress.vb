@@ -228,7 +228,6 @@ Partial Public Class frmCustomerForm
         Dim KeyCode As Short = eventArgs.KeyCode
         ' KeyData divided by &H10000 moves the modifier bits down: Shift gives 1, Control 2 and
         ' Alt 4. So Shift+Enter gives 1.
-        Dim Shift As Short = eventArgs.KeyData \ &H10000
         ' Each field's Enter handler fixes the order of the cursor moves.
         If (KeyCode = Keys.Enter) Then
             TxtCo.Focus()
@@ -237,7 +236,6 @@ Partial Public Class frmCustomerForm
 
     Private Sub TxtCo_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtCo.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
-        Dim Shift As Short = eventArgs.KeyData \ &H10000
         If (KeyCode = Keys.Enter) Then
             TxtDoorNo.Focus()
         End If
@@ -245,7 +243,6 @@ Partial Public Class frmCustomerForm
 
     Private Sub TxtDoorNo_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtDoorNo.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
-        Dim Shift As Short = eventArgs.KeyData \ &H10000
         If (KeyCode = Keys.Enter) Then
             ' After DoorNo the cursor goes to the PAN field, not to Address1.
             TxtPanNo.Focus()
@@ -254,7 +251,6 @@ Partial Public Class frmCustomerForm
 
     Private Sub TxtAddress1_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtAddress1.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
-        Dim Shift As Short = eventArgs.KeyData \ &H10000
         If (KeyCode = Keys.Enter) Then
             TxtAddress2.Focus()
         End If
@@ -262,7 +258,6 @@ Partial Public Class frmCustomerForm
 
     Private Sub TxtAddress2_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtAddress2.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
-        Dim Shift As Short = eventArgs.KeyData \ &H10000
         If (KeyCode = Keys.Enter) Then
             TxtAddress3.Focus()
         End If
@@ -270,7 +265,6 @@ Partial Public Class frmCustomerForm
 
     Private Sub TxtAddress3_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtAddress3.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
-        Dim Shift As Short = eventArgs.KeyData \ &H10000
         If (KeyCode = Keys.Enter) Then
             CboArea.Focus()
         End If
@@ -279,7 +273,6 @@ Partial Public Class frmCustomerForm
     Private Sub CboArea_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles CboArea.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
         Dim rscstr As SqlDataReader
-        Dim Shift As Short = eventArgs.KeyData \ &H10000
 
         If KeyCode = Keys.F1 Then
             ' F1 replaces the box with the one AreaBox returns, then F4 drops its list open.
@@ -311,7 +304,6 @@ Partial Public Class frmCustomerForm
 
     Private Sub CboCity_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles CboCity.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
-        Dim Shift As Short = eventArgs.KeyData \ &H10000
 
         If KeyCode = Keys.F1 Then
             CboCity = CityBox(CboCity) : CboCity.Focus() : System.Windows.Forms.SendKeys.Send("{f4}")
@@ -326,14 +318,12 @@ Partial Public Class frmCustomerForm
     End Sub
     Private Sub txtPincode_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtPincode.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
-        Dim Shift As Short = eventArgs.KeyData \ &H10000
         If (KeyCode = Keys.Enter) Then
             TxtPhone.Focus()
         End If
     End Sub
     Private Sub TxtcellNo_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtCellNo.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
-        Dim Shift As Short = eventArgs.KeyData \ &H10000
         If (KeyCode = Keys.Enter) Then
             CboAreaMaster.Focus()
         End If
@@ -341,7 +331,6 @@ Partial Public Class frmCustomerForm
 
     Private Sub TxtPhone_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtPhone.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
-        Dim Shift As Short = eventArgs.KeyData \ &H10000
         If (KeyCode = Keys.Enter) Then
             TxtCellNo.Focus()
         End If

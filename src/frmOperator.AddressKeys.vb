@@ -89,7 +89,6 @@ Partial Public Class frmOperator
         Dim KeyCode As Short = eventArgs.KeyCode
         ' The modifier keys sit above bit 16 of KeyData, so this gives Shift 1, Control 2, Alt 4,
         ' or their sum. Shift+Enter is &H1000D, which gives 1.
-        Dim Shift As Short = eventArgs.KeyData \ &H10000
 
         ' Enter walks the fields in this order: So, Co, door no, three address lines, area, city,
         ' pincode, phone, active, super user.
@@ -100,7 +99,6 @@ Partial Public Class frmOperator
 
     Private Sub TxtCo_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtCo.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
-        Dim Shift As Short = eventArgs.KeyData \ &H10000
 
         If KeyCode = System.Windows.Forms.Keys.Enter Then
             TxtDoorNo.Focus()
@@ -109,7 +107,6 @@ Partial Public Class frmOperator
 
     Private Sub TxtDoorNo_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtDoorNo.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
-        Dim Shift As Short = eventArgs.KeyData \ &H10000
 
         If KeyCode = System.Windows.Forms.Keys.Enter Then
             TxtAddress1.Focus()
@@ -118,7 +115,6 @@ Partial Public Class frmOperator
 
     Private Sub TxtAddress1_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtAddress1.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
-        Dim Shift As Short = eventArgs.KeyData \ &H10000
 
         If KeyCode = System.Windows.Forms.Keys.Enter Then
             TxtAddress2.Focus()
@@ -127,7 +123,6 @@ Partial Public Class frmOperator
 
     Private Sub TxtAddress2_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtAddress2.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
-        Dim Shift As Short = eventArgs.KeyData \ &H10000
 
         If KeyCode = System.Windows.Forms.Keys.Enter Then
             TxtAddress3.Focus()
@@ -136,7 +131,6 @@ Partial Public Class frmOperator
 
     Private Sub TxtAddress3_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtAddress3.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
-        Dim Shift As Short = eventArgs.KeyData \ &H10000
 
         If KeyCode = System.Windows.Forms.Keys.Enter Then
             CboArea.Focus()
@@ -145,7 +139,6 @@ Partial Public Class frmOperator
 
     Private Sub CboArea_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles CboArea.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
-        Dim Shift As Short = eventArgs.KeyData \ &H10000
         If KeyCode = System.Windows.Forms.Keys.F1 Then
             ' AreaBox's result is assigned back to the WithEvents field, so these handlers follow
             ' whatever combo it returns. Focus comes before the F4 so the keystroke opens that
@@ -162,7 +155,6 @@ Partial Public Class frmOperator
 
     Private Sub CboCity_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles CboCity.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
-        Dim Shift As Short = eventArgs.KeyData \ &H10000
 
         If KeyCode = System.Windows.Forms.Keys.F1 Then
             ' Same order as for area: reload the list, focus, then F4 to drop it open.
@@ -177,7 +169,6 @@ Partial Public Class frmOperator
 
     Private Sub txtPincode_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtPincode.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
-        Dim Shift As Short = eventArgs.KeyData \ &H10000
 
         If KeyCode = System.Windows.Forms.Keys.Enter Then
             TxtPhone.Focus()
@@ -190,7 +181,6 @@ Partial Public Class frmOperator
     Private Sub TxtcellNo_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtCellNo.KeyDown
 
         Dim KeyCode As Short = eventArgs.KeyCode
-        Dim Shift As Short = eventArgs.KeyData \ &H10000
 
         If KeyCode = System.Windows.Forms.Keys.Enter Then
             CboAgent.Focus()
@@ -200,7 +190,6 @@ Partial Public Class frmOperator
     Private Sub TxtPhone_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtPhone.KeyDown
 
         Dim KeyCode As Short = eventArgs.KeyCode
-        Dim Shift As Short = eventArgs.KeyData \ &H10000
 
         If KeyCode = System.Windows.Forms.Keys.Enter Then
             CboActive.Focus()
