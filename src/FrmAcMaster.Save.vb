@@ -60,7 +60,7 @@ Partial Public Class FrmAcMaster
         End If
 
         ' 6 is the Yes answer of MsgBox. On No, nothing is written.
-        If SkCon = 6 Then
+        If SkCon = MsgBoxResult.Yes Then
             Dim SkCon1 As SqlClient.SqlConnection
             Dim SkTran1 As SqlClient.SqlTransaction
             Dim SkDtR, SkDtR1 As SqlClient.SqlDataReader

@@ -142,7 +142,7 @@ Partial Public Class FrmAttendanceTran
             b = Nothing
             MainForm.StrSql = New SqlClient.SqlCommand("SELECT * FROM operator WHERE operpass=@OperPass", MainCon)
             MainForm.StrSql.Parameters.AddWithValue("@OperPass", Trim(TxtOper_Pass.Text))
-            If MainForm.StrSql.Connection.State <> 0 Then MainForm.StrSql.Connection.Close()
+            If MainForm.StrSql.Connection.State <> ConnectionState.Closed Then MainForm.StrSql.Connection.Close()
             MainForm.StrSql.Connection.Open()
             MainForm.StrSql.ExecuteNonQuery()
             MainForm.RSS = MainForm.StrSql.ExecuteReader()
@@ -308,7 +308,7 @@ Partial Public Class FrmAttendanceTran
             b = Nothing
             MainForm.StrSql = New SqlClient.SqlCommand("SELECT * FROM operator WHERE operpass=@OperPass", MainCon)
             MainForm.StrSql.Parameters.AddWithValue("@OperPass", Trim(TxtOper_Pass.Text))
-            If MainForm.StrSql.Connection.State <> 0 Then MainForm.StrSql.Connection.Close()
+            If MainForm.StrSql.Connection.State <> ConnectionState.Closed Then MainForm.StrSql.Connection.Close()
             MainForm.StrSql.Connection.Open()
             MainForm.StrSql.ExecuteNonQuery()
             MainForm.RSS = MainForm.StrSql.ExecuteReader()
