@@ -241,13 +241,13 @@ Partial Public Class FrmAcMaster
     ''' gives transparent, and every other value gives white. A sender without a BackColor member
     ''' fails at run time.
     ''' </summary>
-    Sub BackColorSk(ByVal Str As Object, ByVal Pattern As Integer)
+    Sub BackColorSk(ByVal Ctl As Object, ByVal Pattern As Integer)
         If Pattern = 1 Then
-            Str.backcolor = Color.Aqua
+            Ctl.backcolor = Color.Aqua
         ElseIf Pattern = 2 Then
-            Str.backcolor = Color.Transparent
+            Ctl.backcolor = Color.Transparent
         Else
-            Str.backcolor = Color.White
+            Ctl.backcolor = Color.White
         End If
     End Sub
 

@@ -235,16 +235,16 @@ Partial Public Class FrmAdd
         End If
     End Sub
     ''' <summary>
-    ''' Str is late-bound, so an object without a BackColor property fails only at run time. Pattern
+    ''' Ctl is late-bound, so an object without a BackColor property fails only at run time. Pattern
     ''' 1 is the highlight used on Enter, 2 gives Transparent, and any other value gives White.
     ''' </summary>
-    Public Sub BackColorSk(ByVal Str As Object, ByVal Pattern As Integer)
+    Public Sub BackColorSk(ByVal Ctl As Object, ByVal Pattern As Integer)
         If Pattern = 1 Then
-            Str.backcolor = System.Drawing.Color.Aqua
+            Ctl.backcolor = System.Drawing.Color.Aqua
         ElseIf Pattern = 2 Then
-            Str.backcolor = System.Drawing.Color.Transparent
+            Ctl.backcolor = System.Drawing.Color.Transparent
         Else
-            Str.backcolor = System.Drawing.Color.White
+            Ctl.backcolor = System.Drawing.Color.White
         End If
     End Sub
 End Class

@@ -452,11 +452,11 @@ ERR1:
     ''' The parameter is late-bound, so any control with a BackColor property works. Pattern 1 gives
     ''' the focus colour Aqua; any other value gives White.
     ''' </summary>
-    Sub BackColorSk(ByVal Str As Object, ByVal Pattern As Integer)
+    Sub BackColorSk(ByVal Ctl As Object, ByVal Pattern As Integer)
         If Pattern = 1 Then
-            Str.backcolor = System.Drawing.Color.Aqua
+            Ctl.backcolor = System.Drawing.Color.Aqua
         Else
-            Str.backcolor = System.Drawing.Color.White
+            Ctl.backcolor = System.Drawing.Color.White
         End If
     End Sub
     Private Sub CboReligion_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboReligion.Leave

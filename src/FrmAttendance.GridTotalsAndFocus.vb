@@ -77,16 +77,16 @@ Partial Public Class FrmAttendance
     End Sub
 
     ''' <summary>
-    ''' Str is late-bound, so it must be a control that has a BackColor property. Pattern 1 gives
+    ''' Ctl is late-bound, so it must be a control that has a BackColor property. Pattern 1 gives
     ''' aqua for focus, 2 gives transparent and any other value gives white.
     ''' </summary>
-    Sub BackColorSk(ByVal Str As Object, ByVal Pattern As Integer)
+    Sub BackColorSk(ByVal Ctl As Object, ByVal Pattern As Integer)
         If Pattern = 1 Then
-            Str.backcolor = Color.Aqua
+            Ctl.backcolor = Color.Aqua
         ElseIf Pattern = 2 Then
-            Str.backcolor = Color.Transparent
+            Ctl.backcolor = Color.Transparent
         Else
-            Str.backcolor = Color.White
+            Ctl.backcolor = Color.White
         End If
     End Sub
 

@@ -284,11 +284,11 @@ Partial Public Class FrmAttendanceTran
     ''' The call is late bound on Object, so any control with a BackColor works. Pattern 1 gives
     ''' aqua and any other value gives white.
     ''' </summary>
-    Sub BackColorSk(ByVal Str As Object, ByVal Pattern As Integer)
+    Sub BackColorSk(ByVal Ctl As Object, ByVal Pattern As Integer)
         If Pattern = 1 Then
-            Str.backcolor = System.Drawing.Color.Aqua
+            Ctl.backcolor = System.Drawing.Color.Aqua
         Else
-            Str.BackColor = System.Drawing.Color.White
+            Ctl.BackColor = System.Drawing.Color.White
         End If
     End Sub
 

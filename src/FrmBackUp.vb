@@ -305,9 +305,9 @@ Partial Public Class FrmBackUp
     ''' Paints a vertical white-to-blue gradient as the button background. Pattern 1 uses a darker
     ''' blue with white text; any other value uses the lighter blue with blue text.
     ''' </summary>
-    Private Sub DrawcolorButton(ByVal Str As Button, ByVal Pattern As Int32)
+    Private Sub DrawcolorButton(ByVal Ctl As Button, ByVal Pattern As Int32)
         Dim Bt As Button
-        Bt = Str
+        Bt = Ctl
         ' The bitmap takes the button's size at call time. The buttons use Stretch background
         ' layout, so it still fills them after docking resizes them.
         Dim B As Bitmap = New Bitmap(Bt.Width, Bt.Height, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
@@ -833,17 +833,17 @@ Err:
         BackColorSk(sender, 0)
     End Sub
     ''' <summary>
-    ''' Str is typed Object and BackColor is resolved at run time, so any control with that property
+    ''' Ctl is typed Object and BackColor is resolved at run time, so any control with that property
     ''' works. Pattern 1 gives aqua and anything else white, so a box stays white after it first
     ''' loses focus.
     ''' </summary>
-    Sub BackColorSk(ByVal Str As Object, ByVal Pattern As Int32)
+    Sub BackColorSk(ByVal Ctl As Object, ByVal Pattern As Int32)
 
         If Pattern = 1 Then
 
-            Str.backcolor = Color.Aqua
+            Ctl.backcolor = Color.Aqua
         Else
-            Str.backcolor = Color.White
+            Ctl.backcolor = Color.White
         End If
 
     End Sub

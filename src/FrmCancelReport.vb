@@ -120,13 +120,13 @@ Public Class FrmCancelReport
 
     End Sub
     ''' <summary>
-    ''' Late bound: Str must expose BackColor. Pattern 1 gives Aqua and any other value gives White.
+    ''' Late bound: Ctl must expose BackColor. Pattern 1 gives Aqua and any other value gives White.
     ''' </summary>
-    Sub BackColorSk(ByVal Str As Object, ByVal Pattern As Integer)
+    Sub BackColorSk(ByVal Ctl As Object, ByVal Pattern As Integer)
         If Pattern = 1 Then
-            Str.backcolor = Color.Aqua
+            Ctl.backcolor = Color.Aqua
         Else
-            Str.backcolor = Color.White
+            Ctl.backcolor = Color.White
         End If
     End Sub
     Private Sub CmdView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdView.Click
@@ -539,10 +539,10 @@ Public Class FrmCancelReport
     ''' Paints a vertical white-to-blue gradient as the button background. Pattern 1 uses deeper
     ''' blue with white text. Clearing Image keeps the designer icon from drawing over the gradient.
     ''' </summary>
-    Private Sub DrawcolorButton(ByVal Str As Button, ByVal Pattern As Integer)
+    Private Sub DrawcolorButton(ByVal Ctl As Button, ByVal Pattern As Integer)
         Dim fcolor As Color
         Dim bcolor As Color
-        With Str
+        With Ctl
             Dim bmp As New Bitmap(.Width, .Height, Imaging.PixelFormat.Format32bppArgb)
             Dim g As Graphics = Graphics.FromImage(bmp)
             fcolor = Color.FromArgb(0, 155, 255)

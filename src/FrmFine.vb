@@ -296,16 +296,16 @@ Partial Public Class FrmFine
     End Sub
 
     ''' <summary>
-    ''' Str is late-bound, so any object without a backcolor property fails at run time. Pattern 1
+    ''' Ctl is late-bound, so any object without a backcolor property fails at run time. Pattern 1
     ''' gives aqua, 2 transparent, and anything else white.
     ''' </summary>
-    Sub BackColorSk(ByVal Str As Object, ByVal Pattern As Integer)
+    Sub BackColorSk(ByVal Ctl As Object, ByVal Pattern As Integer)
         If Pattern = 1 Then
-            Str.backcolor = Color.Aqua
+            Ctl.backcolor = Color.Aqua
         ElseIf Pattern = 2 Then
-            Str.backcolor = Color.Transparent
+            Ctl.backcolor = Color.Transparent
         Else
-            Str.backcolor = Color.White
+            Ctl.backcolor = Color.White
         End If
     End Sub
 

@@ -266,11 +266,11 @@ Partial Public Class FrmHolidays
     ''' The control is late-bound, so any object with a BackColor works. Pattern 1 highlights the
     ''' control, and any other value resets it to white.
     ''' </summary>
-    Public Sub BackColorSk(ByVal Str As Object, ByVal Pattern As Integer)
+    Public Sub BackColorSk(ByVal Ctl As Object, ByVal Pattern As Integer)
         If Pattern = 1 Then
-            Str.backcolor = Color.Aqua
+            Ctl.backcolor = Color.Aqua
         Else
-            Str.BackColor = Color.White
+            Ctl.BackColor = Color.White
         End If
     End Sub
     ''' <summary>

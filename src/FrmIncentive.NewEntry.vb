@@ -127,16 +127,16 @@ Partial Public Class FrmIncentive
 
     End Sub
     ''' <summary>
-    ''' Str is late bound and must expose a backcolor property. Pattern 1 highlights a field on
+    ''' Ctl is late bound and must expose a backcolor property. Pattern 1 highlights a field on
     ''' entry, 2 makes it transparent, and anything else makes it white.
     ''' </summary>
-    Sub BackColorSk(ByVal Str As Object, ByVal Pattern As Integer)
+    Sub BackColorSk(ByVal Ctl As Object, ByVal Pattern As Integer)
         If Pattern = 1 Then  '///BackColor
-            Str.backcolor = System.Drawing.Color.Aqua
+            Ctl.backcolor = System.Drawing.Color.Aqua
         ElseIf Pattern = 2 Then '///BackColor
-            Str.backcolor = System.Drawing.Color.Transparent
+            Ctl.backcolor = System.Drawing.Color.Transparent
         Else
-            Str.backcolor = System.Drawing.Color.White
+            Ctl.backcolor = System.Drawing.Color.White
         End If
     End Sub
     ''' <summary>

@@ -158,11 +158,11 @@ Public Class FrmOperLogRelease
         End If
     End Sub
 
-    Public Sub BackColorSk(ByVal Str As Object, ByVal Pattern As Integer)
+    Public Sub BackColorSk(ByVal Ctl As Object, ByVal Pattern As Integer)
         If Pattern = 1 Then
-            Str.backcolor = Color.Aqua
+            Ctl.backcolor = Color.Aqua
         Else
-            Str.backcolor = Color.White
+            Ctl.backcolor = Color.White
         End If
     End Sub
 

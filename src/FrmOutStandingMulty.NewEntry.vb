@@ -129,15 +129,15 @@ Partial Public Class FrmOutStandingMulty
     End Sub
     ''' <summary>
     ''' Pattern 1 marks the focused field, 2 makes it transparent, and any other value restores
-    ''' white. Str is late-bound and must expose BackColor.
+    ''' white. Ctl is late-bound and must expose BackColor.
     ''' </summary>
-    Public Sub BackColorSk(ByVal Str As Object, ByVal Pattern As Integer)
+    Public Sub BackColorSk(ByVal Ctl As Object, ByVal Pattern As Integer)
         If Pattern = 1 Then
-            Str.backcolor = Color.Aqua
+            Ctl.backcolor = Color.Aqua
         ElseIf Pattern = 2 Then
-            Str.backcolor = Color.Transparent
+            Ctl.backcolor = Color.Transparent
         Else
-            Str.backcolor = Color.White
+            Ctl.backcolor = Color.White
         End If
     End Sub
     ''' <summary>

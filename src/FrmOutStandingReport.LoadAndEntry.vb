@@ -147,16 +147,16 @@ Partial Public Class FrmOutStandingReport
 
 
     ''' <summary>
-    ''' Str is late bound, so any control with a BackColor property works. Pattern 1 highlights, 2
+    ''' Ctl is late bound, so any control with a BackColor property works. Pattern 1 highlights, 2
     ''' clears, anything else resets to white.
     ''' </summary>
-    Sub BackColorSk(ByVal Str As Object, ByVal Pattern As Integer)
+    Sub BackColorSk(ByVal Ctl As Object, ByVal Pattern As Integer)
         If Pattern = 1 Then
-            Str.backcolor = Color.Aqua
+            Ctl.backcolor = Color.Aqua
         ElseIf Pattern = 2 Then
-            Str.backcolor = Color.Transparent
+            Ctl.backcolor = Color.Transparent
         Else
-            Str.backcolor = Color.White
+            Ctl.backcolor = Color.White
         End If
     End Sub
 

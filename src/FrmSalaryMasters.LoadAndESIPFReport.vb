@@ -59,14 +59,14 @@ Partial Public Class FrmSalaryMasters
     End Sub
 
     ''' <summary>
-    ''' Str is late-bound, so any control with a BackColor works. Pattern 1 paints it aqua and any
+    ''' Ctl is late-bound, so any control with a BackColor works. Pattern 1 paints it aqua and any
     ''' other value paints it white.
     ''' </summary>
-    Public Sub BackColorSk(ByVal Str As Object, ByVal Pattern As Integer)
+    Public Sub BackColorSk(ByVal Ctl As Object, ByVal Pattern As Integer)
         If Pattern = 1 Then
-            Str.backcolor = Color.Aqua
+            Ctl.backcolor = Color.Aqua
         Else
-            Str.BackColor = Color.White
+            Ctl.BackColor = Color.White
         End If
     End Sub
     Private Sub CmdESIPF_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdESIPF.Click

@@ -58,9 +58,9 @@ Partial Public Class FrmSalaryReportsQ
     ''' Pattern 1 paints aqua and any other value resets to white. The property is set late-bound on
     ''' Object.
     ''' </summary>
-    Public Sub BackColorSk(ByVal Str As Object, ByVal Pattern As Integer)
+    Public Sub BackColorSk(ByVal Ctl As Object, ByVal Pattern As Integer)
         'Pattern 1 For Change The Color    Other For To Set the BackColor
-        If Pattern = 1 Then Str.backcolor = Color.Aqua Else Str.BackColor = Color.White
+        If Pattern = 1 Then Ctl.backcolor = Color.Aqua Else Ctl.BackColor = Color.White
     End Sub
 
     Private Sub CmdESIPF_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdESIPF.Click

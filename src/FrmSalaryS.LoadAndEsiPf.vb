@@ -83,14 +83,14 @@ Partial Public Class FrmSalaryS
     End Sub
 
     ''' <summary>
-    ''' Str is late-bound, so any object with a BackColor property works. Pattern 1 gives Aqua; any
+    ''' Ctl is late-bound, so any object with a BackColor property works. Pattern 1 gives Aqua; any
     ''' other value gives White.
     ''' </summary>
-    Public Sub BackColorSk(ByVal Str As Object, ByVal Pattern As Integer)
+    Public Sub BackColorSk(ByVal Ctl As Object, ByVal Pattern As Integer)
         If Pattern = 1 Then
-            Str.backcolor = Color.Aqua
+            Ctl.backcolor = Color.Aqua
         Else
-            Str.BackColor = Color.White
+            Ctl.BackColor = Color.White
         End If
     End Sub
 

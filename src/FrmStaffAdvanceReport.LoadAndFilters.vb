@@ -57,16 +57,16 @@ Partial Public Class FrmStaffAdvanceReport
     End Sub
 
     ''' <summary>
-    ''' Str is late bound, so any control with a BackColor property works. Pattern 1 marks the
+    ''' Ctl is late bound, so any control with a BackColor property works. Pattern 1 marks the
     ''' focused field, 2 makes it transparent, and any other value restores white.
     ''' </summary>
-    Sub BackColorSk(ByVal Str As Object, ByVal Pattern As Integer)
+    Sub BackColorSk(ByVal Ctl As Object, ByVal Pattern As Integer)
         If Pattern = 1 Then
-            Str.backcolor = System.Drawing.Color.Aqua
+            Ctl.backcolor = System.Drawing.Color.Aqua
         ElseIf Pattern = 2 Then
-            Str.backcolor = System.Drawing.Color.Transparent
+            Ctl.backcolor = System.Drawing.Color.Transparent
         Else
-            Str.backcolor = System.Drawing.Color.White
+            Ctl.backcolor = System.Drawing.Color.White
         End If
     End Sub
 

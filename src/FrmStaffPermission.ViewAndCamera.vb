@@ -274,11 +274,11 @@ Partial Public Class FrmStaffPermission
     ''' This is late-bound, so it works on any control with BackColor. Pattern 1 highlights the
     ''' control; every other value restores white.
     ''' </summary>
-    Public Sub BackColorSk(ByVal Str As Object, ByVal Pattern As Integer)
+    Public Sub BackColorSk(ByVal Ctl As Object, ByVal Pattern As Integer)
         If Pattern = 1 Then
-            Str.backcolor = Color.Aqua
+            Ctl.backcolor = Color.Aqua
         Else
-            Str.BackColor = Color.White
+            Ctl.BackColor = Color.White
         End If
     End Sub
 

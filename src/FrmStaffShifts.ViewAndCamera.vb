@@ -333,11 +333,11 @@ Partial Public Class FrmStaffShifts
     ''' Late bound, so it works on any control with BackColor. A pattern of 1 gives aqua; any other
     ''' value gives white.
     ''' </summary>
-    Sub BackColorSk(ByVal Str As Object, ByVal Pattern As Integer)
+    Sub BackColorSk(ByVal Ctl As Object, ByVal Pattern As Integer)
         If Pattern = 1 Then
-            Str.backcolor = Drawing.Color.Aqua
+            Ctl.backcolor = Drawing.Color.Aqua
         Else
-            Str.BackColor = Drawing.Color.White
+            Ctl.BackColor = Drawing.Color.White
 
         End If
     End Sub

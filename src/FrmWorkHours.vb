@@ -102,14 +102,14 @@ Public Class FrmWorkHours
         b = ""
     End Sub
     ''' <summary>
-    ''' Str is late-bound, so any control with a BackColor works. Pattern 1 highlights the control;
+    ''' Ctl is late-bound, so any control with a BackColor works. Pattern 1 highlights the control;
     ''' any other value gives it the form's own BackColor.
     ''' </summary>
-    Public Sub BackColorSk(Str As Object, Pattern As Integer)
+    Public Sub BackColorSk(Ctl As Object, Pattern As Integer)
         If Pattern = 1 Then
-            Str.backcolor = Color.FromArgb(255, 224, 192)
+            Ctl.backcolor = Color.FromArgb(255, 224, 192)
         Else
-            Str.BackColor = BackColor
+            Ctl.BackColor = BackColor
         End If
     End Sub
     Private Sub TxtOper_Pass_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtOper_Pass.KeyDown

@@ -38,14 +38,14 @@ Public Class FrmWorkSchedule
     End Sub
 
     ''' <summary>
-    ''' Str is late-bound, so any control with a BackColor works. Pattern 1 marks the focused field
+    ''' Ctl is late-bound, so any control with a BackColor works. Pattern 1 marks the focused field
     ''' in aqua, and any other value restores white.
     ''' </summary>
-    Public Sub BackColorSk(ByVal Str As Object, ByVal Pattern As Integer)
+    Public Sub BackColorSk(ByVal Ctl As Object, ByVal Pattern As Integer)
         If Pattern = 1 Then
-            Str.backcolor = Color.Aqua
+            Ctl.backcolor = Color.Aqua
         Else
-            Str.backcolor = Color.White
+            Ctl.backcolor = Color.White
         End If
     End Sub
 

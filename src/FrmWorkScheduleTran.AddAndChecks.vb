@@ -39,13 +39,13 @@ Partial Public Class FrmWorkScheduleTran
         End If
         DtpTranDate.Focus()
     End Sub
-    Public Sub BackColorSk(ByVal Str As Object, ByVal Pattern As Integer)
+    Public Sub BackColorSk(ByVal Ctl As Object, ByVal Pattern As Integer)
         If Pattern = 1 Then
             ' Pattern 1 sets a fixed highlight colour. Any other value restores the form's own
             ' BackColor.
-            Str.BackColor = System.Drawing.Color.FromArgb(255, 224, 192)
+            Ctl.BackColor = System.Drawing.Color.FromArgb(255, 224, 192)
         Else
-            Str.BackColor = BackColor
+            Ctl.BackColor = BackColor
         End If
     End Sub
     ''' <summary>

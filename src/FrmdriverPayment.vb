@@ -271,13 +271,13 @@ Partial Public Class FrmDriverPayment
             CmbParty.Focus()
     End Sub
 
-    Public Sub BackColorSk(ByVal Str As Object, ByVal Pattern As Int32)
-        ' A Pattern of 1 gives aqua and any other value gives white. Str is late-bound, so any
+    Public Sub BackColorSk(ByVal Ctl As Object, ByVal Pattern As Int32)
+        ' A Pattern of 1 gives aqua and any other value gives white. Ctl is late-bound, so any
         ' object with a BackColor property works, and other objects fail at run time.
         If Pattern = 1 Then
-            Str.backcolor = System.Drawing.Color.Aqua
+            Ctl.backcolor = System.Drawing.Color.Aqua
         Else
-            Str.backcolor = System.Drawing.Color.White
+            Ctl.backcolor = System.Drawing.Color.White
         End If
     End Sub
 

@@ -399,14 +399,14 @@ Partial Public Class frmSalary
         End If
     End Sub
     ''' <summary>
-    ''' This call is late-bound, so Str can be any control with a BackColor. Pattern 1 gives aqua
+    ''' This call is late-bound, so Ctl can be any control with a BackColor. Pattern 1 gives aqua
     ''' and anything else gives white.
     ''' </summary>
-    Sub BackColorSk(ByVal Str As Object, ByVal Pattern As Integer)
+    Sub BackColorSk(ByVal Ctl As Object, ByVal Pattern As Integer)
         If Pattern = 1 Then
-            Str.backcolor = Color.Aqua
+            Ctl.backcolor = Color.Aqua
         Else
-            Str.BackColor = Color.White
+            Ctl.BackColor = Color.White
         End If
     End Sub
     ''' <summary>

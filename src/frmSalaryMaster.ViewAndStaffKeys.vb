@@ -77,17 +77,17 @@ Partial Public Class frmSalaryMaster
     End Sub
 
     ''' <summary>
-    ''' Called with late binding, so Str must expose a BackColor property or the call fails at run
+    ''' Called with late binding, so Ctl must expose a BackColor property or the call fails at run
     ''' time. Pattern 1 gives aqua, 2 transparent, and anything else white.
     ''' </summary>
-    Public Sub BackColorSk(ByVal Str As Object, ByVal Pattern As Integer)
+    Public Sub BackColorSk(ByVal Ctl As Object, ByVal Pattern As Integer)
 
         If Pattern = 1 Then
-            Str.backcolor = Color.Aqua
+            Ctl.backcolor = Color.Aqua
         ElseIf Pattern = 2 Then
-            Str.backcolor = Color.Transparent
+            Ctl.backcolor = Color.Transparent
         Else
-            Str.BackColor = Color.White
+            Ctl.BackColor = Color.White
         End If
     End Sub
 
