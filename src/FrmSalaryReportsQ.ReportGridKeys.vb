@@ -48,6 +48,9 @@ Partial Public Class FrmSalaryReportsQ
             End If
             Dim Cellno As String
             Cellno = Trim(InputBox("Enter the Cell Number", "S.Solsatro", Trim(MsfReport.Item(MsfReport.Row, "Cell") & "")))
+            If Cellno = "" Then
+                Exit Sub
+            End If
             ' The Operator row is updated first. If the Customer update then fails, the Operator
             ' change stays and the grid cell is not refreshed.
             If conset.SKCREATE("UpDate Operator Set Cell='" & Replace(Cellno, "'", "''") & "' where Oper_Code=" & Val(MsfReport.Item(MsfReport.Row, "Oper_Code") & ""), conset.MainCon) = False Then

@@ -442,6 +442,25 @@ Public Class SalaryTests
     End Sub
 
     <Fact>
+    Public Sub SalaryReportsQKeepsTheCellNumberWhenItsBoxIsCancelled()
+        Staff(1611, "Q74C STAFF", 9000) : Posted(1611, 9000)
+        AsCompany("SRR74", Function()
+                               Click(Forms.MainForm.MnuSalaryReport)
+                               Dim F = Forms.FrmSalaryReportsQ
+                               conset.compcode = "SRR34"                  ' the company whose slips take cell numbers
+                               TypeInto(F.cboStaff, "")
+                               F.DtpFrDate.Value = Month1 : F.DtpToDate.Value = Month1.AddMonths(1).AddDays(-1)
+                               Click(F.CmdSalarySlip)
+                               F.MsfReport.Row = Enumerable.Range(1, F.MsfReport.Rows.Count - 1).First(Function(I) Val(F.MsfReport.Item(I, "Oper_Code")) = 1611)
+                               Ui.Dialogs.Enqueue(Sub(D) Buttons(D).First(Function(X) X.Text.Replace("&", "") = "Cancel").PerformClick())
+                               Press(F.MsfReport, Keys.M)
+                               F.Close()
+                               Return 0
+                           End Function)
+        Assert.Equal("984001611", Sql("Main", "SELECT Cell FROM Customer WHERE CusCode=1611"))
+    End Sub
+
+    <Fact>
     Public Sub SalaryMastersGeneratesPostsViewsAndPrintsSlips()
         Staff(1801, "MSTA STAFF", 15000) : Month(1801)
         Staff(1802, "MSTB STAFF", 9000)
