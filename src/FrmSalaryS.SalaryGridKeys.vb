@@ -422,10 +422,10 @@ Partial Public Class FrmSalaryS
 
           If Trim(UCase(conset.compcode)) = "ANNAI" Or Trim(UCase(conset.compcode)) = "ANNA0" Or Trim(UCase(conset.compcode)) = "KOVIL" Or Trim(UCase(conset.compcode)) = "HOANN" Then
             ' The fine per unit in column 15 depends on the company code. For SRR74 no multiplier
-            ' applies, so column 16 keeps its value before the fines in column 72 are added.
+            ' applies, so column 16 starts from 0 before the fines in column 72 are added.
             .Item(.Row, 16) = 50 * Val(.Item(.Row, 15) & "")
           ElseIf Trim(UCase(conset.compcode)) = "SRR74" Then
-
+            .Item(.Row, 16) = 0
           Else
             .Item(.Row, 16) = 5 * Val(.Item(.Row, 15) & "")
           End If
@@ -467,6 +467,8 @@ Partial Public Class FrmSalaryS
 
           ' This is blanked so no earlier credit is counted twice in the bank adjustment below.
           .Item(.Row, 22) = "" ' Because of negativ amount credited adjusted befor salary generated 
+          ' The bank column is cleared too, as the bank adjustment below is taken off what it holds.
+          .Item(.Row, 40) = 0
 
           HRABasic = 0 : Basic = 0 : BasicO = 0 : DAo = 0 : DA = 0 : DA1 = 0 : HRA = 0 : BataAmt = 0 : TotalESI = 0
           TotalSalary = 0 : TotalBasic = 0 : TotalHRA = 0 : TotalDA = 0 : TmpBasic = 0 : TmpDA = 0 : TmpHRA = 0 : TotalPF = 0
@@ -482,8 +484,8 @@ Partial Public Class FrmSalaryS
 
           HRABasic = Format(Val(HRABasic), "0")
 
-          ' A zero basic skips the whole split, so columns 27 to 41 keep whatever they held
-          ' before.
+          ' A zero basic skips the whole split, so columns 27 to 39 and 41 keep whatever they
+          ' held before.
           If Val(HRABasic) = 0 Then GoTo 2
           If Val(.Item(.Row, 44) & "") = 0 Then
             BasicO = 0

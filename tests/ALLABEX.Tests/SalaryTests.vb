@@ -609,6 +609,26 @@ Public Class SalaryTests
         IO.File.Delete(Ps)
     End Sub
 
+    <Fact>
+    Public Sub SalarySRecalculatedTwiceTakesTheFineAndTheBankAdjustmentOnce()
+        Staff(1911, "STATD STAFF", 15000) : Month(1911)
+        Sql("Main", "UPDATE SalaryMaster SET CashPayment='Y' WHERE Oper_Code=1911")   ' paid in cash
+        Sql("Tran", "INSERT INTO OutStanding (CusCode, RDate, BillNo, Amount, RecIss, Remarks, BType, De) VALUES (1911,'" & Month1.AddDays(20).ToString("yyyy-MM-dd") & "','B1911',300,'R','SALARY ADJT','BREC','N')")
+        Dim Seen = AsCompany("SRR74", Function()
+                              Click(Forms.MainForm.MnuSalarys)
+                              Dim F = Forms.FrmSalaryS
+                              TypeInto(F.cboStaff, "") : TypeInto(F.TxtDA, "")
+                              F.DtpFrDate.Value = Month1 : F.DtpToDate.Value = Month1.AddMonths(1).AddDays(-1)
+                              Click(F.Button1)
+                              F.Msf.Row = Enumerable.Range(1, F.Msf.Rows.Count - 1).First(Function(I) Val(F.Msf.Item(I, 19)) = 1911)
+                              Ui.Dialogs.Enqueue(Answer(F.Msf.Item(F.Msf.Row, 9) & "")) : Press(F.Msf, Keys.L)   ' again, the same leave
+                              Dim Cells = F.Msf.Item(F.Msf.Row, 16) & "," & F.Msf.Item(F.Msf.Row, 40)   ' the fines and the bank adjustment
+                              F.Close()
+                              Return Cells
+                          End Function)
+        Assert.Equal("-200,-300", Seen)
+    End Sub
+
     ' A salary sheet as FrmSalaryFile reads it: a heading row, then per staff member the attendance code, name, pay
     ' columns, join date, relation, post and the mark column (19).
     Private Shared Function Sheet(ByVal File As String, ByVal ParamArray Rows()() As Object) As String
