@@ -167,10 +167,10 @@ Partial Public Class MainForm
         rep = 14
         Picture1.Visible = False
         VISIBLES()
-        ' The heading is assigned before the Close and Show pair, unlike rep, which is set earlier
-        ' still.
-        reportform.LblMain.Text = "WeddingDateWise Report"
+        ' Close disposes the report form, so the heading is assigned after Close, on the new form
+        ' that Show opens.
         reportform.Close()
+        reportform.LblMain.Text = "WeddingDateWise Report"
         reportform.Show()
     End Sub
 
@@ -182,8 +182,8 @@ Partial Public Class MainForm
         rep = 13
         Picture1.Visible = False
         VISIBLES()
-        reportform.LblMain.Text = "BirthDateWise Report"
         reportform.Close()
+        reportform.LblMain.Text = "BirthDateWise Report"
         reportform.Show()
     End Sub
 

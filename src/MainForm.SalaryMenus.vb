@@ -198,10 +198,10 @@ Partial Public Class MainForm
         rep = 19
         Picture1.Visible = False
         VISIBLES()
-        ' The caption is set before Close and Show, so the reopened report form carries this
-        ' title.
-        reportform.LblMain.Text = "Birth and Wedding Date Wise Report"
+        ' Close disposes the report form, so the caption is set after Close, on the new form that
+        ' Show opens.
         reportform.Close()
+        reportform.LblMain.Text = "Birth and Wedding Date Wise Report"
         reportform.Show()
     End Sub
 

@@ -383,6 +383,15 @@ Public Class StartAndUtilityTests
     End Sub
 
     <Fact>
+    Public Sub BirthAndWeddingReportKeepsItsCaption()
+        Ui.Run(Sub()
+                   Click(Forms.MainForm.MnuWedBirthReport)
+                   Assert.Equal("Birth and Wedding Date Wise Report", Forms.reportform.LblMain.Text)
+                   Click(Forms.reportform.cmdExit)
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub AddressReportsListTheCustomersOfTheTickedValuesAndExportThem()
         AddCustomers()
         Dim Xls = Path.Combine(Program.Folder, "r8names.xls")
