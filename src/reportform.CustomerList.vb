@@ -85,12 +85,12 @@ Partial Friend Class reportform
                 ' exists.
                 SKCLEAR("SKBdate" & Node_Id, MainCon)
                 ' Only month and day are compared; the picker years play no part. Months are
-                ' compared as a range, so from 12 to 01 matches no month. CitySt filters on
-                ' the customer's city in both halves of the union.
-                StrStr = "select cd.Rno,CD.DateOfBirth,PersonName CusName,Person,cd.Cuscode,C.Phone,C.Cell,C.EMAIL into SKBdate" & Node_Id & " from customerdetails CD inner join customer C on c.cuscode=cd.cuscode where month(CD.DateOfBirth) between '" & DtpFrDate.Value.ToString("MM") & "' and '" & DtpToDate.Value.ToString("MM") & "' and isnull(cd.de,'')<>'Y' " & CitySt
+                ' counted on from the from-month, so from 12 to 01 keeps December and January.
+                ' CitySt filters on the customer's city in both halves of the union.
+                StrStr = "select cd.Rno,CD.DateOfBirth,PersonName CusName,Person,cd.Cuscode,C.Phone,C.Cell,C.EMAIL into SKBdate" & Node_Id & " from customerdetails CD inner join customer C on c.cuscode=cd.cuscode where (month(CD.DateOfBirth)+12-" & DtpFrDate.Value.Month & ")%12<=" & (DtpToDate.Value.Month + 12 - DtpFrDate.Value.Month) Mod 12 & " and isnull(cd.de,'')<>'Y' " & CitySt
                 ' Staff rows come from Operator, with Person fixed to 'PERSON', and retired
                 ' operators are left out.
-                StrStr = StrStr & " union all select cd.Rno,CD.Bdate DateOfBirth,OperName CusName,'PERSON' Person,cd.Cuscode,C.Phone,C.Cell,C.EMAIL from Operator CD inner join customer C on c.cuscode=cd.cuscode where month(CD.Bdate) between '" & DtpFrDate.Value.ToString("MM") & "' and '" & DtpToDate.Value.ToString("MM") & "' and isnull(cd.de,'')<>'Y' and isnull(Retd,'')<>'Y' " & CitySt
+                StrStr = StrStr & " union all select cd.Rno,CD.Bdate DateOfBirth,OperName CusName,'PERSON' Person,cd.Cuscode,C.Phone,C.Cell,C.EMAIL from Operator CD inner join customer C on c.cuscode=cd.cuscode where (month(CD.Bdate)+12-" & DtpFrDate.Value.Month & ")%12<=" & (DtpToDate.Value.Month + 12 - DtpFrDate.Value.Month) Mod 12 & " and isnull(cd.de,'')<>'Y' and isnull(Retd,'')<>'Y' " & CitySt
                 SKCREATE(StrStr, MainCon)
                 ' The month filter above keeps whole months, so this and the next delete trim
                 ' the edge months to the chosen days. For 10 Mar to 5 May, months 3 to 5 are
@@ -116,7 +116,7 @@ Partial Friend Class reportform
                 SKCLEAR("SKWdate" & Node_Id, MainCon)
                 ' WeddingDate is renamed DateOfBirth so the same trimming deletes, the final
                 ' select and the reader code serve both kinds of date.
-                StrStr = "Select cd.Rno,WeddingDate DateOfBirth,PersonName CusName,Person,cd.Cuscode,C.Phone,C.Cell,C.EMAIL into SKWdate" & Node_Id & " from customerdetails CD inner join customer C on c.cuscode=cd.cuscode where month(WeddingDate) between '" & DtpFrDate.Value.ToString("MM") & "' and '" & DtpToDate.Value.ToString("MM") & "' and isnull(cd.de,'')<>'Y' " & CitySt
+                StrStr = "Select cd.Rno,WeddingDate DateOfBirth,PersonName CusName,Person,cd.Cuscode,C.Phone,C.Cell,C.EMAIL into SKWdate" & Node_Id & " from customerdetails CD inner join customer C on c.cuscode=cd.cuscode where (month(WeddingDate)+12-" & DtpFrDate.Value.Month & ")%12<=" & (DtpToDate.Value.Month + 12 - DtpFrDate.Value.Month) Mod 12 & " and isnull(cd.de,'')<>'Y' " & CitySt
                 SKCREATE(StrStr, MainCon)
                 StrStr = "Delete from SKWdate" & Node_Id & " where month(DateOfBirth)='" & DtpFrDate.Value.ToString("MM") & "' and day(DateOfBirth)<" & DtpFrDate.Value.ToString("dd") & ""
                 A = SKDATA(StrStr, MainCon)
@@ -142,7 +142,7 @@ Partial Friend Class reportform
                 End If
 
                 SKCLEAR("SKBdate" & Node_Id, MainCon)
-                StrStr = "select cd.Rno,CD.DateOfBirth,PersonName CusName,Person,cd.Cuscode,C.Phone,C.Cell,C.EMAIL into SKBdate" & Node_Id & " from customerdetails CD inner join customer C on c.cuscode=cd.cuscode where month(CD.DateOfBirth) between '" & DtpFrDate.Value.ToString("MM") & "' and '" & DtpToDate.Value.ToString("MM") & "' and isnull(cd.de,'')<>'Y' " & CitySt
+                StrStr = "select cd.Rno,CD.DateOfBirth,PersonName CusName,Person,cd.Cuscode,C.Phone,C.Cell,C.EMAIL into SKBdate" & Node_Id & " from customerdetails CD inner join customer C on c.cuscode=cd.cuscode where (month(CD.DateOfBirth)+12-" & DtpFrDate.Value.Month & ")%12<=" & (DtpToDate.Value.Month + 12 - DtpFrDate.Value.Month) Mod 12 & " and isnull(cd.de,'')<>'Y' " & CitySt
                 SKCREATE(StrStr, MainCon)
                 StrStr = "Delete from SKBdate" & Node_Id & " where month(DateOfBirth)='" & DtpFrDate.Value.ToString("MM") & "' and day(DateOfBirth)<" & DtpFrDate.Value.ToString("dd") & ""
                 A = SKDATA(StrStr, MainCon)
@@ -151,7 +151,7 @@ Partial Friend Class reportform
 
 
                 SKCLEAR("SKWdate" & Node_Id, MainCon)
-                StrStr = "Select cd.Rno,WeddingDate DateOfBirth,PersonName CusName,Person,cd.Cuscode,C.Phone,C.Cell,C.EMAIL into SKWdate" & Node_Id & " from customerdetails CD inner join customer C on c.cuscode=cd.cuscode where month(WeddingDate) between '" & DtpFrDate.Value.ToString("MM") & "' and '" & DtpToDate.Value.ToString("MM") & "' and isnull(cd.de,'')<>'Y' " & CitySt
+                StrStr = "Select cd.Rno,WeddingDate DateOfBirth,PersonName CusName,Person,cd.Cuscode,C.Phone,C.Cell,C.EMAIL into SKWdate" & Node_Id & " from customerdetails CD inner join customer C on c.cuscode=cd.cuscode where (month(WeddingDate)+12-" & DtpFrDate.Value.Month & ")%12<=" & (DtpToDate.Value.Month + 12 - DtpFrDate.Value.Month) Mod 12 & " and isnull(cd.de,'')<>'Y' " & CitySt
                 SKCREATE(StrStr, MainCon)
                 StrStr = "Delete from SKWdate" & Node_Id & " where month(DateOfBirth)='" & DtpFrDate.Value.ToString("MM") & "' and day(DateOfBirth)<" & DtpFrDate.Value.ToString("dd") & ""
                 A = SKDATA(StrStr, MainCon)

@@ -392,6 +392,17 @@ Public Class StartAndUtilityTests
     End Sub
 
     <Fact>
+    Public Sub BirthAndWeddingReportListsARangeThatCrossesTheYearEnd()
+        AddCustomers()
+        Sql("KPAYRMAIN", "insert into CustomerDetails (CusCode,Person,PersonName,DateOfBirth,WeddingDate,De) values (802,'WIFE','R8 WINTER','1982-12-20','2005-01-05','N')")
+        Ui.Run(Sub()
+                   Dim R = DateReport(Forms.MainForm.MnuWedBirthReport, New Date(Today.Year, 12, 15), New Date(Today.Year + 1, 1, 15), "R8TOWN")
+                   Assert.Equal("R8 WINTER,20/Dec/1982,B|R8 WINTER,05/Jan/2005,W", Listed(R))
+                   Click(R.cmdExit)
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub AddressReportsListTheCustomersOfTheTickedValuesAndExportThem()
         AddCustomers()
         Dim Xls = Path.Combine(Program.Folder, "r8names.xls")
