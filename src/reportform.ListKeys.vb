@@ -50,7 +50,8 @@ Partial Friend Class reportform
         ElseIf e.KeyCode = System.Windows.Forms.Keys.F2 Then
             MsgBox("No Of Records [ " & LstAll.Items.Count & " ]")
         ElseIf e.KeyCode = System.Windows.Forms.Keys.Space Then
-            ' Space needs at least one selected item, and only the first selected one is toggled.
+            ' Only the first selected item is toggled. With none selected, Space does nothing.
+            If LstAll.SelectedItems.Count = 0 Then e.Handled = True : Exit Sub
             Cnt = LstAll.SelectedItems(0).Index
             If LstAll.Items.Item(Cnt).Checked = False Then
                 LstAll.Items.Item(Cnt).Checked = True

@@ -403,6 +403,18 @@ Public Class StartAndUtilityTests
     End Sub
 
     <Fact>
+    Public Sub SpaceOnTheReportListWithNothingSelectedChangesNothing()
+        AddCustomers()
+        Ui.Run(Sub()
+                   Dim R = DateReport(Forms.MainForm.MnuBirthDateWise, New Date(Today.Year, 4, 1), New Date(Today.Year, 5, 31), "R8CITY")
+                   R.LstAll.SelectedItems.Clear()
+                   Press(R.LstAll, Keys.Space)
+                   Assert.Equal("R8 SON,10/Apr/1990,B", Listed(R))
+                   Click(R.cmdExit)
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub AddressReportsListTheCustomersOfTheTickedValuesAndExportThem()
         AddCustomers()
         Dim Xls = Path.Combine(Program.Folder, "r8names.xls")
