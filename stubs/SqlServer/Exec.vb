@@ -41,6 +41,8 @@ Partial Friend Class Session
             Dim e = ToSqlErr(ex)
             If Store.Trace Then Console.Error.WriteLine("ERR: " & ex.Message.Replace(vbLf, " "))
             Msg(e.Num, e.Message, e.Cls)
+            ' With XACT_ABORT on, an error ends the batch and rolls its transaction back.
+            If XactAbort AndAlso Store.InTx(Me) Then EndTx(False)
             Done(3, 0, 0)
         End Try
         If rpc Then
@@ -170,6 +172,8 @@ Partial Friend Class Session
             Case TypeOf st Is SetOnOffStatement, TypeOf st Is SetCommandStatement, TypeOf st Is SetTransactionIsolationLevelStatement, TypeOf st Is SetIdentityInsertStatement
                 Dim m = Regex.Match(Raw(RwOf(st), st), "fmtonly(on|off)", RegexOptions.IgnoreCase)
                 If m.Success Then FmtOnly = m.Groups(1).Value.ToLowerInvariant() = "on"
+                Dim x = Regex.Match(Raw(RwOf(st), st), "xact_abort\s*(on|off)", RegexOptions.IgnoreCase)
+                If x.Success Then XactAbort = x.Groups(1).Value.ToLowerInvariant() = "on"
             Case Else
                 If Not FmtOnly Then Store.Run(RwOf(st).Sq(st), Params)
         End Select

@@ -13,7 +13,7 @@ Partial Friend Class Session
     Public Spid As Integer, Db As String = "master", LoginDb As String = "master", Host As String = "", App As String = ""
     Public LoginTime As Date = Now
     Public Params As Dictionary(Of String, Object)
-    Dim PacketSize As Integer = 4096, InProc, FmtOnly As Boolean, TxId As Long
+    Dim PacketSize As Integer = 4096, InProc, FmtOnly, XactAbort As Boolean, TxId As Long
 
     Sub New(c As TcpClient, pw As String)
         Cl = c : Cl.NoDelay = True : Ns = c.GetStream() : Pwd = pw
@@ -64,7 +64,7 @@ Partial Friend Class Session
     Sub ResetConn()
         Store.EndTx(Me, False)
         If Db <> LoginDb Then EnvStr(1, LoginDb, Db) : Db = LoginDb
-        FmtOnly = False
+        FmtOnly = False : XactAbort = False
     End Sub
 
     ' ---- packets ----
