@@ -48,7 +48,7 @@ Partial Public Class FrmAttendanceTran
             Dim Attncode As String = ""
             DtpToDate.Value = Format(DtpToDate.Value, "dd/MMM/yyyy")
             DtpChkDate.Value = Format(DtpFrDate.Value, "dd/MMM/yyyy")
-            If UCase(Trim(compcode)) = "SRR34" Or UCase(Trim(compcode)) = "SRRM0" Or UCase(Trim(compcode)) = "SRRD2" And chkexcel.Checked = True Then
+            If (UCase(Trim(compcode)) = "SRR34" Or UCase(Trim(compcode)) = "SRRM0" Or UCase(Trim(compcode)) = "SRRD2") And chkexcel.Checked = True Then
                 Dim ch As Boolean = False
                 If MsgBox("New Format", vbYesNo + vbQuestion, "S.Solsatro") = vbYes Then
                     ch = True

@@ -585,6 +585,35 @@ Public Class AttendanceTests
         Assert.Equal("902 I 08:45", Rows("select convert(varchar, Oper_Code) + ' ' + InOut + ' ' + convert(varchar(5), ATime, 108) from StaffAttnd where AutoManual='A' and ADate='" & Format(D2, "dd/MMM/yyyy") & "' order by Oper_Code, ATime"))
         Assert.Equal("901 I 09:15|901 O 17:45|902 I 10:00", Rows("select convert(varchar, Oper_Code) + ' ' + InOut + ' ' + convert(varchar(5), ATime, 108) from StaffAttnd where AutoManual='A' and ADate='" & Format(D3, "dd/MMM/yyyy") & "' order by Oper_Code, ATime"))
     End Sub
+    ' SRR34 with the Excel box cleared reads the day's .cap file, as the other device companies do.
+    <Fact>
+    Public Sub AttendanceEntryOfSrr34WithoutExcelImportsTheCapFile()
+        Staff()
+        Dim Caps = IO.Path.Combine(Program.Folder, "Attendance", "Caps"), D1 = Today.AddDays(-14)
+        IO.Directory.CreateDirectory(Caps)
+        IO.File.WriteAllLines(IO.Path.Combine(Caps, D1.ToString("ddMMyyyy") & ".cap"), {"0001" & D1.ToString("MMddyyyy") & "091500000901", "0001" & D1.ToString("MMddyyyy") & "181500000901"})
+        Using Con = Program.Connect("KPAYRMAIN")
+            Call New SqlCommand("update ParamControl set ParamText='Attendance\Caps' where ParamCode='ATTENDANCEMDB'", Con).ExecuteNonQuery()
+        End Using
+        Try
+            AsCompany("SRR34", Sub()
+                                   Click(Forms.MainForm.MnuAttendanceTransactions)
+                                   Dim F = Forms.FrmAttendanceTran
+                                   Login(F.TxtOper_Pass)
+                                   F.chkexcel.Checked = False
+                                   F.DtpFrDate.Value = D1 : F.DtpToDate.Value = D1
+                                   Ui.Messages.Clear()
+                                   Click(F.CmdImport)
+                                   Assert.Equal({"Attendance SAVED "}, Ui.Messages)
+                                   F.Close()
+                               End Sub)
+        Finally
+            Using Con = Program.Connect("KPAYRMAIN")
+                Call New SqlCommand("update ParamControl set ParamText='Attendance\Attendance.mdb' where ParamCode='ATTENDANCEMDB'", Con).ExecuteNonQuery()
+            End Using
+        End Try
+        Assert.Equal("901 I 09:15|901 O 18:15", Rows("select convert(varchar, Oper_Code) + ' ' + InOut + ' ' + convert(varchar(5), ATime, 108) from StaffAttnd where AutoManual='A' and ADate='" & Format(D1, "dd/MMM/yyyy") & "' order by Oper_Code, ATime"))
+    End Sub
     <Fact>
     Public Sub AttendanceEntryBulkGridSavesTheTimesKeyedForEachStaff()
         Staff()
