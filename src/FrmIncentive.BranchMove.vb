@@ -31,14 +31,14 @@ Partial Public Class FrmIncentive
                 ' Answering No leaves the panel hidden but does not clear FindResult.
                 If MsgBox("Confirm Branch UpDate", MsgBoxStyle.YesNo, "J.Doe") = MsgBoxResult.Yes Then
                     Dim Changed As Boolean = False
-                    ' The old branch is recorded in DelReason, e.g. "Branch Change : 5". The
-                    ' commission update runs only if the collection update succeeds. Both match
-                    ' the same key (refno, RecIssNo, old Branch, YearControl, RDate, cash counter,
-                    ' node), so the two records stay paired. EdiTime is not zero-padded, so
-                    ' 09:05:03 is written as '9:5:3'.
+                    ' The old branch is recorded in DelReason, e.g. "Branch Change : 5". Both
+                    ' updates match the same key (refno, RecIssNo, old Branch, YearControl, RDate,
+                    ' cash counter, node) and go to the server as one batch in one transaction.
+                    ' With XACT_ABORT an error in either rolls both back, so the two records stay
+                    ' paired. EdiTime is not zero-padded, so 09:05:03 is written as '9:5:3'.
                     Dim Msg As String = "Branch Change : " & Val(MsfReport.Item(MsfReport.Row, "Branch"))
                     '---Collection Table Upadte
-                    If SKCREATE("Update Collection " & _
+                    If SKCREATE("SET XACT_ABORT ON BEGIN TRAN Update Collection " & _
                                 " set Branch=" & Val(Trim(Mid(Trim(CboFind.Text), InStr(Trim(CboFind.Text), "`") + 1))) & _
                                 ",Transfered='',DelReason='" & Trim(Msg) & "',Edi='Y'" & _
                                 ",EdiStaff=" & Val(Trim(frmRenvaRa.lblusercode.Text)) & _
@@ -49,10 +49,8 @@ Partial Public Class FrmIncentive
                                 " and YearControl='" & Replace(Trim(MsfReport.Item(MsfReport.Row, "YearControl")), "'", "''") & "'" & _
                                 " and RDate='" & Format(MsfReport.Item(MsfReport.Row, "RDate"), "dd/MMM/yyyy") & "'" & _
                                 " and cashcountercode='" & Replace(Trim(MsfReport.Item(MsfReport.Row, "CashCounterCode")), "'", "''") & "'" & _
-                                " and node_id='" & Replace(Trim(MsfReport.Item(MsfReport.Row, "Node_Id")), "'", "''") & "' " _
-                                , TranCon) Then
-                        '--Incentive Table
-                        If SKCREATE("Update StaffCommission " & _
+                                " and node_id='" & Replace(Trim(MsfReport.Item(MsfReport.Row, "Node_Id")), "'", "''") & "' " & _
+                                " Update StaffCommission " & _
                                     " set Branch=" & Val(Trim(Mid(Trim(CboFind.Text), InStr(Trim(CboFind.Text), "`") + 1))) & _
                                     ",Transfered='',DelReason='" & Trim(Msg) & "',Edi='Y'" & _
                                     ",EdiStaff=" & Val(Trim(frmRenvaRa.lblusercode.Text)) & _
@@ -63,11 +61,10 @@ Partial Public Class FrmIncentive
                                     " and YearControl='" & Replace(Trim(MsfReport.Item(MsfReport.Row, "YearControl")), "'", "''") & "'" & _
                                     " and RDate='" & Format(MsfReport.Item(MsfReport.Row, "RDate"), "dd/MMM/yyyy") & "'" & _
                                     " and cashcountercode='" & Replace(Trim(MsfReport.Item(MsfReport.Row, "CashCounterCode")), "'", "''") & "'" & _
-                                    " and node_id='" & Replace(Trim(MsfReport.Item(MsfReport.Row, "Node_Id")), "'", "''") & "' " _
+                                    " and node_id='" & Replace(Trim(MsfReport.Item(MsfReport.Row, "Node_Id")), "'", "''") & "' COMMIT TRAN" _
                                     , TranCon) Then
-                            ' Changed becomes True only when both statements report success.
-                            Changed = True
-                        End If
+                        ' Changed becomes True only when both updates are saved together.
+                        Changed = True
                     End If
                     If Changed = True Then
                         MsgBox("UpDate Success", MsgBoxStyle.OkOnly)

@@ -222,6 +222,35 @@ Public Class PaymentTests
         Assert.Equal({"Allow Branch Edit in With Out Summary Option", "Confirm Branch UpDate", "UpDate Success", "Confirm Branch UpDate", "UpDate Success", "Confirm UpDate"}, Ui.Messages.Skip(Ui.Messages.Count - 8).Take(6))
         Assert.Equal("1,PB,Y,Type Change :", Rows(Kind, Code, "Branch,Flag,Edi,DelReason").Substring(0, 20))
     End Sub
+    ' The incentive's branch move keeps the entry's collection record with its commission record: when the commission
+    ' record cannot move (here a unique index that its new branch would break), the collection record stays too.
+    <Fact>
+    Public Sub IncentiveBranchMoveLeavesBothRecordsWhenTheCommissionCannotMove()
+        Staff(1, "615:MOVE HARI")
+        Dim Branches = ""
+        Ui.Messages.Clear()
+        Ui.Run(Sub()
+                   Dim F = Form("INCENTIVE")
+                   Post(F, "MOVE HARI", "45", "MOVE LINE")
+                   Sql(conset.TRANDB, "update StaffCommission set Branch=2,Remark1='MOVE' where CusCode=615;" &
+                       "insert into Collection(CusCode,RDate,RefNo,RecIssNo,YearControl,Node_Id,CashCounterCode,Branch,RecIss,De) select CusCode,RDate,RefNo,RecIssNo,YearControl,Node_Id,CashCounterCode,Branch,RecIss,De from StaffCommission where CusCode=615;" &
+                       "insert into StaffCommission(CusCode,Branch,Remark1,De) values (615,1,'MOVE','Y');create unique index MoveClash on StaffCommission(Remark1,Branch)")
+                   Press(C(F, "CmbParty1"), Keys.F1) : Pick(C(F, "CmbParty1"), "MOVE HARI")
+                   C(F, "ChkSummary").Checked = False : Click(C(F, "cmdSummary"))
+                   Dim Grid = C(F, "MsfReport")
+                   conset.compcode = "ANNAI"
+                   Try
+                       Grid.Row = Row(Grid, "Remarks", "MOVE LINE") : Press(Grid, Keys.B)
+                       Pick(C(F, "CboFind"), "HEAD OFFICE") : Answer("Yes", "No") : Press(C(F, "CboFind"), Keys.Enter)
+                   Finally
+                       conset.compcode = "KPAYR"
+                       Sql(conset.TRANDB, "drop index StaffCommission.MoveClash")
+                   End Try
+                   F.Close()
+               End Sub)
+        Assert.Equal("Fail", Ui.Messages.Last())
+        Assert.Equal("2/2", Sql(conset.TRANDB, "select convert(varchar, (select Branch from Collection where CusCode=615)) + '/' + convert(varchar, (select Branch from StaffCommission where CusCode=615 and isnull(De,'')<>'Y'))"))
+    End Sub
     ' The generator reads the savings (chit) company's databases that the code names for SRRM0; they are made here.
     <Fact>
     Public Sub IncentiveGeneratorPostsTheSelectedStaffBehindThePassword()
