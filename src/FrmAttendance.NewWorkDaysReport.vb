@@ -627,6 +627,10 @@ Partial Public Class FrmAttendance
 
         If Trim(UCase(compcode)) = "SRR09" Or Trim(UCase(compcode)) = "SRR99" Or Trim(UCase(compcode)) = "SRR13" Or Trim(UCase(compcode)) = "SRR14" Or Trim(UCase(compcode)) = "SRR18" Or Trim(UCase(compcode)) = "SRR15" Or Trim(UCase(compcode)) = "SRR16" Or Trim(UCase(compcode)) = "SRR17" Or Trim(UCase(compcode)) = "SRR19" Or Trim(UCase(compcode)) = "SRR20" Then
             StrStr = "update AttndChk" & Node_Id & " set coun=isnull(Coun,0)-.5 where isnull(coun,0)>0 and cast(Fitime as time) > cast('10:40:00.000' as time) and cast(Fitime as time) < cast('14:00:00.000' as time) "
+            If SKCREATE(StrStr, MainCon) = False Then
+                MsgBox("Generate Error")
+                Exit Sub
+            End If
         ElseIf Trim(UCase(compcode)) = "SRR76" Or Trim(UCase(compcode)) = "SRR34" Or Trim(UCase(compcode)) = "SRRM0" Or Trim(UCase(compcode)) = "SRRD2" Or Trim(UCase(compcode)) = "SRR50" Then
             StrStr = "update AttndChk" & Node_Id & " set coun=1 from AttndChk" & Node_Id & " A,Operator B where A.Mcode=B.Oper_Code and isnull(coun,0)=0.5 and isnull(Counts,0)=4 and cast(Fotime as time)<cast(B.SOutTime as time)"
             If SKCREATE(StrStr, MainCon) = False Then

@@ -758,6 +758,24 @@ Public Class AttendanceTests
         Assert.Contains("|" & Day(1) & ",ATTN DEPT,901,ATTN ANAND,-20,,-59,120,", Reports("Late"))
     End Sub
 
+    ' SRR09's work-days report takes half a day off a day whose first in-punch is after 10:40: Anand in at 10:50 on Wednesday.
+    <Fact>
+    Public Sub AttendanceWorkDaysOfSrr09TakeHalfADayForAnInPunchAfter1040()
+        Dim Grid = ""
+        AsCompany("SRR09", Sub()
+                               Dim D3 = PunchedWeek().AddDays(3), Day = Format(D3, "dd/MMM/yyyy"), F = Forms.FrmAttendance
+                               Using Con = Program.Connect("KPAYRMAIN")
+                                   Call New SqlCommand("insert into StaffAttnd (Oper_Code,DesignationCode,InOut,AInOut,Shifts,ADate,ATime,Remarks,AutoManual,De) values " &
+                                       String.Join(",", {"10:50|I", "13:00|O", "14:00|I", "18:00|O"}.Select(Function(P) "(901,1,'" & P.Split("|"c)(1) & "','" & P.Split("|"c)(1) & "',1,'" & Day & "','" & Day & " " & P.Split("|"c)(0) & "','ATTN LATE','A','N')")), Con).ExecuteNonQuery()
+                               End Using
+                               F.DtpFrDate.Value = D3 : F.DtpToDate.Value = D3
+                               Run(F, F.RadioWork)
+                               Grid = Shown(F.C1FlexGrid1)
+                               F.Close()
+                           End Sub)
+        Assert.Contains("|901,HEAD OFFICE,ATTN ANAND,STAFF,1,0.5,", Grid)
+    End Sub
+
     ' The time-clock program's database (etimetracklite1): its company, two staff and their punches on Monday of PunchedWeek.
     Private Sub TimeClock()
         Dim D0 = Today.AddDays(-50 - Today.AddDays(-50).DayOfWeek), T = Function(N As Integer, H As String) "'" & Format(D0.AddDays(N), "yyyy-MM-dd") & " " & H & "'"
