@@ -139,7 +139,7 @@ Partial Public Class FrmAttendance
             SKCREATE("Select AttnCode,cast ('" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' as smalldatetime) TmpDate,Adate," _
                          & "(case when Adate='" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and datepart(weekday,'" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "')=m.weekoff then 'Present' " _
                          & "when datepart(weekday,'" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "')=m.weekoff then 'WeekOff' else 'Absent' end) Status," _
-                         & " [M].[Oper_code] Mcode,[M].[OperName] MName,(select top 1 Department from Department where Departmentcode=M.Departmentcode) [MDept],(select top 1 Department from Department where Designationcode=M.Designationcode) [MDesg] into SKAttndWeek" & Node_Id & " from [Operator] as M " _
+                         & " [M].[Oper_code] Mcode,[M].[OperName] MName,(select top 1 Department from Department where Departmentcode=M.Departmentcode) [MDept],(select top 1 Designation from Designation where Designationcode=M.Designationcode) [MDesg] into SKAttndWeek" & Node_Id & " from [Operator] as M " _
                          & " left join (select Adate,Oper_Code from [StaffAttnd] where isnull(de,'')<>'Y' AND Adate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "'" _
                          & " and '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' " & IIf(Trim(strmcode) = "", "", " and Oper_Code in(" & strmcode & ")") & " group by Oper_Code,Adate)" _
                          & " As A on A.Oper_code=M.Oper_code " & IIf(Trim(strmcode) = "", "", " where m.Oper_code in(" & strmcode & ")") & " group by WeekOff,M.Oper_code,OperName,Adate,departmentcode,designationcode,AttnCode order by Mname", MainCon)
@@ -149,7 +149,7 @@ Partial Public Class FrmAttendance
                 SKCREATE("insert into SKAttndWeek" & Node_Id & " Select AttnCode,'" & Format(DtpTmpDate.Value, "dd/MMM/yyyy") & "' TmpDate,Adate," _
                             & "(case when Adate='" & Format(DtpTmpDate.Value, "dd/MMM/yyyy") & "' and datepart(weekday,'" & Format(DtpTmpDate.Value, "dd/MMM/yyyy") & "')=m.weekoff then 'Present' " _
                             & "when datepart(weekday,'" & Format(DtpTmpDate.Value, "dd/MMM/yyyy") & "')=m.weekoff then 'WeekOff' else 'Absent' end) Status," _
-                            & " [M].[Oper_code] Mcode,[M].[OperName] MName,(select top 1 Department from Department where Departmentcode=M.Departmentcode) [MDept],(select top 1 Department from Department where Designationcode=M.Designationcode) [MDesg] from [Operator] as M " _
+                            & " [M].[Oper_code] Mcode,[M].[OperName] MName,(select top 1 Department from Department where Departmentcode=M.Departmentcode) [MDept],(select top 1 Designation from Designation where Designationcode=M.Designationcode) [MDesg] from [Operator] as M " _
                             & " left join (select Adate,Oper_Code from [StaffAttnd] where isnull(de,'')<>'Y' AND Adate between '" & Format(DtpTmpDate.Value, "dd/MMM/yyyy") & "'" _
                             & " and '" & Format(DtpTmpDate.Value, "dd/MMM/yyyy") & "' " & IIf(Trim(strmcode) = "", "", " and Oper_code in(" & strmcode & ")") & " group by Oper_Code,Adate)" _
                             & " As A on A.Oper_code=M.Oper_code " & IIf(Trim(strmcode) = "", "", " where m.Oper_code in(" & strmcode & ")") & " group by WeekOff,M.Oper_code,OperName,Adate,departmentcode,designationcode,AttnCode order by Mname", MainCon)

@@ -754,7 +754,7 @@ Public Class AttendanceTests
         Dim Day = Function(N As Integer) Format(D0.AddDays(N), "dd/MMM/yyyy")
         Assert.EndsWith("|901,HEAD OFFICE,ATTN ANAND,STAFF,3,1,1,,0,-1,-7,,,-7,0|902,HEAD OFFICE,ATTN BALU,STAFF,3,1,1,,0,-1,-5,,,-5,0", Reports("Work"))
         Assert.Equal("MCode,Department,StaffName,Designation,Date,Absent,Half,WeekOff|901,ATTN DEPT,ATTN ANAND,STAFF," & Day(2) & ",ABSENT,,|902,ATTN DEPT,ATTN BALU,STAFF," & Day(2) & ",ABSENT,,|901,ATTN DEPT,ATTN ANAND,STAFF," & Day(0) & ",,,WEEK OFF|902,ATTN DEPT,ATTN BALU,STAFF," & Day(0) & ",,,WEEK OFF", Reports("Absent"))
-        Assert.EndsWith("|901,ATTN ANAND,,WeekOff,Present,", Reports("WeekOff"))
+        Assert.EndsWith("|901,ATTN ANAND,STAFF,WeekOff,Present,", Reports("WeekOff"))
         Assert.Contains("|" & Day(1) & ",ATTN DEPT,901,ATTN ANAND,-20,,-59,120,", Reports("Late"))
     End Sub
 
