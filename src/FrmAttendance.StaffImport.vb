@@ -32,6 +32,7 @@ Partial Public Class FrmAttendance
         End If
         Con.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & MdbPath & ";Jet OLEDB:Database Password=" & StrPass & ";"
         Con.Open()
+        Dim TrnCon As New SqlConnection(MainStr), TrnCmd As SqlCommand = Nothing
         Try
         Dt1 = New DataTable
         ' All source rows are loaded into memory here, before the target is emptied, so an
@@ -43,9 +44,11 @@ Partial Public Class FrmAttendance
         Dim strf As String
         Dim strv As String
         R = 0
-        ' From here on the target is emptied and refilled one statement at a time; if an insert
-        ' throws, the rows inserted before it stay and the rest are never written.
-        SKCREATE("Truncate Table Mattd", MainCon)
+        ' From here on the target is emptied and refilled inside one transaction on a connection of
+        ' its own; if any statement fails, it is rolled back and Mattd keeps its old rows.
+        TrnCon.Open()
+        TrnCmd = New SqlCommand("Truncate Table Mattd", TrnCon, TrnCon.BeginTransaction)
+        TrnCmd.ExecuteNonQuery()
         ' R is both the row index and the running count, so after the loop it equals
         ' Dt1.Rows.Count and is the number shown to the user.
         While R < Dt1.Rows.Count
@@ -247,13 +250,21 @@ Partial Public Class FrmAttendance
 
             ' The column list is spelled out, so Mattd may have other columns, but every name
             ' listed here must exist there.
-            SKCREATE("insert into Mattd(" & strf & ") values (" & strv & ")", MainCon)
+            TrnCmd.CommandText = "insert into Mattd(" & strf & ") values (" & strv & ")"
+            TrnCmd.ExecuteNonQuery()
             R = R + 1
         End While
+        TrnCmd.Transaction.Commit()
+        Catch ex As Exception
+        ' The error is shown in place of the count, as nothing has been kept.
+        If TrnCmd IsNot Nothing Then TrnCmd.Transaction.Rollback()
+        MsgBox(ex.Message)
+        Exit Sub
         Finally
         ' The source connection is closed after the last insert, because Con stays in use
         ' until the loop ends, or as soon as any step before that throws.
         If Con.State Then Con.Close()
+        TrnCon.Close()
         End Try
         ' This line is reached only when every insert has run, so the count always equals the
         ' number of source rows.

@@ -709,6 +709,29 @@ Public Class AttendanceTests
         Assert.EndsWith("|102,ATTN MALA,DRIVER,WeekOff,Present,|101,ATTN RAVI,CLERK,WeekOff,Present,", Reports("WeekOff"))
         Assert.Equal("6|ATTN RAVI", Scalar("select convert(varchar, count(*)) + '|' + (select MName from Mattd where MCode=101) from Attnd"))
     End Sub
+
+    ' The staff import empties and refills Mattd in one transaction: an insert that fails (a second 102 against a unique
+    ' index) leaves the old rows and shows the error in place of the count.
+    <Fact>
+    Public Sub AttendanceStaffImportThatFailsKeepsTheOldStaff()
+        Using C As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & Device(Today))
+            C.Open()
+            Call New Mono.Data.Sqlite.SqliteCommand("INSERT INTO MATTD (Mcode, MName) VALUES ('102','ATTN COPY')", C).ExecuteNonQuery()
+        End Using
+        Scalar("delete from Mattd; insert into Mattd (MCode, MName) values (101, 'ATTN OLD'); create unique index MattdCode on Mattd (MCode)")
+        Try
+            Ui.Run(Sub()
+                       Click(Forms.MainForm.MnuAttendance)
+                       Ui.Messages.Clear()
+                       Click(Forms.FrmAttendance.cmdMattdImport)
+                       Assert.StartsWith("Violation of PRIMARY KEY constraint", Ui.Messages.Single())
+                       Forms.FrmAttendance.Close()
+                   End Sub)
+        Finally
+            Scalar("drop index Mattd.MattdCode")
+        End Try
+        Assert.Equal("101 ATTN OLD", Rows("select convert(varchar, MCode) + ' ' + MName from Mattd"))
+    End Sub
     ' Punches of this class's two staff in a past week (Sunday D0 is their week-off): Anand in on Sunday and late on Monday,
     ' Balu in all Monday and half of Tuesday; then the attendance form opened on that week for their department, all staff ticked.
     Private Function PunchedWeek() As Date
