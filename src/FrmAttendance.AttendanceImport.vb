@@ -32,6 +32,7 @@ Partial Public Class FrmAttendance
 
         Con.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + DbName + ";Jet OLEDB:Database Password=" + Dbpassword + ";"
         Con.Open()
+        Dim TrnCon As New SqlConnection(MainStr), TrnCmd As SqlCommand = Nothing
         Try
 
         Dt1 = New DataTable
@@ -42,8 +43,11 @@ Partial Public Class FrmAttendance
 
 
         ' This runs after Fill, so the source rows are already in memory before the target table
-        ' is cleared.
-        SKCREATE("Truncate Table Desg", MainCon)
+        ' is cleared. The three tables are emptied and refilled inside one transaction on a
+        ' connection of its own; if any statement fails, all are rolled back and keep their rows.
+        TrnCon.Open()
+        TrnCmd = New SqlCommand("Truncate Table Desg", TrnCon, TrnCon.BeginTransaction)
+        TrnCmd.ExecuteNonQuery()
 
         Dim FlName, FlValue As String
         While R < Dt1.Rows.Count
@@ -69,7 +73,8 @@ Partial Public Class FrmAttendance
             FlValue = FlValue + ",'" + Replace(Trim(StrStr), "'", "''") + "'"
 
             StrStr = ""
-            SKCREATE("insert into Desg(" + FlName + ") values (" + FlValue + ")", MainCon)
+            TrnCmd.CommandText = "insert into Desg(" + FlName + ") values (" + FlValue + ")"
+            TrnCmd.ExecuteNonQuery()
 
             R = R + 1
 
@@ -82,7 +87,8 @@ Partial Public Class FrmAttendance
         R = 0
 
 
-        SKCREATE("Truncate Table Dept", MainCon)
+        TrnCmd.CommandText = "Truncate Table Dept"
+        TrnCmd.ExecuteNonQuery()
 
         While R < Dt1.Rows.Count
             StrStr = ""
@@ -104,7 +110,8 @@ Partial Public Class FrmAttendance
             FlValue = FlValue + ",'" + Replace(Trim(StrStr), "'", "''") + "'"
 
             StrStr = ""
-            SKCREATE("insert into Dept(" + FlName + ") values (" + FlValue + ")", MainCon)
+            TrnCmd.CommandText = "insert into Dept(" + FlName + ") values (" + FlValue + ")"
+            TrnCmd.ExecuteNonQuery()
 
             R = R + 1
 
@@ -121,7 +128,8 @@ Partial Public Class FrmAttendance
 
         ' The whole Attnd table is emptied, but only rows inside the chosen date range are read
         ' back. Target rows outside the range are not kept.
-        SKCREATE("Truncate Table Attnd", MainCon)
+        TrnCmd.CommandText = "Truncate Table Attnd"
+        TrnCmd.ExecuteNonQuery()
 
         While R < Dt1.Rows.Count
             StrStr = ""
@@ -196,11 +204,13 @@ Partial Public Class FrmAttendance
 
 
             StrStr = ""
-            SKCREATE("insert into Attnd(" + FlName + ") values (" + FlValue + ")", MainCon)
+            TrnCmd.CommandText = "insert into Attnd(" + FlName + ") values (" + FlValue + ")"
+            TrnCmd.ExecuteNonQuery()
 
             R = R + 1
 
         End While
+        TrnCmd.Transaction.Commit()
 
         If Con.State <> ConnectionState.Closed Then Con.Close()
         ' R was reset before the Attnd loop, so this count covers attendance rows only, not Desg
@@ -208,8 +218,13 @@ Partial Public Class FrmAttendance
         MsgBox(R & " Records Transfered")
         Exit Sub
 
+        Catch ex As Exception
+            ' The error is shown in place of the count, as nothing has been kept.
+            If TrnCmd IsNot Nothing Then TrnCmd.Transaction.Rollback()
+            MsgBox(ex.Message)
         Finally
             If Con.State <> ConnectionState.Closed Then Con.Close()
+            TrnCon.Close()
         End Try
     End Sub
 

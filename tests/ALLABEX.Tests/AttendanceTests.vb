@@ -711,26 +711,31 @@ Public Class AttendanceTests
     End Sub
 
     ' The staff import empties and refills Mattd in one transaction: an insert that fails (a second 102 against a unique
-    ' index) leaves the old rows and shows the error in place of the count.
+    ' index) leaves the old rows and shows the error in place of the count. The attendance import does the same for
+    ' Desg, Dept and Attnd (a second designation 1).
     <Fact>
     Public Sub AttendanceStaffImportThatFailsKeepsTheOldStaff()
         Using C As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & Device(Today))
             C.Open()
-            Call New Mono.Data.Sqlite.SqliteCommand("INSERT INTO MATTD (Mcode, MName) VALUES ('102','ATTN COPY')", C).ExecuteNonQuery()
+            Call New Mono.Data.Sqlite.SqliteCommand("INSERT INTO MATTD (Mcode, MName) VALUES ('102','ATTN COPY'); INSERT INTO Desg VALUES (1,'COPY','Y')", C).ExecuteNonQuery()
         End Using
-        Scalar("delete from Mattd; insert into Mattd (MCode, MName) values (101, 'ATTN OLD'); create unique index MattdCode on Mattd (MCode)")
+        Scalar("delete from Mattd; insert into Mattd (MCode, MName) values (101, 'ATTN OLD'); create unique index MattdCode on Mattd (MCode);" &
+               "delete from Desg; insert into Desg (DesCode, Design) values (1, 'OLD'); create unique index DesgCode on Desg (DesCode)")
         Try
             Ui.Run(Sub()
                        Click(Forms.MainForm.MnuAttendance)
                        Ui.Messages.Clear()
                        Click(Forms.FrmAttendance.cmdMattdImport)
-                       Assert.StartsWith("Violation of PRIMARY KEY constraint", Ui.Messages.Single())
+                       Click(Forms.FrmAttendance.cmdAttndImport)
+                       Assert.Equal(2, Ui.Messages.Where(Function(M) M.StartsWith("Violation of PRIMARY KEY constraint")).Count())
+                       Assert.Equal(2, Ui.Messages.Count)
                        Forms.FrmAttendance.Close()
                    End Sub)
         Finally
-            Scalar("drop index Mattd.MattdCode")
+            Scalar("drop index Mattd.MattdCode; drop index Desg.DesgCode")
         End Try
         Assert.Equal("101 ATTN OLD", Rows("select convert(varchar, MCode) + ' ' + MName from Mattd"))
+        Assert.Equal("1 OLD", Rows("select convert(varchar, DesCode) + ' ' + Design from Desg"))
     End Sub
     ' Punches of this class's two staff in a past week (Sunday D0 is their week-off): Anand in on Sunday and late on Monday,
     ' Balu in all Monday and half of Tuesday; then the attendance form opened on that week for their department, all staff ticked.
