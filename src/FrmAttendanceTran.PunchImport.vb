@@ -288,7 +288,7 @@ Skip2:
                 End With
             Loop
 
-            On Error GoTo 0
+            On Error GoTo SaveError
 
             Dim MyCon1 As New SqlConnection(MainStr)
             MyCon1.Open()
@@ -377,7 +377,7 @@ Skip2:
                 LblProcess.Refresh()
 
             Next
-0:
+SaveError:
             ' Commit happens only when Err.Description is empty. Otherwise every row inserted in
             ' this run is rolled back together.
             If Trim(Err.Description) <> "" Then

@@ -585,6 +585,34 @@ Public Class AttendanceTests
         Assert.Equal("902 I 08:45", Rows("select convert(varchar, Oper_Code) + ' ' + InOut + ' ' + convert(varchar(5), ATime, 108) from StaffAttnd where AutoManual='A' and ADate='" & Format(D2, "dd/MMM/yyyy") & "' order by Oper_Code, ATime"))
         Assert.Equal("901 I 09:15|901 O 17:45|902 I 10:00", Rows("select convert(varchar, Oper_Code) + ' ' + InOut + ' ' + convert(varchar(5), ATime, 108) from StaffAttnd where AutoManual='A' and ADate='" & Format(D3, "dd/MMM/yyyy") & "' order by Oper_Code, ATime"))
     End Sub
+    ' A punch that the server refuses (the same punch twice against a unique index) rolls back the whole import.
+    <Fact>
+    Public Sub AttendanceEntryImportThatFailsSavesNoPunches()
+        Staff()
+        Dim Caps = IO.Path.Combine(Program.Folder, "Attendance", "Caps"), D1 = Today.AddDays(-16), Line = "0001" & D1.ToString("MMddyyyy") & "091500000901"
+        IO.Directory.CreateDirectory(Caps)
+        IO.File.WriteAllLines(IO.Path.Combine(Caps, D1.ToString("ddMMyyyy") & ".cap"), {Line, Line})
+        Using Con = Program.Connect("KPAYRMAIN")
+            Call New SqlCommand("update ParamControl set ParamText='Attendance\Caps' where ParamCode='ATTENDANCEMDB'; create unique index PunchOnce on StaffAttnd (Oper_Code, ATime)", Con).ExecuteNonQuery()
+        End Using
+        Try
+            AsCompany("SRR09", Sub()
+                                   Click(Forms.MainForm.MnuAttendanceTransactions)
+                                   Dim F = Forms.FrmAttendanceTran
+                                   Login(F.TxtOper_Pass)
+                                   F.DtpFrDate.Value = D1 : F.DtpToDate.Value = D1
+                                   Ui.Messages.Clear()
+                                   Click(F.CmdImport)
+                                   Assert.StartsWith("Violation of", Ui.Messages.Single())
+                                   F.Close()
+                               End Sub)
+        Finally
+            Using Con = Program.Connect("KPAYRMAIN")
+                Call New SqlCommand("update ParamControl set ParamText='Attendance\Attendance.mdb' where ParamCode='ATTENDANCEMDB'; drop index StaffAttnd.PunchOnce", Con).ExecuteNonQuery()
+            End Using
+        End Try
+        Assert.Equal(0, Scalar("select count(*) from StaffAttnd where ADate='" & Format(D1, "dd/MMM/yyyy") & "'"))
+    End Sub
     ' SRR34 with the Excel box cleared reads the day's .cap file, as the other device companies do.
     <Fact>
     Public Sub AttendanceEntryOfSrr34WithoutExcelImportsTheCapFile()
