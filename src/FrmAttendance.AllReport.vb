@@ -136,12 +136,16 @@ Partial Public Class FrmAttendance
                 .Rows(.Row).AllowMerging = True
                 .Rows(.Row).TextAlign = C1.Win.C1FlexGrid.TextAlignEnum.CenterCenter
 
+                ' A week-off present row holds no date of its own: the date is in column 1 of the
+                ' date heading row (marked ".." in column 4) above it, and column 4 holds the status.
+                Dim WeekOffDate As String = ""
                 For J = 1 To C1FlexGrid1.Rows.Count - 1
+                    If C1FlexGrid1.Item(J, 4) & "" = ".." And IsDate(C1FlexGrid1.Item(J, 1) & "") Then WeekOffDate = C1FlexGrid1.Item(J, 1) & ""
                     .Rows.Count = .Rows.Count + 1
                     .Row = .Rows.Count - 1
                     .Item(.Row, 2) = C1FlexGrid1.Item(J, 0) : .Item(.Row, 4) = C1FlexGrid1.Item(J, 1)
                     .Item(.Row, 3) = C1FlexGrid1.Item(J, 1) : .Item(.Row, 23) = C1FlexGrid1.Item(J, 2)
-                    If DtpFrDate.Value <> DtpToDate.Value Then .Item(.Row, 0) = C1FlexGrid1.Item(J, 4) Else .Item(.Row, 0) = J
+                    If DtpFrDate.Value <> DtpToDate.Value Then .Item(.Row, 0) = WeekOffDate Else .Item(.Row, 0) = J
                     .Item(.Row, 5) = C1FlexGrid1.Item(J, 3)
                     .Item(.Row, 6) = C1FlexGrid1.Item(J, 4)
                 Next J

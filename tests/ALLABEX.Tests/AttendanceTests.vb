@@ -943,7 +943,7 @@ Public Class AttendanceTests
                    F.Close()
                End Sub)
         Dim Day = Function(N As Integer) Format(D0.AddDays(N), "dd/MMM/yyyy")
-        Assert.Matches("\|" & Day(1) & ",901,ATTN ANAND,09:20 am,01:00 pm,02:00 pm,06:00 pm,-20,.*\|,ABSENT LIST,.*\|" & Day(2) & ",ATTN DEPT,ATTN ANAND,ABSENT,.*\|,PRESENT OF WEEK OFF,.*\|Present,ATTN ANAND,ATTN ANAND,WeekOff,Present,", All)
+        Assert.Matches("\|" & Day(1) & ",901,ATTN ANAND,09:20 am,01:00 pm,02:00 pm,06:00 pm,-20,.*\|,ABSENT LIST,.*\|" & Day(2) & ",ATTN DEPT,ATTN ANAND,ABSENT,.*\|,PRESENT OF WEEK OFF,.*\|" & Day(0) & ",ATTN ANAND,ATTN ANAND,WeekOff,Present,", All)
         Assert.StartsWith("ALL:Date,Department,MCode,EmpNo,StaffName", Sheet(Xls))
         Assert.Equal("ALL", Printed.Single())
     End Sub
