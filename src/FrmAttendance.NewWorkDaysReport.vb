@@ -763,7 +763,7 @@ Partial Public Class FrmAttendance
                 If Trim(UCase(compcode)) = "KPAYR" Then
                     If UCase(Trim(rsAlIas.Item("Department") & "")) = "BOARDING" Then
                     ElseIf Val(.Item(.Row, 4) & "") - Val((Val(.Item(.Row, 5) & "") + Val(.Item(.Row, 6) & ""))) > 2 Then
-                        .Item(.Row, 7) = Val(Val(Val(Val(.Item(.Row, 4) & "") - Val((Val(.Item(.Row, 5) & "") + Val(.Item(.Row, 6) & "")))) Mod 3) * 0.5) * -1
+                        .Item(.Row, 7) = Val(Int(Val(Val(.Item(.Row, 4) & "") - Val((Val(.Item(.Row, 5) & "") + Val(.Item(.Row, 6) & "")))) / 3) * 0.5) * -1
                     End If
                 End If
 

@@ -832,6 +832,20 @@ Public Class AttendanceTests
         Assert.Contains("|901,HEAD OFFICE,ATTN ANAND,STAFF,1,0.5,", Grid)
     End Sub
 
+    ' KPAYR takes half a day off for each three absent days: Thursday to Saturday of PunchedWeek have no punches.
+    <Fact>
+    Public Sub AttendanceWorkDaysOfKpayrTakeHalfADayForThreeAbsentDays()
+        Dim Grid = ""
+        AsCompany("KPAYR", Sub()
+                               Dim D4 = PunchedWeek().AddDays(4), F = Forms.FrmAttendance
+                               F.DtpFrDate.Value = D4 : F.DtpToDate.Value = D4.AddDays(2)
+                               Run(F, F.RadioWork)
+                               Grid = Shown(F.C1FlexGrid1)
+                               F.Close()
+                           End Sub)
+        Assert.Contains("|901,HEAD OFFICE,ATTN ANAND,STAFF,3,,0,-0.5,", Grid)
+    End Sub
+
     ' The time-clock program's database (etimetracklite1): its company, two staff and their punches on Monday of PunchedWeek.
     Private Sub TimeClock()
         Dim D0 = Today.AddDays(-50 - Today.AddDays(-50).DayOfWeek), T = Function(N As Integer, H As String) "'" & Format(D0.AddDays(N), "yyyy-MM-dd") & " " & H & "'"
