@@ -109,9 +109,10 @@ NEXT_ROW:               .TopRow = R
                 MsgBox("Update Success")
             End If
         ElseIf e.KeyCode = Keys.C Then
-            ' Val turns an empty, cancelled or non-numeric entry into 0, and that 0 is written to
-            ' column 14. Column 14 is the value saved as Wages.
-            Dim AA As Double = Val(InputBox("Enter the Change Amount", "J.Sample"))
+            ' A cancelled or empty entry leaves the row as it was; otherwise Val of the entry is
+            ' written to column 14, the value saved as Wages.
+            Dim AA As String = Trim(InputBox("Enter the Change Amount", "J.Sample"))
+            If AA = "" Then Exit Sub
             MsfAttnd.Item(MsfAttnd.Row, 14) = Val(AA)
         ElseIf e.KeyCode = Keys.F1 Then
             ' Only these company codes can toggle the detail columns; the code is trimmed and

@@ -919,6 +919,12 @@ Public Class AttendanceTests
                    Press(F.MsfAttnd, Keys.Escape)
                    Run(F, F.RadioLate)
                    Dim M = F.MsfAttnd
+                   M.Row = Enumerable.Range(1, M.Rows.Count - 1).First(Function(R) M(R, 2) & "" = "902")
+                   For Each Answer In {"Cancel", "OK"}
+                       Dim Button = Answer
+                       Ui.Dialogs.Enqueue(Sub(B) B.Controls.OfType(Of Button).First(Function(X) X.Text = Button).PerformClick())
+                       Press(M, Keys.C)
+                   Next
                    M.Row = Enumerable.Range(1, M.Rows.Count - 1).First(Function(R) M(R, 2) & "" = "901")
                    Ui.Dialogs.Enqueue(Sub(B)
                                           B.Controls.OfType(Of TextBox).First().Text = "150"
