@@ -41,7 +41,7 @@ Partial Public Class FrmSalaryS
             SqlStr = SqlStr & "(select top 1 UANNo from Operator where Oper_Code=D.Oper_Code) [UAN NUMER],"
             SqlStr = SqlStr & "(select top 1 EsiNo from Operator where Oper_Code=D.Oper_Code) [ESI NO],"
             SqlStr = SqlStr & "(select top 1 OperName from Operator where Oper_Code=D.Oper_Code) NAME,"
-            SqlStr = SqlStr & "(Select Top 1 Designation where DesignationCode=(select top 1 DesignationCode from Operator where Oper_Code=D.Oper_Code)) DESIGNATION,"
+            SqlStr = SqlStr & "(Select Top 1 Designation from Designation where DesignationCode=(select top 1 DesignationCode from Operator where Oper_Code=D.Oper_Code)) DESIGNATION,"
             SqlStr = SqlStr & "(select top 1 Nights from Staffperfomance where oper_code=D.Oper_Code and todate=D.ToDate and isnull(de,'')<>'Y') Incentive,"
             SqlStr = SqlStr & "(select top 1 convert(varchar,JDate,103) from Operator where Oper_Code=D.Oper_Code) [DOJ],"
             SqlStr = SqlStr & "(select top 1 Basic from StaffSalary where oper_code=D.Oper_Code and todate=D.ToDate and isnull(de,'')<>'Y') SALARY,"

@@ -589,6 +589,7 @@ Public Class SalaryTests
                               Next
                               Click(F.cmdProTax)
                               Shown.Add(CStr(F.MsfReport1.Rows.Count > 1))
+                              Shown.Add(F.MsfReport1.Item(2, 3) & "")   ' the first staff row's designation, from Designation
                               Ui.Dialogs.Enqueue(Answer(Xls))
                               Press(F.MsfReport1, Keys.F4)
                               Application.OpenForms.Cast(Of Form).First(Function(X) X.Text = "Excel").Close()
@@ -602,7 +603,7 @@ Public Class SalaryTests
                               F.Close()
                               Return Shown
                           End Function)
-        Assert.Equal({"STATA STAFF=15000", "400,-200", "True", "STATA STAFF", "STATA STAFF", "STATA STAFF", "STATA STAFF", "True", "True", "True", "True", "True", "True", "STATA STAFF", "-600=-600.00"}, Seen)   ' the slip: the pay less the fine 200 and jewel 400; the bank takes the pay
+        Assert.Equal({"STATA STAFF=15000", "400,-200", "True", "STATA STAFF", "STATA STAFF", "STATA STAFF", "STATA STAFF", "True", "True", "True", "True", "True", "True", "STAFF", "STATA STAFF", "-600=-600.00"}, Seen)   ' the slip: the pay less the fine 200 and jewel 400; the bank takes the pay
         Assert.Equal({"No Record Found Are You Find First", "Do You Want UpDate", "UpDate Records Count =1", "PERFOMANCE   [YES]     ESI PF  [NO]     SUMMARY [CANCEL]"}, Ui.Messages)
         Assert.StartsWith("%!PS", IO.File.ReadAllText(Ps))
         Assert.True(IO.File.Exists(Xls)) : IO.File.Delete(Xls)
