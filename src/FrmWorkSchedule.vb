@@ -278,6 +278,7 @@ Public Class FrmWorkSchedule
                 Dim DS As New DataSet
                 ' The table name includes Node_Id.
                 ObjTranCommand.Fill(DS, "SKWorkS" & Node_Id)
+                ObjTranCon.Close()
                 .DataSource = Nothing
                 .DataSource = DS.Tables("SKWorkS" & Node_Id)
 

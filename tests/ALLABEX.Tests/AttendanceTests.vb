@@ -374,6 +374,9 @@ Public Class AttendanceTests
                    Press(F.CboVPerson, Keys.Enter)
                    Assert.Equal({"ATTN AUDIT", "ATTN STOCK"}, {F.MsfReport(1, "WorkName"), F.MsfReport(2, "WorkName")})
                    Assert.Equal("9:30AM", F.MsfReport(1, "Times"))
+                   Dim Sessions = CInt(Scalar("select count(*) from master..sysprocesses"))
+                   Press(F.CboVPerson, Keys.Enter) : Press(F.CboVPerson, Keys.Enter)
+                   Assert.Equal(Sessions, CInt(Scalar("select count(*) from master..sysprocesses")))   ' each search gives its connection back
                    F.Close()
                End Sub)
         Using Con = Program.Connect("KPAYR" & Right(CStr(If(Today.Month > 3, Today.Year, Today.Year - 1)), 2) & Right(CStr(If(Today.Month > 3, Today.Year + 1, Today.Year)), 2))
