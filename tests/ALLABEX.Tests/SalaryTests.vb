@@ -623,11 +623,11 @@ Public Class SalaryTests
                               Click(F.Button1)
                               F.Msf.Row = Enumerable.Range(1, F.Msf.Rows.Count - 1).First(Function(I) Val(F.Msf.Item(I, 19)) = 1911)
                               Ui.Dialogs.Enqueue(Answer(F.Msf.Item(F.Msf.Row, 9) & "")) : Press(F.Msf, Keys.L)   ' again, the same leave
-                              Dim Cells = F.Msf.Item(F.Msf.Row, 16) & "," & F.Msf.Item(F.Msf.Row, 40)   ' the fines and the bank adjustment
+                              Dim Cells = F.Msf.Item(F.Msf.Row, 16) & "," & F.Msf.Item(F.Msf.Row, 40) & "," & F.Msf.Item(F.Msf.Row, 55) & "," & F.Msf.Item(F.Msf.Row, 58)   ' the fines, the bank adjustment, the jewel column and the total deductions
                               F.Close()
                               Return Cells
                           End Function)
-        Assert.Equal("-200,-300", Seen)
+        Assert.Equal("-200,-300,700,900", Seen)   ' the jewel column holds the two adjustments 400 and 300 once; deductions 700 + leave 200
     End Sub
 
     ' A salary sheet as FrmSalaryFile reads it: a heading row, then per staff member the attendance code, name, pay
