@@ -135,6 +135,37 @@ Public Class SalaryTests
         Assert.Equal("N", Sql("Tran", "SELECT Lok FROM BControl"))
         Assert.Equal(3, CInt(Sql("Tran", "SELECT COUNT(*) FROM Collection WHERE De='Y' AND RefNo=" & CInt(Sql("Main", "SELECT RefNo FROM SalaryTran WHERE Oper_Code=1101")))))
     End Sub
+    ' The Delete key marks a payment's SalaryTran, OutStanding, CollTran and Collection rows together: when the Collection
+    ' row cannot be marked (here a unique index that its De='Y' would break), the other rows stay live too.
+    <Fact>
+    Public Sub SalaryPaymentDeleteLeavesEveryRowWhenTheCollectionCannotBeMarked()
+        Staff(1111, "PAYD STAFF", 9000)
+        Dim Day = "'" & Today.ToString("yyyy-MM-dd") & "'"
+        Sql("Main", "INSERT INTO SalaryTran (Oper_Code, CusCode, RefNo, RecIssNo, Branch, YearControl, RDate, FromDate, ToDate, CashCounterCode, Node_Id, NetAmt, De) VALUES (1111,1111,91111,1,1,'Y'," & Day & "," & Day & "," & Day & ",1,'N1',100,'N')")
+        For Each T In {"OutStanding", "CollTran", "Collection"}
+            Sql("Tran", "INSERT INTO " & T & " (CusCode, RefNo, RecIssNo, Branch, YearControl, RDate, CashCounterCode, Node_Id, De) VALUES (1111,91111,1,1,'Y'," & Day & ",1,'N1','N')")
+        Next
+        Sql("Tran", "UPDATE Collection SET BckUp='DELCLASH' WHERE RefNo=91111; INSERT INTO Collection (CusCode, RefNo, BckUp, De) VALUES (1111,91112,'DELCLASH','Y'); CREATE UNIQUE INDEX DeleteClash ON Collection (BckUp, De)")
+        Ui.Messages.Clear()
+        AsCompany("SALRY", Function()
+                               Click(Forms.MainForm.MnuSalaryReport)
+                               Dim F = Forms.frmSalary
+                               Try
+                                   F.DtpView.Value = Today.AddDays(-1) : F.DtpViewTo.Value = Today.AddDays(1)
+                                   Click(F.CmdView)
+                                   F.DataView.CurrentCell = F.DataView.Rows.Cast(Of DataGridViewRow).First(Function(R) CInt(R.Cells("Oper_Code").Value) = 1111).Cells(0)
+                                   Ui.Answers.Enqueue("Yes") : Ui.Answers.Enqueue("No")   ' confirm; no retry of the refused update
+                                   Press(F.DataView, Keys.Delete)
+                               Finally
+                                   Sql("Tran", "DROP INDEX Collection.DeleteClash")
+                               End Try
+                               F.Close()
+                               Return 0
+                           End Function)
+        Assert.Equal("Fail", Ui.Messages.Last())
+        Assert.Equal("N", Sql("Main", "SELECT De FROM SalaryTran WHERE Oper_Code=1111"))
+        Assert.Equal("N/N", Sql("Tran", "SELECT (SELECT De FROM OutStanding WHERE RefNo=91111) + '/' + (SELECT De FROM CollTran WHERE RefNo=91111)"))
+    End Sub
 
     <Fact>
     Public Sub SalaryMasterSavesANewRowRetiringTheOldAndSoftDeletesFromTheView()
