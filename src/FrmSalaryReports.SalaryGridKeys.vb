@@ -99,28 +99,44 @@ Partial Public Class FrmSalaryReports
                     Exit Sub
                 End If
                 Dim ICnt As Integer = 0
+                ' Every statement of the posting runs in one transaction on a connection of its own,
+                ' opened by the first statement. A statement that fails shows its error and returns
+                ' False; the Exit Sub after its message leaves before the commit, and Finally rolls
+                ' back everything this posting marked or wrote, earlier rows included.
+                Dim TrnCon As New SqlConnection(conset.MainStr), Trn As SqlTransaction = Nothing
+                Dim TrnRun As Func(Of String, Boolean) = Function(StrSql As String) As Boolean
+                    Try
+                        If Trn Is Nothing Then TrnCon.Open() : Trn = TrnCon.BeginTransaction
+                        Call New SqlCommand(StrSql, TrnCon, Trn).ExecuteNonQuery()
+                        Return True
+                    Catch ex As Exception
+                        MsgBox(ex.Message)
+                        Return False
+                    End Try
+                End Function
+                Try
                 With Msf
                     For I = 1 To .Rows.Count - 1
                         If UCase(Trim(.Item(I, 21) & "")) = "Y" And Val(.Item(i, 16) & "") <> 0 Then
                             ' delete old record entry in payroll table
-                            If conset.SKCREATE("Update StaffPerfomance set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where frdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' and Oper_Code=" & Val(.Item(i, 16) & ""), conset.MainCon) = False Then
+                            If TrnRun("Update StaffPerfomance set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where frdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' and Oper_Code=" & Val(.Item(i, 16) & "")) = False Then
                                 MsgBox("Create Error Kindly ReTry") : Exit Sub
-                            ElseIf conset.SKCREATE("Update StaffPerfomance set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y'  and Oper_Code=" & Val(.Item(i, 16) & ""), conset.MainCon) = False Then
-                                MsgBox("Create Error Kindly ReTry") : Exit Sub
-                            End If
-                            If conset.SKCREATE("Update StaffESIPF set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where frdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' and Oper_Code=" & Val(.Item(i, 16) & ""), conset.MainCon) = False Then
-                                MsgBox("Create Error Kindly ReTry") : Exit Sub
-                            ElseIf conset.SKCREATE("Update StaffESIPF set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y'  and Oper_Code=" & Val(.Item(i, 16) & ""), conset.MainCon) = False Then
+                            ElseIf TrnRun("Update StaffPerfomance set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y'  and Oper_Code=" & Val(.Item(i, 16) & "")) = False Then
                                 MsgBox("Create Error Kindly ReTry") : Exit Sub
                             End If
-                            If conset.SKCREATE("Update StaffSalary set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where frdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' and Oper_Code=" & Val(.Item(i, 16) & ""), conset.MainCon) = False Then
+                            If TrnRun("Update StaffESIPF set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where frdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' and Oper_Code=" & Val(.Item(i, 16) & "")) = False Then
                                 MsgBox("Create Error Kindly ReTry") : Exit Sub
-                            ElseIf conset.SKCREATE("Update StaffSalary set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y'  and Oper_Code=" & Val(.Item(i, 16) & ""), conset.MainCon) = False Then
+                            ElseIf TrnRun("Update StaffESIPF set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y'  and Oper_Code=" & Val(.Item(i, 16) & "")) = False Then
+                                MsgBox("Create Error Kindly ReTry") : Exit Sub
+                            End If
+                            If TrnRun("Update StaffSalary set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where frdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' and Oper_Code=" & Val(.Item(i, 16) & "")) = False Then
+                                MsgBox("Create Error Kindly ReTry") : Exit Sub
+                            ElseIf TrnRun("Update StaffSalary set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y'  and Oper_Code=" & Val(.Item(i, 16) & "")) = False Then
                                 MsgBox("Create Error Kindly ReTry") : Exit Sub
                             End If
                             ' ICnt counts a row once its deletes are issued, before any insert. If
-                            ' an insert fails, Exit Sub skips the summary message, and rows posted
-                            ' earlier in this loop stay posted.
+                            ' an insert fails, Exit Sub skips the summary message, and the rows
+                            ' posted earlier in this loop are rolled back with it.
                             ICnt += 1
                             StrColumn = "Oper_Code,"
                             ' Columns and values are built in matching order. A new field must be
@@ -195,7 +211,7 @@ Partial Public Class FrmSalaryReports
                             ' The time is built without zero padding, so 9:05:03 is stored as
                             ' "9:5:3".
                             StrInsert += "'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "'"
-                            If conset.SKCREATE("Insert into StaffPerfomance (" & StrColumn & ") values (" & StrInsert & ") ", conset.MainCon) = False Then
+                            If TrnRun("Insert into StaffPerfomance (" & StrColumn & ") values (" & StrInsert & ") ") = False Then
                                 MsgBox("Insert Failed Kindly ReTry") : Exit Sub ' payroll insert
                             End If
                             ' Every StaffESIPF row posted here has zero for BasicDA, HRA,
@@ -258,7 +274,7 @@ Partial Public Class FrmSalaryReports
                             StrInsert += "'" & Now.ToString("dd/MMM/yyyy") & "',"
                             StrColumn += "UpTime"
                             StrInsert += "'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "'"
-                            If conset.SKCREATE("Insert into StaffESIPF (" & StrColumn & ") values (" & StrInsert & ") ", conset.MainCon) = False Then
+                            If TrnRun("Insert into StaffESIPF (" & StrColumn & ") values (" & StrInsert & ") ") = False Then
                                 MsgBox("Insert Failed Kindly ReTry") : Exit Sub
                             End If
                             StrColumn = "Oper_Code,"
@@ -325,12 +341,17 @@ Partial Public Class FrmSalaryReports
                             StrInsert += "'" & Now.ToString("dd/MMM/yyyy") & "',"
                             StrColumn += "UpTime"
                             StrInsert += "'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "'"
-                            If conset.SKCREATE("Insert into StaffSalary (" & StrColumn & ") values (" & StrInsert & ") ", conset.MainCon) = False Then
+                            If TrnRun("Insert into StaffSalary (" & StrColumn & ") values (" & StrInsert & ") ") = False Then
                                 MsgBox("Insert Failed Kindly ReTry") : Exit Sub
                             End If
                         End If
                     Next
                 End With
+                If Trn IsNot Nothing Then Trn.Commit() : Trn = Nothing
+                Finally
+                If Trn IsNot Nothing Then Trn.Rollback()
+                TrnCon.Close()
+                End Try
                 If ICnt > 0 Then
                     MsgBox("UpDate Records Count =" & ICnt)
                 Else

@@ -316,6 +316,41 @@ Public Class SalaryTests
         Assert.Equal(0, CInt(Sql("Main", "SELECT COUNT(*) FROM StaffSalary WHERE Oper_Code=1302")))
     End Sub
 
+    ' F3 posts the marked rows in one transaction: when the second row's StaffSalary insert fails (a unique index that
+    ' its earlier posting already fills), the first row's posting and the second's marked and written records are
+    ' rolled back, so each keeps its old records live and nothing new is written.
+    <Fact>
+    Public Sub SalaryReportsPostingThatFailsKeepsTheOldRecords()
+        Staff(1311, "REPC STAFF", 12000) : Posted(1311, 12000)
+        Staff(1312, "REPD STAFF", 8000) : Posted(1312, 8000)
+        Sql("Main", "UPDATE StaffSalary SET AttnCode='1312' WHERE Oper_Code=1312; CREATE UNIQUE INDEX PostOnce ON StaffSalary (Oper_Code, AttnCode)")
+        Try
+            Ui.Run(Sub()
+                       Click(Forms.MainForm.MnuSalaryReport)
+                       Dim F = Forms.FrmSalaryReports
+                       Ui.Messages.Clear()
+                       TypeInto(F.cboStaff, "")
+                       F.DtpFrDate.Value = Month1 : F.DtpToDate.Value = Month1.AddMonths(1).AddDays(-1)
+                       Click(F.Button1)
+                       For Each Code In {1311, 1312}
+                           F.Msf.Row = Enumerable.Range(1, F.Msf.Rows.Count - 1).First(Function(I) Val(F.Msf.Item(I, 16)) = Code)
+                           Press(F.Msf, Keys.Space)
+                       Next
+                       Ui.Answers.Enqueue("OK") : Ui.Answers.Enqueue("Yes") : Ui.Dialogs.Enqueue(Answer("*1"))
+                       Press(F.Msf, Keys.F3)
+                       F.Close()
+                   End Sub)
+        Finally
+            Sql("Main", "DROP INDEX StaffSalary.PostOnce")
+        End Try
+        Assert.Equal({"2 Records Selected", "Do You Want UpDate"}, Ui.Messages.Take(2))
+        Assert.Equal("Insert Failed Kindly ReTry", Ui.Messages.Last())
+        For Each Table In {"StaffSalary", "StaffPerfomance", "StaffESIPF"}
+            Assert.Equal(2, CInt(Sql("Main", "SELECT COUNT(*) FROM " & Table & " WHERE Oper_Code IN (1311, 1312) AND De IS NULL")))
+            Assert.Equal(2, CInt(Sql("Main", "SELECT COUNT(*) FROM " & Table & " WHERE Oper_Code IN (1311, 1312)")))
+        Next
+    End Sub
+
     <Fact>
     Public Sub SalarySlipsTakeAMobileNumberSendThePaySmsAndPrint()
         Staff(1401, "SLIPA STAFF", 12000) : Posted(1401, 12000)
