@@ -178,13 +178,15 @@ Partial Public Class FrmSalaryReports
                 ' "Oper_Code" header text give 0 from Val and are skipped.
                 For Row = 2 To .Rows.Count - 1
                     If Val(.Item(Row, .Cols.Count - 1) & "") <> 0 Then
-                        Selstr = "select Wages,day(RDate) Days from StaffLatePay D where RDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(de,'')<>'Y' and isnull(Oper_Code,0)=" & Val(.Item(Row, .Cols.Count - 1) & "") & " and isnull(Wages,0)<>0 order by Days "
+                        Selstr = "select Wages,RDate from StaffLatePay D where RDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(de,'')<>'Y' and isnull(Oper_Code,0)=" & Val(.Item(Row, .Cols.Count - 1) & "") & " and isnull(Wages,0)<>0 order by RDate "
                         Dr = SKDATA(Selstr, MainCon)
                         While Dr.Read
-                            ' Day columns run from 1 to Cols.Count - 3. Each one is matched
-                            ' against the day of month shown in header row 1.
+                            ' Day columns run from 1 to Cols.Count - 3, column 1 being the from-date
+                            ' and each next one the day after. Each is matched against the full
+                            ' date, so a day number that repeats in a range longer than a month
+                            ' takes only the wage of its own date.
                             For Column = 1 To .Cols.Count - 3
-                                If Val(.Item(1, Column) & "") = Val(Dr!Days & "") Then
+                                If DateAdd(DateInterval.Day, Column - 1, DtpFrDate.Value.Date) = CDate(Dr!RDate).Date Then
                                     .Item(Row, Column) = IIf(Val(Dr!Wages & "") = 0, "", Val(Dr!Wages & ""))
                                 End If
                             Next

@@ -195,15 +195,15 @@ Partial Public Class FrmSalaryReportsQ
 
                     If Val(.Item(II, .Cols.Count - 1) & "") <> 0 Then
 
-                        SSQL = "select Wages,day(RDate) Days from StaffLatePay D where RDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(de,'')<>'Y' and isnull(Oper_Code,0)=" & Val(.Item(II, .Cols.Count - 1) & "") & " and isnull(Wages,0)<>0 order by Days "
+                        SSQL = "select Wages,RDate from StaffLatePay D where RDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(de,'')<>'Y' and isnull(Oper_Code,0)=" & Val(.Item(II, .Cols.Count - 1) & "") & " and isnull(Wages,0)<>0 order by RDate "
                         RsEmp = SKDATA(SSQL, MainCon)
                         Do While RsEmp.Read
                             ' The last two columns are TOTAL and Oper_Code, so this loop stops
                             ' before them.
                             For J = 1 To .Cols.Count - 3
-                                ' Wages land by matching the day-of-month number stored in row 1.
-                                ' The month is not part of the match.
-                                If Val(.Item(1, J) & "") = Val(RsEmp.Item("Days") & "") Then .Item(II, J) = IIf(Val(RsEmp.Item("Wages") & "") = 0, "", Val(RsEmp.Item("Wages") & ""))
+                                ' Column 1 is the from-date and each next column the day after, so
+                                ' wages land by matching the full date, month included.
+                                If DateAdd(DateInterval.Day, J - 1, DtpFrDate.Value.Date) = CDate(RsEmp.Item("RDate")).Date Then .Item(II, J) = IIf(Val(RsEmp.Item("Wages") & "") = 0, "", Val(RsEmp.Item("Wages") & ""))
                             Next
                             .Item(II, .Cols.Count - 2) = Val(.Item(II, .Cols.Count - 2) & "") + Val(RsEmp.Item("Wages") & "")
                         Loop

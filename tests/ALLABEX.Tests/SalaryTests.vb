@@ -441,6 +441,11 @@ Public Class SalaryTests
                                Dim Abs As C1.Win.C1FlexGrid.C1FlexGrid = C("MsfBetaAbstruct")
                                Dim Abstract = Enumerable.Range(0, Abs.Rows.Count).SelectMany(Function(R) Enumerable.Range(0, Abs.Cols.Count).Select(Function(K) Abs.Item(R, K) & "")).ToList()
                                Seen.Add(CStr(Abstract.Contains(P & "VIEWA STAFF") AndAlso Abstract.Contains("75")))   ' the day-wise abstract
+                               C("DtpToDate").Value = Month1.AddMonths(1).AddDays(9)     ' into the next month: days 1 to 10 show twice
+                               Ui.Answers.Enqueue("Yes")
+                               Click(C("cmdBataList"))
+                               Dim Own = Enumerable.Range(0, Abs.Rows.Count).First(Function(R) Abs.Item(R, 0) & "" = P & "VIEWA STAFF")
+                               Seen.Add(String.Join(",", Enumerable.Range(1, Abs.Cols.Count - 3).Where(Function(K) Abs.Item(Own, K) & "" = "75")))   ' the 5th of the first month only
                                Ui.Dialogs.Enqueue(AddressOf Ok)
                                Click(C("cmdPrintSettings"))
                                Seen.Add(CStr(C("comboPaperSize").Items.Count > 1))
@@ -453,7 +458,7 @@ Public Class SalaryTests
         Expected.Add(P & "VIEWA STAFF=11000," & P & "VIEWB STAFF=7000")
         Expected.Add(If(Company = "KPAYR", "000000000000001", "743600000000001"))
         If Company = "KPAYR" Then Expected.Add(Both)
-        Expected.AddRange({"True", "True"})
+        Expected.AddRange({"True", "5", "True"})
         Assert.Equal(Expected, Shown)
         Assert.Equal(75D, CDec(Sql("Main", "SELECT Wages FROM StaffLatePay WHERE Oper_Code=" & Code)))
     End Sub
