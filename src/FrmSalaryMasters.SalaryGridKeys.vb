@@ -60,7 +60,23 @@ Partial Public Class FrmSalaryMasters
                 ' The entry is trimmed and upper-cased before comparison.
                 If UCase(Trim(MsgReturn)) <> "*1" Then MsgBox("Invalid  Password") : Exit Sub
                 RecCount = 0
+                ' Every statement of the posting runs in one transaction on a connection of its own,
+                ' opened by the first statement. A statement that fails shows its error and returns
+                ' False; the Exit Sub after its message leaves before the commit, and Finally rolls
+                ' back everything this posting marked or wrote, earlier rows included.
+                Dim TrnCon As New SqlConnection(MainStr), Trn As SqlTransaction = Nothing
+                Dim TrnRun As Func(Of String, Boolean) = Function(StrSql As String) As Boolean
+                    Try
+                        If Trn Is Nothing Then TrnCon.Open() : Trn = TrnCon.BeginTransaction
+                        Call New SqlCommand(StrSql, TrnCon, Trn).ExecuteNonQuery()
+                        Return True
+                    Catch ex As Exception
+                        MsgBox(ex.Message)
+                        Return False
+                    End Try
+                End Function
                 With Msf
+                    Try
                     ' Row 0 is the header. Only rows whose col 20 reads 'Y', ignoring case and
                     ' spaces, are posted.
                     For I As Integer = 1 To Msf.Rows.Count - 1
@@ -71,20 +87,20 @@ Partial Public Class FrmSalaryMasters
                             ' ToDate pass below runs only if this one returns True. Between them,
                             ' posting the same period again retires the older rows, so only one
                             ' live set remains.
-                            If SKCREATE("Update StaffPerfomance set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where frdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' and Oper_Code=" & Val(.Item(I, 19) & ""), MainCon) = True Then
+                            If TrnRun("Update StaffPerfomance set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where frdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' and Oper_Code=" & Val(.Item(I, 19) & "")) = True Then
                                 ' Second pass: catches rows whose ToDate falls inside the period,
                                 ' which covers records that overlap the period at either end.
-                                If SKCREATE("Update StaffPerfomance set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y'  and Oper_Code=" & Val(.Item(I, 19) & ""), MainCon) = False Then MsgBox("Create Error Kindly ReTry") : Exit Sub
+                                If TrnRun("Update StaffPerfomance set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y'  and Oper_Code=" & Val(.Item(I, 19) & "")) = False Then MsgBox("Create Error Kindly ReTry") : Exit Sub
                             Else
                                 MsgBox("Create Error Kindly ReTry") : Exit Sub
                             End If
-                            If SKCREATE("Update StaffESIPF set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where frdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' and Oper_Code=" & Val(.Item(I, 19) & ""), MainCon) = True Then
-                                If SKCREATE("Update StaffESIPF set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y'  and Oper_Code=" & Val(.Item(I, 19) & ""), MainCon) = False Then MsgBox("Create Error Kindly ReTry") : Exit Sub
+                            If TrnRun("Update StaffESIPF set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where frdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' and Oper_Code=" & Val(.Item(I, 19) & "")) = True Then
+                                If TrnRun("Update StaffESIPF set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y'  and Oper_Code=" & Val(.Item(I, 19) & "")) = False Then MsgBox("Create Error Kindly ReTry") : Exit Sub
                             Else
                                 MsgBox("Create Error Kindly ReTry") : Exit Sub
                             End If
-                            If SKCREATE("Update StaffSalary set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where frdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' and Oper_Code=" & Val(.Item(I, 19) & ""), MainCon) = True Then
-                                If SKCREATE("Update StaffSalary set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y'  and Oper_Code=" & Val(.Item(I, 19) & ""), MainCon) = False Then MsgBox("Create Error Kindly ReTry") : Exit Sub
+                            If TrnRun("Update StaffSalary set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where frdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' and Oper_Code=" & Val(.Item(I, 19) & "")) = True Then
+                                If TrnRun("Update StaffSalary set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y'  and Oper_Code=" & Val(.Item(I, 19) & "")) = False Then MsgBox("Create Error Kindly ReTry") : Exit Sub
                             Else
                                 MsgBox("Create Error Kindly ReTry") : Exit Sub
                             End If
@@ -145,10 +161,9 @@ Partial Public Class FrmSalaryMasters
                             StrColumn = StrColumn & "UpTime"
                             ' The time parts are not zero-padded.
                             StrInsert = StrInsert & "'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "'"
-                            ' A failed insert leaves the whole loop at once. Rows posted before it
-                            ' stay posted and no count is shown. Pressing F3 again retires them
-                            ' through the De updates before inserting fresh rows.
-                            If SKCREATE("Insert into StaffPerfomance (" & StrColumn & ") values (" & StrInsert & ") ", MainCon) = False Then MsgBox("Insert Failed Kindly ReTry") : Exit Sub
+                            ' A failed insert leaves the whole loop at once and no count is shown.
+                            ' The rows posted before it are rolled back with it.
+                            If TrnRun("Insert into StaffPerfomance (" & StrColumn & ") values (" & StrInsert & ") ") = False Then MsgBox("Insert Failed Kindly ReTry") : Exit Sub
                             '-------------ESI INSERT---------------
                             StrColumn = "Oper_Code" & ","
                             StrInsert = "" & Val(.Item(I, 19) & "") & ","
@@ -202,7 +217,7 @@ Partial Public Class FrmSalaryMasters
                             StrInsert = StrInsert & "'" & Now.ToString("dd/MMM/yyyy") & "',"
                             StrColumn = StrColumn & "UpTime"
                             StrInsert = StrInsert & "'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "'"
-                            If SKCREATE("Insert into StaffESIPF (" & StrColumn & ") values (" & StrInsert & ") ", MainCon) = False Then MsgBox("Insert Failed Kindly ReTry") : Exit Sub
+                            If TrnRun("Insert into StaffESIPF (" & StrColumn & ") values (" & StrInsert & ") ") = False Then MsgBox("Insert Failed Kindly ReTry") : Exit Sub
                             '-------------End Of ESI INSERT--------
                             '-------------SalaryNew Insert--------
                             StrColumn = "Oper_Code" & ","
@@ -267,9 +282,14 @@ Partial Public Class FrmSalaryMasters
                             StrInsert = StrInsert & "'" & Now.ToString("dd/MMM/yyyy") & "',"
                             StrColumn = StrColumn & "UpTime"
                             StrInsert = StrInsert & "'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "'"
-                            If SKCREATE("Insert into StaffSalary (" & StrColumn & ") values (" & StrInsert & ") ", MainCon) = False Then MsgBox("Insert Failed Kindly ReTry") : Exit Sub
+                            If TrnRun("Insert into StaffSalary (" & StrColumn & ") values (" & StrInsert & ") ") = False Then MsgBox("Insert Failed Kindly ReTry") : Exit Sub
                         End If
                     Next I
+                    If Trn IsNot Nothing Then Trn.Commit() : Trn = Nothing
+                    Finally
+                    If Trn IsNot Nothing Then Trn.Rollback()
+                    TrnCon.Close()
+                    End Try
                     If RecCount > 0 Then
                         MsgBox("UpDate Records Count =" & RecCount)
                     Else

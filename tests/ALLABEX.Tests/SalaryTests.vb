@@ -585,6 +585,40 @@ Public Class SalaryTests
         IO.File.Delete(Ps)
     End Sub
 
+    ' As SalaryReportsPostingThatFailsKeepsTheOldRecords: the second row's StaffSalary insert fails on a unique index,
+    ' and the whole posting is rolled back.
+    <Fact>
+    Public Sub SalaryMastersPostingThatFailsKeepsTheOldRecords()
+        Staff(1821, "MSTC STAFF", 12000) : Posted(1821, 12000)
+        Staff(1822, "MSTD STAFF", 8000) : Posted(1822, 8000)
+        Sql("Main", "UPDATE StaffSalary SET CusCode=1822 WHERE Oper_Code=1822; CREATE UNIQUE INDEX PostOnce ON StaffSalary (Oper_Code, CusCode)")
+        Try
+            AsCompany("ANNAI", Function()
+                                   Click(Forms.MainForm.MnuSalaryReport)
+                                   Dim F = Forms.FrmSalaryMasters
+                                   Ui.Messages.Clear()
+                                   TypeInto(F.cboStaff, "")
+                                   F.DtpFrDate.Value = Month1 : F.DtpToDate.Value = Month1.AddMonths(1).AddDays(-1)
+                                   Click(F.Button1)
+                                   For Each Code In {1821, 1822}
+                                       F.Msf.Row = Enumerable.Range(1, F.Msf.Rows.Count - 1).First(Function(I) Val(F.Msf.Item(I, 19)) = Code)
+                                       Press(F.Msf, Keys.Space)
+                                   Next
+                                   Ui.Answers.Enqueue("Yes") : Ui.Dialogs.Enqueue(Answer("*1"))
+                                   Press(F.Msf, Keys.F3)
+                                   F.Close()
+                                   Return 0
+                               End Function)
+        Finally
+            Sql("Main", "DROP INDEX StaffSalary.PostOnce")
+        End Try
+        Assert.Equal("Insert Failed Kindly ReTry", Ui.Messages.Last())
+        For Each Table In {"StaffSalary", "StaffPerfomance", "StaffESIPF"}
+            Assert.Equal(2, CInt(Sql("Main", "SELECT COUNT(*) FROM " & Table & " WHERE Oper_Code IN (1821, 1822) AND De IS NULL")))
+            Assert.Equal(2, CInt(Sql("Main", "SELECT COUNT(*) FROM " & Table & " WHERE Oper_Code IN (1821, 1822)")))
+        Next
+    End Sub
+
     <Fact>
     Public Sub SalaryMastersPrintsTwoMarkedSlipsOnOnePage()
         Staff(1811, "PAGEA STAFF", 9000) : Posted(1811, 9000)
