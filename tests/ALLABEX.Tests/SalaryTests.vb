@@ -512,6 +512,41 @@ Public Class SalaryTests
         Printed(Since, "(?s)(?=.*STAFF NAME +: " & System.Text.RegularExpressions.Regex.Escape(Names(0)) & ")(?=.*STAFF NAME +: " & System.Text.RegularExpressions.Regex.Escape(Names(1)) & ")")
     End Sub
 
+    ' As SalaryReportsPostingThatFailsKeepsTheOldRecords: the second row's StaffSalary insert fails on a unique index,
+    ' and the whole posting is rolled back.
+    <Fact>
+    Public Sub SalaryReportsQPostingThatFailsKeepsTheOldRecords()
+        Staff(1621, "Q74D STAFF", 12000) : Posted(1621, 12000)
+        Staff(1622, "Q74E STAFF", 8000) : Posted(1622, 8000)
+        Sql("Main", "UPDATE StaffSalary SET AttnCode='1622' WHERE Oper_Code=1622; CREATE UNIQUE INDEX PostOnce ON StaffSalary (Oper_Code, AttnCode)")
+        Try
+            AsCompany("SRR74", Function()
+                                   Click(Forms.MainForm.MnuSalaryReport)
+                                   Dim F = Forms.FrmSalaryReportsQ
+                                   Ui.Messages.Clear()
+                                   TypeInto(F.cboStaff, "")
+                                   F.DtpFrDate.Value = Month1 : F.DtpToDate.Value = Month1.AddMonths(1).AddDays(-1)
+                                   Click(F.Button1)
+                                   For Each Code In {1621, 1622}
+                                       F.Msf.Row = Enumerable.Range(1, F.Msf.Rows.Count - 1).First(Function(I) Val(F.Msf.Item(I, 15)) = Code)
+                                       Press(F.Msf, Keys.Space)
+                                   Next
+                                   Ui.Answers.Enqueue("OK") : Ui.Answers.Enqueue("Yes") : Ui.Dialogs.Enqueue(Answer("*1"))
+                                   Press(F.Msf, Keys.F3)
+                                   F.Close()
+                                   Return 0
+                               End Function)
+        Finally
+            Sql("Main", "DROP INDEX StaffSalary.PostOnce")
+        End Try
+        Assert.Equal({"2 Records Selected", "Do You Want UpDate"}, Ui.Messages.Take(2))
+        Assert.Equal("Insert Failed Kindly ReTry", Ui.Messages.Last())
+        For Each Table In {"StaffSalary", "StaffPerfomance", "StaffESIPF"}
+            Assert.Equal(2, CInt(Sql("Main", "SELECT COUNT(*) FROM " & Table & " WHERE Oper_Code IN (1621, 1622) AND De IS NULL")))
+            Assert.Equal(2, CInt(Sql("Main", "SELECT COUNT(*) FROM " & Table & " WHERE Oper_Code IN (1621, 1622)")))
+        Next
+    End Sub
+
     <Fact>
     Public Sub SalaryReportsQKeepsTheCellNumberWhenItsBoxIsCancelled()
         Staff(1611, "Q74C STAFF", 9000) : Posted(1611, 9000)
