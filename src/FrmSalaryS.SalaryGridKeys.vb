@@ -73,6 +73,22 @@ Partial Public Class FrmSalaryS
         Dim I, cnt As Integer
 
         cnt = 0
+        ' Every statement of the posting runs in one transaction on a connection of its own,
+        ' opened by the first statement. A statement that fails shows its error and returns
+        ' False; the Exit Sub after its message leaves before the commit, and Finally rolls
+        ' back everything this posting marked or wrote, earlier rows included.
+        Dim TrnCon As New SqlConnection(conset.MainStr), Trn As SqlTransaction = Nothing
+        Dim TrnRun As Func(Of String, Boolean) = Function(StrSql As String) As Boolean
+          Try
+            If Trn Is Nothing Then TrnCon.Open() : Trn = TrnCon.BeginTransaction
+            Call New SqlCommand(StrSql, TrnCon, Trn).ExecuteNonQuery()
+            Return True
+          Catch ex As Exception
+            MsgBox(ex.Message)
+            Return False
+          End Try
+        End Function
+        Try
         With Msf
           ' Row 0 is the fixed header row. Only rows flagged 'Y' in column 20 are posted, keyed by
           ' Oper_Code in column 19.
@@ -83,24 +99,24 @@ Partial Public Class FrmSalaryS
               ' Oper_Code whose FrDate falls in the period are marked De='Y'; the ToDate update
               ' then catches rows that only end inside it. If one of these updates fails, a
               ' message is shown and the posting stops.
-              If conset.SKCREATE("Update StaffPerfomance set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where frdate between '" & Format(Me.DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(Me.DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' and Oper_Code=" & Val(.Item(I, 19) & ""), conset.MainCon) = True Then
-                If conset.SKCREATE("Update StaffPerfomance set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(Me.DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(Me.DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y'  and Oper_Code=" & Val(.Item(I, 19) & ""), conset.MainCon) = False Then
+              If TrnRun("Update StaffPerfomance set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where frdate between '" & Format(Me.DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(Me.DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' and Oper_Code=" & Val(.Item(I, 19) & "")) = True Then
+                If TrnRun("Update StaffPerfomance set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(Me.DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(Me.DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y'  and Oper_Code=" & Val(.Item(I, 19) & "")) = False Then
                   MsgBox("Create Error Kindly ReTry") : Exit Sub
                 End If
               Else
                 MsgBox("Create Error Kindly ReTry") : Exit Sub
               End If
 
-              If conset.SKCREATE("Update StaffESIPF set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where frdate between '" & Format(Me.DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(Me.DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' and Oper_Code=" & Val(.Item(I, 19) & ""), conset.MainCon) = True Then
-                If conset.SKCREATE("Update StaffESIPF set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(Me.DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(Me.DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y'  and Oper_Code=" & Val(.Item(I, 19) & ""), conset.MainCon) = False Then
+              If TrnRun("Update StaffESIPF set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where frdate between '" & Format(Me.DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(Me.DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' and Oper_Code=" & Val(.Item(I, 19) & "")) = True Then
+                If TrnRun("Update StaffESIPF set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(Me.DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(Me.DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y'  and Oper_Code=" & Val(.Item(I, 19) & "")) = False Then
                   MsgBox("Create Error Kindly ReTry") : Exit Sub
                 End If
               Else
                 MsgBox("Create Error Kindly ReTry") : Exit Sub
               End If
 
-              If conset.SKCREATE("Update StaffSalary set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where frdate between '" & Format(Me.DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(Me.DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' and Oper_Code=" & Val(.Item(I, 19) & ""), conset.MainCon) = True Then
-                If conset.SKCREATE("Update StaffSalary set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(Me.DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(Me.DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y'  and Oper_Code=" & Val(.Item(I, 19) & ""), conset.MainCon) = False Then
+              If TrnRun("Update StaffSalary set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where frdate between '" & Format(Me.DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(Me.DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' and Oper_Code=" & Val(.Item(I, 19) & "")) = True Then
+                If TrnRun("Update StaffSalary set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(Me.DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(Me.DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y'  and Oper_Code=" & Val(.Item(I, 19) & "")) = False Then
                   MsgBox("Create Error Kindly ReTry") : Exit Sub
                 End If
               Else
@@ -175,10 +191,9 @@ Partial Public Class FrmSalaryS
               ' written as 9:5:3.
               StrInsert = StrInsert & "'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "'"
 
-              ' A failed insert exits at once. Rows posted earlier stay posted, and this row's
-              ' older records are already marked deleted in all three tables, so a retry re-marks
-              ' and re-inserts.
-              If conset.SKCREATE("Insert into StaffPerfomance (" & StrColumn & ") values (" & StrInsert & ") ", conset.MainCon) = False Then
+              ' A failed insert exits at once, and this row's marks and inserts are rolled back
+              ' with the rows posted earlier.
+              If TrnRun("Insert into StaffPerfomance (" & StrColumn & ") values (" & StrInsert & ") ") = False Then
                 MsgBox("Insert Failed Kindly ReTry")
                 Exit Sub
               End If
@@ -266,7 +281,7 @@ Partial Public Class FrmSalaryS
               StrColumn = StrColumn & "UpTime"
               StrInsert = StrInsert & "'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "'"
 
-              If conset.SKCREATE("Insert into StaffESIPF (" & StrColumn & ") values (" & StrInsert & ") ", conset.MainCon) = False Then
+              If TrnRun("Insert into StaffESIPF (" & StrColumn & ") values (" & StrInsert & ") ") = False Then
                 MsgBox("Insert Failed Kindly ReTry")
                 Exit Sub
               End If
@@ -335,13 +350,18 @@ Partial Public Class FrmSalaryS
               StrColumn = StrColumn & "UpTime"
               StrInsert = StrInsert & "'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "'"
 
-              If conset.SKCREATE("Insert into StaffSalary (" & StrColumn & ") values (" & StrInsert & ") ", conset.MainCon) = False Then
+              If TrnRun("Insert into StaffSalary (" & StrColumn & ") values (" & StrInsert & ") ") = False Then
                 MsgBox("Insert Failed Kindly ReTry")
                 Exit Sub
               End If
             End If
           Next
         End With
+        If Trn IsNot Nothing Then Trn.Commit() : Trn = Nothing
+        Finally
+        If Trn IsNot Nothing Then Trn.Rollback()
+        TrnCon.Close()
+        End Try
 
         If cnt > 0 Then
           MsgBox("UpDate Records Count =" & cnt)

@@ -750,6 +750,40 @@ Public Class SalaryTests
         IO.File.Delete(Ps)
     End Sub
 
+    ' As SalaryReportsPostingThatFailsKeepsTheOldRecords: the second row's StaffSalary insert fails on a unique index,
+    ' and the whole posting is rolled back.
+    <Fact>
+    Public Sub SalarySPostingThatFailsKeepsTheOldRecords()
+        Staff(1921, "STATE STAFF", 12000) : Posted(1921, 12000)
+        Staff(1922, "STATF STAFF", 8000) : Posted(1922, 8000)
+        Sql("Main", "UPDATE StaffSalary SET CusCode=1922 WHERE Oper_Code=1922; CREATE UNIQUE INDEX PostOnce ON StaffSalary (Oper_Code, CusCode)")
+        Try
+            AsCompany("SRR74", Function()
+                                   Click(Forms.MainForm.MnuSalarys)
+                                   Dim F = Forms.FrmSalaryS
+                                   Ui.Messages.Clear()
+                                   TypeInto(F.cboStaff, "") : TypeInto(F.TxtDA, "")
+                                   F.DtpFrDate.Value = Month1 : F.DtpToDate.Value = Month1.AddMonths(1).AddDays(-1)
+                                   Click(F.Button1)
+                                   For Each Code In {1921, 1922}
+                                       F.Msf.Row = Enumerable.Range(1, F.Msf.Rows.Count - 1).First(Function(I) Val(F.Msf.Item(I, 19)) = Code)
+                                       Press(F.Msf, Keys.Space)
+                                   Next
+                                   Ui.Answers.Enqueue("Yes") : Ui.Dialogs.Enqueue(Answer("*1"))
+                                   Press(F.Msf, Keys.F3)
+                                   F.Close()
+                                   Return 0
+                               End Function)
+        Finally
+            Sql("Main", "DROP INDEX StaffSalary.PostOnce")
+        End Try
+        Assert.Equal("Insert Failed Kindly ReTry", Ui.Messages.Last())
+        For Each Table In {"StaffSalary", "StaffPerfomance", "StaffESIPF"}
+            Assert.Equal(2, CInt(Sql("Main", "SELECT COUNT(*) FROM " & Table & " WHERE Oper_Code IN (1921, 1922) AND De IS NULL")))
+            Assert.Equal(2, CInt(Sql("Main", "SELECT COUNT(*) FROM " & Table & " WHERE Oper_Code IN (1921, 1922)")))
+        Next
+    End Sub
+
     <Fact>
     Public Sub SalarySRecalculatedTwiceTakesTheFineAndTheBankAdjustmentOnce()
         Staff(1911, "STATD STAFF", 15000) : Month(1911)
