@@ -149,7 +149,23 @@ Partial Public Class FrmAttendance
                                     ' The reply is trimmed and upper-cased before the comparison.
                                     If UCase(Trim(MsgReturn)) <> "*1" Then : MsgBox("Invalid  Password") : Exit Sub : End If
 
+                                    ' Every statement of the posting runs in one transaction on a connection of its own,
+                                    ' opened by the first statement. A statement that fails shows its error and returns
+                                    ' False; the Exit Sub after its message leaves before the commit, and Finally rolls
+                                    ' back everything this posting marked or wrote, earlier rows included.
+                                    Dim TrnCon As New SqlClient.SqlConnection(MainStr), Trn As SqlClient.SqlTransaction = Nothing
+                                    Dim TrnRun As Func(Of String, Boolean) = Function(StrSql As String) As Boolean
+                                        Try
+                                            If Trn Is Nothing Then TrnCon.Open() : Trn = TrnCon.BeginTransaction
+                                            Call New SqlClient.SqlCommand(StrSql, TrnCon, Trn).ExecuteNonQuery()
+                                            Return True
+                                        Catch ex As Exception
+                                            MsgBox(ex.Message)
+                                            Return False
+                                        End Try
+                                    End Function
                                     With C1FlexGrid1
+                                        Try
                                         For R As Integer = 1 To .Rows.Count - 1
                                             If UCase(Trim((.Item(R, 16) & ""))) = "Y" Then
                                                 ' Earlier attendance rows for this staff member are
@@ -157,16 +173,16 @@ Partial Public Class FrmAttendance
                                                 ' falls in the range, then those whose ToDate does.
                                                 ' The isnull(De,'')<>'Y' test keeps rows that are
                                                 ' already retired from being stamped again.
-                                                If SKCREATE("Update StaffAttndDetailss set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & _
+                                                If TrnRun("Update StaffAttndDetailss set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & _
                                                             Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where frdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & _
-                                                            "' and isnull(De,'')<>'Y' and Oper_Code=" & Val((.Item(R, 14) & "")), MainCon) = True Then
+                                                            "' and isnull(De,'')<>'Y' and Oper_Code=" & Val((.Item(R, 14) & ""))) = True Then
 
-                                                    ' A failure in either pass exits. Rows already
-                                                    ' processed earlier in this loop stay retired and
-                                                    ' inserted.
-                                                    If SKCREATE("Update StaffAttndDetailss set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & _
+                                                    ' A failure in either pass exits, and the rows
+                                                    ' processed earlier in this loop are rolled back
+                                                    ' with it.
+                                                    If TrnRun("Update StaffAttndDetailss set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & _
                                                                Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & _
-                                                             "' and isnull(De,'')<>'Y' and Oper_Code=" & Val((.Item(R, 14) & "")), MainCon) = False Then
+                                                             "' and isnull(De,'')<>'Y' and Oper_Code=" & Val((.Item(R, 14) & ""))) = False Then
                                                         MsgBox("Create Error Kindly ReTry") : Exit Sub
                                                     End If
                                                 Else
@@ -246,13 +262,18 @@ Partial Public Class FrmAttendance
                                                 ' and 7 seconds are stored as "9:5:7".
                                                 StrInsert += "'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "'"
 
-                                                If SKCREATE("Insert into StaffAttndDetailss (" & StrColumn & ") values (" & StrInsert & ") ", MainCon) = False Then
-                                                    ' Exiting here skips "Insert Success", but rows
-                                                    ' saved earlier in the loop remain saved.
+                                                If TrnRun("Insert into StaffAttndDetailss (" & StrColumn & ") values (" & StrInsert & ") ") = False Then
+                                                    ' Exiting here skips "Insert Success", and rows
+                                                    ' saved earlier in the loop are rolled back.
                                                     MsgBox("Insert Failed Kindly ReTry") : Exit Sub
                                                 End If
                                             End If
                                         Next
+                                        If Trn IsNot Nothing Then Trn.Commit() : Trn = Nothing
+                                        Finally
+                                        If Trn IsNot Nothing Then Trn.Rollback()
+                                        TrnCon.Close()
+                                        End Try
                                         MsgBox("Insert Success")
                                     End With
 

@@ -24,12 +24,28 @@ Partial Public Class FrmAttendance
                     MsgBox("Invalid  Password")
                     Exit Sub
                 End If
+                ' Every statement of the posting runs in one transaction on a connection of its own,
+                ' opened by the first statement. A statement that fails shows its error and returns
+                ' False; the Exit Sub after its message leaves before the commit, and Finally rolls
+                ' back everything this posting marked or wrote, earlier rows included.
+                Dim TrnCon As New SqlClient.SqlConnection(MainStr), Trn As SqlClient.SqlTransaction = Nothing
+                Dim TrnRun As Func(Of String, Boolean) = Function(StrSql As String) As Boolean
+                    Try
+                        If Trn Is Nothing Then TrnCon.Open() : Trn = TrnCon.BeginTransaction
+                        Call New SqlClient.SqlCommand(StrSql, TrnCon, Trn).ExecuteNonQuery()
+                        Return True
+                    Catch ex As Exception
+                        MsgBox(ex.Message)
+                        Return False
+                    End Try
+                End Function
+                Try
                 With MsfAttnd
                     ' Before any insert, every not-yet-flagged row whose RDate falls in the picked
                     ' range is marked De='Y' and stamped with the user, date and time. Rows are
                     ' flagged, never removed, and a null De counts as not flagged. BETWEEN
                     ' includes both end dates.
-                    If SKCREATE("Update StaffLatePay set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where RDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' ", MainCon) Then
+                    If TrnRun("Update StaffLatePay set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where RDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' ") Then
                     Else
                         MsgBox("Create Error Kindly ReTry")
                         Exit Sub
@@ -97,7 +113,7 @@ Partial Public Class FrmAttendance
 
                             ' Returns on the first failed insert and does not try the rows after
                             ' it.
-                            If SKCREATE("Insert into StaffLatePay (" & StrColumn & ") values (" & StrInsert & ") ", MainCon) = False Then
+                            If TrnRun("Insert into StaffLatePay (" & StrColumn & ") values (" & StrInsert & ") ") = False Then
                                 MsgBox("Insert Failed Kindly ReTry")
                                 Exit Sub
                             End If
@@ -106,6 +122,11 @@ Partial Public Class FrmAttendance
 NEXT_ROW:               .TopRow = R
                     Next
                 End With
+                If Trn IsNot Nothing Then Trn.Commit() : Trn = Nothing
+                Finally
+                If Trn IsNot Nothing Then Trn.Rollback()
+                TrnCon.Close()
+                End Try
                 MsgBox("Update Success")
             End If
         ElseIf e.KeyCode = Keys.C Then

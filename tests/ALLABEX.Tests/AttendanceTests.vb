@@ -945,6 +945,42 @@ Public Class AttendanceTests
         Assert.Equal("901 3.00 1.00", Rows("select convert(varchar, Oper_Code) + ' ' + convert(varchar, Dayss) + ' ' + convert(varchar, Present) from StaffAttndDetailss where isnull(De,'')<>'Y' and Oper_Code in (901,902)"))
         Assert.Equal("901 150.00 -20.00|902 80.00 0.00", Rows("select convert(varchar, Oper_Code) + ' ' + convert(varchar, Wages) + ' ' + convert(varchar, AMLate) from StaffLatePay where isnull(De,'')<>'Y' and RDate='" & Format(D0.AddDays(1), "dd/MMM/yyyy") & "' order by Oper_Code"))
     End Sub
+
+    ' The details' and the late pay's F3 postings each run in one transaction: when the second staff's insert fails (a
+    ' unique index that its old row already fills), the marks and inserts are rolled back and the old rows stay live.
+    <Fact>
+    Public Sub AttendanceGridKeysPostingsThatFailKeepTheOldRows()
+        Dim D0 = Today.AddDays(-50 - Today.AddDays(-50).DayOfWeek), Day = Function(N As Integer) "'" & Format(D0.AddDays(N), "dd/MMM/yyyy") & "'"
+        Dim Clear = "delete from StaffAttndDetailss where Oper_Code in (901,902); delete from StaffLatePay where Oper_Code in (901,902)"
+        Scalar(Clear & "; insert into StaffAttndDetailss (Oper_Code,AttnCode,FrDate,ToDate,Dayss) values (901,'OLD'," & Day(0) & "," & Day(2) & ",9),(902,'902'," & Day(0) & "," & Day(2) & ",9);" &
+               "insert into StaffLatePay (Oper_Code,RDate,Wages) values (901," & Day(2) & ",9),(902," & Day(1) & ",9);" &
+               "create unique index DetailsOnce on StaffAttndDetailss (Oper_Code, AttnCode); create unique index LateOnce on StaffLatePay (Oper_Code, RDate)")
+        Try
+            Ui.Run(Sub()
+                       PunchedWeek()
+                       Dim F = Forms.FrmAttendance, G = F.C1FlexGrid1
+                       Run(F, F.RadioWork)
+                       For Each Code In {"901", "902"}
+                           G.Row = Enumerable.Range(1, G.Rows.Count - 1).First(Function(R) G(R, 14) & "" = Code)
+                           Press(G, Keys.Space)
+                       Next
+                       Ui.Messages.Clear()
+                       Ui.Answers.Enqueue("OK") : Ui.Answers.Enqueue("Yes") : Prompt("*1")
+                       Press(G, Keys.F3)
+                       Run(F, F.RadioLate)
+                       Ui.Answers.Enqueue("Yes") : Prompt("UPD")
+                       Press(F.MsfAttnd, Keys.F3)
+                       F.Close()
+                   End Sub)
+            Assert.Equal({"2 Records Selected", "Do You Want Update"}, Ui.Messages.Take(2))
+            Assert.Equal(2, Ui.Messages.Where(Function(M) M = "Insert Failed Kindly ReTry").Count())
+            Assert.Equal("901 9.00 |902 9.00 ", Rows("select convert(varchar, Oper_Code) + ' ' + convert(varchar, Dayss) + ' ' + isnull(De,'') from StaffAttndDetailss where Oper_Code in (901,902) order by Oper_Code"))
+            Assert.Equal("901 9.00 |902 9.00 ", Rows("select convert(varchar, Oper_Code) + ' ' + convert(varchar, Wages) + ' ' + isnull(De,'') from StaffLatePay where Oper_Code in (901,902) order by Oper_Code"))
+        Finally
+            Scalar("drop index StaffAttndDetailss.DetailsOnce; drop index StaffLatePay.LateOnce; " & Clear)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub AttendanceAllSheetJoinsTheLateAbsentAndWeekOffListsAndClears()
         Dim Printed As New List(Of String), Xls As String = Nothing, All As String = Nothing, D0 As Date
