@@ -154,16 +154,6 @@ Partial Public Class FrmAttendance
                                     ' False; the Exit Sub after its message leaves before the commit, and Finally rolls
                                     ' back everything this posting marked or wrote, earlier rows included.
                                     Dim TrnCon As New SqlClient.SqlConnection(MainStr), Trn As SqlClient.SqlTransaction = Nothing
-                                    Dim TrnRun As Func(Of String, Boolean) = Function(StrSql As String) As Boolean
-                                        Try
-                                            If Trn Is Nothing Then TrnCon.Open() : Trn = TrnCon.BeginTransaction
-                                            Call New SqlClient.SqlCommand(StrSql, TrnCon, Trn).ExecuteNonQuery()
-                                            Return True
-                                        Catch ex As Exception
-                                            MsgBox(ex.Message)
-                                            Return False
-                                        End Try
-                                    End Function
                                     With C1FlexGrid1
                                         Try
                                         For R As Integer = 1 To .Rows.Count - 1
@@ -173,16 +163,16 @@ Partial Public Class FrmAttendance
                                                 ' falls in the range, then those whose ToDate does.
                                                 ' The isnull(De,'')<>'Y' test keeps rows that are
                                                 ' already retired from being stamped again.
-                                                If TrnRun("Update StaffAttndDetailss set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & _
+                                                If SKCREATE("Update StaffAttndDetailss set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & _
                                                             Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where frdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & _
-                                                            "' and isnull(De,'')<>'Y' and Oper_Code=" & Val((.Item(R, 14) & ""))) = True Then
+                                                            "' and isnull(De,'')<>'Y' and Oper_Code=" & Val((.Item(R, 14) & "")), Trn, TrnCon) = True Then
 
                                                     ' A failure in either pass exits, and the rows
                                                     ' processed earlier in this loop are rolled back
                                                     ' with it.
-                                                    If TrnRun("Update StaffAttndDetailss set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & _
+                                                    If SKCREATE("Update StaffAttndDetailss set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & _
                                                                Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & _
-                                                             "' and isnull(De,'')<>'Y' and Oper_Code=" & Val((.Item(R, 14) & ""))) = False Then
+                                                             "' and isnull(De,'')<>'Y' and Oper_Code=" & Val((.Item(R, 14) & "")), Trn, TrnCon) = False Then
                                                         MsgBox("Create Error Kindly ReTry") : Exit Sub
                                                     End If
                                                 Else
@@ -262,7 +252,7 @@ Partial Public Class FrmAttendance
                                                 ' and 7 seconds are stored as "9:5:7".
                                                 StrInsert += "'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "'"
 
-                                                If TrnRun("Insert into StaffAttndDetailss (" & StrColumn & ") values (" & StrInsert & ") ") = False Then
+                                                If SKCREATE("Insert into StaffAttndDetailss (" & StrColumn & ") values (" & StrInsert & ") ", Trn, TrnCon) = False Then
                                                     ' Exiting here skips "Insert Success", and rows
                                                     ' saved earlier in the loop are rolled back.
                                                     MsgBox("Insert Failed Kindly ReTry") : Exit Sub

@@ -29,23 +29,13 @@ Partial Public Class FrmAttendance
                 ' False; the Exit Sub after its message leaves before the commit, and Finally rolls
                 ' back everything this posting marked or wrote, earlier rows included.
                 Dim TrnCon As New SqlClient.SqlConnection(MainStr), Trn As SqlClient.SqlTransaction = Nothing
-                Dim TrnRun As Func(Of String, Boolean) = Function(StrSql As String) As Boolean
-                    Try
-                        If Trn Is Nothing Then TrnCon.Open() : Trn = TrnCon.BeginTransaction
-                        Call New SqlClient.SqlCommand(StrSql, TrnCon, Trn).ExecuteNonQuery()
-                        Return True
-                    Catch ex As Exception
-                        MsgBox(ex.Message)
-                        Return False
-                    End Try
-                End Function
                 Try
                 With MsfAttnd
                     ' Before any insert, every not-yet-flagged row whose RDate falls in the picked
                     ' range is marked De='Y' and stamped with the user, date and time. Rows are
                     ' flagged, never removed, and a null De counts as not flagged. BETWEEN
                     ' includes both end dates.
-                    If TrnRun("Update StaffLatePay set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where RDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' ") Then
+                    If SKCREATE("Update StaffLatePay set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where RDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' ", Trn, TrnCon) Then
                     Else
                         MsgBox("Create Error Kindly ReTry")
                         Exit Sub
@@ -113,7 +103,7 @@ Partial Public Class FrmAttendance
 
                             ' Returns on the first failed insert and does not try the rows after
                             ' it.
-                            If TrnRun("Insert into StaffLatePay (" & StrColumn & ") values (" & StrInsert & ") ") = False Then
+                            If SKCREATE("Insert into StaffLatePay (" & StrColumn & ") values (" & StrInsert & ") ", Trn, TrnCon) = False Then
                                 MsgBox("Insert Failed Kindly ReTry")
                                 Exit Sub
                             End If

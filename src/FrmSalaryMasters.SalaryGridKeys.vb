@@ -65,16 +65,6 @@ Partial Public Class FrmSalaryMasters
                 ' False; the Exit Sub after its message leaves before the commit, and Finally rolls
                 ' back everything this posting marked or wrote, earlier rows included.
                 Dim TrnCon As New SqlConnection(MainStr), Trn As SqlTransaction = Nothing
-                Dim TrnRun As Func(Of String, Boolean) = Function(StrSql As String) As Boolean
-                    Try
-                        If Trn Is Nothing Then TrnCon.Open() : Trn = TrnCon.BeginTransaction
-                        Call New SqlCommand(StrSql, TrnCon, Trn).ExecuteNonQuery()
-                        Return True
-                    Catch ex As Exception
-                        MsgBox(ex.Message)
-                        Return False
-                    End Try
-                End Function
                 With Msf
                     Try
                     ' Row 0 is the header. Only rows whose col 20 reads 'Y', ignoring case and
@@ -87,20 +77,20 @@ Partial Public Class FrmSalaryMasters
                             ' ToDate pass below runs only if this one returns True. Between them,
                             ' posting the same period again retires the older rows, so only one
                             ' live set remains.
-                            If TrnRun("Update StaffPerfomance set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where frdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' and Oper_Code=" & Val(.Item(I, 19) & "")) = True Then
+                            If SKCREATE("Update StaffPerfomance set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where frdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' and Oper_Code=" & Val(.Item(I, 19) & ""), Trn, TrnCon) = True Then
                                 ' Second pass: catches rows whose ToDate falls inside the period,
                                 ' which covers records that overlap the period at either end.
-                                If TrnRun("Update StaffPerfomance set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y'  and Oper_Code=" & Val(.Item(I, 19) & "")) = False Then MsgBox("Create Error Kindly ReTry") : Exit Sub
+                                If SKCREATE("Update StaffPerfomance set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y'  and Oper_Code=" & Val(.Item(I, 19) & ""), Trn, TrnCon) = False Then MsgBox("Create Error Kindly ReTry") : Exit Sub
                             Else
                                 MsgBox("Create Error Kindly ReTry") : Exit Sub
                             End If
-                            If TrnRun("Update StaffESIPF set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where frdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' and Oper_Code=" & Val(.Item(I, 19) & "")) = True Then
-                                If TrnRun("Update StaffESIPF set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y'  and Oper_Code=" & Val(.Item(I, 19) & "")) = False Then MsgBox("Create Error Kindly ReTry") : Exit Sub
+                            If SKCREATE("Update StaffESIPF set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where frdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' and Oper_Code=" & Val(.Item(I, 19) & ""), Trn, TrnCon) = True Then
+                                If SKCREATE("Update StaffESIPF set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y'  and Oper_Code=" & Val(.Item(I, 19) & ""), Trn, TrnCon) = False Then MsgBox("Create Error Kindly ReTry") : Exit Sub
                             Else
                                 MsgBox("Create Error Kindly ReTry") : Exit Sub
                             End If
-                            If TrnRun("Update StaffSalary set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where frdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' and Oper_Code=" & Val(.Item(I, 19) & "")) = True Then
-                                If TrnRun("Update StaffSalary set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y'  and Oper_Code=" & Val(.Item(I, 19) & "")) = False Then MsgBox("Create Error Kindly ReTry") : Exit Sub
+                            If SKCREATE("Update StaffSalary set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where frdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' and Oper_Code=" & Val(.Item(I, 19) & ""), Trn, TrnCon) = True Then
+                                If SKCREATE("Update StaffSalary set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y'  and Oper_Code=" & Val(.Item(I, 19) & ""), Trn, TrnCon) = False Then MsgBox("Create Error Kindly ReTry") : Exit Sub
                             Else
                                 MsgBox("Create Error Kindly ReTry") : Exit Sub
                             End If
@@ -163,7 +153,7 @@ Partial Public Class FrmSalaryMasters
                             StrInsert = StrInsert & "'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "'"
                             ' A failed insert leaves the whole loop at once and no count is shown.
                             ' The rows posted before it are rolled back with it.
-                            If TrnRun("Insert into StaffPerfomance (" & StrColumn & ") values (" & StrInsert & ") ") = False Then MsgBox("Insert Failed Kindly ReTry") : Exit Sub
+                            If SKCREATE("Insert into StaffPerfomance (" & StrColumn & ") values (" & StrInsert & ") ", Trn, TrnCon) = False Then MsgBox("Insert Failed Kindly ReTry") : Exit Sub
                             '-------------ESI INSERT---------------
                             StrColumn = "Oper_Code" & ","
                             StrInsert = "" & Val(.Item(I, 19) & "") & ","
@@ -217,7 +207,7 @@ Partial Public Class FrmSalaryMasters
                             StrInsert = StrInsert & "'" & Now.ToString("dd/MMM/yyyy") & "',"
                             StrColumn = StrColumn & "UpTime"
                             StrInsert = StrInsert & "'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "'"
-                            If TrnRun("Insert into StaffESIPF (" & StrColumn & ") values (" & StrInsert & ") ") = False Then MsgBox("Insert Failed Kindly ReTry") : Exit Sub
+                            If SKCREATE("Insert into StaffESIPF (" & StrColumn & ") values (" & StrInsert & ") ", Trn, TrnCon) = False Then MsgBox("Insert Failed Kindly ReTry") : Exit Sub
                             '-------------End Of ESI INSERT--------
                             '-------------SalaryNew Insert--------
                             StrColumn = "Oper_Code" & ","
@@ -282,7 +272,7 @@ Partial Public Class FrmSalaryMasters
                             StrInsert = StrInsert & "'" & Now.ToString("dd/MMM/yyyy") & "',"
                             StrColumn = StrColumn & "UpTime"
                             StrInsert = StrInsert & "'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "'"
-                            If TrnRun("Insert into StaffSalary (" & StrColumn & ") values (" & StrInsert & ") ") = False Then MsgBox("Insert Failed Kindly ReTry") : Exit Sub
+                            If SKCREATE("Insert into StaffSalary (" & StrColumn & ") values (" & StrInsert & ") ", Trn, TrnCon) = False Then MsgBox("Insert Failed Kindly ReTry") : Exit Sub
                         End If
                     Next I
                     If Trn IsNot Nothing Then Trn.Commit() : Trn = Nothing

@@ -104,34 +104,24 @@ Partial Public Class FrmSalaryReports
                 ' False; the Exit Sub after its message leaves before the commit, and Finally rolls
                 ' back everything this posting marked or wrote, earlier rows included.
                 Dim TrnCon As New SqlConnection(conset.MainStr), Trn As SqlTransaction = Nothing
-                Dim TrnRun As Func(Of String, Boolean) = Function(StrSql As String) As Boolean
-                    Try
-                        If Trn Is Nothing Then TrnCon.Open() : Trn = TrnCon.BeginTransaction
-                        Call New SqlCommand(StrSql, TrnCon, Trn).ExecuteNonQuery()
-                        Return True
-                    Catch ex As Exception
-                        MsgBox(ex.Message)
-                        Return False
-                    End Try
-                End Function
                 Try
                 With Msf
                     For I = 1 To .Rows.Count - 1
                         If UCase(Trim(.Item(I, 21) & "")) = "Y" And Val(.Item(i, 16) & "") <> 0 Then
                             ' delete old record entry in payroll table
-                            If TrnRun("Update StaffPerfomance set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where frdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' and Oper_Code=" & Val(.Item(i, 16) & "")) = False Then
+                            If conset.SKCREATE("Update StaffPerfomance set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where frdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' and Oper_Code=" & Val(.Item(i, 16) & ""), Trn, TrnCon) = False Then
                                 MsgBox("Create Error Kindly ReTry") : Exit Sub
-                            ElseIf TrnRun("Update StaffPerfomance set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y'  and Oper_Code=" & Val(.Item(i, 16) & "")) = False Then
-                                MsgBox("Create Error Kindly ReTry") : Exit Sub
-                            End If
-                            If TrnRun("Update StaffESIPF set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where frdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' and Oper_Code=" & Val(.Item(i, 16) & "")) = False Then
-                                MsgBox("Create Error Kindly ReTry") : Exit Sub
-                            ElseIf TrnRun("Update StaffESIPF set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y'  and Oper_Code=" & Val(.Item(i, 16) & "")) = False Then
+                            ElseIf conset.SKCREATE("Update StaffPerfomance set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y'  and Oper_Code=" & Val(.Item(i, 16) & ""), Trn, TrnCon) = False Then
                                 MsgBox("Create Error Kindly ReTry") : Exit Sub
                             End If
-                            If TrnRun("Update StaffSalary set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where frdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' and Oper_Code=" & Val(.Item(i, 16) & "")) = False Then
+                            If conset.SKCREATE("Update StaffESIPF set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where frdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' and Oper_Code=" & Val(.Item(i, 16) & ""), Trn, TrnCon) = False Then
                                 MsgBox("Create Error Kindly ReTry") : Exit Sub
-                            ElseIf TrnRun("Update StaffSalary set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y'  and Oper_Code=" & Val(.Item(i, 16) & "")) = False Then
+                            ElseIf conset.SKCREATE("Update StaffESIPF set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y'  and Oper_Code=" & Val(.Item(i, 16) & ""), Trn, TrnCon) = False Then
+                                MsgBox("Create Error Kindly ReTry") : Exit Sub
+                            End If
+                            If conset.SKCREATE("Update StaffSalary set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where frdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' and Oper_Code=" & Val(.Item(i, 16) & ""), Trn, TrnCon) = False Then
+                                MsgBox("Create Error Kindly ReTry") : Exit Sub
+                            ElseIf conset.SKCREATE("Update StaffSalary set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y'  and Oper_Code=" & Val(.Item(i, 16) & ""), Trn, TrnCon) = False Then
                                 MsgBox("Create Error Kindly ReTry") : Exit Sub
                             End If
                             ' ICnt counts a row once its deletes are issued, before any insert. If
@@ -211,7 +201,7 @@ Partial Public Class FrmSalaryReports
                             ' The time is built without zero padding, so 9:05:03 is stored as
                             ' "9:5:3".
                             StrInsert += "'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "'"
-                            If TrnRun("Insert into StaffPerfomance (" & StrColumn & ") values (" & StrInsert & ") ") = False Then
+                            If conset.SKCREATE("Insert into StaffPerfomance (" & StrColumn & ") values (" & StrInsert & ") ", Trn, TrnCon) = False Then
                                 MsgBox("Insert Failed Kindly ReTry") : Exit Sub ' payroll insert
                             End If
                             ' Every StaffESIPF row posted here has zero for BasicDA, HRA,
@@ -274,7 +264,7 @@ Partial Public Class FrmSalaryReports
                             StrInsert += "'" & Now.ToString("dd/MMM/yyyy") & "',"
                             StrColumn += "UpTime"
                             StrInsert += "'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "'"
-                            If TrnRun("Insert into StaffESIPF (" & StrColumn & ") values (" & StrInsert & ") ") = False Then
+                            If conset.SKCREATE("Insert into StaffESIPF (" & StrColumn & ") values (" & StrInsert & ") ", Trn, TrnCon) = False Then
                                 MsgBox("Insert Failed Kindly ReTry") : Exit Sub
                             End If
                             StrColumn = "Oper_Code,"
@@ -341,7 +331,7 @@ Partial Public Class FrmSalaryReports
                             StrInsert += "'" & Now.ToString("dd/MMM/yyyy") & "',"
                             StrColumn += "UpTime"
                             StrInsert += "'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "'"
-                            If TrnRun("Insert into StaffSalary (" & StrColumn & ") values (" & StrInsert & ") ") = False Then
+                            If conset.SKCREATE("Insert into StaffSalary (" & StrColumn & ") values (" & StrInsert & ") ", Trn, TrnCon) = False Then
                                 MsgBox("Insert Failed Kindly ReTry") : Exit Sub
                             End If
                         End If

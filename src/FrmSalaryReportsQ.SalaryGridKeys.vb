@@ -99,16 +99,6 @@ Partial Public Class FrmSalaryReportsQ
             ' False; the Exit Sub after its message leaves before the commit, and Finally rolls
             ' back everything this posting marked or wrote, earlier rows included.
             Dim TrnCon As New SqlConnection(conset.MainStr), Trn As SqlTransaction = Nothing
-            Dim TrnRun As Func(Of String, Boolean) = Function(StrSql As String) As Boolean
-                Try
-                    If Trn Is Nothing Then TrnCon.Open() : Trn = TrnCon.BeginTransaction
-                    Call New SqlCommand(StrSql, TrnCon, Trn).ExecuteNonQuery()
-                    Return True
-                Catch ex As Exception
-                    MsgBox(ex.Message)
-                    Return False
-                End Try
-            End Function
             Try
             For i = 1 To Msf.Rows.Count - 1
                 If UCase(Trim(Msf(i, 20) & "")) = "Y" And Val(Msf(i, 15) & "") <> 0 Then
@@ -117,22 +107,22 @@ Partial Public Class FrmSalaryReportsQ
                     ' the same for rows whose ToDate falls in it, so records overlapping either
                     ' end are retired. The ToDate pass runs only if the FrDate pass succeeded. A
                     ' failure shows a message and stops the posting.
-                    If TrnRun("Update StaffPerfomance set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where frdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' and Oper_Code=" & Val(Msf(i, 15) & "")) Then
-                        If TrnRun("Update StaffPerfomance set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y'  and Oper_Code=" & Val(Msf(i, 15) & "")) = False Then
+                    If conset.SKCREATE("Update StaffPerfomance set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where frdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' and Oper_Code=" & Val(Msf(i, 15) & ""), Trn, TrnCon) Then
+                        If conset.SKCREATE("Update StaffPerfomance set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y'  and Oper_Code=" & Val(Msf(i, 15) & ""), Trn, TrnCon) = False Then
                             MsgBox("Create Error Kindly ReTry") : Exit Sub
                         End If
                     Else
                         MsgBox("Create Error Kindly ReTry") : Exit Sub
                     End If
-                    If TrnRun("Update StaffESIPF set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where frdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' and Oper_Code=" & Val(Msf(i, 15) & "")) Then
-                        If TrnRun("Update StaffESIPF set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y'  and Oper_Code=" & Val(Msf(i, 15) & "")) = False Then
+                    If conset.SKCREATE("Update StaffESIPF set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where frdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' and Oper_Code=" & Val(Msf(i, 15) & ""), Trn, TrnCon) Then
+                        If conset.SKCREATE("Update StaffESIPF set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y'  and Oper_Code=" & Val(Msf(i, 15) & ""), Trn, TrnCon) = False Then
                             MsgBox("Create Error Kindly ReTry") : Exit Sub
                         End If
                     Else
                         MsgBox("Create Error Kindly ReTry") : Exit Sub
                     End If
-                    If TrnRun("Update StaffSalary set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where frdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' and Oper_Code=" & Val(Msf(i, 15) & "")) Then
-                        If TrnRun("Update StaffSalary set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y'  and Oper_Code=" & Val(Msf(i, 15) & "")) = False Then
+                    If conset.SKCREATE("Update StaffSalary set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "', DelReason='Previous Data' where frdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y' and Oper_Code=" & Val(Msf(i, 15) & ""), Trn, TrnCon) Then
+                        If conset.SKCREATE("Update StaffSalary set De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(frmRENVARA.lblusercode.Text) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DelReason='Previous Data' where ToDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(De,'')<>'Y'  and Oper_Code=" & Val(Msf(i, 15) & ""), Trn, TrnCon) = False Then
                             MsgBox("Create Error Kindly ReTry") : Exit Sub
                         End If
                     Else
@@ -210,7 +200,7 @@ Partial Public Class FrmSalaryReportsQ
                     StrInsert = StrInsert & "'" & Now.ToString("dd/MMM/yyyy") & "',"
                     StrColumn = StrColumn & "UpTime"
                     StrInsert = StrInsert & "'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "'"
-                    If TrnRun("Insert into StaffPerfomance (" & StrColumn & ") values (" & StrInsert & ") ") = False Then
+                    If conset.SKCREATE("Insert into StaffPerfomance (" & StrColumn & ") values (" & StrInsert & ") ", Trn, TrnCon) = False Then
                         MsgBox("Insert Failed Kindly ReTry")
                         Exit Sub
                     End If
@@ -271,7 +261,7 @@ Partial Public Class FrmSalaryReportsQ
                     StrInsert = StrInsert & "'" & Now.ToString("dd/MMM/yyyy") & "',"
                     StrColumn = StrColumn & "UpTime"
                     StrInsert = StrInsert & "'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "'"
-                    If TrnRun("Insert into StaffESIPF (" & StrColumn & ") values (" & StrInsert & ") ") = False Then
+                    If conset.SKCREATE("Insert into StaffESIPF (" & StrColumn & ") values (" & StrInsert & ") ", Trn, TrnCon) = False Then
                         MsgBox("Insert Failed Kindly ReTry")
                         Exit Sub
                     End If
@@ -344,7 +334,7 @@ Partial Public Class FrmSalaryReportsQ
                     StrInsert = StrInsert & "'" & Now.ToString("dd/MMM/yyyy") & "',"
                     StrColumn = StrColumn & "UpTime"
                     StrInsert = StrInsert & "'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "'"
-                    If TrnRun("Insert into StaffSalary (" & StrColumn & ") values (" & StrInsert & ") ") = False Then
+                    If conset.SKCREATE("Insert into StaffSalary (" & StrColumn & ") values (" & StrInsert & ") ", Trn, TrnCon) = False Then
                         MsgBox("Insert Failed Kindly ReTry")
                         Exit Sub
                     End If

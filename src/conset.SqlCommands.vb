@@ -115,6 +115,20 @@ retry1:
         End Try
     End Function
 
+    ' Runs one statement of a posting in the posting's own transaction on STRDATA, which the first
+    ' statement opens and begins. A failure shows its error and returns False, with no offer to retry:
+    ' the caller leaves and rolls the transaction back.
+    Public Function SKCREATE(ByVal STRSTR As String, ByRef STRTRAN As SqlTransaction, ByVal STRDATA As SqlConnection) As Boolean
+        Try
+            If STRTRAN Is Nothing Then STRDATA.Open() : STRTRAN = STRDATA.BeginTransaction
+            Dim comclear As New SqlCommand(STRSTR, STRDATA, STRTRAN)
+            comclear.ExecuteNonQuery()
+            SKCREATE = True
+        Catch ex As Exception
+            MsgBox(ex.Message)
+        End Try
+    End Function
+
     Public Function SKCREATE1(ByVal STRSTR As String, ByVal STRDATA As SqlConnection) As Boolean
         Dim comclear As SqlCommand
         Try
