@@ -316,39 +316,53 @@ Public Class SalaryTests
         Assert.Equal(0, CInt(Sql("Main", "SELECT COUNT(*) FROM StaffSalary WHERE Oper_Code=1302")))
     End Sub
 
-    ' F3 posts the marked rows in one transaction: when the second row's StaffSalary insert fails (a unique index that
-    ' its earlier posting already fills), the first row's posting and the second's marked and written records are
-    ' rolled back, so each keeps its old records live and nothing new is written.
-    <Fact>
-    Public Sub SalaryReportsPostingThatFailsKeepsTheOldRecords()
-        Staff(1311, "REPC STAFF", 12000) : Posted(1311, 12000)
-        Staff(1312, "REPD STAFF", 8000) : Posted(1312, 8000)
-        Sql("Main", "UPDATE StaffSalary SET AttnCode='1312' WHERE Oper_Code=1312; CREATE UNIQUE INDEX PostOnce ON StaffSalary (Oper_Code, AttnCode)")
+    ' F3 posts the marked rows in one transaction. Staff A and B have a posted month, and B's StaffSalary insert fails on a
+    ' unique index over (Oper_Code, Column) that its earlier posting already fills. Under company Company, Menu opens
+    ' Form, whose grid column CodeColumn holds Oper_Code; Answers are the posting's questions before its "*1". The first
+    ' row's posting and the second's marked and written records are rolled back, so each keeps its old records live and
+    ' nothing new is written. Gives the messages shown.
+    Private Function PostingThatFails(ByVal A As Integer, ByVal B As Integer, ByVal Company As String, ByVal Column As String, ByVal Menu As Func(Of MenuItem), ByVal Form As Func(Of Object), ByVal CodeColumn As Integer, ByVal ParamArray Answers As String()) As List(Of String)
+        Staff(A, "FAIL" & A & " STAFF", 12000) : Posted(A, 12000)
+        Staff(B, "FAIL" & B & " STAFF", 8000) : Posted(B, 8000)
+        Sql("Main", "UPDATE StaffSalary SET " & Column & "='" & B & "' WHERE Oper_Code=" & B & "; CREATE UNIQUE INDEX PostOnce ON StaffSalary (Oper_Code, " & Column & ")")
         Try
-            Ui.Run(Sub()
-                       Click(Forms.MainForm.MnuSalaryReport)
-                       Dim F = Forms.FrmSalaryReports
-                       Ui.Messages.Clear()
-                       TypeInto(F.cboStaff, "")
-                       F.DtpFrDate.Value = Month1 : F.DtpToDate.Value = Month1.AddMonths(1).AddDays(-1)
-                       Click(F.Button1)
-                       For Each Code In {1311, 1312}
-                           F.Msf.Row = Enumerable.Range(1, F.Msf.Rows.Count - 1).First(Function(I) Val(F.Msf.Item(I, 16)) = Code)
-                           Press(F.Msf, Keys.Space)
-                       Next
-                       Ui.Answers.Enqueue("OK") : Ui.Answers.Enqueue("Yes") : Ui.Dialogs.Enqueue(Answer("*1"))
-                       Press(F.Msf, Keys.F3)
-                       F.Close()
-                   End Sub)
+            AsCompany(Company, Function()
+                                   Click(Menu())
+                                   Dim F As Form = Form()
+                                   Dim C = Function(Name As String) As Object
+                                               Return F.Controls.Find(Name, True).First()
+                                           End Function
+                                   Ui.Messages.Clear()
+                                   TypeInto(C("cboStaff"), "")
+                                   If TypeOf F Is FrmSalaryS Then TypeInto(C("TxtDA"), "")
+                                   C("DtpFrDate").Value = Month1 : C("DtpToDate").Value = Month1.AddMonths(1).AddDays(-1)
+                                   Click(C("Button1"))
+                                   Dim Msf As C1.Win.C1FlexGrid.C1FlexGrid = C("Msf")
+                                   For Each Code In {A, B}
+                                       Msf.Row = Enumerable.Range(1, Msf.Rows.Count - 1).First(Function(I) Val(Msf.Item(I, CodeColumn)) = Code)
+                                       Press(Msf, Keys.Space)
+                                   Next
+                                   For Each Reply In Answers : Ui.Answers.Enqueue(Reply) : Next
+                                   Ui.Dialogs.Enqueue(Answer("*1"))
+                                   Press(Msf, Keys.F3)
+                                   F.Close()
+                                   Return 0
+                               End Function)
         Finally
             Sql("Main", "DROP INDEX StaffSalary.PostOnce")
         End Try
-        Assert.Equal({"2 Records Selected", "Do You Want UpDate"}, Ui.Messages.Take(2))
         Assert.Equal("Insert Failed Kindly ReTry", Ui.Messages.Last())
         For Each Table In {"StaffSalary", "StaffPerfomance", "StaffESIPF"}
-            Assert.Equal(2, CInt(Sql("Main", "SELECT COUNT(*) FROM " & Table & " WHERE Oper_Code IN (1311, 1312) AND De IS NULL")))
-            Assert.Equal(2, CInt(Sql("Main", "SELECT COUNT(*) FROM " & Table & " WHERE Oper_Code IN (1311, 1312)")))
+            Assert.Equal(2, CInt(Sql("Main", "SELECT COUNT(*) FROM " & Table & " WHERE Oper_Code IN (" & A & ", " & B & ") AND De IS NULL")))
+            Assert.Equal(2, CInt(Sql("Main", "SELECT COUNT(*) FROM " & Table & " WHERE Oper_Code IN (" & A & ", " & B & ")")))
         Next
+        Return Ui.Messages.ToList()
+    End Function
+
+    <Fact>
+    Public Sub SalaryReportsPostingThatFailsKeepsTheOldRecords()
+        Dim Messages = PostingThatFails(1311, 1312, "KPAYR", "AttnCode", Function() Forms.MainForm.MnuSalaryReport, Function() Forms.FrmSalaryReports, 16, "OK", "Yes")
+        Assert.Equal({"2 Records Selected", "Do You Want UpDate"}, Messages.Take(2))
     End Sub
 
     <Fact>
@@ -512,39 +526,10 @@ Public Class SalaryTests
         Printed(Since, "(?s)(?=.*STAFF NAME +: " & System.Text.RegularExpressions.Regex.Escape(Names(0)) & ")(?=.*STAFF NAME +: " & System.Text.RegularExpressions.Regex.Escape(Names(1)) & ")")
     End Sub
 
-    ' As SalaryReportsPostingThatFailsKeepsTheOldRecords: the second row's StaffSalary insert fails on a unique index,
-    ' and the whole posting is rolled back.
     <Fact>
     Public Sub SalaryReportsQPostingThatFailsKeepsTheOldRecords()
-        Staff(1621, "Q74D STAFF", 12000) : Posted(1621, 12000)
-        Staff(1622, "Q74E STAFF", 8000) : Posted(1622, 8000)
-        Sql("Main", "UPDATE StaffSalary SET AttnCode='1622' WHERE Oper_Code=1622; CREATE UNIQUE INDEX PostOnce ON StaffSalary (Oper_Code, AttnCode)")
-        Try
-            AsCompany("SRR74", Function()
-                                   Click(Forms.MainForm.MnuSalaryReport)
-                                   Dim F = Forms.FrmSalaryReportsQ
-                                   Ui.Messages.Clear()
-                                   TypeInto(F.cboStaff, "")
-                                   F.DtpFrDate.Value = Month1 : F.DtpToDate.Value = Month1.AddMonths(1).AddDays(-1)
-                                   Click(F.Button1)
-                                   For Each Code In {1621, 1622}
-                                       F.Msf.Row = Enumerable.Range(1, F.Msf.Rows.Count - 1).First(Function(I) Val(F.Msf.Item(I, 15)) = Code)
-                                       Press(F.Msf, Keys.Space)
-                                   Next
-                                   Ui.Answers.Enqueue("OK") : Ui.Answers.Enqueue("Yes") : Ui.Dialogs.Enqueue(Answer("*1"))
-                                   Press(F.Msf, Keys.F3)
-                                   F.Close()
-                                   Return 0
-                               End Function)
-        Finally
-            Sql("Main", "DROP INDEX StaffSalary.PostOnce")
-        End Try
-        Assert.Equal({"2 Records Selected", "Do You Want UpDate"}, Ui.Messages.Take(2))
-        Assert.Equal("Insert Failed Kindly ReTry", Ui.Messages.Last())
-        For Each Table In {"StaffSalary", "StaffPerfomance", "StaffESIPF"}
-            Assert.Equal(2, CInt(Sql("Main", "SELECT COUNT(*) FROM " & Table & " WHERE Oper_Code IN (1621, 1622) AND De IS NULL")))
-            Assert.Equal(2, CInt(Sql("Main", "SELECT COUNT(*) FROM " & Table & " WHERE Oper_Code IN (1621, 1622)")))
-        Next
+        Dim Messages = PostingThatFails(1621, 1622, "SRR74", "AttnCode", Function() Forms.MainForm.MnuSalaryReport, Function() Forms.FrmSalaryReportsQ, 15, "OK", "Yes")
+        Assert.Equal({"2 Records Selected", "Do You Want UpDate"}, Messages.Take(2))
     End Sub
 
     <Fact>
@@ -620,38 +605,9 @@ Public Class SalaryTests
         IO.File.Delete(Ps)
     End Sub
 
-    ' As SalaryReportsPostingThatFailsKeepsTheOldRecords: the second row's StaffSalary insert fails on a unique index,
-    ' and the whole posting is rolled back.
     <Fact>
     Public Sub SalaryMastersPostingThatFailsKeepsTheOldRecords()
-        Staff(1821, "MSTC STAFF", 12000) : Posted(1821, 12000)
-        Staff(1822, "MSTD STAFF", 8000) : Posted(1822, 8000)
-        Sql("Main", "UPDATE StaffSalary SET CusCode=1822 WHERE Oper_Code=1822; CREATE UNIQUE INDEX PostOnce ON StaffSalary (Oper_Code, CusCode)")
-        Try
-            AsCompany("ANNAI", Function()
-                                   Click(Forms.MainForm.MnuSalaryReport)
-                                   Dim F = Forms.FrmSalaryMasters
-                                   Ui.Messages.Clear()
-                                   TypeInto(F.cboStaff, "")
-                                   F.DtpFrDate.Value = Month1 : F.DtpToDate.Value = Month1.AddMonths(1).AddDays(-1)
-                                   Click(F.Button1)
-                                   For Each Code In {1821, 1822}
-                                       F.Msf.Row = Enumerable.Range(1, F.Msf.Rows.Count - 1).First(Function(I) Val(F.Msf.Item(I, 19)) = Code)
-                                       Press(F.Msf, Keys.Space)
-                                   Next
-                                   Ui.Answers.Enqueue("Yes") : Ui.Dialogs.Enqueue(Answer("*1"))
-                                   Press(F.Msf, Keys.F3)
-                                   F.Close()
-                                   Return 0
-                               End Function)
-        Finally
-            Sql("Main", "DROP INDEX StaffSalary.PostOnce")
-        End Try
-        Assert.Equal("Insert Failed Kindly ReTry", Ui.Messages.Last())
-        For Each Table In {"StaffSalary", "StaffPerfomance", "StaffESIPF"}
-            Assert.Equal(2, CInt(Sql("Main", "SELECT COUNT(*) FROM " & Table & " WHERE Oper_Code IN (1821, 1822) AND De IS NULL")))
-            Assert.Equal(2, CInt(Sql("Main", "SELECT COUNT(*) FROM " & Table & " WHERE Oper_Code IN (1821, 1822)")))
-        Next
+        PostingThatFails(1821, 1822, "ANNAI", "CusCode", Function() Forms.MainForm.MnuSalaryReport, Function() Forms.FrmSalaryMasters, 19, "Yes")
     End Sub
 
     <Fact>
@@ -750,38 +706,9 @@ Public Class SalaryTests
         IO.File.Delete(Ps)
     End Sub
 
-    ' As SalaryReportsPostingThatFailsKeepsTheOldRecords: the second row's StaffSalary insert fails on a unique index,
-    ' and the whole posting is rolled back.
     <Fact>
     Public Sub SalarySPostingThatFailsKeepsTheOldRecords()
-        Staff(1921, "STATE STAFF", 12000) : Posted(1921, 12000)
-        Staff(1922, "STATF STAFF", 8000) : Posted(1922, 8000)
-        Sql("Main", "UPDATE StaffSalary SET CusCode=1922 WHERE Oper_Code=1922; CREATE UNIQUE INDEX PostOnce ON StaffSalary (Oper_Code, CusCode)")
-        Try
-            AsCompany("SRR74", Function()
-                                   Click(Forms.MainForm.MnuSalarys)
-                                   Dim F = Forms.FrmSalaryS
-                                   Ui.Messages.Clear()
-                                   TypeInto(F.cboStaff, "") : TypeInto(F.TxtDA, "")
-                                   F.DtpFrDate.Value = Month1 : F.DtpToDate.Value = Month1.AddMonths(1).AddDays(-1)
-                                   Click(F.Button1)
-                                   For Each Code In {1921, 1922}
-                                       F.Msf.Row = Enumerable.Range(1, F.Msf.Rows.Count - 1).First(Function(I) Val(F.Msf.Item(I, 19)) = Code)
-                                       Press(F.Msf, Keys.Space)
-                                   Next
-                                   Ui.Answers.Enqueue("Yes") : Ui.Dialogs.Enqueue(Answer("*1"))
-                                   Press(F.Msf, Keys.F3)
-                                   F.Close()
-                                   Return 0
-                               End Function)
-        Finally
-            Sql("Main", "DROP INDEX StaffSalary.PostOnce")
-        End Try
-        Assert.Equal("Insert Failed Kindly ReTry", Ui.Messages.Last())
-        For Each Table In {"StaffSalary", "StaffPerfomance", "StaffESIPF"}
-            Assert.Equal(2, CInt(Sql("Main", "SELECT COUNT(*) FROM " & Table & " WHERE Oper_Code IN (1921, 1922) AND De IS NULL")))
-            Assert.Equal(2, CInt(Sql("Main", "SELECT COUNT(*) FROM " & Table & " WHERE Oper_Code IN (1921, 1922)")))
-        Next
+        PostingThatFails(1921, 1922, "SRR74", "CusCode", Function() Forms.MainForm.MnuSalarys, Function() Forms.FrmSalaryS, 19, "Yes")
     End Sub
 
     <Fact>
